@@ -1,0 +1,62 @@
+using System;
+using System.Runtime.CompilerServices;
+using System.Runtime.InteropServices;
+namespace BelviMex.Interop.quameTo
+{
+    /// <summary>
+    /// ClassInterface 0 means no class interface is generated; members are reached only through
+    /// _AreaInf and AreaInf.
+    /// </summary>
+    [ComImport, TypeLibType((short)2), ClassInterface((short)0), Guid("F7901D77-A89A-4A62-AA77-F60568789688")]
+    public class AreaInfClass : _AreaInf, AreaInf
+    {
+        /// <summary>
+        /// Each DispId must match the type library; a wrong number dispatches to a different member
+        /// at run time with no compile-time error.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809370)]
+        public virtual extern void Clear();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809371)]
+        public virtual extern void InitializeFlags([In] SQLFlagConstants Value);
+        /// <summary>
+        /// Optional parameters here have no C# default value, so C# callers must still pass an
+        /// argument.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809372)]
+        public virtual extern bool Add([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional] DatabaseAddConstants Options);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809373)]
+        public virtual extern bool AddBuffer([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional] DatabaseAddConstants Options);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809374)]
+        public virtual extern bool Edit([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809375)]
+        public virtual extern bool Delete([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809376)]
+        public virtual extern bool DeleteBuffer([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809377)]
+        public virtual extern bool Find([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional] int Options);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809378)]
+        public virtual extern bool FillList([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, MarshalAs(UnmanagedType.IDispatch)] object ListToFill);
+        /// <summary>
+        /// UpdateRec and AddRec take the interface type and not AreaInfClass, so any object that
+        /// implements AreaInf can be passed.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809379)]
+        public virtual extern void UpdateRec([In, MarshalAs(UnmanagedType.Interface)] AreaInf Value);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809380)]
+        public virtual extern void AddRec([In, MarshalAs(UnmanagedType.Interface)] AreaInf Value);
+        /// <summary>
+        /// GotoRec, FirstRec, NextRec, PrevRec and LastRec use the consecutive DispIds 1610809381
+        /// to 1610809385; keep them in step with _AreaInf.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809381)]
+        public virtual extern bool GotoRec([In] int Index);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809382)]
+        public virtual extern bool FirstRec();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809383)]
+        public virtual extern bool NextRec();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809384)]
+        public virtual extern bool PrevRec();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809385)]
+        public virtual extern bool LastRec();
+    }
+}

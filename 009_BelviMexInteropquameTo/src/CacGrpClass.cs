@@ -1,0 +1,53 @@
+using System;
+using System.Runtime.CompilerServices;
+using System.Runtime.InteropServices;
+namespace BelviMex.Interop.quameTo
+{
+    /// <summary>
+    /// DispIds start two lower than in CacDatClass (Clear is 1610809368), so copying IDs from
+    /// another class would misroute calls.
+    /// </summary>
+    [ComImport, TypeLibType((short)2), ClassInterface((short)0), Guid("C86272BE-2644-4C7B-8180-0CD0D1155279")]
+    public class CacGrpClass : _CacGrp, CacGrp
+    {
+        /// <summary>
+        /// Each member keeps the DispId for its place in the sequence; inserting a member here
+        /// without matching the type library shifts nothing automatically.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809368)]
+        public virtual extern void Clear();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809369)]
+        public virtual extern void InitializeFlags([In] SQLFlagConstants Value);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809370)]
+        public virtual extern bool Add([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional] DatabaseAddConstants Options);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809371)]
+        public virtual extern bool AddBuffer([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional] DatabaseAddConstants Options);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809372)]
+        public virtual extern bool Edit([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809373)]
+        public virtual extern bool Delete([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809374)]
+        public virtual extern bool DeleteBuffer([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809375)]
+        public virtual extern bool Find([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional] int Options);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809376)]
+        public virtual extern bool FillList([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, MarshalAs(UnmanagedType.IDispatch)] object ListToFill);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809377)]
+        public virtual extern void UpdateRec([In, MarshalAs(UnmanagedType.Interface)] CacGrp Value);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809378)]
+        public virtual extern void AddRec([In, MarshalAs(UnmanagedType.Interface)] CacGrp Value);
+        /// <summary>
+        /// Cursor members use 1610809379 to 1610809383.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809379)]
+        public virtual extern bool GotoRec([In] int Index);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809380)]
+        public virtual extern bool FirstRec();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809381)]
+        public virtual extern bool NextRec();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809382)]
+        public virtual extern bool PrevRec();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809383)]
+        public virtual extern bool LastRec();
+    }
+}

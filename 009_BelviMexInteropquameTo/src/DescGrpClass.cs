@@ -1,0 +1,70 @@
+namespace BelviMex.Interop.quameTo {
+  using System;
+  using System.Runtime.CompilerServices;
+  using System.Runtime.InteropServices;
+  /// <summary>
+  /// Runtime-callable wrapper for the COM class with this GUID. Calls go through the runtime to the
+  /// COM object, so the declarations must match the type library exactly.
+  /// </summary>
+  [ClassInterface(ClassInterfaceType.None)]
+  [Guid("01375221-8ED8-418E-928D-EC3DCFB881BC")]
+  [TypeLibType(TypeLibTypeFlags.FCanCreate)]
+  [ComImport()]
+  public class DescGrpClass : _DescGrp, DescGrp {
+    /// <summary>
+    /// The DispIds here begin two lower than in DeptInfClass, and they must match _DescGrp. Copying
+    /// ids from another class would send the call to the wrong member.
+    /// </summary>
+    [DispId(1610809368)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern void Clear();
+    [DispId(1610809369)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern void InitializeFlags([In] SQLFlagConstants Value);
+    [DispId(1610809370)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern bool Add([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional()] DatabaseAddConstants Options);
+    [DispId(1610809371)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern bool AddBuffer([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional()] DatabaseAddConstants Options);
+    [DispId(1610809372)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern bool Edit([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+    [DispId(1610809373)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern bool Delete([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+    [DispId(1610809374)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern bool DeleteBuffer([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+    [DispId(1610809375)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern bool Find([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional()] int Options);
+    [DispId(1610809376)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern bool FillList([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, MarshalAs(UnmanagedType.IDispatch)] object ListToFill);
+    [DispId(1610809377)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern void UpdateRec([In, MarshalAs(UnmanagedType.Interface)] DescGrp Value);
+    [DispId(1610809378)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern void AddRec([In, MarshalAs(UnmanagedType.Interface)] DescGrp Value);
+    /// <summary>
+    /// Returns false rather than throwing, so callers should check it before reading the record.
+    /// </summary>
+    [DispId(1610809379)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern bool GotoRec([In] int Index);
+    [DispId(1610809380)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern bool FirstRec();
+    [DispId(1610809381)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern bool NextRec();
+    [DispId(1610809382)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern bool PrevRec();
+    [DispId(1610809383)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    public virtual extern bool LastRec();
+  }
+}

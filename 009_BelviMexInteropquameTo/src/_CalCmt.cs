@@ -1,0 +1,43 @@
+using System;
+using System.Runtime.InteropServices;
+namespace BelviMex.Interop.quameTo
+{
+    /// <summary>
+    /// Dispatch interface for calibration-comment records with the same record and cursor methods.
+    /// </summary>
+    [TypeLibType((short)4112), Guid("36A54B4F-9B52-481F-88F3-EB120E99FD81")]
+    public interface _CalCmt
+    {
+        void Clear();
+        void InitializeFlags([In] SQLFlagConstants Value);
+        [return: MarshalAs(UnmanagedType.VariantBool)]
+        bool Add([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional] DatabaseAddConstants Options);
+        [return: MarshalAs(UnmanagedType.VariantBool)]
+        bool AddBuffer([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional] DatabaseAddConstants Options);
+        [return: MarshalAs(UnmanagedType.VariantBool)]
+        bool Edit([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+        [return: MarshalAs(UnmanagedType.VariantBool)]
+        bool Delete([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+        [return: MarshalAs(UnmanagedType.VariantBool)]
+        bool DeleteBuffer([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+        [return: MarshalAs(UnmanagedType.VariantBool)]
+        bool Find([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional] int Options);
+        [return: MarshalAs(UnmanagedType.VariantBool)]
+        bool FillList([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, MarshalAs(UnmanagedType.IDispatch)] object ListToFill);
+        /// <summary>
+        /// Takes a CalCmt, so records of other types cannot be passed here.
+        /// </summary>
+        void UpdateRec([In, MarshalAs(UnmanagedType.Interface)] CalCmt Value);
+        void AddRec([In, MarshalAs(UnmanagedType.Interface)] CalCmt Value);
+        [return: MarshalAs(UnmanagedType.VariantBool)]
+        bool GotoRec([In] int Index);
+        [return: MarshalAs(UnmanagedType.VariantBool)]
+        bool FirstRec();
+        [return: MarshalAs(UnmanagedType.VariantBool)]
+        bool NextRec();
+        [return: MarshalAs(UnmanagedType.VariantBool)]
+        bool PrevRec();
+        [return: MarshalAs(UnmanagedType.VariantBool)]
+        bool LastRec();
+    }
+}

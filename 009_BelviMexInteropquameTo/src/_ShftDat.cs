@@ -1,0 +1,96 @@
+namespace BelviMex.Interop.quameTo {
+    using System;
+    using System.Runtime.CompilerServices;
+    using System.Runtime.InteropServices;
+    
+    
+    /// <summary>
+    /// The runtime finds this interface on the COM object by this GUID, and the methods are called
+    /// through the object's table in the order declared here. Changing the GUID, or adding,
+    /// removing or reordering members, breaks calls into the component.
+    /// </summary>
+    [ComImport()]
+    [Guid("A9FA8097-810F-4D10-AE07-B8A84B22ED49")]
+    [TypeLibType(((short)(4304)))]
+    public interface _ShftDat {
+        /// <summary>
+        /// InternalCall with no body means the call goes straight to the COM object. The DispIds
+        /// here continue in order from this member, and late-bound callers use the same numbers.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809370)]
+        void Clear();
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809371)]
+        void InitializeFlags([In()] SQLFlagConstants Value);
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809372)]
+        bool Add([In()] [MarshalAs(UnmanagedType.Interface)] Database DB, [In()] [Optional()] DatabaseAddConstants Options);
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809373)]
+        bool AddBuffer([In()] [MarshalAs(UnmanagedType.Interface)] Database DB, [In()] [Optional()] DatabaseAddConstants Options);
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809374)]
+        bool Edit([In()] [MarshalAs(UnmanagedType.Interface)] Database DB);
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809375)]
+        bool Delete([In()] [MarshalAs(UnmanagedType.Interface)] Database DB);
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809376)]
+        bool DeleteBuffer([In()] [MarshalAs(UnmanagedType.Interface)] Database DB);
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809377)]
+        bool Find([In()] [MarshalAs(UnmanagedType.Interface)] Database DB, [In()] [Optional()] int Options);
+        
+        /// <summary>
+        /// ListToFill is marshalled as IDispatch, so the object passed must expose IDispatch or the
+        /// call fails before it reaches the component.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809378)]
+        bool FillList([In()] [MarshalAs(UnmanagedType.Interface)] Database DB, [In()] [MarshalAs(UnmanagedType.IDispatch)] object ListToFill);
+        
+        /// <summary>
+        /// UpdateRec and AddRec take a ShftDat interface pointer, so the argument must be a COM
+        /// object of that type.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809379)]
+        void UpdateRec([In()] [MarshalAs(UnmanagedType.Interface)] ShftDat Value);
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809380)]
+        void AddRec([In()] [MarshalAs(UnmanagedType.Interface)] ShftDat Value);
+        
+        /// <summary>
+        /// GotoRec and the First, Next, Prev and Last calls report through their bool result rather
+        /// than throwing, so callers should check it before reading the record.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809381)]
+        bool GotoRec([In()] int Index);
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809382)]
+        bool FirstRec();
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809383)]
+        bool NextRec();
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809384)]
+        bool PrevRec();
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809385)]
+        bool LastRec();
+    }
+}

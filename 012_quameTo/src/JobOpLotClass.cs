@@ -1,0 +1,51 @@
+namespace quameTo
+{
+    using System;
+    using System.Runtime.CompilerServices;
+    using System.Runtime.InteropServices;
+
+    /// <summary>
+    /// ComImport with this Guid makes "new JobOpLotClass()" create the registered COM object; the
+    /// Guid must match the type library or creation fails.
+    /// </summary>
+    [ClassInterface(ClassInterfaceType.None), Guid("5DDA32B4-04ED-4DB3-BF70-99AE65C251E9"), TypeLibType(TypeLibTypeFlags.FCanCreate), ComImport]
+    public class JobOpLotClass : _JobOpLot, JobOpLot
+    {
+        /// <summary>
+        /// The CLR forwards each extern call to the COM object by dispatch id; these ids must stay
+        /// as in the type library or calls reach the wrong method.
+        /// </summary>
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030014)]
+        public virtual extern void Clear();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030015)]
+        public virtual extern void InitializeFlags([In] SQLFlagConstants Value);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030016)]
+        public virtual extern bool Add([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional] DatabaseAddConstants Options);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030017)]
+        public virtual extern bool AddBuffer([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional] DatabaseAddConstants Options);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030018)]
+        public virtual extern bool Edit([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030019)]
+        public virtual extern bool Delete([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6003001a)]
+        public virtual extern bool DeleteBuffer([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6003001b)]
+        public virtual extern bool Find([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, Optional] int Options);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6003001c)]
+        public virtual extern bool FillList([In, MarshalAs(UnmanagedType.Interface)] Database DB, [In, MarshalAs(UnmanagedType.IDispatch)] object ListToFill);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6003001d)]
+        public virtual extern void UpdateRec([In, MarshalAs(UnmanagedType.Interface)] JobOpLot Value);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6003001e)]
+        public virtual extern void AddRec([In, MarshalAs(UnmanagedType.Interface)] JobOpLot Value);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6003001f)]
+        public virtual extern bool GotoRec([In] int Index);
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030020)]
+        public virtual extern bool FirstRec();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030021)]
+        public virtual extern bool NextRec();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030022)]
+        public virtual extern bool PrevRec();
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030023)]
+        public virtual extern bool LastRec();
+    }
+}

@@ -1,0 +1,14 @@
+Option Explicit On
+Imports Microsoft.VisualBasic
+
+Namespace Utility.INI
+
+    ''' <summary>
+    ''' Values start at 1, so a default HiveConstants of 0 matches no member.
+    ''' </summary>
+    Public Enum HiveConstants As Integer
+        CurrentUser = 1
+        LocalMachine = 2
+    End Enum
+
+End Namespace
