@@ -59,14 +59,43 @@ namespace AxsolneRa
     public delegate void __ParetoChart_KeyPressEventHandler(object sender, __ParetoChart_KeyPressEvent e);
 
     /// <summary>
-    /// The ControlChart and CapabilityChart handlers name event data types that are not defined in
-    /// this file.
+    /// The ControlChart handlers and their event data stand in AxControlChart.cs.
     /// </summary>
-    public delegate void __ControlChart_KeydownEventHandler(object sender, __ControlChart_KeydownEvent e);
+    public class __CapabilityChart_KeydownEvent
+    {
+        public short keyCode;
 
-    public delegate void __ControlChart_KeyUpEventHandler(object sender, __ControlChart_KeyUpEvent e);
+        public short shift;
 
-    public delegate void __ControlChart_KeyPressEventHandler(object sender, __ControlChart_KeyPressEvent e);
+        public __CapabilityChart_KeydownEvent(short keyCode, short shift)
+        {
+            this.keyCode = keyCode;
+            this.shift = shift;
+        }
+    }
+
+    public class __CapabilityChart_KeyPressEvent
+    {
+        public short keyAscii;
+
+        public __CapabilityChart_KeyPressEvent(short keyAscii)
+        {
+            this.keyAscii = keyAscii;
+        }
+    }
+
+    public class __CapabilityChart_KeyUpEvent
+    {
+        public short keyCode;
+
+        public short shift;
+
+        public __CapabilityChart_KeyUpEvent(short keyCode, short shift)
+        {
+            this.keyCode = keyCode;
+            this.shift = shift;
+        }
+    }
 
     public delegate void __CapabilityChart_KeydownEventHandler(object sender, __CapabilityChart_KeydownEvent e);
 

@@ -81,6 +81,79 @@ namespace solneRa
 	[TypeLibType(((short)(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual)))]
 	public interface _ParetoChart
 	{
+		// The properties that the AxsolneRa wrapper reads and writes, with the DispIds it gives them.
+		[DispId(0x68030000)]
+		int ScaleWidth { get; }
+		[DispId(0x68030001)]
+		int ScaleTop { get; }
+		[DispId(0x68030002)]
+		int ScaleLeft { get; }
+		[DispId(0x68030003)]
+		int ScaleHeight { get; }
+		[DispId(0x68030004)]
+		VBRUN.ScaleModeConstants ScaleMode { get; }
+		[DispId(0x68030005)]
+		object PAResults { get; }
+		[DispId(0x68030006)]
+		object PADisplay { get; set; }
+		[DispId(0x68030007)]
+		object PAProcessing { get; set; }
+		[DispId(0x68030008)]
+		object DataSelect { get; set; }
+		[DispId(0x68030009)]
+		object Language { get; set; }
+		[DispId(0x6803000A)]
+		object Database { get; set; }
+		[DispId(0x6803000B)]
+		double SizeFactor { get; set; }
+		[DispId(0x6803000C)]
+		bool ShowGridLines { get; set; }
+		[DispId(0x6803000D)]
+		gpGraphAxis ShowAxisTitle { get; set; }
+		[DispId(0x6803000E)]
+		gpGraphAxis ShowAxisLabels { get; set; }
+		[DispId(0x6803000F)]
+		double MaxPercent { get; set; }
+		[DispId(0x68030010)]
+		bool ShowEmptyBins { get; set; }
+		[DispId(0x68030011)]
+		paAccumulationTypes AccumulationType { get; set; }
+		[DispId(0x68030012)]
+		paProcessingTypes ProcessingType { get; set; }
+		[DispId(0x68030013)]
+		System.DateTime StartTime { get; set; }
+		[DispId(0x68030014)]
+		int TimeInterval { get; set; }
+		[DispId(0x68030015)]
+		paTimePeriods TIMEPERIOD { get; set; }
+		[DispId(0x68030016)]
+		string MinorName { get; set; }
+		[DispId(0x68030017)]
+		string MajorName { get; set; }
+		[DispId(0x68030018)]
+		paBinTypes BinTypeMinor { get; set; }
+		[DispId(0x68030019)]
+		paBinTypes BinTypeMajor { get; set; }
+		[DispId(0x6803001A)]
+		paResourceTypes ResourceType { get; set; }
+		[DispId(0x6803001B)]
+		int BinCount { get; set; }
+		[DispId(0x6803001C)]
+		string Test { get; set; }
+		[DispId(0x6803001D)]
+		string Process { get; set; }
+		[DispId(0x6803001E)]
+		string Part { get; set; }
+		[DispId(0x6803001F)]
+		int MaximumItems { get; set; }
+		[DispId(0x68030020)]
+		DateRangePeriods DateRangePeriod { get; set; }
+		[DispId(0x68030021)]
+		int DateRangeInterval { get; set; }
+		[DispId(0x68030022)]
+		bool Visible { get; set; }
+		[DispId(0x68030023)]
+		bool Border { get; set; }
 		
 		/// <summary>
 		/// DispIds on _ParetoChart sit one below those of the same methods on _CapabilityChart and
@@ -184,6 +257,79 @@ namespace solneRa
 	[TypeLibType(((short)(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual)))]
 	public interface _CapabilityChart
 	{
+		// The properties that the AxsolneRa wrapper reads and writes, with the DispIds it gives them.
+		[DispId(0x68030000)]
+		double SizeFactor { get; set; }
+		[DispId(0x68030001)]
+		int ScaleWidth { get; }
+		[DispId(0x68030002)]
+		int ScaleTop { get; }
+		[DispId(0x68030003)]
+		int ScaleLeft { get; }
+		[DispId(0x68030004)]
+		int ScaleHeight { get; }
+		[DispId(0x68030005)]
+		VBRUN.ScaleModeConstants ScaleMode { get; }
+		[DispId(0x68030006)]
+		object CAResults { get; }
+		[DispId(0x68030007)]
+		object CADisplay { get; set; }
+		[DispId(0x68030008)]
+		object CAProcessing { get; set; }
+		[DispId(0x68030009)]
+		object DataSelect { get; set; }
+		[DispId(0x6803000A)]
+		object Language { get; set; }
+		[DispId(0x6803000B)]
+		object Database { get; set; }
+		[DispId(0x6803000C)]
+		double YScaleValue { get; set; }
+		[DispId(0x6803000D)]
+		caYScaleTypes YScaleType { get; set; }
+		[DispId(0x6803000E)]
+		bool ShowSpecMarkers { get; set; }
+		[DispId(0x6803000F)]
+		bool ShowSDMarkers { get; set; }
+		[DispId(0x68030010)]
+		bool ShowMeanMarker { get; set; }
+		[DispId(0x68030011)]
+		bool ShowGridLines { get; set; }
+		[DispId(0x68030012)]
+		gpGraphAxis ShowAxisTitle { get; set; }
+		[DispId(0x68030013)]
+		gpGraphAxis ShowAxisLabels { get; set; }
+		[DispId(0x68030014)]
+		int Precision { get; set; }
+		[DispId(0x68030015)]
+		int CurveCount { get; set; }
+		[DispId(0x68030016)]
+		int BinCount { get; set; }
+		[DispId(0x68030017)]
+		double WindowMaximum { get; set; }
+		[DispId(0x68030018)]
+		double WindowMinimum { get; set; }
+		[DispId(0x68030019)]
+		double WindowSD { get; set; }
+		[DispId(0x6803001A)]
+		caWindowTypes WindowType { get; set; }
+		[DispId(0x6803001B)]
+		caFitTypes FitType { get; set; }
+		[DispId(0x6803001C)]
+		string Test { get; set; }
+		[DispId(0x6803001D)]
+		string Process { get; set; }
+		[DispId(0x6803001E)]
+		string Part { get; set; }
+		[DispId(0x6803001F)]
+		int MaximumItems { get; set; }
+		[DispId(0x68030020)]
+		DateRangePeriods DateRangePeriod { get; set; }
+		[DispId(0x68030021)]
+		int DateRangeInterval { get; set; }
+		[DispId(0x68030022)]
+		bool Visible { get; set; }
+		[DispId(0x68030023)]
+		bool Border { get; set; }
 		
 		/// <summary>
 		/// Refresh is 0x60030032 here, 0x60030031 on the Pareto chart and 0x6003002F on the control
@@ -326,6 +472,75 @@ namespace solneRa
 	[Guid("C9D375DC-4CCC-4C14-9D12-90544F7A8E06")]
 	public interface _ControlChart
 	{
+		// The properties that the AxsolneRa wrapper reads and writes, with the DispIds it gives them.
+		[DispId(0x68030000)]
+		double SizeFactor { get; set; }
+		[DispId(0x68030001)]
+		int ScaleWidth { get; }
+		[DispId(0x68030002)]
+		int ScaleTop { get; }
+		[DispId(0x68030003)]
+		int ScaleLeft { get; }
+		[DispId(0x68030004)]
+		int ScaleHeight { get; }
+		[DispId(0x68030005)]
+		VBRUN.ScaleModeConstants ScaleMode { get; }
+		[DispId(0x68030006)]
+		object CCResults { get; }
+		[DispId(0x68030007)]
+		object CCDisplay { get; set; }
+		[DispId(0x68030008)]
+		object CCProcessing { get; set; }
+		[DispId(0x68030009)]
+		object DataSelect { get; set; }
+		[DispId(0x6803000A)]
+		ccGraph3Types Graph3Type { get; set; }
+		[DispId(0x6803000B)]
+		ccGraph2Types Graph2Type { get; set; }
+		[DispId(0x6803000C)]
+		ccGraph1Types Graph1Type { get; set; }
+		[DispId(0x6803000D)]
+		int PrecisionGraph3 { get; set; }
+		[DispId(0x6803000E)]
+		int PrecisionGraph2 { get; set; }
+		[DispId(0x6803000F)]
+		int PrecisionGraph1 { get; set; }
+		[DispId(0x68030010)]
+		bool ShowGraph3 { get; set; }
+		[DispId(0x68030011)]
+		bool ShowGraph2 { get; set; }
+		[DispId(0x68030012)]
+		bool ShowGraph1 { get; set; }
+		[DispId(0x68030013)]
+		object Language { get; set; }
+		[DispId(0x68030014)]
+		object Database { get; set; }
+		[DispId(0x68030015)]
+		gpGraphAxis ShowGridLines { get; set; }
+		[DispId(0x68030016)]
+		gpGraphAxis ShowAxisTitle { get; set; }
+		[DispId(0x68030017)]
+		gpGraphAxis ShowAxisLabels { get; set; }
+		[DispId(0x68030018)]
+		ccMarkerTypes ShowAlarmMarkers { get; set; }
+		[DispId(0x68030019)]
+		ccMarkerTypes ShowLimitMarkers { get; set; }
+		[DispId(0x6803001A)]
+		string Test { get; set; }
+		[DispId(0x6803001B)]
+		string Process { get; set; }
+		[DispId(0x6803001C)]
+		string Part { get; set; }
+		[DispId(0x6803001D)]
+		int MaximumItems { get; set; }
+		[DispId(0x6803001E)]
+		DateRangePeriods DateRangePeriod { get; set; }
+		[DispId(0x6803001F)]
+		int DateRangeInterval { get; set; }
+		[DispId(0x68030020)]
+		bool Visible { get; set; }
+		[DispId(0x68030021)]
+		bool Border { get; set; }
 		
 		[DispId(0x6003002F)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -421,6 +636,86 @@ namespace solneRa
 	[ComImport()]
 	public class CapabilityChartClass : _CapabilityChart, CapabilityChart, __CapabilityChart_Event
 	{
+		// The properties that the AxsolneRa wrapper reads and writes, with the DispIds it gives them.
+		[DispId(0x68030000)]
+		public virtual extern double SizeFactor { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030001)]
+		public virtual extern int ScaleWidth { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030002)]
+		public virtual extern int ScaleTop { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030003)]
+		public virtual extern int ScaleLeft { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030004)]
+		public virtual extern int ScaleHeight { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030005)]
+		public virtual extern VBRUN.ScaleModeConstants ScaleMode { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030006)]
+		public virtual extern object CAResults { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030007)]
+		public virtual extern object CADisplay { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030008)]
+		public virtual extern object CAProcessing { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030009)]
+		public virtual extern object DataSelect { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000A)]
+		public virtual extern object Language { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000B)]
+		public virtual extern object Database { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000C)]
+		public virtual extern double YScaleValue { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000D)]
+		public virtual extern caYScaleTypes YScaleType { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000E)]
+		public virtual extern bool ShowSpecMarkers { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000F)]
+		public virtual extern bool ShowSDMarkers { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030010)]
+		public virtual extern bool ShowMeanMarker { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030011)]
+		public virtual extern bool ShowGridLines { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030012)]
+		public virtual extern gpGraphAxis ShowAxisTitle { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030013)]
+		public virtual extern gpGraphAxis ShowAxisLabels { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030014)]
+		public virtual extern int Precision { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030015)]
+		public virtual extern int CurveCount { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030016)]
+		public virtual extern int BinCount { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030017)]
+		public virtual extern double WindowMaximum { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030018)]
+		public virtual extern double WindowMinimum { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030019)]
+		public virtual extern double WindowSD { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001A)]
+		public virtual extern caWindowTypes WindowType { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001B)]
+		public virtual extern caFitTypes FitType { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001C)]
+		public virtual extern string Test { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001D)]
+		public virtual extern string Process { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001E)]
+		public virtual extern string Part { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001F)]
+		public virtual extern int MaximumItems { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030020)]
+		public virtual extern DateRangePeriods DateRangePeriod { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030021)]
+		public virtual extern int DateRangeInterval { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030022)]
+		public virtual extern bool Visible { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030023)]
+		public virtual extern bool Border { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		
+		// The events of __CapabilityChart; the runtime hands adding and removing a handler to __CapabilityChart_EventProvider.
+		public virtual extern event __CapabilityChart_ClickEventHandler Click;
+		public virtual extern event __CapabilityChart_DblClickEventHandler DblClick;
+		public virtual extern event __CapabilityChart_KeydownEventHandler Keydown;
+		public virtual extern event __CapabilityChart_KeyPressEventHandler KeyPress;
+		public virtual extern event __CapabilityChart_KeyUpEventHandler KeyUp;
 		
 		/// <summary>
 		/// These DispIds must stay identical to the ones on _CapabilityChart, or calls through the
@@ -454,6 +749,82 @@ namespace solneRa
 	[ComImport()]
 	public class ControlChartClass : _ControlChart, ControlChart, __ControlChart_Event
 	{
+		// The properties that the AxsolneRa wrapper reads and writes, with the DispIds it gives them.
+		[DispId(0x68030000)]
+		public virtual extern double SizeFactor { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030001)]
+		public virtual extern int ScaleWidth { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030002)]
+		public virtual extern int ScaleTop { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030003)]
+		public virtual extern int ScaleLeft { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030004)]
+		public virtual extern int ScaleHeight { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030005)]
+		public virtual extern VBRUN.ScaleModeConstants ScaleMode { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030006)]
+		public virtual extern object CCResults { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030007)]
+		public virtual extern object CCDisplay { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030008)]
+		public virtual extern object CCProcessing { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030009)]
+		public virtual extern object DataSelect { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000A)]
+		public virtual extern ccGraph3Types Graph3Type { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000B)]
+		public virtual extern ccGraph2Types Graph2Type { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000C)]
+		public virtual extern ccGraph1Types Graph1Type { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000D)]
+		public virtual extern int PrecisionGraph3 { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000E)]
+		public virtual extern int PrecisionGraph2 { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000F)]
+		public virtual extern int PrecisionGraph1 { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030010)]
+		public virtual extern bool ShowGraph3 { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030011)]
+		public virtual extern bool ShowGraph2 { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030012)]
+		public virtual extern bool ShowGraph1 { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030013)]
+		public virtual extern object Language { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030014)]
+		public virtual extern object Database { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030015)]
+		public virtual extern gpGraphAxis ShowGridLines { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030016)]
+		public virtual extern gpGraphAxis ShowAxisTitle { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030017)]
+		public virtual extern gpGraphAxis ShowAxisLabels { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030018)]
+		public virtual extern ccMarkerTypes ShowAlarmMarkers { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030019)]
+		public virtual extern ccMarkerTypes ShowLimitMarkers { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001A)]
+		public virtual extern string Test { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001B)]
+		public virtual extern string Process { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001C)]
+		public virtual extern string Part { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001D)]
+		public virtual extern int MaximumItems { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001E)]
+		public virtual extern DateRangePeriods DateRangePeriod { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001F)]
+		public virtual extern int DateRangeInterval { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030020)]
+		public virtual extern bool Visible { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030021)]
+		public virtual extern bool Border { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		
+		// The events of __ControlChart; the runtime hands adding and removing a handler to __ControlChart_EventProvider.
+		public virtual extern event __ControlChart_ClickEventHandler Click;
+		public virtual extern event __ControlChart_DblClickEventHandler DblClick;
+		public virtual extern event __ControlChart_KeydownEventHandler Keydown;
+		public virtual extern event __ControlChart_KeyPressEventHandler KeyPress;
+		public virtual extern event __ControlChart_KeyUpEventHandler KeyUp;
 		
 		/// <summary>
 		/// These ids must equal those on _ControlChart, including 0x6003002F for Refresh.
@@ -506,6 +877,86 @@ namespace solneRa
 	[ComImport()]
 	public class ParetoChartClass : _ParetoChart, ParetoChart, __ParetoChart_Event
 	{
+		// The properties that the AxsolneRa wrapper reads and writes, with the DispIds it gives them.
+		[DispId(0x68030000)]
+		public virtual extern int ScaleWidth { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030001)]
+		public virtual extern int ScaleTop { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030002)]
+		public virtual extern int ScaleLeft { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030003)]
+		public virtual extern int ScaleHeight { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030004)]
+		public virtual extern VBRUN.ScaleModeConstants ScaleMode { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030005)]
+		public virtual extern object PAResults { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+		[DispId(0x68030006)]
+		public virtual extern object PADisplay { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030007)]
+		public virtual extern object PAProcessing { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030008)]
+		public virtual extern object DataSelect { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030009)]
+		public virtual extern object Language { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000A)]
+		public virtual extern object Database { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000B)]
+		public virtual extern double SizeFactor { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000C)]
+		public virtual extern bool ShowGridLines { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000D)]
+		public virtual extern gpGraphAxis ShowAxisTitle { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000E)]
+		public virtual extern gpGraphAxis ShowAxisLabels { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803000F)]
+		public virtual extern double MaxPercent { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030010)]
+		public virtual extern bool ShowEmptyBins { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030011)]
+		public virtual extern paAccumulationTypes AccumulationType { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030012)]
+		public virtual extern paProcessingTypes ProcessingType { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030013)]
+		public virtual extern System.DateTime StartTime { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030014)]
+		public virtual extern int TimeInterval { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030015)]
+		public virtual extern paTimePeriods TIMEPERIOD { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030016)]
+		public virtual extern string MinorName { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030017)]
+		public virtual extern string MajorName { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030018)]
+		public virtual extern paBinTypes BinTypeMinor { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030019)]
+		public virtual extern paBinTypes BinTypeMajor { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001A)]
+		public virtual extern paResourceTypes ResourceType { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001B)]
+		public virtual extern int BinCount { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001C)]
+		public virtual extern string Test { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001D)]
+		public virtual extern string Process { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001E)]
+		public virtual extern string Part { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x6803001F)]
+		public virtual extern int MaximumItems { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030020)]
+		public virtual extern DateRangePeriods DateRangePeriod { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030021)]
+		public virtual extern int DateRangeInterval { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030022)]
+		public virtual extern bool Visible { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(0x68030023)]
+		public virtual extern bool Border { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		
+		// The events of __ParetoChart; the runtime hands adding and removing a handler to __ParetoChart_EventProvider.
+		public virtual extern event __ParetoChart_ClickEventHandler Click;
+		public virtual extern event __ParetoChart_DblClickEventHandler DblClick;
+		public virtual extern event __ParetoChart_KeydownEventHandler Keydown;
+		public virtual extern event __ParetoChart_KeyPressEventHandler KeyPress;
+		public virtual extern event __ParetoChart_KeyUpEventHandler KeyUp;
 		
 		/// <summary>
 		/// Refresh, CopyMeta and PlayMeta use 0x60030031, 0x60030035 and 0x60030036, the same as

@@ -26,7 +26,8 @@ namespace solneRa {
         /// one at a time. Adding the same handler twice creates two sinks, and it takes two removes
         /// to detach both.
         /// </summary>
-        public void add_Click(__ParetoChart_ClickEventHandler handler) {
+        public event __ParetoChart_ClickEventHandler Click {
+        add {
             // Locks on this instance, so adds and removes of all event kinds are serialized
             // against the shared list and connection point.
             System.Threading.Monitor.Enter(this);
@@ -43,20 +44,18 @@ namespace solneRa {
                 eventSinkHelper.m_dwCookie = cookie;
                 // Only this event's delegate is set on the sink. Remove methods use that to tell
                 // which event kind a sink belongs to.
-                eventSinkHelper.m_ClickDelegate = handler;
+                eventSinkHelper.m_ClickDelegate = value;
                 m_aEventSinkHelpers.Add(eventSinkHelper);
             } 
             finally {
                 System.Threading.Monitor.Exit(this);
             }
         }
-        /// <summary>
-        /// Detaches at most one sink: the first whose Click delegate equals the handler. Delegate
-        /// equality compares target and method, so a newly created delegate for the same method on
-        /// the same object still matches. If the list is null or empty, or nothing matches, it does
-        /// nothing.
-        /// </summary>
-        public void remove_Click(__ParetoChart_ClickEventHandler handler) {
+        // Detaches at most one sink: the first whose Click delegate equals the handler. Delegate
+        // equality compares target and method, so a newly created delegate for the same method on
+        // the same object still matches. If the list is null or empty, or nothing matches, it does
+        // nothing.
+        remove {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_aEventSinkHelpers != null) {
@@ -68,7 +67,7 @@ namespace solneRa {
                             __ParetoChart_SinkHelper eventSinkHelper = (__ParetoChart_SinkHelper)m_aEventSinkHelpers[i];
                             // Sinks registered for other events have a null Click delegate and are
                             // skipped.
-                            if (eventSinkHelper.m_ClickDelegate != null && eventSinkHelper.m_ClickDelegate.Equals(handler) == true) {
+                            if (eventSinkHelper.m_ClickDelegate != null && eventSinkHelper.m_ClickDelegate.Equals(value) == true) {
                                 // The loop breaks right after this, so the index shift from
                                 // RemoveAt never affects the scan.
                                 m_aEventSinkHelpers.RemoveAt(i);
@@ -95,10 +94,12 @@ namespace solneRa {
                 System.Threading.Monitor.Exit(this);
             }
         }
+        }
         /// <summary>
-        /// Same scheme as add_Click, storing the handler in the sink's DblClick slot.
+        /// Same scheme as Click's add, storing the handler in the sink's DblClick slot.
         /// </summary>
-        public void add_DblClick(__ParetoChart_DblClickEventHandler handler) {
+        public event __ParetoChart_DblClickEventHandler DblClick {
+        add {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_ConnectionPoint == null) {
@@ -108,18 +109,16 @@ namespace solneRa {
                 int cookie = 0;
                 m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
                 eventSinkHelper.m_dwCookie = cookie;
-                eventSinkHelper.m_DblClickDelegate = handler;
+                eventSinkHelper.m_DblClickDelegate = value;
                 m_aEventSinkHelpers.Add(eventSinkHelper);
             } 
             finally {
                 System.Threading.Monitor.Exit(this);
             }
         }
-        /// <summary>
-        /// Same scheme as remove_Click, matching on the DblClick delegate. Closing the connection
-        /// point still depends on the total sink count across all events.
-        /// </summary>
-        public void remove_DblClick(__ParetoChart_DblClickEventHandler handler) {
+        // Same scheme as Click's remove, matching on the DblClick delegate. Closing the connection
+        // point still depends on the total sink count across all events.
+        remove {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_aEventSinkHelpers != null) {
@@ -128,7 +127,7 @@ namespace solneRa {
                     if (0 < helperCount) {
                         do {
                             __ParetoChart_SinkHelper eventSinkHelper = (__ParetoChart_SinkHelper)m_aEventSinkHelpers[i];
-                            if (eventSinkHelper.m_DblClickDelegate != null && eventSinkHelper.m_DblClickDelegate.Equals(handler) == true) {
+                            if (eventSinkHelper.m_DblClickDelegate != null && eventSinkHelper.m_DblClickDelegate.Equals(value) == true) {
                                 m_aEventSinkHelpers.RemoveAt(i);
                                 m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
                                 if (helperCount > 1) {
@@ -148,10 +147,12 @@ namespace solneRa {
                 System.Threading.Monitor.Exit(this);
             }
         }
+        }
         /// <summary>
-        /// Same scheme as add_Click, storing the handler in the Keydown slot.
+        /// Same scheme as Click's add, storing the handler in the Keydown slot.
         /// </summary>
-        public void add_Keydown(__ParetoChart_KeydownEventHandler handler) {
+        public event __ParetoChart_KeydownEventHandler Keydown {
+        add {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_ConnectionPoint == null) {
@@ -161,17 +162,15 @@ namespace solneRa {
                 int cookie = 0;
                 m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
                 eventSinkHelper.m_dwCookie = cookie;
-                eventSinkHelper.m_KeydownDelegate = handler;
+                eventSinkHelper.m_KeydownDelegate = value;
                 m_aEventSinkHelpers.Add(eventSinkHelper);
             } 
             finally {
                 System.Threading.Monitor.Exit(this);
             }
         }
-        /// <summary>
-        /// Same scheme as remove_Click, matching on the Keydown delegate.
-        /// </summary>
-        public void remove_Keydown(__ParetoChart_KeydownEventHandler handler) {
+        // Same scheme as Click's remove, matching on the Keydown delegate.
+        remove {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_aEventSinkHelpers != null) {
@@ -180,7 +179,7 @@ namespace solneRa {
                     if (0 < helperCount) {
                         do {
                             __ParetoChart_SinkHelper eventSinkHelper = (__ParetoChart_SinkHelper)m_aEventSinkHelpers[i];
-                            if (eventSinkHelper.m_KeydownDelegate != null && eventSinkHelper.m_KeydownDelegate.Equals(handler) == true) {
+                            if (eventSinkHelper.m_KeydownDelegate != null && eventSinkHelper.m_KeydownDelegate.Equals(value) == true) {
                                 m_aEventSinkHelpers.RemoveAt(i);
                                 m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
                                 if (helperCount > 1) {
@@ -200,10 +199,12 @@ namespace solneRa {
                 System.Threading.Monitor.Exit(this);
             }
         }
+        }
         /// <summary>
-        /// Same scheme as add_Click, storing the handler in the KeyPress slot.
+        /// Same scheme as Click's add, storing the handler in the KeyPress slot.
         /// </summary>
-        public void add_KeyPress(__ParetoChart_KeyPressEventHandler handler) {
+        public event __ParetoChart_KeyPressEventHandler KeyPress {
+        add {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_ConnectionPoint == null) {
@@ -213,17 +214,15 @@ namespace solneRa {
                 int cookie = 0;
                 m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
                 eventSinkHelper.m_dwCookie = cookie;
-                eventSinkHelper.m_KeyPressDelegate = handler;
+                eventSinkHelper.m_KeyPressDelegate = value;
                 m_aEventSinkHelpers.Add(eventSinkHelper);
             } 
             finally {
                 System.Threading.Monitor.Exit(this);
             }
         }
-        /// <summary>
-        /// Same scheme as remove_Click, matching on the KeyPress delegate.
-        /// </summary>
-        public void remove_KeyPress(__ParetoChart_KeyPressEventHandler handler) {
+        // Same scheme as Click's remove, matching on the KeyPress delegate.
+        remove {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_aEventSinkHelpers != null) {
@@ -232,7 +231,7 @@ namespace solneRa {
                     if (0 < helperCount) {
                         do {
                             __ParetoChart_SinkHelper eventSinkHelper = (__ParetoChart_SinkHelper)m_aEventSinkHelpers[i];
-                            if (eventSinkHelper.m_KeyPressDelegate != null && eventSinkHelper.m_KeyPressDelegate.Equals(handler) == true) {
+                            if (eventSinkHelper.m_KeyPressDelegate != null && eventSinkHelper.m_KeyPressDelegate.Equals(value) == true) {
                                 m_aEventSinkHelpers.RemoveAt(i);
                                 m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
                                 if (helperCount > 1) {
@@ -252,10 +251,12 @@ namespace solneRa {
                 System.Threading.Monitor.Exit(this);
             }
         }
+        }
         /// <summary>
-        /// Same scheme as add_Click, storing the handler in the KeyUp slot.
+        /// Same scheme as Click's add, storing the handler in the KeyUp slot.
         /// </summary>
-        public void add_KeyUp(__ParetoChart_KeyUpEventHandler handler) {
+        public event __ParetoChart_KeyUpEventHandler KeyUp {
+        add {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_ConnectionPoint == null) {
@@ -265,17 +266,15 @@ namespace solneRa {
                 int cookie = 0;
                 m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
                 eventSinkHelper.m_dwCookie = cookie;
-                eventSinkHelper.m_KeyUpDelegate = handler;
+                eventSinkHelper.m_KeyUpDelegate = value;
                 m_aEventSinkHelpers.Add(eventSinkHelper);
             } 
             finally {
                 System.Threading.Monitor.Exit(this);
             }
         }
-        /// <summary>
-        /// Same scheme as remove_Click, matching on the KeyUp delegate.
-        /// </summary>
-        public void remove_KeyUp(__ParetoChart_KeyUpEventHandler handler) {
+        // Same scheme as Click's remove, matching on the KeyUp delegate.
+        remove {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_aEventSinkHelpers != null) {
@@ -284,7 +283,7 @@ namespace solneRa {
                     if (0 < helperCount) {
                         do {
                             __ParetoChart_SinkHelper eventSinkHelper = (__ParetoChart_SinkHelper)m_aEventSinkHelpers[i];
-                            if (eventSinkHelper.m_KeyUpDelegate != null && eventSinkHelper.m_KeyUpDelegate.Equals(handler) == true) {
+                            if (eventSinkHelper.m_KeyUpDelegate != null && eventSinkHelper.m_KeyUpDelegate.Equals(value) == true) {
                                 m_aEventSinkHelpers.RemoveAt(i);
                                 m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
                                 if (helperCount > 1) {
@@ -303,6 +302,7 @@ namespace solneRa {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
+        }
         }
         /// <summary>
         /// Only stores the container. No connection point is looked up until the first handler is
@@ -315,11 +315,39 @@ namespace solneRa {
         }
     
         /// <summary>
-        /// Runs the cleanup in Finalize directly, then suppresses finalization so the runtime does
+        /// Unadvises every sink still on the connection point and releases the point. Dispose
+        /// calls it, and so does the finalizer when Dispose was never called; a failure here (the
+        /// control already gone) is dropped, since nothing is left to clean up.
+        /// </summary>
+        private void ReleaseEventSinks() {
+            System.Threading.Monitor.Enter(this);
+            try {
+                if (m_ConnectionPoint != null) {
+                    int helperCount = m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < helperCount; i++) {
+                        __ParetoChart_SinkHelper eventSinkHelper = (__ParetoChart_SinkHelper)m_aEventSinkHelpers[i];
+                        m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                }
+            }
+            catch (System.Exception) {
+            }
+            finally {
+                System.Threading.Monitor.Exit(this);
+            }
+        }
+
+        ~__ParetoChart_EventProvider() {
+            ReleaseEventSinks();
+        }
+
+        /// <summary>
+        /// Runs the finalizer's cleanup directly, then suppresses finalization so the runtime does
         /// not run it a second time for this instance.
         /// </summary>
         public void Dispose() {
-            Finalize();
+            ReleaseEventSinks();
             System.GC.SuppressFinalize(this);
         }
     }
@@ -340,7 +368,8 @@ namespace solneRa {
         /// <summary>
         /// One sink and one cookie per handler, as in the Pareto provider.
         /// </summary>
-        public void add_Click(__ControlChart_ClickEventHandler handler) {
+        public event __ControlChart_ClickEventHandler Click {
+        add {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_ConnectionPoint == null) {
@@ -350,18 +379,16 @@ namespace solneRa {
                 int cookie = 0;
                 m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
                 eventSinkHelper.m_dwCookie = cookie;
-                eventSinkHelper.m_ClickDelegate = handler;
+                eventSinkHelper.m_ClickDelegate = value;
                 m_aEventSinkHelpers.Add(eventSinkHelper);
             } 
             finally {
                 System.Threading.Monitor.Exit(this);
             }
         }
-        /// <summary>
-        /// Removes only the first sink whose Click delegate equals the handler. The connection
-        /// point is released only when that sink was the last of any kind.
-        /// </summary>
-        public void remove_Click(__ControlChart_ClickEventHandler handler) {
+        // Removes only the first sink whose Click delegate equals the handler. The connection
+        // point is released only when that sink was the last of any kind.
+        remove {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_aEventSinkHelpers != null) {
@@ -371,7 +398,7 @@ namespace solneRa {
                     if (0 < helperCount) {
                         do {
                             __ControlChart_SinkHelper eventSinkHelper = (__ControlChart_SinkHelper)m_aEventSinkHelpers[i];
-                            if (eventSinkHelper.m_ClickDelegate != null && eventSinkHelper.m_ClickDelegate.Equals(handler) == true) {
+                            if (eventSinkHelper.m_ClickDelegate != null && eventSinkHelper.m_ClickDelegate.Equals(value) == true) {
                                 m_aEventSinkHelpers.RemoveAt(i);
                                 m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
                                 // Other sinks are still advised on this connection point, so it
@@ -395,10 +422,12 @@ namespace solneRa {
                 System.Threading.Monitor.Exit(this);
             }
         }
+        }
         /// <summary>
-        /// Same as add_Click, using the DblClick slot.
+        /// Same as Click's add, using the DblClick slot.
         /// </summary>
-        public void add_DblClick(__ControlChart_DblClickEventHandler handler) {
+        public event __ControlChart_DblClickEventHandler DblClick {
+        add {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_ConnectionPoint == null) {
@@ -408,17 +437,15 @@ namespace solneRa {
                 int cookie = 0;
                 m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
                 eventSinkHelper.m_dwCookie = cookie;
-                eventSinkHelper.m_DblClickDelegate = handler;
+                eventSinkHelper.m_DblClickDelegate = value;
                 m_aEventSinkHelpers.Add(eventSinkHelper);
             } 
             finally {
                 System.Threading.Monitor.Exit(this);
             }
         }
-        /// <summary>
-        /// Same as remove_Click, matching on the DblClick delegate.
-        /// </summary>
-        public void remove_DblClick(__ControlChart_DblClickEventHandler handler) {
+        // Same as Click's remove, matching on the DblClick delegate.
+        remove {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_aEventSinkHelpers != null) {
@@ -427,7 +454,7 @@ namespace solneRa {
                     if (0 < helperCount) {
                         do {
                             __ControlChart_SinkHelper eventSinkHelper = (__ControlChart_SinkHelper)m_aEventSinkHelpers[i];
-                            if (eventSinkHelper.m_DblClickDelegate != null && eventSinkHelper.m_DblClickDelegate.Equals(handler) == true) {
+                            if (eventSinkHelper.m_DblClickDelegate != null && eventSinkHelper.m_DblClickDelegate.Equals(value) == true) {
                                 m_aEventSinkHelpers.RemoveAt(i);
                                 m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
                                 if (helperCount > 1) {
@@ -447,10 +474,12 @@ namespace solneRa {
                 System.Threading.Monitor.Exit(this);
             }
         }
+        }
         /// <summary>
-        /// Same as add_Click, using the Keydown slot.
+        /// Same as Click's add, using the Keydown slot.
         /// </summary>
-        public void add_Keydown(__ControlChart_KeydownEventHandler handler) {
+        public event __ControlChart_KeydownEventHandler Keydown {
+        add {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_ConnectionPoint == null) {
@@ -460,17 +489,15 @@ namespace solneRa {
                 int cookie = 0;
                 m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
                 eventSinkHelper.m_dwCookie = cookie;
-                eventSinkHelper.m_KeydownDelegate = handler;
+                eventSinkHelper.m_KeydownDelegate = value;
                 m_aEventSinkHelpers.Add(eventSinkHelper);
             } 
             finally {
                 System.Threading.Monitor.Exit(this);
             }
         }
-        /// <summary>
-        /// Same as remove_Click, matching on the Keydown delegate.
-        /// </summary>
-        public void remove_Keydown(__ControlChart_KeydownEventHandler handler) {
+        // Same as Click's remove, matching on the Keydown delegate.
+        remove {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_aEventSinkHelpers != null) {
@@ -479,7 +506,7 @@ namespace solneRa {
                     if (0 < helperCount) {
                         do {
                             __ControlChart_SinkHelper eventSinkHelper = (__ControlChart_SinkHelper)m_aEventSinkHelpers[i];
-                            if (eventSinkHelper.m_KeydownDelegate != null && eventSinkHelper.m_KeydownDelegate.Equals(handler) == true) {
+                            if (eventSinkHelper.m_KeydownDelegate != null && eventSinkHelper.m_KeydownDelegate.Equals(value) == true) {
                                 m_aEventSinkHelpers.RemoveAt(i);
                                 m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
                                 if (helperCount > 1) {
@@ -499,10 +526,12 @@ namespace solneRa {
                 System.Threading.Monitor.Exit(this);
             }
         }
+        }
         /// <summary>
-        /// Same as add_Click, using the KeyPress slot.
+        /// Same as Click's add, using the KeyPress slot.
         /// </summary>
-        public void add_KeyPress(__ControlChart_KeyPressEventHandler handler) {
+        public event __ControlChart_KeyPressEventHandler KeyPress {
+        add {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_ConnectionPoint == null) {
@@ -512,17 +541,15 @@ namespace solneRa {
                 int cookie = 0;
                 m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
                 eventSinkHelper.m_dwCookie = cookie;
-                eventSinkHelper.m_KeyPressDelegate = handler;
+                eventSinkHelper.m_KeyPressDelegate = value;
                 m_aEventSinkHelpers.Add(eventSinkHelper);
             } 
             finally {
                 System.Threading.Monitor.Exit(this);
             }
         }
-        /// <summary>
-        /// Same as remove_Click, matching on the KeyPress delegate.
-        /// </summary>
-        public void remove_KeyPress(__ControlChart_KeyPressEventHandler handler) {
+        // Same as Click's remove, matching on the KeyPress delegate.
+        remove {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_aEventSinkHelpers != null) {
@@ -531,7 +558,7 @@ namespace solneRa {
                     if (0 < helperCount) {
                         do {
                             __ControlChart_SinkHelper eventSinkHelper = (__ControlChart_SinkHelper)m_aEventSinkHelpers[i];
-                            if (eventSinkHelper.m_KeyPressDelegate != null && eventSinkHelper.m_KeyPressDelegate.Equals(handler) == true) {
+                            if (eventSinkHelper.m_KeyPressDelegate != null && eventSinkHelper.m_KeyPressDelegate.Equals(value) == true) {
                                 m_aEventSinkHelpers.RemoveAt(i);
                                 m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
                                 if (helperCount > 1) {
@@ -551,10 +578,12 @@ namespace solneRa {
                 System.Threading.Monitor.Exit(this);
             }
         }
+        }
         /// <summary>
-        /// Same as add_Click, using the KeyUp slot.
+        /// Same as Click's add, using the KeyUp slot.
         /// </summary>
-        public void add_KeyUp(__ControlChart_KeyUpEventHandler handler) {
+        public event __ControlChart_KeyUpEventHandler KeyUp {
+        add {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_ConnectionPoint == null) {
@@ -564,17 +593,15 @@ namespace solneRa {
                 int cookie = 0;
                 m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
                 eventSinkHelper.m_dwCookie = cookie;
-                eventSinkHelper.m_KeyUpDelegate = handler;
+                eventSinkHelper.m_KeyUpDelegate = value;
                 m_aEventSinkHelpers.Add(eventSinkHelper);
             } 
             finally {
                 System.Threading.Monitor.Exit(this);
             }
         }
-        /// <summary>
-        /// Same as remove_Click, matching on the KeyUp delegate.
-        /// </summary>
-        public void remove_KeyUp(__ControlChart_KeyUpEventHandler handler) {
+        // Same as Click's remove, matching on the KeyUp delegate.
+        remove {
             System.Threading.Monitor.Enter(this);
             try {
                 if (m_aEventSinkHelpers != null) {
@@ -583,7 +610,7 @@ namespace solneRa {
                     if (0 < helperCount) {
                         do {
                             __ControlChart_SinkHelper eventSinkHelper = (__ControlChart_SinkHelper)m_aEventSinkHelpers[i];
-                            if (eventSinkHelper.m_KeyUpDelegate != null && eventSinkHelper.m_KeyUpDelegate.Equals(handler) == true) {
+                            if (eventSinkHelper.m_KeyUpDelegate != null && eventSinkHelper.m_KeyUpDelegate.Equals(value) == true) {
                                 m_aEventSinkHelpers.RemoveAt(i);
                                 m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
                                 if (helperCount > 1) {
@@ -602,6 +629,7 @@ namespace solneRa {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
+        }
         }
         /// <summary>
         /// Stores the container only. The connection point lookup waits until the first add.
@@ -611,11 +639,39 @@ namespace solneRa {
         }
     
         /// <summary>
-        /// Calls Finalize directly, then suppresses finalization so the same cleanup does not run
-        /// again on the finalizer thread.
+        /// Unadvises every sink still on the connection point and releases the point. Dispose
+        /// calls it, and so does the finalizer when Dispose was never called; a failure here (the
+        /// control already gone) is dropped, since nothing is left to clean up.
+        /// </summary>
+        private void ReleaseEventSinks() {
+            System.Threading.Monitor.Enter(this);
+            try {
+                if (m_ConnectionPoint != null) {
+                    int helperCount = m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < helperCount; i++) {
+                        __ControlChart_SinkHelper eventSinkHelper = (__ControlChart_SinkHelper)m_aEventSinkHelpers[i];
+                        m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                }
+            }
+            catch (System.Exception) {
+            }
+            finally {
+                System.Threading.Monitor.Exit(this);
+            }
+        }
+
+        ~__ControlChart_EventProvider() {
+            ReleaseEventSinks();
+        }
+
+        /// <summary>
+        /// Runs the finalizer's cleanup directly, then suppresses finalization so the same cleanup
+        /// does not run again on the finalizer thread.
         /// </summary>
         public void Dispose() {
-            Finalize();
+            ReleaseEventSinks();
             System.GC.SuppressFinalize(this);
         }
     }

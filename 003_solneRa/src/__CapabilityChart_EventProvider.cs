@@ -412,9 +412,44 @@ namespace solneRa
             m_ConnectionPointContainer = (IConnectionPointContainer)container;
         }
 
+        /// <summary>
+        /// Unadvises every sink still on the connection point and releases the point. Dispose
+        /// calls it, and so does the finalizer when Dispose was never called; a failure here (the
+        /// control already gone) is dropped, since nothing is left to clean up.
+        /// </summary>
+        private void ReleaseEventSinks()
+        {
+            Monitor.Enter(this);
+            try
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    int count = m_aEventSinkHelpers.Count;
+                    for (int num = 0; num < count; num++)
+                    {
+                        __CapabilityChart_SinkHelper sinkHelper = (__CapabilityChart_SinkHelper)m_aEventSinkHelpers[num];
+                        m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                }
+            }
+            catch (Exception)
+            {
+            }
+            finally
+            {
+                Monitor.Exit(this);
+            }
+        }
+
+        ~__CapabilityChart_EventProvider()
+        {
+            ReleaseEventSinks();
+        }
+
         public void Dispose()
         {
-            Finalize();
+            ReleaseEventSinks();
             // Stops the finalizer from running for this instance after the explicit call above.
             GC.SuppressFinalize(this);
         }

@@ -23,7 +23,9 @@ namespace talvoDex
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
-        public void add_TreeItemClick(__QualityMonitor_TreeItemClickEventHandler handler)
+        public event __QualityMonitor_TreeItemClickEventHandler TreeItemClick
+        {
+        add
         {
             System.Threading.Monitor.Enter(this);
             try
@@ -34,7 +36,7 @@ namespace talvoDex
                 int Cookie = 0;
                 this.m_ConnectionPoint.Advise(tempSinkHelper, out Cookie);
                 tempSinkHelper.m_dwCookie = Cookie;
-                tempSinkHelper.m_TreeItemClickDelegate = handler;
+                tempSinkHelper.m_TreeItemClickDelegate = value;
                 this.m_aEventSinkHelpers.Add(tempSinkHelper);
             }
             finally
@@ -43,7 +45,7 @@ namespace talvoDex
             }
         }
 
-        public void remove_TreeItemClick(__QualityMonitor_TreeItemClickEventHandler handler)
+        remove
         {
             System.Threading.Monitor.Enter(this);
             try
@@ -54,7 +56,7 @@ namespace talvoDex
                     for (int Index = 0; Index < Count; Index++)
                     {
                         __QualityMonitor_SinkHelper tempSinkHelper = (__QualityMonitor_SinkHelper)this.m_aEventSinkHelpers[Index];
-                        if ((tempSinkHelper.m_TreeItemClickDelegate != null) && (tempSinkHelper.m_TreeItemClickDelegate.Equals(handler)))
+                        if ((tempSinkHelper.m_TreeItemClickDelegate != null) && (tempSinkHelper.m_TreeItemClickDelegate.Equals(value)))
                         {
                             this.m_aEventSinkHelpers.RemoveAt(Index);
                             this.m_ConnectionPoint.Unadvise(tempSinkHelper.m_dwCookie);
@@ -74,8 +76,11 @@ namespace talvoDex
                 System.Threading.Monitor.Exit(this);
             }
         }
+        }
 
-        public void add_DblClick(__QualityMonitor_DblClickEventHandler handler)
+        public event __QualityMonitor_DblClickEventHandler DblClick
+        {
+        add
         {
             System.Threading.Monitor.Enter(this);
             try
@@ -86,7 +91,7 @@ namespace talvoDex
                 int Cookie = 0;
                 this.m_ConnectionPoint.Advise(tempSinkHelper, out Cookie);
                 tempSinkHelper.m_dwCookie = Cookie;
-                tempSinkHelper.m_DblClickDelegate = handler;
+                tempSinkHelper.m_DblClickDelegate = value;
                 this.m_aEventSinkHelpers.Add(tempSinkHelper);
             }
             finally
@@ -95,7 +100,7 @@ namespace talvoDex
             }
         }
 
-        public void remove_DblClick(__QualityMonitor_DblClickEventHandler handler)
+        remove
         {
             System.Threading.Monitor.Enter(this);
             try
@@ -106,7 +111,7 @@ namespace talvoDex
                     for (int Index = 0; Index < Count; Index++)
                     {
                         __QualityMonitor_SinkHelper tempSinkHelper = (__QualityMonitor_SinkHelper)this.m_aEventSinkHelpers[Index];
-                        if ((tempSinkHelper.m_DblClickDelegate != null) && (tempSinkHelper.m_DblClickDelegate.Equals(handler)))
+                        if ((tempSinkHelper.m_DblClickDelegate != null) && (tempSinkHelper.m_DblClickDelegate.Equals(value)))
                         {
                             this.m_aEventSinkHelpers.RemoveAt(Index);
                             this.m_ConnectionPoint.Unadvise(tempSinkHelper.m_dwCookie);
@@ -126,8 +131,11 @@ namespace talvoDex
                 System.Threading.Monitor.Exit(this);
             }
         }
+        }
 
-        public void add_Click(__QualityMonitor_ClickEventHandler handler)
+        public event __QualityMonitor_ClickEventHandler Click
+        {
+        add
         {
             System.Threading.Monitor.Enter(this);
             try
@@ -138,7 +146,7 @@ namespace talvoDex
                 int Cookie = 0;
                 this.m_ConnectionPoint.Advise(tempSinkHelper, out Cookie);
                 tempSinkHelper.m_dwCookie = Cookie;
-                tempSinkHelper.m_ClickDelegate = handler;
+                tempSinkHelper.m_ClickDelegate = value;
                 this.m_aEventSinkHelpers.Add(tempSinkHelper);
             }
             finally
@@ -147,7 +155,7 @@ namespace talvoDex
             }
         }
 
-        public void remove_Click(__QualityMonitor_ClickEventHandler handler)
+        remove
         {
             System.Threading.Monitor.Enter(this);
             try
@@ -158,7 +166,7 @@ namespace talvoDex
                     for (int Index = 0; Index < Count; Index++)
                     {
                         __QualityMonitor_SinkHelper tempSinkHelper = (__QualityMonitor_SinkHelper)this.m_aEventSinkHelpers[Index];
-                        if ((tempSinkHelper.m_ClickDelegate != null) && (tempSinkHelper.m_ClickDelegate.Equals(handler)))
+                        if ((tempSinkHelper.m_ClickDelegate != null) && (tempSinkHelper.m_ClickDelegate.Equals(value)))
                         {
                             this.m_aEventSinkHelpers.RemoveAt(Index);
                             this.m_ConnectionPoint.Unadvise(tempSinkHelper.m_dwCookie);
@@ -177,11 +185,47 @@ namespace talvoDex
             {
                 System.Threading.Monitor.Exit(this);
             }
+        }
         }
 
         public __QualityMonitor_EventProvider(Object container)
         {
             this.m_ConnectionPointContainer = (IConnectionPointContainer)container;
+        }
+
+        /// <summary>
+        /// Unadvises every sink still on the connection point and releases the point. Dispose
+        /// calls it, and so does the finalizer when Dispose was never called; a failure here (the
+        /// control already gone) is dropped, since nothing is left to clean up.
+        /// </summary>
+        private void ReleaseEventSinks()
+        {
+            System.Threading.Monitor.Enter(this);
+            try
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    int count = m_aEventSinkHelpers.Count;
+                    for (int num = 0; num < count; num++)
+                    {
+                        __QualityMonitor_SinkHelper sinkHelper = (__QualityMonitor_SinkHelper)m_aEventSinkHelpers[num];
+                        m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                }
+            }
+            catch (Exception)
+            {
+            }
+            finally
+            {
+                System.Threading.Monitor.Exit(this);
+            }
+        }
+
+        ~__QualityMonitor_EventProvider()
+        {
+            ReleaseEventSinks();
         }
 
         public void Dispose()
