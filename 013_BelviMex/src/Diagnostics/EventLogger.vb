@@ -586,7 +586,7 @@ Public Class EventLogger
         While lngFileSize >= mintMaxFileSize
             If intCounter = 0 Then
                 strFileName = strBaseName & ".log"
-                If Not File.Exists(strFileName) Then
+                If Not IO.File.Exists(strFileName) Then
                     'No file with that name so we're done searching for the file
                     Exit While
                 End If
@@ -599,7 +599,7 @@ Public Class EventLogger
                 End If
             Else
                 strFileName = strBaseName & "(" & intCounter.ToString() & ").log"
-                If Not File.Exists(strFileName) Then
+                If Not IO.File.Exists(strFileName) Then
                     'No file with that name so we're done searching for the file
                     Exit While
                 End If
@@ -626,7 +626,7 @@ Public Class EventLogger
             mtxLogLock = New Mutex(False, objInfo.Name)
             mtxLogLock.WaitOne()
             ' Open an appending stream to the log file if the file exists.
-            If File.Exists(strFileName) = True Then
+            If IO.File.Exists(strFileName) = True Then
                 Try
                     objFile = New FileStream(strFileName, FileMode.Append, FileAccess.Write, FileShare.ReadWrite)
                     objWriter = New StreamWriter(objFile, System.Text.Encoding.UTF8)
@@ -696,9 +696,9 @@ Public Class EventLogger
             Try
                 ' Age is judged by file creation time, not by the date in the file name. A
                 ' retention of 0 deletes every file created before now.
-                datDatestamp = File.GetCreationTime(strFilename)
+                datDatestamp = IO.File.GetCreationTime(strFilename)
                 If datDatestamp < datTemp Then
-                    File.Delete(strFilename)
+                    IO.File.Delete(strFilename)
                 End If
             Catch ex As Exception
             End Try

@@ -347,6 +347,9 @@ Public Class File
             lvarVersionNumbers(1) = lvarVersionSplit(1)
             lvarVersionNumbers(2) = "0"
             lvarVersionNumbers(3) = lvarVersionSplit(2)
+        Else
+            ' A blank (or otherwise shaped) version counts as 0.0.0.0.
+            Return New System.Version(0, 0, 0, 0)
         End If
 
         VersionString = String.Join(".", lvarVersionNumbers)

@@ -233,7 +233,7 @@ Public Class IssueClient
 
                 ' The issue was successfully submitted
                 ' Delete the backup file
-                File.Delete(BackUpFileName)
+                IO.File.Delete(BackUpFileName)
                 SendPreviouslyFailedSubmissionAttempts(strURL)
                 'display confirmation form
                 Dim ConfirmationForm As New frmConfirmation(IssueID)
@@ -599,7 +599,7 @@ Public Class IssueClient
 
                 ' The issue was successfully submitted
                 ' Delete the backup file
-                File.Delete(BackUpFileName)
+                IO.File.Delete(BackUpFileName)
                 SendPreviouslyFailedSubmissionAttemptsNew(strURL)
                 'display confirmation form
                 Dim ConfirmationForm As New frmConfirmation(IssueID)
@@ -724,6 +724,22 @@ Public Class IssueClient
     End Function
 
     Private Function SubmitIssueToServerNew(ByVal URL As String, ByVal IssueObject As Issue, ByVal ExceptionObject As System.Exception, ByRef StatusText As String, ByRef IssueID As Integer) As Boolean
+        ' Posts the issue as its sibling SubmitIssueToServer does. A failure returns False, so the
+        ' caller keeps the saved copy for a later attempt and tells the user.
+        Try
+            If IssueObject Is Nothing Then IssueObject = New Issue(ExceptionObject)
+            Dim XML As New XmlDocument()
+            XML.LoadXml(IssueObject.XML)
+            Me.AppendFileVersionInfoToIssueXML(XML)
+
+            Dim Response As XmlDocument = SendXMLRequest(URL, XML, StatusText)
+            Dim iResponseValue As Integer = 0
+            If GetIssueIDFromResponse(Response, iResponseValue) Then
+                IssueID = iResponseValue
+                Return True
+            End If
+        Catch ex As Exception
+        End Try
         Return False
     End Function
 

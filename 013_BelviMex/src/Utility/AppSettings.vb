@@ -163,7 +163,7 @@ Public Class AppSettings
         ' Search order is the Program Files applications folder first, then the folder of the
         ' executing assembly. If neither holds belvimex.ini, the failure is logged and
         ' FileNotFoundException is thrown, naming both paths.
-        If Not File.Exists(strFullNameAndPath) Then
+        If Not IO.File.Exists(strFullNameAndPath) Then
             'if not found there then we set the FullNameAndPath to the path of the program folder
             Dim strFolder As String
             Dim asm As Assembly = System.Reflection.Assembly.GetExecutingAssembly()
@@ -174,7 +174,7 @@ Public Class AppSettings
             strFolder = strPF
             strPF = fiProgram.DirectoryName
             strFullNameAndPath = Path.Combine(strPF, strFilename)
-            If Not File.Exists(strFullNameAndPath) Then
+            If Not IO.File.Exists(strFullNameAndPath) Then
                 'if we didn't find the settings file then we throw an exception
                 Dim msg As String
                 msg = String.Concat("[", strFilename, "]", " not found in:" & vbNewLine & strFolder & vbNewLine & "*OR*" & vbNewLine & strPF)
@@ -214,7 +214,7 @@ Public Class AppSettings
         strFolder = fi.DirectoryName
 
         'if it exists at the given path, then use it
-        If File.Exists(strFullNameAndPath) Then
+        If IO.File.Exists(strFullNameAndPath) Then
             fiSet = New FileInfo(Filename)
             _shortFilename = fiSet.Name
             diSet = New DirectoryInfo(fiSet.DirectoryName)
@@ -226,7 +226,7 @@ Public Class AppSettings
             fiProgram = New IO.FileInfo(uriLocation.LocalPath.Replace("/", "\"))
             diSet = New DirectoryInfo(fiProgram.DirectoryName)
             strFullNameAndPath = Path.Combine(diSet.FullName, strFilename)
-            If Not File.Exists(strFullNameAndPath) Then
+            If Not IO.File.Exists(strFullNameAndPath) Then
                 'if not found in same folder as this assembly, then is it in the BelviMex special windows folder
                 Dim fldr As String = strFullNameAndPath
                 ' If the special folder cannot be resolved, nothing is thrown. The search then
@@ -293,7 +293,7 @@ Public Class AppSettings
             fiProgram = New IO.FileInfo(uriLocation.LocalPath.Replace("/", "\"))
             diSet = New DirectoryInfo(fiProgram.DirectoryName)
             newPath = Path.Combine(diSet.FullName, strFilename)
-            If Not File.Exists(newPath) Then
+            If Not IO.File.Exists(newPath) Then
                 'if not found in same folder as this assembly, then is it in the BelviMex special windows folder
                 Dim fldr As String = ""
                 If FileUtilities.GetSpecialDirectory(Utility.FileUtilities.SpecialDirectoryConstant.sdc_BelviMex, fldr) Then
@@ -355,7 +355,7 @@ Public Class AppSettings
             fiProgram = New IO.FileInfo(uriLocation.LocalPath.Replace("/", "\"))
             diSet = New DirectoryInfo(fiProgram.DirectoryName)
             newPath = Path.Combine(diSet.FullName, strFilename)
-            If Not File.Exists(newPath) Then
+            If Not IO.File.Exists(newPath) Then
                 'if not found in same folder as this assembly, then is it in the BelviMex special windows folder
                 Dim fldr As String = ""
 

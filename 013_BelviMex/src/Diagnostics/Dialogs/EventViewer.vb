@@ -524,7 +524,7 @@ Public Class EventViewer
                 Dim astrFileNames() As String
                 oFile = New FilePath
                 oFile.FullPath = sFile
-                sFolder = oFile.Folder
+                sFolder = oFile.FilePath
                 sFileName = oFile.FileName.ToUpper
                 If sFileName.Contains("(") Then sFileName = Split(sFileName, "(")(0)
                 If sFileName.EndsWith(".LOG") Then sFileName = sFileName.Substring(0, sFileName.Length - 4)
@@ -534,7 +534,7 @@ Public Class EventViewer
                     ' still removed.
                     For Each sFileDeleteName In astrFileNames
                         Try
-                            File.Delete(sFileDeleteName)
+                            IO.File.Delete(sFileDeleteName)
                         Catch ex As Exception
                             ' Do nothing
                         End Try
@@ -561,7 +561,7 @@ Public Class EventViewer
         sDir &= "EventLogs\"
 
         Try
-            If File.Exists(sDir) Then dlgFileOpen.FileName = sDir
+            If IO.File.Exists(sDir) Then dlgFileOpen.FileName = sDir
         Catch ex As Exception
         End Try
 
@@ -611,7 +611,7 @@ Public Class EventViewer
                     Else
                         sFilePath = sFileNameBase & "(" & iIndex.ToString & ").log"
                     End If
-                    If Not File.Exists(sFilePath) Then
+                    If Not IO.File.Exists(sFilePath) Then
                         iIndex -= 1
                         If iIndex <= 0 Then
                             sFilePath = sFileNameBase & ".log"
@@ -634,7 +634,7 @@ Public Class EventViewer
                     sFilePath = sFileNameBase & "(" & Me.mintCurrentNavigateIndex.ToString & ").log"
 
                 End If
-                If Not File.Exists(sFilePath) Then
+                If Not IO.File.Exists(sFilePath) Then
                     iIndex = Me.mintCurrentNavigateIndex
                     Do While iIndex >= 0
                         If iIndex = 0 Then
@@ -644,7 +644,7 @@ Public Class EventViewer
                             sFilePath = sFileNameBase & "(" & iIndex.ToString & ").log"
                             Me.mintCurrentNavigateIndex = iIndex
                         End If
-                        If File.Exists(sFilePath) Then Exit Do
+                        If IO.File.Exists(sFilePath) Then Exit Do
                         iIndex -= 1
                     Loop
                 End If
@@ -652,7 +652,7 @@ Public Class EventViewer
                 iIndex = Me.mintCurrentNavigateIndex + 1
                 sFilePath = sFileNameBase & "(" & iIndex.ToString & ").log"
                 Me.mintCurrentNavigateIndex = iIndex
-                If Not File.Exists(sFilePath) Then
+                If Not IO.File.Exists(sFilePath) Then
                     iIndex = Me.mintCurrentNavigateIndex
                     Do While iIndex >= 0
                         If iIndex = 0 Then
@@ -662,7 +662,7 @@ Public Class EventViewer
                             sFilePath = sFileNameBase & "(" & iIndex.ToString & ").log"
                             Me.mintCurrentNavigateIndex = iIndex
                         End If
-                        If File.Exists(sFilePath) Then Exit Do
+                        If IO.File.Exists(sFilePath) Then Exit Do
                         iIndex -= 1
                     Loop
                 End If
@@ -675,7 +675,7 @@ Public Class EventViewer
                     sFilePath = sFileNameBase & "(" & iIndex.ToString & ").log"
                 End If
                 Me.mintCurrentNavigateIndex = iIndex
-                If Not File.Exists(sFilePath) Then
+                If Not IO.File.Exists(sFilePath) Then
                     iIndex = Me.mintCurrentNavigateIndex
                     Do While iIndex >= 0
                         If iIndex = 0 Then
@@ -685,7 +685,7 @@ Public Class EventViewer
                             sFilePath = sFileNameBase & "(" & iIndex.ToString & ").log"
                             Me.mintCurrentNavigateIndex = iIndex
                         End If
-                        If File.Exists(sFilePath) Then Exit Do
+                        If IO.File.Exists(sFilePath) Then Exit Do
                         iIndex -= 1
                     Loop
                 End If
@@ -702,7 +702,7 @@ Public Class EventViewer
         sFileOnly = oInfo.Name
 
         Text = moLanguage.Text("6530|Event Log") & " [" & sFileOnly & "]"
-        If File.Exists(sFilePath) Then
+        If IO.File.Exists(sFilePath) Then
             LogFileFullPath = sFilePath
             Return True
         Else
@@ -732,12 +732,12 @@ Public Class EventViewer
             SyncLock (Me.lvwEventLog)
 
                 Me.lvwEventLog.SelectedIndices.Clear()
+                Me.lvwEventLog.VirtualMode = False
                 Me.lvwEventLog.Items.Clear()
                 For Each clColumn In Me.lvwEventLog.Columns
                     clColumn.ImageKey = ""
                     clColumn.ImageIndex = -1
                 Next
-                Me.lvwEventLog.VirtualMode = False
                 Me.moItemsCache = New System.Collections.Generic.List(Of EventItem)
                 Me.lvwEventLog.BeginUpdate()
                 Me.lblEventLog.Refresh()
@@ -1138,7 +1138,7 @@ Public Class EventViewer
             Else
                 sFilePath = sFileNameBase & "(" & iIndex.ToString & ").log"
             End If
-            If Not File.Exists(sFilePath) Then
+            If Not IO.File.Exists(sFilePath) Then
                 iIndex -= 1
                 If iIndex <= 0 Then
                     sFilePath = sFileNameBase & ".log"
@@ -1171,7 +1171,7 @@ Public Class EventViewer
             Else
                 sFilePath = sFileNameBase & "(" & iIndex.ToString & ").log"
             End If
-            If File.Exists(sFilePath) Then
+            If IO.File.Exists(sFilePath) Then
                 fsStream = New FileStream(sFilePath, FileMode.Open, FileAccess.Read)
                 srReader = New StreamReader(CType(fsStream, Stream), System.Text.Encoding.UTF8)
                 saEntries = Split(srReader.ReadToEnd(), vbCrLf)

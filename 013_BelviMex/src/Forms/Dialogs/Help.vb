@@ -56,6 +56,7 @@ Public Class Help
         Forms
         ProFicient
         Mail
+        GPS
     End Enum
 
     ''' <summary>

@@ -151,8 +151,8 @@ Public Class FormHandler
                 Case "System.Windows.Forms.TextBox"
                 Case "BelviMex.Shared.ctlHeader"
                     Dim newObject As BelviMex.Forms.Controls.Header = CType(ControlObject, BelviMex.Forms.Controls.Header)
-                    sValue = newObject.HeaderText
-                    newObject.HeaderText = FormLanguage.Text(sValue)
+                    sValue = newObject.Header
+                    newObject.Header = FormLanguage.Text(sValue)
                     sValue = newObject.SubHeader
                     newObject.SubHeader = FormLanguage.Text(sValue)
 
@@ -547,7 +547,7 @@ Public Class FormHandler
             iHeight = Registry.GetValue(Of Integer)(Registry.HiveConstants.CurrentUser, _
                         RegistryKey, "Height", ThisForm.Height)
 
-            oEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, _
+            oEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                    "Dialog Positions Found:" & vbCrLf & _
                                    "  Dialog.Left=" & ThisForm.Left.ToString & vbCrLf & _
                                    "  Dialog.Top=" & ThisForm.Top.ToString & vbCrLf & _
@@ -606,7 +606,7 @@ Public Class FormHandler
                         iTop = iCenterTop - (oFormSize.Height / 2)
 
                         oFormLocation = New Point(iLeft, iTop)
-                        oEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, _
+                        oEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                               "Owner center at " & iCenterLeft.ToString & "," & iCenterTop.ToString & vbCrLf & _
                                               "Dialog Position at " & iLeft.ToString & "," & iTop.ToString, False)
                     Catch ex As Exception
@@ -622,7 +622,7 @@ Public Class FormHandler
                         iTop = iCenterTop - (oFormSize.Height / 2)
 
                         oFormLocation = New Point(iLeft, iTop)
-                        oEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, _
+                        oEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                               "ParentForm center at " & iCenterLeft.ToString & "," & iCenterTop.ToString & vbCrLf & _
                                               "Dialog Position at " & iLeft.ToString & "," & iTop.ToString, False)
                     Catch ex As Exception
@@ -638,7 +638,7 @@ Public Class FormHandler
                         iTop = iCenterTop - (oFormSize.Height / 2)
 
                         oFormLocation = New Point(iLeft, iTop)
-                        oEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, _
+                        oEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                               "Parent center at " & iCenterLeft.ToString & "," & iCenterTop.ToString & vbCrLf & _
                                               "Dialog Position at " & iLeft.ToString & "," & iTop.ToString, False)
 
@@ -657,7 +657,7 @@ Public Class FormHandler
                 AdjustCoordinates(oFormSize, oFormLocation, oScreen)
             End If
 
-            oEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, _
+            oEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                    "Adjusted dialog attributes:" & vbCrLf & _
                                    "Width=" & oFormSize.Width.ToString & vbCrLf & _
                                    "Height=" & oFormSize.Height.ToString & vbCrLf & _

@@ -32,7 +32,7 @@ Public Class PublicKey
             mstrExponent = Exponent
 
             ' Attempt to load the key from a provided XML string.
-            Dim moXmlDoc As New Xml.XmlDocument()
+            Dim moXmlDoc As New XmlDocument()
             moXmlDoc.XmlResolver = Nothing
             moXmlDoc.LoadXml(XMLBlock)
             mstrModulus = moXmlDoc.SelectSingleNode("//Modulus").InnerText

@@ -9,6 +9,10 @@ Namespace Utility.INI
     Public Enum HiveConstants As Integer
         CurrentUser = 1
         LocalMachine = 2
+        ' Names other parts use for the same hives.
+        HKEY_CURRENT_USER = CurrentUser
+        HKEY_LOCAL_MACHINE = LocalMachine
+        Local = LocalMachine
     End Enum
 
 End Namespace
