@@ -122,6 +122,14 @@ namespace BelviMex.Interop.quameTo {
         [DispIdAttribute(1610809381)]
         [MethodImplAttribute(MethodImplOptions.InternalCall)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Buffer { get; set; }
+        public virtual extern int Id { get; set; }
+        public virtual extern int Sreq { get; set; }
+        public virtual extern SQLFlagConstants SreqFlag { get; set; }
+        public virtual extern int Test { get; set; }
+        public virtual extern int Tndx { get; set; }
     }
 
     /// <summary>
@@ -205,6 +213,13 @@ namespace BelviMex.Interop.quameTo {
         [DispIdAttribute(1610809381)]
         [MethodImplAttribute(MethodImplOptions.InternalCall)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern string Lstr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern int Ndx { get; set; }
+        public virtual extern int Sreq_Test { get; set; }
+        public virtual extern SQLFlagConstants Sreq_TestFlag { get; set; }
+        public virtual extern int Typ { get; set; }
     }
 
     /// <summary>
@@ -284,6 +299,15 @@ namespace BelviMex.Interop.quameTo {
         [DispIdAttribute(1610809385)]
         [MethodImplAttribute(MethodImplOptions.InternalCall)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Buffer { get; set; }
+        public virtual extern int Empl { get; set; }
+        public virtual extern System.DateTime Fntm { get; set; }
+        public virtual extern int Opt { get; set; }
+        public virtual extern int Sreq { get; set; }
+        public virtual extern SQLFlagConstants SreqFlag { get; set; }
+        public virtual extern System.DateTime Sttm { get; set; }
     }
 
     /// <summary>
@@ -436,5 +460,38 @@ namespace BelviMex.Interop.quameTo {
         [DispIdAttribute(1610809391)]
         [MethodImplAttribute(MethodImplOptions.InternalCall)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Buffer { get; set; }
+        public virtual extern System.DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+        public virtual extern int Dsbl { get; set; }
+        public virtual extern SQLFlagConstants DsblFlag { get; set; }
+        public virtual extern System.DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+        public virtual extern int Empl { get; set; }
+        public virtual extern SQLFlagConstants EmplFlag { get; set; }
+        public virtual extern int Flag { get; set; }
+        public virtual extern SQLFlagConstants FlagFlag { get; set; }
+        public virtual extern int Mail { get; set; }
+        public virtual extern SQLFlagConstants MailFlag { get; set; }
+        public virtual extern int Part { get; set; }
+        public virtual extern SQLFlagConstants PartFlag { get; set; }
+        public virtual extern int Prcs { get; set; }
+        public virtual extern SQLFlagConstants PrcsFlag { get; set; }
+        public virtual extern int Prgp { get; set; }
+        public virtual extern SQLFlagConstants PrgpFlag { get; set; }
+        public virtual extern int Ptgp { get; set; }
+        public virtual extern SQLFlagConstants PtgpFlag { get; set; }
+        public virtual extern int Rfc { get; set; }
+        public virtual extern SQLFlagConstants RfcFlag { get; set; }
+        public virtual extern int Test { get; set; }
+        public virtual extern SQLFlagConstants TestFlag { get; set; }
+        public virtual extern System.DateTime Trtm { get; set; }
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        public virtual extern int Tsgp { get; set; }
+        public virtual extern SQLFlagConstants TsgpFlag { get; set; }
+        public virtual extern int User { get; set; }
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
     }
 }

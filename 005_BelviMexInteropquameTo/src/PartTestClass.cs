@@ -64,5 +64,11 @@ namespace BelviMex.Interop.quameTo
 
         [DispId(1610809395)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        [DispId(1745027072)]
+        public virtual extern object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern int Part { get; set; }
+        public virtual extern int Test { get; set; }
     }
 }

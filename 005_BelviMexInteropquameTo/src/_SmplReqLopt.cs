@@ -57,5 +57,21 @@ namespace BelviMex.Interop.quameTo {
         bool PrevRec();
         [DispId(0x60020025), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [DispId(1745027092)]
+        int Buffer { get; set; }
+        [DispId(1745027073)]
+        [IndexerName("Count")]
+        object this[[In, MarshalAs(UnmanagedType.Interface)] Database DB] { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027080)]
+        int Opt { get; set; }
+        [DispId(1745027084)]
+        int Sreq { get; set; }
+        [DispId(1745027085)]
+        SQLFlagConstants SreqFlag { get; set; }
+        [DispId(1745027082)]
+        int Typ { get; set; }
     }
 }

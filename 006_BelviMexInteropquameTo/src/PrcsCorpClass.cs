@@ -1,5 +1,4 @@
 namespace BelviMex.Interop.quameTo {
-    using BelviMex.alvilixPlatform6;
     using System;
     using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;

@@ -190,6 +190,53 @@ namespace BelviMex.Interop.quameTo {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809395)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants AbbrFlag { get; set; }
+        int Buffer { get; set; }
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        [DispId(1745027080)]
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        DateTime Fntm { get; set; }
+        SQLFlagConstants FntmFlag { get; set; }
+        DateTime Hold { get; set; }
+        SQLFlagConstants HoldFlag { get; set; }
+        [DispId(1745027096)]
+        int Jbgp { get; set; }
+        SQLFlagConstants JbgpFlag { get; set; }
+        [DispId(1745027104)]
+        int Job { get; set; }
+        [DispId(1745027105)]
+        SQLFlagConstants JobFlag { get; set; }
+        [DispId(1745027094)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027095)]
+        SQLFlagConstants NameFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        int Site { get; set; }
+        SQLFlagConstants SiteFlag { get; set; }
+        int Stat { get; set; }
+        SQLFlagConstants StatFlag { get; set; }
+        [DispId(1745027088)]
+        DateTime Sttm { get; set; }
+        SQLFlagConstants SttmFlag { get; set; }
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
     
     /// <summary>
@@ -268,6 +315,28 @@ namespace BelviMex.Interop.quameTo {
         [DispId(1610809379)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Desc { get; set; }
+        SQLFlagConstants DescFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        int Jbds { get; set; }
+        SQLFlagConstants JbdsFlag { get; set; }
+        int Job { get; set; }
+        SQLFlagConstants JobFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
     
     /// <summary>
@@ -344,6 +413,39 @@ namespace BelviMex.Interop.quameTo {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809383)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants AbbrFlag { get; set; }
+        int Buffer { get; set; }
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        [DispId(1745027080)]
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        [DispId(1745027092)]
+        int Jbgp { get; set; }
+        [DispId(1745027093)]
+        SQLFlagConstants JbgpFlag { get; set; }
+        [DispId(1745027086)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027087)]
+        SQLFlagConstants NameFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
     
     /// <summary>
@@ -420,5 +522,35 @@ namespace BelviMex.Interop.quameTo {
         [DispId(1610809391)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants AbbrFlag { get; set; }
+        int Buffer { get; set; }
+        DateTime Closed { get; set; }
+        SQLFlagConstants ClosedFlag { get; set; }
+        DateTime Crtm { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        int Jbop { get; set; }
+        SQLFlagConstants JbopFlag { get; set; }
+        int Job { get; set; }
+        SQLFlagConstants JobFlag { get; set; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants NameFlag { get; set; }
+        DateTime Opened { get; set; }
+        SQLFlagConstants OpenedFlag { get; set; }
+        int Opno { get; set; }
+        SQLFlagConstants OpnoFlag { get; set; }
+        int Part { get; set; }
+        SQLFlagConstants PartFlag { get; set; }
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
 }

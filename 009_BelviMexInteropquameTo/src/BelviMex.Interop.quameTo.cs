@@ -108,6 +108,15 @@ namespace BelviMex.Interop.quameTo
 		[DispId(1610809383)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		public extern virtual bool LastRec();
+
+		// The members of the implemented interfaces that this class did not declare.
+		public virtual extern int Buffer { get; set; }
+		public virtual extern int Coac { get; set; }
+		public virtual extern SQLFlagConstants CoacFlag { get; set; }
+		public virtual extern int Ndx { get; set; }
+		public virtual extern int Opt { get; set; }
+		public virtual extern string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		public virtual extern int Wkst { get; set; }
 	}
 	/// <summary>
 	/// This class has the same member set as SmplReqActMsgClass, but its DispIds start two higher:
@@ -183,6 +192,16 @@ namespace BelviMex.Interop.quameTo
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1610809385)]
 		public extern virtual bool LastRec();
+
+		// The members of the implemented interfaces that this class did not declare.
+		public virtual extern int Buffer { get; set; }
+		public virtual extern int Coac { get; set; }
+		public virtual extern SQLFlagConstants CoacFlag { get; set; }
+		public virtual extern int Ndx { get; set; }
+		public virtual extern int Opt { get; set; }
+		public virtual extern int Part { get; set; }
+		public virtual extern int Prcs { get; set; }
+		public virtual extern int State { get; set; }
 	}
 	/// <summary>
 	/// This class has the same member set, with ids from 1610809372 for Clear to 1610809387 for
@@ -257,6 +276,17 @@ namespace BelviMex.Interop.quameTo
 		[DispId(1610809387)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		public extern virtual bool LastRec();
+
+		// The members of the implemented interfaces that this class did not declare.
+		public virtual extern int Buffer { get; set; }
+		public virtual extern int Coac { get; set; }
+		public virtual extern SQLFlagConstants CoacFlag { get; set; }
+		public virtual extern int Ndx { get; set; }
+		public virtual extern int Opt { get; set; }
+		public virtual extern int Part { get; set; }
+		public virtual extern int Prcs { get; set; }
+		public virtual extern int Sreq { get; set; }
+		public virtual extern int Wkst { get; set; }
 	}
 	/// <summary>
 	/// This class has the same member set and the same ids as SmplReqActMsgClass, 1610809368 to
@@ -331,6 +361,14 @@ namespace BelviMex.Interop.quameTo
 		[DispId(1610809383)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		public extern virtual bool LastRec();
+
+		// The members of the implemented interfaces that this class did not declare.
+		public virtual extern int Buffer { get; set; }
+		public virtual extern int Cmp { get; set; }
+		public virtual extern int Coac { get; set; }
+		public virtual extern SQLFlagConstants CoacFlag { get; set; }
+		public virtual extern int Ndx { get; set; }
+		public virtual extern int Prcs { get; set; }
 	}
 	/// <summary>
 	/// This class has the same member set, with ids starting twelve above SmplReqActMsgClass:
@@ -405,5 +443,49 @@ namespace BelviMex.Interop.quameTo
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1610809395)]
 		public extern virtual bool LastRec();
+
+		// The members of the implemented interfaces that this class did not declare.
+		public virtual extern string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		public virtual extern SQLFlagConstants AbbrFlag { get; set; }
+		public virtual extern string App { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		public virtual extern SQLFlagConstants AppFlag { get; set; }
+		[DispId(1745027106)]
+		public virtual extern int Buffer { get; set; }
+		public virtual extern string Cfg { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		public virtual extern SQLFlagConstants CfgFlag { get; set; }
+		[DispId(1745027072)]
+		public virtual extern object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+		public virtual extern DateTime Crtm { get; set; }
+		public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+		public virtual extern DateTime Edtm { get; set; }
+		public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+		public virtual extern string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		public virtual extern SQLFlagConstants NameFlag { get; set; }
+		public virtual extern int Ndx { get; set; }
+		public virtual extern SQLFlagConstants NdxFlag { get; set; }
+		public virtual extern int Owner { get; set; }
+		public virtual extern SQLFlagConstants OwnerFlag { get; set; }
+		public virtual extern int Smpl_Init { get; set; }
+		public virtual extern SQLFlagConstants Smpl_InitFlag { get; set; }
+		public virtual extern int Smpl_Max { get; set; }
+		public virtual extern SQLFlagConstants Smpl_MaxFlag { get; set; }
+		public virtual extern int Smpl_Min { get; set; }
+		public virtual extern SQLFlagConstants Smpl_MinFlag { get; set; }
+		public virtual extern int Smpl_Size { get; set; }
+		public virtual extern SQLFlagConstants Smpl_SizeFlag { get; set; }
+		public virtual extern int Smpl_Tar { get; set; }
+		public virtual extern SQLFlagConstants Smpl_TarFlag { get; set; }
+		[DispId(1745027104)]
+		public virtual extern int Sreq { get; set; }
+		[DispId(1745027105)]
+		public virtual extern SQLFlagConstants SreqFlag { get; set; }
+		public virtual extern string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		public virtual extern SQLFlagConstants TextFlag { get; set; }
+		[DispId(1745027128)]
+		public virtual extern DateTime Trtm { get; set; }
+		[DispId(1745027129)]
+		public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+		public virtual extern int User { get; set; }
+		public virtual extern SQLFlagConstants UserFlag { get; set; }
 	}
 }

@@ -61,5 +61,47 @@ namespace BelviMex.Interop.quameTo
         bool LastRec();
 
         #endregion
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Ctrl { get; set; }
+        SQLFlagConstants CtrlFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        DateTime Eftm { get; set; }
+        SQLFlagConstants EftmFlag { get; set; }
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        DateTime Fntm { get; set; }
+        SQLFlagConstants FntmFlag { get; set; }
+        double Mean { get; set; }
+        SQLFlagConstants MeanFlag { get; set; }
+        int Part { get; set; }
+        SQLFlagConstants PartFlag { get; set; }
+        int Prcs { get; set; }
+        SQLFlagConstants PrcsFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        double Sp { get; set; }
+        SQLFlagConstants SpFlag { get; set; }
+        double Spl { get; set; }
+        SQLFlagConstants SplFlag { get; set; }
+        DateTime Sttm { get; set; }
+        SQLFlagConstants SttmFlag { get; set; }
+        double Sw { get; set; }
+        SQLFlagConstants SwFlag { get; set; }
+        double Swl { get; set; }
+        SQLFlagConstants SwlFlag { get; set; }
+        int Test { get; set; }
+        SQLFlagConstants TestFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
 }

@@ -64,5 +64,59 @@ namespace BelviMex.Interop.quameTo {
     [DispId(1610809385)]
     [MethodImpl(MethodImplOptions.InternalCall)]
     public virtual extern bool LastRec();
+
+    // The members of the implemented interfaces that this class did not declare.
+    [DispId(1745027082)]
+    public virtual extern string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    [DispId(1745027083)]
+    public virtual extern SQLFlagConstants AbbrFlag { get; set; }
+    [DispId(1745027096)]
+    public virtual extern int Buffer { get; set; }
+    [DispId(1745027072)]
+    public virtual extern object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    [DispId(1745027092)]
+    public virtual extern DateTime Crtm { get; set; }
+    [DispId(1745027093)]
+    public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+    [DispId(1745027094)]
+    public virtual extern int Dept { get; set; }
+    [DispId(1745027095)]
+    public virtual extern SQLFlagConstants DeptFlag { get; set; }
+    [DispId(1745027076)]
+    public virtual extern int Dsbl { get; set; }
+    [DispId(1745027077)]
+    public virtual extern SQLFlagConstants DsblFlag { get; set; }
+    [DispId(1745027090)]
+    public virtual extern DateTime Edtm { get; set; }
+    [DispId(1745027091)]
+    public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+    [DispId(1745027080)]
+    public virtual extern double Fctr { get; set; }
+    [DispId(1745027081)]
+    public virtual extern SQLFlagConstants FctrFlag { get; set; }
+    [DispId(1745027086)]
+    public virtual extern string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    [DispId(1745027087)]
+    public virtual extern SQLFlagConstants NameFlag { get; set; }
+    [DispId(1745027074)]
+    public virtual extern int Rfc { get; set; }
+    [DispId(1745027075)]
+    public virtual extern SQLFlagConstants RfcFlag { get; set; }
+    [DispId(1745027088)]
+    public virtual extern int Site { get; set; }
+    [DispId(1745027089)]
+    public virtual extern SQLFlagConstants SiteFlag { get; set; }
+    [DispId(1745027084)]
+    public virtual extern string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    [DispId(1745027085)]
+    public virtual extern SQLFlagConstants TextFlag { get; set; }
+    [DispId(1745027114)]
+    public virtual extern DateTime Trtm { get; set; }
+    [DispId(1745027115)]
+    public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+    [DispId(1745027078)]
+    public virtual extern int User { get; set; }
+    [DispId(1745027079)]
+    public virtual extern SQLFlagConstants UserFlag { get; set; }
   }
 }

@@ -112,6 +112,15 @@ namespace BelviMex.Interop.quameTo {
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(1610809383)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        int Cmp { get; set; }
+        int Coac { get; set; }
+        SQLFlagConstants CoacFlag { get; set; }
+        int Ndx { get; set; }
+        int Test { get; set; }
     }
     
     /// <summary>
@@ -175,6 +184,24 @@ namespace BelviMex.Interop.quameTo {
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(1610809383)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [System.Runtime.InteropServices.DispId(1745027094)]
+        int Buffer { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027080)]
+        int Cmp { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027086)]
+        int Coac { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027087)]
+        SQLFlagConstants CoacFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027073)]
+        [System.Runtime.CompilerServices.IndexerName("Count")]
+        object this[[System.Runtime.InteropServices.In, System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Database DB] { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
+        [System.Runtime.InteropServices.DispId(1745027084)]
+        int Ndx { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027082)]
+        int Typ { get; set; }
     }
     
     /// <summary>
@@ -238,6 +265,21 @@ namespace BelviMex.Interop.quameTo {
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(1610809381)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [System.Runtime.InteropServices.DispId(1745027092)]
+        int Buffer { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027090)]
+        int Coac { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027080)]
+        string Logic { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        [System.Runtime.InteropServices.DispId(1745027082)]
+        int Ndx { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027084)]
+        int Sreq { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027085)]
+        SQLFlagConstants SreqFlag { get; set; }
     }
     
     /// <summary>
@@ -301,6 +343,30 @@ namespace BelviMex.Interop.quameTo {
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispId(1610809389)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [System.Runtime.InteropServices.DispId(1745027100)]
+        int Buffer { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027073)]
+        [System.Runtime.CompilerServices.IndexerName("Count")]
+        object this[[System.Runtime.InteropServices.In, System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Database DB] { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
+        [System.Runtime.InteropServices.DispId(1745027084)]
+        int Dndx { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027088)]
+        int Group { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027086)]
+        int Item { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027080)]
+        int Locked { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027082)]
+        int Required { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027092)]
+        int Sreq { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027093)]
+        SQLFlagConstants SreqFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027090)]
+        int Typ { get; set; }
     }
     
     /// <summary>

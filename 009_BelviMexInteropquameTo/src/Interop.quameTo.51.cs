@@ -73,6 +73,88 @@ namespace BelviMex.Interop.quameTo
         bool PrevRec();
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030059)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Aflag { get; set; }
+        SQLFlagConstants AflagFlag { get; set; }
+        int Buffer { get; set; }
+        double Cp { get; set; }
+        SQLFlagConstants CpFlag { get; set; }
+        double Cpk { get; set; }
+        SQLFlagConstants CpkFlag { get; set; }
+        DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        int Eflag { get; set; }
+        SQLFlagConstants EflagFlag { get; set; }
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        int Fit { get; set; }
+        SQLFlagConstants FitFlag { get; set; }
+        int Job { get; set; }
+        SQLFlagConstants JobFlag { get; set; }
+        double Lds { get; set; }
+        SQLFlagConstants LdsFlag { get; set; }
+        double Lgb { get; set; }
+        SQLFlagConstants LgbFlag { get; set; }
+        int Lot { get; set; }
+        SQLFlagConstants LotFlag { get; set; }
+        double Lrl { get; set; }
+        SQLFlagConstants LrlFlag { get; set; }
+        double Lsg { get; set; }
+        SQLFlagConstants LsgFlag { get; set; }
+        double Lsl { get; set; }
+        SQLFlagConstants LslFlag { get; set; }
+        int Ltyp { get; set; }
+        SQLFlagConstants LtypFlag { get; set; }
+        double Lwp { get; set; }
+        SQLFlagConstants LwpFlag { get; set; }
+        int Part { get; set; }
+        SQLFlagConstants PartFlag { get; set; }
+        double Pp { get; set; }
+        SQLFlagConstants PpFlag { get; set; }
+        double Ppk { get; set; }
+        SQLFlagConstants PpkFlag { get; set; }
+        int Prcs { get; set; }
+        SQLFlagConstants PrcsFlag { get; set; }
+        int Rev { get; set; }
+        SQLFlagConstants RevFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        double Rrmar { get; set; }
+        SQLFlagConstants RrmarFlag { get; set; }
+        double Rrmax { get; set; }
+        SQLFlagConstants RrmaxFlag { get; set; }
+        int Scal { get; set; }
+        SQLFlagConstants ScalFlag { get; set; }
+        int Spec { get; set; }
+        SQLFlagConstants SpecFlag { get; set; }
+        double Tar { get; set; }
+        SQLFlagConstants TarFlag { get; set; }
+        int Test { get; set; }
+        SQLFlagConstants TestFlag { get; set; }
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        double Uds { get; set; }
+        SQLFlagConstants UdsFlag { get; set; }
+        double Ugb { get; set; }
+        SQLFlagConstants UgbFlag { get; set; }
+        double Url { get; set; }
+        SQLFlagConstants UrlFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
+        double Usg { get; set; }
+        SQLFlagConstants UsgFlag { get; set; }
+        double Usl { get; set; }
+        SQLFlagConstants UslFlag { get; set; }
+        double Uwp { get; set; }
+        SQLFlagConstants UwpFlag { get; set; }
     }
 
     /// <summary>
@@ -118,6 +200,44 @@ namespace BelviMex.Interop.quameTo
         bool PrevRec();
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030031)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants AbbrFlag { get; set; }
+        int Buffer { get; set; }
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dfgp { get; set; }
+        SQLFlagConstants DfgpFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        int Mtyp { get; set; }
+        SQLFlagConstants MtypFlag { get; set; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants NameFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        int Test { get; set; }
+        SQLFlagConstants TestFlag { get; set; }
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int Tsgp { get; set; }
+        SQLFlagConstants TsgpFlag { get; set; }
+        int Typ { get; set; }
+        SQLFlagConstants TypFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
+        int Utyp { get; set; }
+        SQLFlagConstants UtypFlag { get; set; }
     }
 
     /// <summary>
@@ -158,6 +278,34 @@ namespace BelviMex.Interop.quameTo
         bool PrevRec();
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030027)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants AbbrFlag { get; set; }
+        int Buffer { get; set; }
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants NameFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int Tsgp { get; set; }
+        SQLFlagConstants TsgpFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
 
     /// <summary>
@@ -198,6 +346,32 @@ namespace BelviMex.Interop.quameTo
         bool PrevRec();
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030027)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants AbbrFlag { get; set; }
+        int Buffer { get; set; }
+        DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants NameFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
+        int Utyp { get; set; }
+        SQLFlagConstants UtypFlag { get; set; }
     }
 
     /// <summary>

@@ -70,5 +70,62 @@ namespace BelviMex.Interop.quameTo
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809415)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Buffer { get; set; }
+        public virtual extern int Cnt { get; set; }
+        public virtual extern SQLFlagConstants CntFlag { get; set; }
+        public virtual extern DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+        public virtual extern int Dsbl { get; set; }
+        public virtual extern SQLFlagConstants DsblFlag { get; set; }
+        public virtual extern DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+        public virtual extern int Eflag { get; set; }
+        public virtual extern SQLFlagConstants EflagFlag { get; set; }
+        public virtual extern int Evct { get; set; }
+        public virtual extern SQLFlagConstants EvctFlag { get; set; }
+        public virtual extern DateTime Fntm { get; set; }
+        public virtual extern SQLFlagConstants FntmFlag { get; set; }
+        public virtual extern int Lot { get; set; }
+        public virtual extern SQLFlagConstants LotFlag { get; set; }
+        public virtual extern double Lrl { get; set; }
+        public virtual extern SQLFlagConstants LrlFlag { get; set; }
+        public virtual extern double Lsl { get; set; }
+        public virtual extern SQLFlagConstants LslFlag { get; set; }
+        public virtual extern int Ltsm { get; set; }
+        public virtual extern SQLFlagConstants LtsmFlag { get; set; }
+        public virtual extern double Max { get; set; }
+        public virtual extern SQLFlagConstants MaxFlag { get; set; }
+        public virtual extern double Mean { get; set; }
+        public virtual extern SQLFlagConstants MeanFlag { get; set; }
+        public virtual extern double Min { get; set; }
+        public virtual extern SQLFlagConstants MinFlag { get; set; }
+        public virtual extern int Oor { get; set; }
+        public virtual extern SQLFlagConstants OorFlag { get; set; }
+        public virtual extern int Oos { get; set; }
+        public virtual extern SQLFlagConstants OosFlag { get; set; }
+        public virtual extern double Pp { get; set; }
+        public virtual extern SQLFlagConstants PpFlag { get; set; }
+        public virtual extern double Ppk { get; set; }
+        public virtual extern SQLFlagConstants PpkFlag { get; set; }
+        public virtual extern int Rfc { get; set; }
+        public virtual extern SQLFlagConstants RfcFlag { get; set; }
+        public virtual extern double Sp { get; set; }
+        public virtual extern SQLFlagConstants SpFlag { get; set; }
+        public virtual extern DateTime Sttm { get; set; }
+        public virtual extern SQLFlagConstants SttmFlag { get; set; }
+        public virtual extern double Tar { get; set; }
+        public virtual extern SQLFlagConstants TarFlag { get; set; }
+        public virtual extern int Test { get; set; }
+        public virtual extern SQLFlagConstants TestFlag { get; set; }
+        public virtual extern DateTime Trtm { get; set; }
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        public virtual extern double Url { get; set; }
+        public virtual extern SQLFlagConstants UrlFlag { get; set; }
+        public virtual extern int User { get; set; }
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
+        public virtual extern double Usl { get; set; }
+        public virtual extern SQLFlagConstants UslFlag { get; set; }
     }
 }

@@ -69,5 +69,66 @@ namespace BelviMex.Interop.quameTo
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809421)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Aflag { get; set; }
+        public virtual extern SQLFlagConstants AflagFlag { get; set; }
+        public virtual extern int Buffer { get; set; }
+        public virtual extern DateTime Crtm { get; set; }
+        public virtual extern int Dsbl { get; set; }
+        public virtual extern SQLFlagConstants DsblFlag { get; set; }
+        public virtual extern DateTime Edtm { get; set; }
+        public virtual extern int Eflag { get; set; }
+        public virtual extern SQLFlagConstants EflagFlag { get; set; }
+        public virtual extern double Fctr { get; set; }
+        public virtual extern SQLFlagConstants FctrFlag { get; set; }
+        public virtual extern int Job { get; set; }
+        public virtual extern SQLFlagConstants JobFlag { get; set; }
+        public virtual extern int Lot { get; set; }
+        public virtual extern SQLFlagConstants LotFlag { get; set; }
+        public virtual extern double Lsc { get; set; }
+        public virtual extern SQLFlagConstants LscFlag { get; set; }
+        public virtual extern int Ltyp { get; set; }
+        public virtual extern SQLFlagConstants LtypFlag { get; set; }
+        public virtual extern double Mavl { get; set; }
+        public virtual extern SQLFlagConstants MavlFlag { get; set; }
+        public virtual extern double Mavlp { get; set; }
+        public virtual extern SQLFlagConstants MavlpFlag { get; set; }
+        public virtual extern double Mavu { get; set; }
+        public virtual extern SQLFlagConstants MavuFlag { get; set; }
+        public virtual extern double Mavup { get; set; }
+        public virtual extern SQLFlagConstants MavupFlag { get; set; }
+        public virtual extern int Nccl { get; set; }
+        public virtual extern SQLFlagConstants NcclFlag { get; set; }
+        public virtual extern int Part { get; set; }
+        public virtual extern SQLFlagConstants PartFlag { get; set; }
+        public virtual extern int Prcs { get; set; }
+        public virtual extern SQLFlagConstants PrcsFlag { get; set; }
+        public virtual extern int Ptrv { get; set; }
+        public virtual extern SQLFlagConstants PtrvFlag { get; set; }
+        public virtual extern double T1l { get; set; }
+        public virtual extern SQLFlagConstants T1lFlag { get; set; }
+        public virtual extern double T1lp { get; set; }
+        public virtual extern SQLFlagConstants T1lpFlag { get; set; }
+        public virtual extern double T1u { get; set; }
+        public virtual extern SQLFlagConstants T1uFlag { get; set; }
+        public virtual extern double T1up { get; set; }
+        public virtual extern SQLFlagConstants T1upFlag { get; set; }
+        public virtual extern double T2l { get; set; }
+        public virtual extern SQLFlagConstants T2lFlag { get; set; }
+        public virtual extern double T2lp { get; set; }
+        public virtual extern SQLFlagConstants T2lpFlag { get; set; }
+        public virtual extern double T2u { get; set; }
+        public virtual extern SQLFlagConstants T2uFlag { get; set; }
+        public virtual extern double T2up { get; set; }
+        public virtual extern SQLFlagConstants T2upFlag { get; set; }
+        public virtual extern int Test { get; set; }
+        public virtual extern SQLFlagConstants TestFlag { get; set; }
+        public virtual extern string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants TextFlag { get; set; }
+        public virtual extern DateTime Trtm { get; set; }
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        public virtual extern int User { get; set; }
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
     }
 }

@@ -104,5 +104,58 @@ namespace BelviMex.Interop.quameTo {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809401)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants AbbrFlag { get; set; }
+        public virtual extern int Buffer { get; set; }
+        public virtual extern DateTime Ccpnt { get; set; }
+        public virtual extern SQLFlagConstants CcpntFlag { get; set; }
+        public virtual extern DateTime Closed { get; set; }
+        public virtual extern SQLFlagConstants ClosedFlag { get; set; }
+        public virtual extern double Cost { get; set; }
+        public virtual extern SQLFlagConstants CostFlag { get; set; }
+        [DispId(1745027072)]
+        public virtual extern object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+        public virtual extern DateTime Ctest { get; set; }
+        public virtual extern SQLFlagConstants CtestFlag { get; set; }
+        public virtual extern int Dsbl { get; set; }
+        public virtual extern SQLFlagConstants DsblFlag { get; set; }
+        public virtual extern DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+        public virtual extern double Fctr { get; set; }
+        public virtual extern SQLFlagConstants FctrFlag { get; set; }
+        public virtual extern DateTime Hold { get; set; }
+        public virtual extern SQLFlagConstants HoldFlag { get; set; }
+        public virtual extern int Lot { get; set; }
+        public virtual extern SQLFlagConstants LotFlag { get; set; }
+        public virtual extern string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants NameFlag { get; set; }
+        public virtual extern int Part { get; set; }
+        public virtual extern SQLFlagConstants PartFlag { get; set; }
+        public virtual extern int Prcs { get; set; }
+        public virtual extern SQLFlagConstants PrcsFlag { get; set; }
+        public virtual extern double Quantity { get; set; }
+        public virtual extern SQLFlagConstants QuantityFlag { get; set; }
+        public virtual extern DateTime Rcpnt { get; set; }
+        public virtual extern SQLFlagConstants RcpntFlag { get; set; }
+        public virtual extern int Rfc { get; set; }
+        public virtual extern SQLFlagConstants RfcFlag { get; set; }
+        public virtual extern DateTime Rtest { get; set; }
+        public virtual extern SQLFlagConstants RtestFlag { get; set; }
+        public virtual extern int Site { get; set; }
+        public virtual extern SQLFlagConstants SiteFlag { get; set; }
+        public virtual extern int Size { get; set; }
+        public virtual extern SQLFlagConstants SizeFlag { get; set; }
+        public virtual extern string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants TextFlag { get; set; }
+        public virtual extern DateTime Trtm { get; set; }
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        public virtual extern int User { get; set; }
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
+        public virtual extern int Utyp { get; set; }
+        public virtual extern SQLFlagConstants UtypFlag { get; set; }
     }
 }

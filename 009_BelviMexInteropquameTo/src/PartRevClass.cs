@@ -105,5 +105,38 @@ namespace BelviMex.Interop.quameTo {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809389)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants AbbrFlag { get; set; }
+        public virtual extern int Buffer { get; set; }
+        [DispId(1745027072)]
+        public virtual extern object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+        public virtual extern int Dsbl { get; set; }
+        public virtual extern SQLFlagConstants DsblFlag { get; set; }
+        public virtual extern DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+        public virtual extern double Fctr { get; set; }
+        public virtual extern SQLFlagConstants FctrFlag { get; set; }
+        public virtual extern DateTime Fntm { get; set; }
+        public virtual extern SQLFlagConstants FntmFlag { get; set; }
+        public virtual extern string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants NameFlag { get; set; }
+        public virtual extern int Part { get; set; }
+        public virtual extern SQLFlagConstants PartFlag { get; set; }
+        public virtual extern int Ptrv { get; set; }
+        public virtual extern SQLFlagConstants PtrvFlag { get; set; }
+        public virtual extern int Rfc { get; set; }
+        public virtual extern SQLFlagConstants RfcFlag { get; set; }
+        public virtual extern DateTime Sttm { get; set; }
+        public virtual extern SQLFlagConstants SttmFlag { get; set; }
+        public virtual extern string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants TextFlag { get; set; }
+        public virtual extern DateTime Trtm { get; set; }
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        public virtual extern int User { get; set; }
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
     }
 }

@@ -92,4 +92,33 @@ public class SgrpInfClass : _SgrpInf, SgrpInf
 	[DispId(1610809397)]
 	[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 	public virtual extern bool LastRec();
+
+	// The members of the implemented interfaces that this class did not declare.
+	[DispId(1745027108)]
+	public virtual extern int Buffer { get; set; }
+	public virtual extern System.DateTime Crtm { get; set; }
+	public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+	public virtual extern int Dsbl { get; set; }
+	public virtual extern System.DateTime Edtm { get; set; }
+	public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+	public virtual extern int Empl { get; set; }
+	public virtual extern int Flag { get; set; }
+	public virtual extern int Job { get; set; }
+	public virtual extern int Lot { get; set; }
+	public virtual extern int Part { get; set; }
+	public virtual extern int Prcs { get; set; }
+	public virtual extern int Ptrv { get; set; }
+	[DispId(1745027106)]
+	public virtual extern int Sgrp { get; set; }
+	[DispId(1745027107)]
+	public virtual extern SQLFlagConstants SgrpFlag { get; set; }
+	public virtual extern int Sgsz { get; set; }
+	public virtual extern System.DateTime Sgtm { get; set; }
+	public virtual extern int Splt { get; set; }
+	[DispId(1745027126)]
+	public virtual extern System.DateTime Trtm { get; set; }
+	[DispId(1745027127)]
+	public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+	public virtual extern int User { get; set; }
+	public virtual extern SQLFlagConstants UserFlag { get; set; }
 }

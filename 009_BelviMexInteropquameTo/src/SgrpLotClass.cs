@@ -91,4 +91,11 @@ public class SgrpLotClass : _SgrpLot, SgrpLot
 	[DispId(1610809377)]
 	[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 	public virtual extern bool LastRec();
+
+	// The members of the implemented interfaces that this class did not declare.
+	public virtual extern int Buffer { get; set; }
+	public virtual extern int Clot { get; set; }
+	public virtual extern int Part { get; set; }
+	public virtual extern int Sgrp { get; set; }
+	public virtual extern SQLFlagConstants SgrpFlag { get; set; }
 }

@@ -89,4 +89,18 @@ public class SgrpTstClass : _SgrpTst, SgrpTst
 	[DispId(1610809389)]
 	[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 	public virtual extern bool LastRec();
+
+	// The members of the implemented interfaces that this class did not declare.
+	public virtual extern int Buffer { get; set; }
+	public virtual extern int Def { get; set; }
+	public virtual extern int Sbno { get; set; }
+	public virtual extern SQLFlagConstants SbnoFlag { get; set; }
+	public virtual extern int Sgrp { get; set; }
+	public virtual extern SQLFlagConstants SgrpFlag { get; set; }
+	public virtual extern int Sn { get; set; }
+	public virtual extern int Test { get; set; }
+	public virtual extern SQLFlagConstants TestFlag { get; set; }
+	public virtual extern int Tsno { get; set; }
+	public virtual extern SQLFlagConstants TsnoFlag { get; set; }
+	public virtual extern double Val { get; set; }
 }

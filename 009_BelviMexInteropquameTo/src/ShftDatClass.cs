@@ -90,4 +90,33 @@ public class ShftDatClass : _ShftDat, ShftDat
 	[DispId(1610809385)]
 	[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 	public virtual extern bool LastRec();
+
+	// The members of the implemented interfaces that this class did not declare.
+	public virtual extern string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+	public virtual extern SQLFlagConstants AbbrFlag { get; set; }
+	public virtual extern int Buffer { get; set; }
+	[DispId(1745027072)]
+	public virtual extern object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+	public virtual extern System.DateTime Crtm { get; set; }
+	public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+	public virtual extern int Dsbl { get; set; }
+	public virtual extern SQLFlagConstants DsblFlag { get; set; }
+	public virtual extern System.DateTime Edtm { get; set; }
+	public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+	public virtual extern double Fctr { get; set; }
+	public virtual extern SQLFlagConstants FctrFlag { get; set; }
+	public virtual extern string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+	public virtual extern SQLFlagConstants NameFlag { get; set; }
+	public virtual extern int Rfc { get; set; }
+	public virtual extern SQLFlagConstants RfcFlag { get; set; }
+	public virtual extern int Shft { get; set; }
+	public virtual extern SQLFlagConstants ShftFlag { get; set; }
+	public virtual extern int Shgp { get; set; }
+	public virtual extern SQLFlagConstants ShgpFlag { get; set; }
+	public virtual extern string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+	public virtual extern SQLFlagConstants TextFlag { get; set; }
+	public virtual extern System.DateTime Trtm { get; set; }
+	public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+	public virtual extern int User { get; set; }
+	public virtual extern SQLFlagConstants UserFlag { get; set; }
 }

@@ -81,5 +81,39 @@ namespace BelviMex.Interop.quameTo
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(0x6009002F)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Acgp { get; set; }
+        SQLFlagConstants AcgpFlag { get; set; }
+        int Buffer { get; set; }
+        DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        int Flag { get; set; }
+        SQLFlagConstants FlagFlag { get; set; }
+        int Link { get; set; }
+        SQLFlagConstants LinkFlag { get; set; }
+        int Part { get; set; }
+        SQLFlagConstants PartFlag { get; set; }
+        int Prcs { get; set; }
+        SQLFlagConstants PrcsFlag { get; set; }
+        int Prgp { get; set; }
+        SQLFlagConstants PrgpFlag { get; set; }
+        int Ptgp { get; set; }
+        SQLFlagConstants PtgpFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        int Test { get; set; }
+        SQLFlagConstants TestFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int Tsgp { get; set; }
+        SQLFlagConstants TsgpFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
 }

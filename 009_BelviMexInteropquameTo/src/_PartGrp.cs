@@ -92,5 +92,30 @@ namespace BelviMex.Interop.quameTo
     [MethodImpl(MethodImplOptions.InternalCall)]
     [DispId(1610809383)]
     bool LastRec();
+
+    // Record fields with their SQL flags, and the other members the VB callers use;
+    // DispIds where the VB copies give them.
+    string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants AbbrFlag { get; set; }
+    int Buffer { get; set; }
+    [DispId(1745027072)]
+    object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    DateTime Crtm { get; set; }
+    int Dsbl { get; set; }
+    SQLFlagConstants DsblFlag { get; set; }
+    DateTime Edtm { get; set; }
+    double Fctr { get; set; }
+    SQLFlagConstants FctrFlag { get; set; }
+    string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants NameFlag { get; set; }
+    int Ptgp { get; set; }
+    SQLFlagConstants PtgpFlag { get; set; }
+    int Rfc { get; set; }
+    string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants TextFlag { get; set; }
+    DateTime Trtm { get; set; }
+    SQLFlagConstants TrtmFlag { get; set; }
+    int User { get; set; }
+    SQLFlagConstants UserFlag { get; set; }
   }
 }

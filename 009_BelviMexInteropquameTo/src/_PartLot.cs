@@ -91,5 +91,59 @@ namespace BelviMex.Interop.quameTo
     [DispId(1610809401)]
     [MethodImpl(MethodImplOptions.InternalCall)]
     bool LastRec();
+
+    // Record fields with their SQL flags, and the other members the VB callers use;
+    // DispIds where the VB copies give them.
+    string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants AbbrFlag { get; set; }
+    int Buffer { get; set; }
+    DateTime Ccpnt { get; set; }
+    SQLFlagConstants CcpntFlag { get; set; }
+    DateTime Closed { get; set; }
+    SQLFlagConstants ClosedFlag { get; set; }
+    double Cost { get; set; }
+    SQLFlagConstants CostFlag { get; set; }
+    [DispId(1745027072)]
+    object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    DateTime Crtm { get; set; }
+    SQLFlagConstants CrtmFlag { get; set; }
+    DateTime Ctest { get; set; }
+    SQLFlagConstants CtestFlag { get; set; }
+    int Dsbl { get; set; }
+    SQLFlagConstants DsblFlag { get; set; }
+    DateTime Edtm { get; set; }
+    SQLFlagConstants EdtmFlag { get; set; }
+    double Fctr { get; set; }
+    SQLFlagConstants FctrFlag { get; set; }
+    DateTime Hold { get; set; }
+    SQLFlagConstants HoldFlag { get; set; }
+    int Lot { get; set; }
+    SQLFlagConstants LotFlag { get; set; }
+    string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants NameFlag { get; set; }
+    int Part { get; set; }
+    SQLFlagConstants PartFlag { get; set; }
+    int Prcs { get; set; }
+    SQLFlagConstants PrcsFlag { get; set; }
+    double Quantity { get; set; }
+    SQLFlagConstants QuantityFlag { get; set; }
+    DateTime Rcpnt { get; set; }
+    SQLFlagConstants RcpntFlag { get; set; }
+    int Rfc { get; set; }
+    SQLFlagConstants RfcFlag { get; set; }
+    DateTime Rtest { get; set; }
+    SQLFlagConstants RtestFlag { get; set; }
+    int Site { get; set; }
+    SQLFlagConstants SiteFlag { get; set; }
+    int Size { get; set; }
+    SQLFlagConstants SizeFlag { get; set; }
+    string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants TextFlag { get; set; }
+    DateTime Trtm { get; set; }
+    SQLFlagConstants TrtmFlag { get; set; }
+    int User { get; set; }
+    SQLFlagConstants UserFlag { get; set; }
+    int Utyp { get; set; }
+    SQLFlagConstants UtypFlag { get; set; }
   }
 }

@@ -90,5 +90,39 @@ namespace BelviMex.Interop.quameTo
     [DispId(1610809389)]
     [MethodImpl(MethodImplOptions.InternalCall)]
     bool LastRec();
+
+    // Record fields with their SQL flags, and the other members the VB callers use;
+    // DispIds where the VB copies give them.
+    string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants AbbrFlag { get; set; }
+    int Buffer { get; set; }
+    [DispId(1745027072)]
+    object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    DateTime Crtm { get; set; }
+    SQLFlagConstants CrtmFlag { get; set; }
+    int Dsbl { get; set; }
+    SQLFlagConstants DsblFlag { get; set; }
+    DateTime Edtm { get; set; }
+    SQLFlagConstants EdtmFlag { get; set; }
+    double Fctr { get; set; }
+    SQLFlagConstants FctrFlag { get; set; }
+    DateTime Fntm { get; set; }
+    SQLFlagConstants FntmFlag { get; set; }
+    string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants NameFlag { get; set; }
+    int Part { get; set; }
+    SQLFlagConstants PartFlag { get; set; }
+    int Ptrv { get; set; }
+    SQLFlagConstants PtrvFlag { get; set; }
+    int Rfc { get; set; }
+    SQLFlagConstants RfcFlag { get; set; }
+    DateTime Sttm { get; set; }
+    SQLFlagConstants SttmFlag { get; set; }
+    string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants TextFlag { get; set; }
+    DateTime Trtm { get; set; }
+    SQLFlagConstants TrtmFlag { get; set; }
+    int User { get; set; }
+    SQLFlagConstants UserFlag { get; set; }
   }
 }

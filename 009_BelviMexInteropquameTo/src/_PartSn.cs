@@ -95,5 +95,31 @@ namespace BelviMex.Interop.quameTo
     [MethodImpl(MethodImplOptions.InternalCall)]
     [DispId(1610809381)]
     bool LastRec();
+
+    // Record fields with their SQL flags, and the other members the VB callers use;
+    // DispIds where the VB copies give them.
+    int Buffer { get; set; }
+    [DispId(1745027072)]
+    object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    DateTime Crtm { get; set; }
+    SQLFlagConstants CrtmFlag { get; set; }
+    int Dsbl { get; set; }
+    SQLFlagConstants DsblFlag { get; set; }
+    DateTime Edtm { get; set; }
+    SQLFlagConstants EdtmFlag { get; set; }
+    int Flag { get; set; }
+    SQLFlagConstants FlagFlag { get; set; }
+    string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants NameFlag { get; set; }
+    int Part { get; set; }
+    SQLFlagConstants PartFlag { get; set; }
+    int Rfc { get; set; }
+    SQLFlagConstants RfcFlag { get; set; }
+    int Sn { get; set; }
+    SQLFlagConstants SnFlag { get; set; }
+    DateTime Trtm { get; set; }
+    SQLFlagConstants TrtmFlag { get; set; }
+    int User { get; set; }
+    SQLFlagConstants UserFlag { get; set; }
   }
 }

@@ -52,5 +52,35 @@ namespace BelviMex.Interop.quameTo
         bool PrevRec();
         [DispId(0x60030029)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants AbbrFlag { get; set; }
+        int Buffer { get; set; }
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        System.DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        System.DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants NameFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        int State { get; set; }
+        SQLFlagConstants StateFlag { get; set; }
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        System.DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int Typ { get; set; }
+        SQLFlagConstants TypFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
 }

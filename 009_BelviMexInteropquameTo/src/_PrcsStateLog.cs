@@ -54,5 +54,35 @@ namespace BelviMex.Interop.quameTo
         bool PrevRec();
         [DispId(0x60030029)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        System.DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        System.DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        System.DateTime Fntm { get; set; }
+        SQLFlagConstants FntmFlag { get; set; }
+        int Id { get; set; }
+        SQLFlagConstants IdFlag { get; set; }
+        int Part { get; set; }
+        SQLFlagConstants PartFlag { get; set; }
+        int Prcs { get; set; }
+        SQLFlagConstants PrcsFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        int State { get; set; }
+        SQLFlagConstants StateFlag { get; set; }
+        System.DateTime Time { get; set; }
+        SQLFlagConstants TimeFlag { get; set; }
+        System.DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
+        int Wkst { get; set; }
+        SQLFlagConstants WkstFlag { get; set; }
     }
 }

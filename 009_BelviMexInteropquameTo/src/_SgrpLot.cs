@@ -91,5 +91,13 @@ namespace BelviMex.Interop.quameTo {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809377)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        int Clot { get; set; }
+        int Part { get; set; }
+        int Sgrp { get; set; }
+        SQLFlagConstants SgrpFlag { get; set; }
     }
 }

@@ -92,5 +92,20 @@ namespace BelviMex.Interop.quameTo {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809389)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        int Def { get; set; }
+        int Sbno { get; set; }
+        SQLFlagConstants SbnoFlag { get; set; }
+        int Sgrp { get; set; }
+        SQLFlagConstants SgrpFlag { get; set; }
+        int Sn { get; set; }
+        int Test { get; set; }
+        SQLFlagConstants TestFlag { get; set; }
+        int Tsno { get; set; }
+        SQLFlagConstants TsnoFlag { get; set; }
+        double Val { get; set; }
     }
 }

@@ -188,6 +188,36 @@ namespace BelviMex.Interop.quameTo
         [global::System.Runtime.InteropServices.DispId(1610809385)]
         [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Abbr { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        SQLFlagConstants AbbrFlag { get; set; }
+        int Buffer { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027072)]
+        object CountRec { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
+        System.DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        System.DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        string Name { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        SQLFlagConstants NameFlag { get; set; }
+        int Net { get; set; }
+        SQLFlagConstants NetFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        string Text { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        System.DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
+        int Wkst { get; set; }
+        SQLFlagConstants WkstFlag { get; set; }
     }
     
     /// <summary>
@@ -263,6 +293,13 @@ namespace BelviMex.Interop.quameTo
         [global::System.Runtime.InteropServices.DispId(1610809379)]
         [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        int Prcs { get; set; }
+        SQLFlagConstants PrcsFlag { get; set; }
+        int Wkst { get; set; }
     }
     
     /// <summary>
@@ -337,6 +374,10 @@ namespace BelviMex.Interop.quameTo
         [global::System.Runtime.InteropServices.DispId(1610809391)]
         [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Var2 { get; set; }
     }
     
     /// <summary>

@@ -210,5 +210,46 @@ namespace BelviMex.Interop.quameTo
 		public virtual extern bool PrevRec();
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(1610809387)]
 		public virtual extern bool LastRec();
+
+		// The members of the implemented interfaces that this class did not declare.
+		public virtual extern int Buffer { get; set; }
+		[DispId(1745027072)]
+		public virtual extern object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+		[DispId(1745027094)]
+		public virtual extern DateTime Crtm { get; set; }
+		[DispId(1745027095)]
+		public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+		public virtual extern int Dept { get; set; }
+		public virtual extern SQLFlagConstants DeptFlag { get; set; }
+		public virtual extern int Dsbl { get; set; }
+		public virtual extern SQLFlagConstants DsblFlag { get; set; }
+		[DispId(1745027092)]
+		public virtual extern DateTime Edtm { get; set; }
+		[DispId(1745027093)]
+		public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+		public virtual extern string Email { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		public virtual extern SQLFlagConstants EmailFlag { get; set; }
+		[DispId(1745027096)]
+		public virtual extern int Empl { get; set; }
+		[DispId(1745027097)]
+		public virtual extern SQLFlagConstants EmplFlag { get; set; }
+		[DispId(1745027086)]
+		public virtual extern string Epid { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		[DispId(1745027087)]
+		public virtual extern SQLFlagConstants EpidFlag { get; set; }
+		[DispId(1745027080)]
+		public virtual extern double Fctr { get; set; }
+		public virtual extern SQLFlagConstants FctrFlag { get; set; }
+		[DispId(1745027088)]
+		public virtual extern string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		public virtual extern SQLFlagConstants NameFlag { get; set; }
+		public virtual extern int Rfc { get; set; }
+		public virtual extern SQLFlagConstants RfcFlag { get; set; }
+		public virtual extern int Stat { get; set; }
+		public virtual extern SQLFlagConstants StatFlag { get; set; }
+		public virtual extern DateTime Trtm { get; set; }
+		public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+		public virtual extern int User { get; set; }
+		public virtual extern SQLFlagConstants UserFlag { get; set; }
 	}
 }

@@ -98,6 +98,47 @@ namespace BelviMex.Interop.quameTo
         [DispId(1610809399)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Buffer { get; set; }
+        public virtual extern DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+        public virtual extern int Ctrl { get; set; }
+        public virtual extern SQLFlagConstants CtrlFlag { get; set; }
+        public virtual extern int Dsbl { get; set; }
+        public virtual extern SQLFlagConstants DsblFlag { get; set; }
+        public virtual extern DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+        public virtual extern DateTime Eftm { get; set; }
+        public virtual extern SQLFlagConstants EftmFlag { get; set; }
+        public virtual extern double Fctr { get; set; }
+        public virtual extern SQLFlagConstants FctrFlag { get; set; }
+        public virtual extern DateTime Fntm { get; set; }
+        public virtual extern SQLFlagConstants FntmFlag { get; set; }
+        public virtual extern double Mean { get; set; }
+        public virtual extern SQLFlagConstants MeanFlag { get; set; }
+        public virtual extern int Part { get; set; }
+        public virtual extern SQLFlagConstants PartFlag { get; set; }
+        public virtual extern int Prcs { get; set; }
+        public virtual extern SQLFlagConstants PrcsFlag { get; set; }
+        public virtual extern int Rfc { get; set; }
+        public virtual extern SQLFlagConstants RfcFlag { get; set; }
+        public virtual extern double Sp { get; set; }
+        public virtual extern SQLFlagConstants SpFlag { get; set; }
+        public virtual extern double Spl { get; set; }
+        public virtual extern SQLFlagConstants SplFlag { get; set; }
+        public virtual extern DateTime Sttm { get; set; }
+        public virtual extern SQLFlagConstants SttmFlag { get; set; }
+        public virtual extern double Sw { get; set; }
+        public virtual extern SQLFlagConstants SwFlag { get; set; }
+        public virtual extern double Swl { get; set; }
+        public virtual extern SQLFlagConstants SwlFlag { get; set; }
+        public virtual extern int Test { get; set; }
+        public virtual extern SQLFlagConstants TestFlag { get; set; }
+        public virtual extern DateTime Trtm { get; set; }
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        public virtual extern int User { get; set; }
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
     }
 }
 

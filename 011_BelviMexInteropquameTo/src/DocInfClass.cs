@@ -95,5 +95,17 @@ namespace BelviMex.Interop.quameTo
 		[DispId(1610809385)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		public virtual extern bool LastRec();
+
+		// The members of the implemented interfaces that this class did not declare.
+		[DispId(1745027072)]
+		public virtual extern object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+		[DispId(1745027094)]
+		public virtual extern int Id { get; set; }
+		[DispId(1745027095)]
+		public virtual extern SQLFlagConstants IdFlag { get; set; }
+		[DispId(1745027088)]
+		public virtual extern string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		[DispId(1745027089)]
+		public virtual extern SQLFlagConstants NameFlag { get; set; }
 	}
 }

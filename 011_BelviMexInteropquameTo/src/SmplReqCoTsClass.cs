@@ -101,5 +101,13 @@ namespace BelviMex.Interop.quameTo {
         [DispId(1610809383)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Buffer { get; set; }
+        public virtual extern int Cmp { get; set; }
+        public virtual extern int Coac { get; set; }
+        public virtual extern SQLFlagConstants CoacFlag { get; set; }
+        public virtual extern int Ndx { get; set; }
+        public virtual extern int Test { get; set; }
     }
 }

@@ -94,5 +94,22 @@ namespace BelviMex.Interop.quameTo {
         [DispId(1610809383)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        [DispId(1745027094)]
+        public virtual extern int Buffer { get; set; }
+        [DispId(1745027080)]
+        public virtual extern int Cmp { get; set; }
+        [DispId(1745027086)]
+        public virtual extern int Coac { get; set; }
+        [DispId(1745027087)]
+        public virtual extern SQLFlagConstants CoacFlag { get; set; }
+        [DispId(1745027073)]
+        [IndexerName("Count")]
+        public virtual extern object this[[In, MarshalAs(UnmanagedType.Interface)] Database DB] { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027084)]
+        public virtual extern int Ndx { get; set; }
+        [DispId(1745027082)]
+        public virtual extern int Typ { get; set; }
     }
 }

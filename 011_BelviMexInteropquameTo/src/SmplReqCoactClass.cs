@@ -92,5 +92,19 @@ namespace BelviMex.Interop.quameTo {
         [DispId(1610809381)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        [DispId(1745027092)]
+        public virtual extern int Buffer { get; set; }
+        [DispId(1745027090)]
+        public virtual extern int Coac { get; set; }
+        [DispId(1745027080)]
+        public virtual extern string Logic { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027082)]
+        public virtual extern int Ndx { get; set; }
+        [DispId(1745027084)]
+        public virtual extern int Sreq { get; set; }
+        [DispId(1745027085)]
+        public virtual extern SQLFlagConstants SreqFlag { get; set; }
     }
 }

@@ -94,5 +94,28 @@ namespace BelviMex.Interop.quameTo {
         [DispId(1610809389)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        [DispId(1745027100)]
+        public virtual extern int Buffer { get; set; }
+        [DispId(1745027073)]
+        [IndexerName("Count")]
+        public virtual extern object this[[In, MarshalAs(UnmanagedType.Interface)] Database DB] { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027084)]
+        public virtual extern int Dndx { get; set; }
+        [DispId(1745027088)]
+        public virtual extern int Group { get; set; }
+        [DispId(1745027086)]
+        public virtual extern int Item { get; set; }
+        [DispId(1745027080)]
+        public virtual extern int Locked { get; set; }
+        [DispId(1745027082)]
+        public virtual extern int Required { get; set; }
+        [DispId(1745027092)]
+        public virtual extern int Sreq { get; set; }
+        [DispId(1745027093)]
+        public virtual extern SQLFlagConstants SreqFlag { get; set; }
+        [DispId(1745027090)]
+        public virtual extern int Typ { get; set; }
     }
 }

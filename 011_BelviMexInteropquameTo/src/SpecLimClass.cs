@@ -65,5 +65,86 @@ namespace BelviMex.Interop.quameTo
 		public virtual extern bool PrevRec();
 		[DispId(1610809433)]
 		public virtual extern bool LastRec();
+
+		// The members of the implemented interfaces that this class did not declare.
+		public virtual extern int Aflag { get; set; }
+		public virtual extern SQLFlagConstants AflagFlag { get; set; }
+		public virtual extern int Buffer { get; set; }
+		public virtual extern double Cp { get; set; }
+		public virtual extern SQLFlagConstants CpFlag { get; set; }
+		public virtual extern double Cpk { get; set; }
+		public virtual extern SQLFlagConstants CpkFlag { get; set; }
+		public virtual extern DateTime Crtm { get; set; }
+		public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+		public virtual extern int Dsbl { get; set; }
+		public virtual extern SQLFlagConstants DsblFlag { get; set; }
+		public virtual extern DateTime Edtm { get; set; }
+		public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+		public virtual extern int Eflag { get; set; }
+		public virtual extern SQLFlagConstants EflagFlag { get; set; }
+		public virtual extern double Fctr { get; set; }
+		public virtual extern SQLFlagConstants FctrFlag { get; set; }
+		public virtual extern int Fit { get; set; }
+		public virtual extern SQLFlagConstants FitFlag { get; set; }
+		public virtual extern int Job { get; set; }
+		public virtual extern SQLFlagConstants JobFlag { get; set; }
+		public virtual extern double Lds { get; set; }
+		public virtual extern SQLFlagConstants LdsFlag { get; set; }
+		public virtual extern double Lgb { get; set; }
+		public virtual extern SQLFlagConstants LgbFlag { get; set; }
+		public virtual extern int Lot { get; set; }
+		public virtual extern SQLFlagConstants LotFlag { get; set; }
+		public virtual extern double Lrl { get; set; }
+		public virtual extern SQLFlagConstants LrlFlag { get; set; }
+		public virtual extern double Lsg { get; set; }
+		public virtual extern SQLFlagConstants LsgFlag { get; set; }
+		public virtual extern double Lsl { get; set; }
+		public virtual extern SQLFlagConstants LslFlag { get; set; }
+		public virtual extern int Ltyp { get; set; }
+		public virtual extern SQLFlagConstants LtypFlag { get; set; }
+		public virtual extern double Lwp { get; set; }
+		public virtual extern SQLFlagConstants LwpFlag { get; set; }
+		public virtual extern int Part { get; set; }
+		public virtual extern SQLFlagConstants PartFlag { get; set; }
+		public virtual extern double Pp { get; set; }
+		public virtual extern SQLFlagConstants PpFlag { get; set; }
+		public virtual extern double Ppk { get; set; }
+		public virtual extern SQLFlagConstants PpkFlag { get; set; }
+		public virtual extern int Prcs { get; set; }
+		public virtual extern SQLFlagConstants PrcsFlag { get; set; }
+		public virtual extern int Rev { get; set; }
+		public virtual extern SQLFlagConstants RevFlag { get; set; }
+		public virtual extern int Rfc { get; set; }
+		public virtual extern SQLFlagConstants RfcFlag { get; set; }
+		public virtual extern double Rrmar { get; set; }
+		public virtual extern SQLFlagConstants RrmarFlag { get; set; }
+		public virtual extern double Rrmax { get; set; }
+		public virtual extern SQLFlagConstants RrmaxFlag { get; set; }
+		public virtual extern int Scal { get; set; }
+		public virtual extern SQLFlagConstants ScalFlag { get; set; }
+		public virtual extern int Spec { get; set; }
+		public virtual extern SQLFlagConstants SpecFlag { get; set; }
+		public virtual extern double Tar { get; set; }
+		public virtual extern SQLFlagConstants TarFlag { get; set; }
+		public virtual extern int Test { get; set; }
+		public virtual extern SQLFlagConstants TestFlag { get; set; }
+		public virtual extern string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		public virtual extern SQLFlagConstants TextFlag { get; set; }
+		public virtual extern DateTime Trtm { get; set; }
+		public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+		public virtual extern double Uds { get; set; }
+		public virtual extern SQLFlagConstants UdsFlag { get; set; }
+		public virtual extern double Ugb { get; set; }
+		public virtual extern SQLFlagConstants UgbFlag { get; set; }
+		public virtual extern double Url { get; set; }
+		public virtual extern SQLFlagConstants UrlFlag { get; set; }
+		public virtual extern int User { get; set; }
+		public virtual extern SQLFlagConstants UserFlag { get; set; }
+		public virtual extern double Usg { get; set; }
+		public virtual extern SQLFlagConstants UsgFlag { get; set; }
+		public virtual extern double Usl { get; set; }
+		public virtual extern SQLFlagConstants UslFlag { get; set; }
+		public virtual extern double Uwp { get; set; }
+		public virtual extern SQLFlagConstants UwpFlag { get; set; }
 	}
 }

@@ -83,5 +83,14 @@ namespace BelviMex.Interop.quameTo {
     [DispId(0x6003002D)]
     [MethodImpl(MethodImplOptions.InternalCall)]
     bool LastRec();
+
+    // Record fields with their SQL flags, and the other members the VB callers use;
+    // DispIds where the VB copies give them.
+    [DispId(1745027072)]
+    object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants NameFlag { get; set; }
+    int Secu { get; set; }
+    SQLFlagConstants SecuFlag { get; set; }
   }
 }

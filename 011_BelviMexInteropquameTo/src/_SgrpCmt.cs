@@ -83,5 +83,18 @@ namespace BelviMex.Interop.quameTo {
     [DispId(0x60030027)]
     [MethodImpl(MethodImplOptions.InternalCall)]
     bool LastRec();
+
+    // Record fields with their SQL flags, and the other members the VB callers use;
+    // DispIds where the VB copies give them.
+    int Buffer { get; set; }
+    DateTime Crtm { get; set; }
+    SQLFlagConstants CrtmFlag { get; set; }
+    DateTime Edtm { get; set; }
+    string Empl { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    string Note { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    int Sgrp { get; set; }
+    SQLFlagConstants SgrpFlag { get; set; }
+    int Test { get; set; }
+    int Tsno { get; set; }
   }
 }

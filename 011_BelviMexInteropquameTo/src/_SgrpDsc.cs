@@ -81,5 +81,14 @@ namespace BelviMex.Interop.quameTo {
     [DispId(0x60030023)]
     [MethodImpl(MethodImplOptions.InternalCall)]
     bool LastRec();
+
+    // Record fields with their SQL flags, and the other members the VB callers use;
+    // DispIds where the VB copies give them.
+    int Buffer { get; set; }
+    int Desc { get; set; }
+    int Dsgp { get; set; }
+    int Sgrp { get; set; }
+    SQLFlagConstants SgrpFlag { get; set; }
+    int Tsno { get; set; }
   }
 }

@@ -2,7 +2,7 @@ using System;
 using System.Runtime.InteropServices;
 using System.Runtime.CompilerServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
 
     /// <summary>
@@ -65,6 +65,39 @@ namespace quameTo
         public virtual extern bool PrevRec();
         [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809391)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Acgp { get; set; }
+        public virtual extern SQLFlagConstants AcgpFlag { get; set; }
+        public virtual extern int Buffer { get; set; }
+        public virtual extern DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+        public virtual extern int Dsbl { get; set; }
+        public virtual extern SQLFlagConstants DsblFlag { get; set; }
+        public virtual extern DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+        public virtual extern int Flag { get; set; }
+        public virtual extern SQLFlagConstants FlagFlag { get; set; }
+        public virtual extern int Link { get; set; }
+        public virtual extern SQLFlagConstants LinkFlag { get; set; }
+        public virtual extern int Part { get; set; }
+        public virtual extern SQLFlagConstants PartFlag { get; set; }
+        public virtual extern int Prcs { get; set; }
+        public virtual extern SQLFlagConstants PrcsFlag { get; set; }
+        public virtual extern int Prgp { get; set; }
+        public virtual extern SQLFlagConstants PrgpFlag { get; set; }
+        public virtual extern int Ptgp { get; set; }
+        public virtual extern SQLFlagConstants PtgpFlag { get; set; }
+        public virtual extern int Rfc { get; set; }
+        public virtual extern SQLFlagConstants RfcFlag { get; set; }
+        public virtual extern int Test { get; set; }
+        public virtual extern SQLFlagConstants TestFlag { get; set; }
+        public virtual extern DateTime Trtm { get; set; }
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        public virtual extern int Tsgp { get; set; }
+        public virtual extern SQLFlagConstants TsgpFlag { get; set; }
+        public virtual extern int User { get; set; }
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
     }
 
 }

@@ -1,4 +1,4 @@
-namespace quameTo {
+namespace BelviMex.Interop.quameTo {
     using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
 

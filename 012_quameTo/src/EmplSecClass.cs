@@ -1,4 +1,4 @@
-namespace quameTo {
+namespace BelviMex.Interop.quameTo {
     using System;
     using System.Runtime.InteropServices;
     using global::System.Runtime.CompilerServices;
@@ -106,5 +106,61 @@ namespace quameTo {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [DispId(1610809391)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        [DispId(1745027088)]
+        public virtual extern DateTime Actm { get; set; }
+        [DispId(1745027089)]
+        public virtual extern SQLFlagConstants ActmFlag { get; set; }
+        [DispId(1745027102)]
+        public virtual extern int Buffer { get; set; }
+        [DispId(1745027090)]
+        public virtual extern DateTime Chtm { get; set; }
+        [DispId(1745027091)]
+        public virtual extern SQLFlagConstants ChtmFlag { get; set; }
+        [DispId(1745027094)]
+        public virtual extern string Code { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027095)]
+        public virtual extern SQLFlagConstants CodeFlag { get; set; }
+        [DispId(1745027098)]
+        public virtual extern DateTime Crtm { get; set; }
+        [DispId(1745027099)]
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+        [DispId(1745027096)]
+        public virtual extern DateTime Edtm { get; set; }
+        [DispId(1745027097)]
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+        [DispId(1745027100)]
+        public virtual extern int Empl { get; set; }
+        [DispId(1745027101)]
+        public virtual extern SQLFlagConstants EmplFlag { get; set; }
+        [DispId(1745027080)]
+        public virtual extern DateTime Locked { get; set; }
+        [DispId(1745027081)]
+        public virtual extern SQLFlagConstants LockedFlag { get; set; }
+        [DispId(1745027092)]
+        public virtual extern string Pwd { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027093)]
+        public virtual extern SQLFlagConstants PwdFlag { get; set; }
+        [DispId(1745027084)]
+        public virtual extern int Rtry { get; set; }
+        [DispId(1745027085)]
+        public virtual extern SQLFlagConstants RtryFlag { get; set; }
+        [DispId(1745027082)]
+        public virtual extern DateTime Rttm { get; set; }
+        [DispId(1745027083)]
+        public virtual extern SQLFlagConstants RttmFlag { get; set; }
+        [DispId(1745027086)]
+        public virtual extern int Secu { get; set; }
+        [DispId(1745027087)]
+        public virtual extern SQLFlagConstants SecuFlag { get; set; }
+        [DispId(1745027120)]
+        public virtual extern DateTime Trtm { get; set; }
+        [DispId(1745027121)]
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        [DispId(1745027078)]
+        public virtual extern int User { get; set; }
+        [DispId(1745027079)]
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
     }
 }

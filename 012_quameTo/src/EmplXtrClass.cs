@@ -1,4 +1,4 @@
-namespace quameTo {
+namespace BelviMex.Interop.quameTo {
     using System;
     using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
@@ -95,5 +95,29 @@ namespace quameTo {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809391)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        [DispId(1745027094)]
+        public virtual extern int Empl { get; set; }
+        [DispId(1745027095)]
+        public virtual extern SQLFlagConstants EmplFlag { get; set; }
+        [DispId(1745027082)]
+        public virtual extern string Str1 { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027083)]
+        public virtual extern SQLFlagConstants Str1Flag { get; set; }
+        [DispId(1745027092)]
+        public virtual extern int Typ { get; set; }
+        [DispId(1745027093)]
+        public virtual extern SQLFlagConstants TypFlag { get; set; }
+        [DispId(1745027090)]
+        public virtual extern int Var1 { get; set; }
+        [DispId(1745027091)]
+        public virtual extern SQLFlagConstants Var1Flag { get; set; }
+        [DispId(1745027088)]
+        public virtual extern int Var2 { get; set; }
+        [DispId(1745027089)]
+        public virtual extern SQLFlagConstants Var2Flag { get; set; }
+        [DispId(1745027100)]
+        public virtual extern int Xtra { get; set; }
     }
 }

@@ -1,4 +1,4 @@
-namespace quameTo {
+namespace BelviMex.Interop.quameTo {
     using System;
     using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
@@ -94,5 +94,24 @@ namespace quameTo {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809379)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        [DispId(1745027090)]
+        public virtual extern int Buffer { get; set; }
+        [DispId(1745027073)]
+        [IndexerName("Count")]
+        public virtual extern object this[[In, MarshalAs(UnmanagedType.Interface)] Database DB] { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027086)]
+        public virtual extern DateTime Crtm { get; set; }
+        [DispId(1745027084)]
+        public virtual extern DateTime Edtm { get; set; }
+        [DispId(1745027082)]
+        public virtual extern string Empl { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027088)]
+        public virtual extern int Evnt { get; set; }
+        [DispId(1745027089)]
+        public virtual extern SQLFlagConstants EvntFlag { get; set; }
+        [DispId(1745027080)]
+        public virtual extern string Note { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
     }
 }

@@ -1,4 +1,4 @@
-namespace quameTo {
+namespace BelviMex.Interop.quameTo {
     using System;
     using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
@@ -92,5 +92,91 @@ namespace quameTo {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809405)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        [DispId(1745027092)]
+        public virtual extern int Acc { get; set; }
+        [DispId(1745027093)]
+        public virtual extern SQLFlagConstants AccFlag { get; set; }
+        [DispId(1745027090)]
+        public virtual extern int Acem { get; set; }
+        [DispId(1745027091)]
+        public virtual extern SQLFlagConstants AcemFlag { get; set; }
+        [DispId(1745027088)]
+        public virtual extern DateTime Actm { get; set; }
+        [DispId(1745027089)]
+        public virtual extern SQLFlagConstants ActmFlag { get; set; }
+        [DispId(1745027116)]
+        public virtual extern int Buffer { get; set; }
+        [DispId(1745027086)]
+        public virtual extern int Cac { get; set; }
+        [DispId(1745027087)]
+        public virtual extern SQLFlagConstants CacFlag { get; set; }
+        [DispId(1745027084)]
+        public virtual extern int Caem { get; set; }
+        [DispId(1745027085)]
+        public virtual extern SQLFlagConstants CaemFlag { get; set; }
+        [DispId(1745027082)]
+        public virtual extern DateTime Catm { get; set; }
+        [DispId(1745027083)]
+        public virtual extern SQLFlagConstants CatmFlag { get; set; }
+        [DispId(1745027112)]
+        public virtual extern DateTime Crtm { get; set; }
+        [DispId(1745027113)]
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+        [DispId(1745027077)]
+        public virtual extern SQLFlagConstants DsblFlag { get; set; }
+        [DispId(1745027110)]
+        public virtual extern DateTime Edtm { get; set; }
+        [DispId(1745027111)]
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+        [DispId(1745027104)]
+        public virtual extern int Empl { get; set; }
+        [DispId(1745027105)]
+        public virtual extern SQLFlagConstants EmplFlag { get; set; }
+        [DispId(1745027114)]
+        public virtual extern int Evnt { get; set; }
+        [DispId(1745027115)]
+        public virtual extern SQLFlagConstants EvntFlag { get; set; }
+        [DispId(1745027102)]
+        public virtual extern DateTime Evtm { get; set; }
+        [DispId(1745027103)]
+        public virtual extern SQLFlagConstants EvtmFlag { get; set; }
+        [DispId(1745027080)]
+        public virtual extern int Flag { get; set; }
+        [DispId(1745027081)]
+        public virtual extern SQLFlagConstants FlagFlag { get; set; }
+        [DispId(1745027106)]
+        public virtual extern string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027098)]
+        public virtual extern int Part { get; set; }
+        [DispId(1745027099)]
+        public virtual extern SQLFlagConstants PartFlag { get; set; }
+        [DispId(1745027100)]
+        public virtual extern int Prcs { get; set; }
+        [DispId(1745027101)]
+        public virtual extern SQLFlagConstants PrcsFlag { get; set; }
+        [DispId(1745027075)]
+        public virtual extern SQLFlagConstants RfcFlag { get; set; }
+        [DispId(1745027094)]
+        public virtual extern DateTime Sgtm { get; set; }
+        [DispId(1745027095)]
+        public virtual extern SQLFlagConstants SgtmFlag { get; set; }
+        [DispId(1745027096)]
+        public virtual extern int Test { get; set; }
+        [DispId(1745027097)]
+        public virtual extern SQLFlagConstants TestFlag { get; set; }
+        [DispId(1745027134)]
+        public virtual extern DateTime Trtm { get; set; }
+        [DispId(1745027135)]
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        [DispId(1745027108)]
+        public virtual extern int Typ { get; set; }
+        [DispId(1745027109)]
+        public virtual extern SQLFlagConstants TypFlag { get; set; }
+        [DispId(1745027078)]
+        public virtual extern int User { get; set; }
+        [DispId(1745027079)]
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
     }
 }

@@ -2,19 +2,6 @@ namespace quameTo
 {                
 
     /// <summary>
-    /// Empty interface whose CoClass attribute lets callers write new SgrpCmt() and get an
-    /// SgrpCmtClass instance. All members come from _SgrpCmt, so adding members here does not reach
-    /// the COM object.
-    /// </summary>
-    [System.Runtime.InteropServices.ComImportAttribute()]
-    [System.Runtime.InteropServices.GuidAttribute("324EF5BA-9072-4ED1-BFCF-81300C8CEB86")]
-    [System.Runtime.InteropServices.CoClassAttribute(typeof(SgrpCmtClass))]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
-    public interface SgrpCmt : _SgrpCmt
-    {
-    }
-
-    /// <summary>
     /// Runtime-callable wrapper for the comment record. The GUID here serves as the CLSID used to
     /// create the COM object. It matches the interface GUID above, so both must be changed together
     /// with the registered component or activation fails.
@@ -141,18 +128,6 @@ namespace quameTo
     }
 
     /// <summary>
-    /// Description-record counterpart of SgrpCmt. It has the same shape, but its own GUID and
-    /// dispatch ids.
-    /// </summary>
-    [System.Runtime.InteropServices.ComImportAttribute()]
-    [System.Runtime.InteropServices.GuidAttribute("2BEF212D-2CD2-4BF8-BC0D-2D106963B399")]
-    [System.Runtime.InteropServices.CoClassAttribute(typeof(SgrpDscClass))]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
-    public interface SgrpDsc : _SgrpDsc
-    {
-    }
-
-    /// <summary>
     /// The CLSID equals the interface GUID above. Keep them in step with the registered component.
     /// </summary>
     [System.Runtime.InteropServices.ComImportAttribute()]
@@ -244,17 +219,6 @@ namespace quameTo
     }
 
     /// <summary>
-    /// Extension record wrapper. new SgrpExt() creates SgrpExtClass through the CoClass attribute.
-    /// </summary>
-    [System.Runtime.InteropServices.ComImportAttribute()]
-    [System.Runtime.InteropServices.GuidAttribute("B3D9E49C-2CC8-4758-ACCB-3433C093F325")]
-    [System.Runtime.InteropServices.CoClassAttribute(typeof(SgrpExtClass))]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
-    public interface SgrpExt : _SgrpExt
-    {
-    }
-
-    /// <summary>
     /// This class exposes no Add, AddBuffer, Edit, Delete or DeleteBuffer. From here, extension
     /// records can only be found, listed, stepped through, or changed through UpdateRec and AddRec.
     /// </summary>
@@ -326,17 +290,6 @@ namespace quameTo
     }
 
     /// <summary>
-    /// Corporate extension record wrapper. Its GUID is shared by the interface and the coclass.
-    /// </summary>
-    [System.Runtime.InteropServices.ComImportAttribute()]
-    [System.Runtime.InteropServices.GuidAttribute("38A5E29C-2ACA-4EED-ADFE-974CC93EC30C")]
-    [System.Runtime.InteropServices.CoClassAttribute(typeof(SgrpExtCorpClass))]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
-    public interface SgrpExtCorp : _SgrpExtCorp
-    {
-    }
-
-    /// <summary>
     /// Like SgrpExtClass, this class offers no database add, edit or delete methods, only Find,
     /// FillList, the record calls and navigation.
     /// </summary>
@@ -399,18 +352,6 @@ namespace quameTo
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(1610809424)]
         public virtual extern bool LastRec();
-    }
-
-    /// <summary>
-    /// Group info record wrapper. Its disabled and incomplete states are described by
-    /// SgrpInfDsblConstants.
-    /// </summary>
-    [System.Runtime.InteropServices.ComImportAttribute()]
-    [System.Runtime.InteropServices.GuidAttribute("6EB2EA09-DC1A-4FEE-ACD2-19EAEB98E2AF")]
-    [System.Runtime.InteropServices.CoClassAttribute(typeof(SgrpInfClass))]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
-    public interface SgrpInf : _SgrpInf
-    {
     }
 
     /// <summary>

@@ -1,4 +1,4 @@
-namespace quameTo {
+namespace BelviMex.Interop.quameTo {
     
     
     /// <summary>
@@ -216,6 +216,15 @@ namespace quameTo {
         [System.Runtime.InteropServices.DispIdAttribute(1610809384)]
         [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.IDispatch)]
         object MyWkstInf();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [System.Runtime.InteropServices.DispId(1745027080)]
+        string DSN { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        [System.Runtime.InteropServices.DispId(1745027082)]
+        bool IsConnected { get; }
+        [System.Runtime.InteropServices.DispId(1745027078)]
+        string UserName { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
     }
     
     [System.Runtime.InteropServices.ComImport]
@@ -354,5 +363,22 @@ namespace quameTo {
         
         [System.Runtime.InteropServices.DispIdAttribute(1610809389)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        string Str1 { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        SQLFlagConstants Str1Flag { get; set; }
+        string Str2 { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        SQLFlagConstants Str2Flag { get; set; }
+        int Typ { get; set; }
+        SQLFlagConstants TypFlag { get; set; }
+        int Var1 { get; set; }
+        SQLFlagConstants Var1Flag { get; set; }
+        int Var2 { get; set; }
+        SQLFlagConstants Var2Flag { get; set; }
+        int Var3 { get; set; }
+        int Var4 { get; set; }
+        SQLFlagConstants Var4Flag { get; set; }
     }
 }

@@ -4,7 +4,7 @@
 #pragma warning disable CS0661 // Type defines operator == or operator != but does not override Object.GetHashCode
 #pragma warning disable CS1591 // Missing XML comment for publicly visible type or member
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
@@ -131,6 +131,38 @@ namespace quameTo
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(0x60030029)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants AbbrFlag { get; set; }
+        int Buffer { get; set; }
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        System.DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Def { get; set; }
+        SQLFlagConstants DefFlag { get; set; }
+        int Dfgp { get; set; }
+        SQLFlagConstants DfgpFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        System.DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants NameFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        System.DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
+        double Val { get; set; }
+        SQLFlagConstants ValFlag { get; set; }
     }
     
     /// <summary>
@@ -224,6 +256,34 @@ namespace quameTo
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(0x60030027)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants AbbrFlag { get; set; }
+        int Buffer { get; set; }
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        System.DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dfgp { get; set; }
+        SQLFlagConstants DfgpFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        System.DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants NameFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        System.DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
     
     /// <summary>
@@ -309,6 +369,30 @@ namespace quameTo
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(0x60030025)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        System.DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dfop { get; set; }
+        SQLFlagConstants DfopFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        System.DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        int Opps { get; set; }
+        SQLFlagConstants OppsFlag { get; set; }
+        int Part { get; set; }
+        SQLFlagConstants PartFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        int Test { get; set; }
+        SQLFlagConstants TestFlag { get; set; }
+        System.DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
     
     /// <summary>
@@ -394,6 +478,61 @@ namespace quameTo
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(0x60030029)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [DispId(1745027082)]
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027083)]
+        SQLFlagConstants AbbrFlag { get; set; }
+        [DispId(1745027096)]
+        int Buffer { get; set; }
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027092)]
+        System.DateTime Crtm { get; set; }
+        [DispId(1745027093)]
+        SQLFlagConstants CrtmFlag { get; set; }
+        [DispId(1745027094)]
+        int Dept { get; set; }
+        [DispId(1745027095)]
+        SQLFlagConstants DeptFlag { get; set; }
+        [DispId(1745027076)]
+        int Dsbl { get; set; }
+        [DispId(1745027077)]
+        SQLFlagConstants DsblFlag { get; set; }
+        [DispId(1745027090)]
+        System.DateTime Edtm { get; set; }
+        [DispId(1745027091)]
+        SQLFlagConstants EdtmFlag { get; set; }
+        [DispId(1745027080)]
+        double Fctr { get; set; }
+        [DispId(1745027081)]
+        SQLFlagConstants FctrFlag { get; set; }
+        [DispId(1745027086)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027087)]
+        SQLFlagConstants NameFlag { get; set; }
+        [DispId(1745027074)]
+        int Rfc { get; set; }
+        [DispId(1745027075)]
+        SQLFlagConstants RfcFlag { get; set; }
+        [DispId(1745027088)]
+        int Site { get; set; }
+        [DispId(1745027089)]
+        SQLFlagConstants SiteFlag { get; set; }
+        [DispId(1745027084)]
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027085)]
+        SQLFlagConstants TextFlag { get; set; }
+        [DispId(1745027114)]
+        System.DateTime Trtm { get; set; }
+        [DispId(1745027115)]
+        SQLFlagConstants TrtmFlag { get; set; }
+        [DispId(1745027078)]
+        int User { get; set; }
+        [DispId(1745027079)]
+        SQLFlagConstants UserFlag { get; set; }
     }
     
     [Guid("8B44A3A4-E3DD-4F58-9408-746FE6270F8E")]
@@ -475,5 +614,60 @@ namespace quameTo
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(0x60030029)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [DispId(1745027082)]
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027083)]
+        SQLFlagConstants AbbrFlag { get; set; }
+        [DispId(1745027096)]
+        int Buffer { get; set; }
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027092)]
+        System.DateTime Crtm { get; set; }
+        [DispId(1745027093)]
+        SQLFlagConstants CrtmFlag { get; set; }
+        [DispId(1745027094)]
+        int Desc { get; set; }
+        [DispId(1745027095)]
+        SQLFlagConstants DescFlag { get; set; }
+        [DispId(1745027076)]
+        int Dsbl { get; set; }
+        [DispId(1745027077)]
+        SQLFlagConstants DsblFlag { get; set; }
+        [DispId(1745027088)]
+        int Dsgp { get; set; }
+        [DispId(1745027089)]
+        SQLFlagConstants DsgpFlag { get; set; }
+        [DispId(1745027090)]
+        System.DateTime Edtm { get; set; }
+        [DispId(1745027091)]
+        SQLFlagConstants EdtmFlag { get; set; }
+        [DispId(1745027080)]
+        double Fctr { get; set; }
+        [DispId(1745027081)]
+        SQLFlagConstants FctrFlag { get; set; }
+        [DispId(1745027086)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027087)]
+        SQLFlagConstants NameFlag { get; set; }
+        [DispId(1745027074)]
+        int Rfc { get; set; }
+        [DispId(1745027075)]
+        SQLFlagConstants RfcFlag { get; set; }
+        [DispId(1745027084)]
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027085)]
+        SQLFlagConstants TextFlag { get; set; }
+        [DispId(1745027114)]
+        System.DateTime Trtm { get; set; }
+        [DispId(1745027115)]
+        SQLFlagConstants TrtmFlag { get; set; }
+        [DispId(1745027078)]
+        int User { get; set; }
+        [DispId(1745027079)]
+        SQLFlagConstants UserFlag { get; set; }
     }
 }

@@ -2,7 +2,7 @@ using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// COM coclass wrapper. Calls go to the registered component, so this GUID and every DispId
@@ -349,48 +349,6 @@ namespace quameTo
     }
 
     /// <summary>
-    /// Post values sit in the low 12 bits and Log values in the bits from 4096 up. The two groups
-    /// never overlap, so one of each can be combined with |.
-    /// </summary>
-    [Guid("B4BB7A37-B0F5-4371-9D3B-E8CA8C8929D9")]
-    public enum DatabaseAccessErrorConstants
-    {
-        PostNoErrors = 0,
-        PostErrorsOnly = 1,
-        PostWarningsOnly = 2,
-        /// <summary>
-        /// 15 sets bits 1, 2, 4 and 8, so it includes PostErrorsOnly and PostWarningsOnly plus two
-        /// more bits.
-        /// </summary>
-        PostAllErrors = 15,
-
-        /// <summary>
-        /// Equal to PostNoErrors. Enum.ToString and switch statements cannot tell the two names
-        /// apart.
-        /// </summary>
-        LogNoErrors = 0,
-        LogErrorsOnly = 4096,
-        LogWarningsOnly = 8192,
-        /// <summary>
-        /// -4096 is 0xFFFFF000, every bit from 4096 upward. It includes LogErrorsOnly (0x1000) and
-        /// LogWarningsOnly (0x2000), and its low 12 bits are zero, so it leaves the Post bits
-        /// untouched. For example, LogAll | PostAllErrors = 0xFFFFF00F.
-        /// </summary>
-        LogAll = -4096
-    }
-
-    /// <summary>
-    /// Bit flags meant to be combined with |. NoAutomaticID is 0x20000000 and NoAutomaticDate is
-    /// 0x40000000.
-    /// </summary>
-    [Guid("2CB2E0D5-07B8-44AD-8D1F-9176E310A4E2")]
-    public enum DatabaseAddConstants
-    {
-        NoAutomaticID = 536870912,
-        NoAutomaticDate = 1073741824
-    }
-
-    /// <summary>
     /// Raises events through the __Database source interface.
     /// </summary>
     [Guid("7EB4660A-CADE-41B9-BED3-7856C0967D8F")]
@@ -486,37 +444,16 @@ namespace quameTo
         [MethodImpl(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.IDispatch)]
         public virtual extern object MyWkstInf();
+
+        // The members of the implemented interfaces that this class did not declare.
+        [DispId(1745027080)]
+        public virtual extern string DSN { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027082)]
+        public virtual extern bool IsConnected { get; }
+        [DispId(1745027078)]
+        public virtual extern string UserName { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern event __Database_ConnectedEventHandler Connected;
+        public virtual extern event __Database_DisconnectedEventHandler Disconnected;
     }
 
-    /// <summary>
-    /// Bit 1 selects resolve and bit 2 selects prompt, so ResolvePrompt is ResolveNoPrompt |
-    /// PromptNoResolve.
-    /// </summary>
-    [Guid("6AA23D69-7D05-4500-9410-C6D4981B15D2")]
-    public enum DatabaseConnectOptionConstants
-    {
-        NoResolveNoPrompt = 0,
-        ResolveNoPrompt = 1,
-        PromptNoResolve = 2,
-        ResolvePrompt = 3
-    }
-
-    /// <summary>
-    /// Values from -2147221503 to -2147221498 are 0x80040001 to 0x80040006, failure HRESULTs in the
-    /// interface-specific range. Compare them with COMException.ErrorCode.
-    /// </summary>
-    [Guid("67905DDC-0774-483C-9F50-6617786658CB")]
-    public enum DatabaseErrorConstants
-    {
-        InvalidReference = -2147221503,
-        InvalidTask = -2147221502,
-        Connected = -2147221501,
-        InvalidDB = -2147221500,
-        AlreadyConnected = -2147221499,
-        NoRecordsFound = -2147221498,
-        /// <summary>
-        /// Zero is success, unlike the negative failure codes above.
-        /// </summary>
-        NoDatabaseError = 0
-    }
 }

@@ -2,7 +2,7 @@ using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     #region _DescGrp Interface
 
@@ -116,6 +116,57 @@ namespace quameTo
         [DispId(1610809383)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [DispId(1745027082)]
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027083)]
+        SQLFlagConstants AbbrFlag { get; set; }
+        [DispId(1745027094)]
+        int Buffer { get; set; }
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027090)]
+        DateTime Crtm { get; set; }
+        [DispId(1745027091)]
+        SQLFlagConstants CrtmFlag { get; set; }
+        [DispId(1745027076)]
+        int Dsbl { get; set; }
+        [DispId(1745027077)]
+        SQLFlagConstants DsblFlag { get; set; }
+        [DispId(1745027092)]
+        int Dsgp { get; set; }
+        [DispId(1745027093)]
+        SQLFlagConstants DsgpFlag { get; set; }
+        [DispId(1745027088)]
+        DateTime Edtm { get; set; }
+        [DispId(1745027089)]
+        SQLFlagConstants EdtmFlag { get; set; }
+        [DispId(1745027080)]
+        double Fctr { get; set; }
+        [DispId(1745027081)]
+        SQLFlagConstants FctrFlag { get; set; }
+        [DispId(1745027086)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027087)]
+        SQLFlagConstants NameFlag { get; set; }
+        [DispId(1745027074)]
+        int Rfc { get; set; }
+        [DispId(1745027075)]
+        SQLFlagConstants RfcFlag { get; set; }
+        [DispId(1745027084)]
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027085)]
+        SQLFlagConstants TextFlag { get; set; }
+        [DispId(1745027112)]
+        DateTime Trtm { get; set; }
+        [DispId(1745027113)]
+        SQLFlagConstants TrtmFlag { get; set; }
+        [DispId(1745027078)]
+        int User { get; set; }
+        [DispId(1745027079)]
+        SQLFlagConstants UserFlag { get; set; }
     }
 
     #endregion
@@ -361,6 +412,36 @@ namespace quameTo
         [DispId(1610809385)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants AbbrFlag { get; set; }
+        int Buffer { get; set; }
+        int Co { get; set; }
+        SQLFlagConstants CoFlag { get; set; }
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Div { get; set; }
+        SQLFlagConstants DivFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants NameFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
 
     #endregion
@@ -441,6 +522,19 @@ namespace quameTo
         [DispId(1610809385)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027094)]
+        int Id { get; set; }
+        [DispId(1745027095)]
+        SQLFlagConstants IdFlag { get; set; }
+        [DispId(1745027088)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027089)]
+        SQLFlagConstants NameFlag { get; set; }
     }
 
     #endregion

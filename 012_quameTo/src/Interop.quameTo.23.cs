@@ -1,4 +1,4 @@
-namespace quameTo {
+namespace BelviMex.Interop.quameTo {
     using System.Runtime.InteropServices;
     
     
@@ -105,6 +105,28 @@ namespace quameTo {
         ///</summary>
         [DispId(1610809379)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        System.DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Desc { get; set; }
+        SQLFlagConstants DescFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        System.DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        int Jbop { get; set; }
+        SQLFlagConstants JbopFlag { get; set; }
+        int Jods { get; set; }
+        SQLFlagConstants JodsFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        System.DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
     
     /// <summary>
@@ -210,6 +232,28 @@ namespace quameTo {
         ///</summary>
         [DispId(1610809379)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        System.DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        System.DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        int Jbop { get; set; }
+        SQLFlagConstants JbopFlag { get; set; }
+        int Jolt { get; set; }
+        SQLFlagConstants JoltFlag { get; set; }
+        int Lot { get; set; }
+        SQLFlagConstants LotFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        System.DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
     
     /// <summary>
@@ -315,6 +359,28 @@ namespace quameTo {
         ///</summary>
         [DispId(1610809379)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        System.DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        System.DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        int Jbop { get; set; }
+        SQLFlagConstants JbopFlag { get; set; }
+        int Jopr { get; set; }
+        SQLFlagConstants JoprFlag { get; set; }
+        int Prcs { get; set; }
+        SQLFlagConstants PrcsFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        System.DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
     
     /// <summary>
@@ -420,6 +486,68 @@ namespace quameTo {
         ///</summary>
         [DispId(1610809419)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        int Cnt { get; set; }
+        SQLFlagConstants CntFlag { get; set; }
+        System.DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        System.DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        int Eflag { get; set; }
+        SQLFlagConstants EflagFlag { get; set; }
+        int Evct { get; set; }
+        SQLFlagConstants EvctFlag { get; set; }
+        System.DateTime Fntm { get; set; }
+        SQLFlagConstants FntmFlag { get; set; }
+        int Jbsm { get; set; }
+        SQLFlagConstants JbsmFlag { get; set; }
+        int Job { get; set; }
+        SQLFlagConstants JobFlag { get; set; }
+        double Lrl { get; set; }
+        SQLFlagConstants LrlFlag { get; set; }
+        double Lsl { get; set; }
+        SQLFlagConstants LslFlag { get; set; }
+        double Max { get; set; }
+        SQLFlagConstants MaxFlag { get; set; }
+        double Mean { get; set; }
+        SQLFlagConstants MeanFlag { get; set; }
+        double Min { get; set; }
+        SQLFlagConstants MinFlag { get; set; }
+        int Oor { get; set; }
+        SQLFlagConstants OorFlag { get; set; }
+        int Oos { get; set; }
+        SQLFlagConstants OosFlag { get; set; }
+        int Part { get; set; }
+        SQLFlagConstants PartFlag { get; set; }
+        double Pp { get; set; }
+        SQLFlagConstants PpFlag { get; set; }
+        double Ppk { get; set; }
+        SQLFlagConstants PpkFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        int Size { get; set; }
+        SQLFlagConstants SizeFlag { get; set; }
+        double Sp { get; set; }
+        SQLFlagConstants SpFlag { get; set; }
+        System.DateTime Sttm { get; set; }
+        SQLFlagConstants SttmFlag { get; set; }
+        double Tar { get; set; }
+        SQLFlagConstants TarFlag { get; set; }
+        int Test { get; set; }
+        SQLFlagConstants TestFlag { get; set; }
+        System.DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        double Url { get; set; }
+        SQLFlagConstants UrlFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
+        double Usl { get; set; }
+        SQLFlagConstants UslFlag { get; set; }
     }
     
     /// <summary>

@@ -1,4 +1,4 @@
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     using global::System;
     using global::System.Runtime.CompilerServices;

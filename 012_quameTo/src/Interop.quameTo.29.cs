@@ -1,4 +1,4 @@
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     using System;
     using System.Runtime.CompilerServices;
@@ -65,6 +65,24 @@ namespace quameTo
         bool PrevRec();
         [DispId(0x60030025), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [DispId(1745027092)]
+        int Buffer { get; set; }
+        [DispId(1745027073)]
+        [IndexerName("Count")]
+        object this[[In, MarshalAs(UnmanagedType.Interface)] Database DB] { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027080)]
+        string Lstr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027110)]
+        int Ndx { get; set; }
+        [DispId(1745027084)]
+        int Sreq { get; set; }
+        [DispId(1745027085)]
+        SQLFlagConstants SreqFlag { get; set; }
+        [DispId(1745027082)]
+        int Typ { get; set; }
     }
 
     /// <summary>
@@ -111,6 +129,20 @@ namespace quameTo
         bool PrevRec();
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60030023)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [DispId(1745027090)]
+        int Buffer { get; set; }
+        [DispId(1745027073)]
+        [IndexerName("Count")]
+        object this[[In, MarshalAs(UnmanagedType.Interface)] Database DB] { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027080)]
+        int Part { get; set; }
+        [DispId(1745027082)]
+        int Sreq { get; set; }
+        [DispId(1745027083)]
+        SQLFlagConstants SreqFlag { get; set; }
     }
 
     /// <summary>
@@ -156,6 +188,20 @@ namespace quameTo
         bool PrevRec();
         [DispId(0x60030023), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [DispId(1745027090)]
+        int Buffer { get; set; }
+        [DispId(1745027073)]
+        [IndexerName("Count")]
+        object this[[In, MarshalAs(UnmanagedType.Interface)] Database DB] { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027080)]
+        int Prcs { get; set; }
+        [DispId(1745027082)]
+        int Sreq { get; set; }
+        [DispId(1745027083)]
+        SQLFlagConstants SreqFlag { get; set; }
     }
 
     /// <summary>
@@ -201,6 +247,13 @@ namespace quameTo
         bool PrevRec();
         [DispId(0x60030023), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        int Sreq { get; set; }
+        SQLFlagConstants SreqFlag { get; set; }
+        int State { get; set; }
     }
 
     /// <summary>
@@ -249,5 +302,14 @@ namespace quameTo
         bool PrevRec();
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60030025)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        int Id { get; set; }
+        int Sreq { get; set; }
+        SQLFlagConstants SreqFlag { get; set; }
+        int Test { get; set; }
+        int Tndx { get; set; }
     }
 }

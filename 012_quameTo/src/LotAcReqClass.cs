@@ -1,7 +1,7 @@
 using System;
 using System.Runtime.InteropServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// Creation with new goes through the COM class with this Guid, which must stay registered on

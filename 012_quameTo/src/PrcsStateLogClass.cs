@@ -2,7 +2,7 @@ using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using System.Security;
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
 	/// <summary>
 	/// Creatable COM coclass registered under this Guid. Its DispIds match those of
@@ -91,5 +91,34 @@ namespace quameTo
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1610809385)]
 		public virtual extern bool LastRec();
+
+		// The members of the implemented interfaces that this class did not declare.
+		public virtual extern int Buffer { get; set; }
+		public virtual extern DateTime Crtm { get; set; }
+		public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+		public virtual extern int Dsbl { get; set; }
+		public virtual extern SQLFlagConstants DsblFlag { get; set; }
+		public virtual extern DateTime Edtm { get; set; }
+		public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+		public virtual extern DateTime Fntm { get; set; }
+		public virtual extern SQLFlagConstants FntmFlag { get; set; }
+		public virtual extern int Id { get; set; }
+		public virtual extern SQLFlagConstants IdFlag { get; set; }
+		public virtual extern int Part { get; set; }
+		public virtual extern SQLFlagConstants PartFlag { get; set; }
+		public virtual extern int Prcs { get; set; }
+		public virtual extern SQLFlagConstants PrcsFlag { get; set; }
+		public virtual extern int Rfc { get; set; }
+		public virtual extern SQLFlagConstants RfcFlag { get; set; }
+		public virtual extern int State { get; set; }
+		public virtual extern SQLFlagConstants StateFlag { get; set; }
+		public virtual extern DateTime Time { get; set; }
+		public virtual extern SQLFlagConstants TimeFlag { get; set; }
+		public virtual extern DateTime Trtm { get; set; }
+		public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+		public virtual extern int User { get; set; }
+		public virtual extern SQLFlagConstants UserFlag { get; set; }
+		public virtual extern int Wkst { get; set; }
+		public virtual extern SQLFlagConstants WkstFlag { get; set; }
 	}
 }

@@ -2,7 +2,7 @@ using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using System.Security;
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
 	/// <summary>
 	/// Creatable COM coclass registered under this Guid. Its DispIds run consecutively from
@@ -92,5 +92,32 @@ namespace quameTo
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1610809385)]
 		public virtual extern bool LastRec();
+
+		// The members of the implemented interfaces that this class did not declare.
+		public virtual extern string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		public virtual extern SQLFlagConstants AbbrFlag { get; set; }
+		public virtual extern int Area { get; set; }
+		public virtual extern SQLFlagConstants AreaFlag { get; set; }
+		public virtual extern int Buffer { get; set; }
+		public virtual extern DateTime Crtm { get; set; }
+		public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+		public virtual extern int Dsbl { get; set; }
+		public virtual extern SQLFlagConstants DsblFlag { get; set; }
+		public virtual extern DateTime Edtm { get; set; }
+		public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+		public virtual extern double Fctr { get; set; }
+		public virtual extern SQLFlagConstants FctrFlag { get; set; }
+		public virtual extern string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		public virtual extern SQLFlagConstants NameFlag { get; set; }
+		public virtual extern int Prut { get; set; }
+		public virtual extern SQLFlagConstants PrutFlag { get; set; }
+		public virtual extern int Rfc { get; set; }
+		public virtual extern SQLFlagConstants RfcFlag { get; set; }
+		public virtual extern string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		public virtual extern SQLFlagConstants TextFlag { get; set; }
+		public virtual extern DateTime Trtm { get; set; }
+		public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+		public virtual extern int User { get; set; }
+		public virtual extern SQLFlagConstants UserFlag { get; set; }
 	}
 }

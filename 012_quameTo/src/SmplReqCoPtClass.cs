@@ -1,4 +1,4 @@
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
@@ -59,5 +59,13 @@ namespace quameTo
         public virtual extern bool DeleteBuffer([MarshalAs(UnmanagedType.Interface), In] Database DB);
         [DispId(0x60020025), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern bool NextRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Buffer { get; set; }
+        public virtual extern int Cmp { get; set; }
+        public virtual extern int Coac { get; set; }
+        public virtual extern SQLFlagConstants CoacFlag { get; set; }
+        public virtual extern int Ndx { get; set; }
+        public virtual extern int Part { get; set; }
     }
 }

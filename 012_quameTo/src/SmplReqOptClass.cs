@@ -1,4 +1,4 @@
-namespace quameTo {
+namespace BelviMex.Interop.quameTo {
   using System;
   using System.Runtime.CompilerServices;
   using System.Runtime.InteropServices;
@@ -56,5 +56,22 @@ namespace quameTo {
     public virtual extern bool PrevRec();
     [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030025)]
     public virtual extern bool LastRec();
+
+    // The members of the implemented interfaces that this class did not declare.
+    [DispId(1745027092)]
+    public virtual extern int Buffer { get; set; }
+    [DispId(1745027073)]
+    [IndexerName("Count")]
+    public virtual extern object this[[In, MarshalAs(UnmanagedType.Interface)] Database DB] { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    [DispId(1745027080)]
+    public virtual extern string Lstr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    [DispId(1745027110)]
+    public virtual extern int Ndx { get; set; }
+    [DispId(1745027084)]
+    public virtual extern int Sreq { get; set; }
+    [DispId(1745027085)]
+    public virtual extern SQLFlagConstants SreqFlag { get; set; }
+    [DispId(1745027082)]
+    public virtual extern int Typ { get; set; }
   }
 }

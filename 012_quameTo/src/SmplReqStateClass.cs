@@ -1,4 +1,4 @@
-namespace quameTo {
+namespace BelviMex.Interop.quameTo {
   using System;
   using System.Runtime.CompilerServices;
   using System.Runtime.InteropServices;
@@ -54,5 +54,11 @@ namespace quameTo {
     public virtual extern bool PrevRec();
     [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030023)]
     public virtual extern bool LastRec();
+
+    // The members of the implemented interfaces that this class did not declare.
+    public virtual extern int Buffer { get; set; }
+    public virtual extern int Sreq { get; set; }
+    public virtual extern SQLFlagConstants SreqFlag { get; set; }
+    public virtual extern int State { get; set; }
   }
 }

@@ -1,4 +1,4 @@
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     using System;
     using System.Runtime.CompilerServices;
@@ -53,5 +53,34 @@ namespace quameTo
         public virtual extern bool Edit([In, MarshalAs(UnmanagedType.Interface)] Database DB);
         [DispId(0x6003001f), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern bool Delete([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants AbbrFlag { get; set; }
+        public virtual extern int Buffer { get; set; }
+        [DispId(1745027072)]
+        public virtual extern object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        public virtual extern DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+        public virtual extern int Dsbl { get; set; }
+        public virtual extern SQLFlagConstants DsblFlag { get; set; }
+        public virtual extern DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+        public virtual extern double Fctr { get; set; }
+        public virtual extern SQLFlagConstants FctrFlag { get; set; }
+        public virtual extern string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants NameFlag { get; set; }
+        public virtual extern int Net { get; set; }
+        public virtual extern SQLFlagConstants NetFlag { get; set; }
+        public virtual extern int Rfc { get; set; }
+        public virtual extern SQLFlagConstants RfcFlag { get; set; }
+        public virtual extern string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants TextFlag { get; set; }
+        public virtual extern DateTime Trtm { get; set; }
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        public virtual extern int User { get; set; }
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
+        public virtual extern int Wkst { get; set; }
+        public virtual extern SQLFlagConstants WkstFlag { get; set; }
     }
 }

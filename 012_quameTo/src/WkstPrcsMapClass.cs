@@ -1,4 +1,4 @@
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     using System;
     using System.Runtime.CompilerServices;
@@ -54,5 +54,11 @@ namespace quameTo
         public virtual extern bool Edit([In, MarshalAs(UnmanagedType.Interface)] Database DB);
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030019)]
         public virtual extern bool Delete([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Buffer { get; set; }
+        public virtual extern int Prcs { get; set; }
+        public virtual extern SQLFlagConstants PrcsFlag { get; set; }
+        public virtual extern int Wkst { get; set; }
     }
 }

@@ -1,4 +1,4 @@
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     using System;
     using System.Runtime.CompilerServices;
@@ -52,5 +52,8 @@ namespace quameTo
         public virtual extern bool Edit([In, MarshalAs(UnmanagedType.Interface)] Database DB);
         [DispId(0x60030025), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern bool Delete([In, MarshalAs(UnmanagedType.Interface)] Database DB);
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Var2 { get; set; }
     }
 }

@@ -2,7 +2,7 @@ using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
   /// <summary>
   /// Dual COM interface for dashboard-settings records. It must keep the type library's Guid and

@@ -2,7 +2,7 @@ using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
   /// <summary>
   /// Dual COM interface for per-user dashboard-settings records. Its Guid and member order must

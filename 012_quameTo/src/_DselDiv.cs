@@ -1,9 +1,9 @@
-using quameTo;
+using BelviMex.Interop.quameTo;
 using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// COM interface for DselDiv records. It is dual, so vtable order and DispIds must both stay as

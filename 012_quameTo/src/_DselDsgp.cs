@@ -1,9 +1,9 @@
-using quameTo;
+using BelviMex.Interop.quameTo;
 using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// COM interface for DselDsgp records. Slot order is fixed by the vtable: add, remove or

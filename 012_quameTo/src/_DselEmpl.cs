@@ -1,9 +1,9 @@
-using quameTo;
+using BelviMex.Interop.quameTo;
 using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// COM interface for DselEmpl records. It is a dual interface, so callers may bind by vtable

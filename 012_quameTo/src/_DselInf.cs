@@ -1,9 +1,9 @@
-using quameTo;
+using BelviMex.Interop.quameTo;
 using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// COM interface for DselInf records. Its members match the other four, but its DispIds are not

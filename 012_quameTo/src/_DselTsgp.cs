@@ -2,7 +2,7 @@ using System;
 using System.Runtime.InteropServices;
 using System.Runtime.CompilerServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// Member order defines the slot layout, so keep this sequence intact. The flags 4304 mark it

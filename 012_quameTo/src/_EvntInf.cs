@@ -1,4 +1,4 @@
-namespace quameTo {
+namespace BelviMex.Interop.quameTo {
     
     
     /// <summary>
@@ -83,5 +83,92 @@ namespace quameTo {
         
         [System.Runtime.InteropServices.DispIdAttribute(1610809405)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [System.Runtime.InteropServices.DispId(1745027092)]
+        int Acc { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027093)]
+        SQLFlagConstants AccFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027090)]
+        int Acem { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027091)]
+        SQLFlagConstants AcemFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027088)]
+        System.DateTime Actm { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027089)]
+        SQLFlagConstants ActmFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027116)]
+        int Buffer { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027086)]
+        int Cac { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027087)]
+        SQLFlagConstants CacFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027084)]
+        int Caem { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027085)]
+        SQLFlagConstants CaemFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027082)]
+        System.DateTime Catm { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027083)]
+        SQLFlagConstants CatmFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027112)]
+        System.DateTime Crtm { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027113)]
+        SQLFlagConstants CrtmFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027077)]
+        SQLFlagConstants DsblFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027110)]
+        System.DateTime Edtm { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027111)]
+        SQLFlagConstants EdtmFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027104)]
+        int Empl { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027105)]
+        SQLFlagConstants EmplFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027114)]
+        int Evnt { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027115)]
+        SQLFlagConstants EvntFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027102)]
+        System.DateTime Evtm { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027103)]
+        SQLFlagConstants EvtmFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027080)]
+        int Flag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027081)]
+        SQLFlagConstants FlagFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027106)]
+        string Name { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        [System.Runtime.InteropServices.DispId(1745027098)]
+        int Part { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027099)]
+        SQLFlagConstants PartFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027100)]
+        int Prcs { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027101)]
+        SQLFlagConstants PrcsFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027075)]
+        SQLFlagConstants RfcFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027094)]
+        System.DateTime Sgtm { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027095)]
+        SQLFlagConstants SgtmFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027096)]
+        int Test { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027097)]
+        SQLFlagConstants TestFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027134)]
+        System.DateTime Trtm { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027135)]
+        SQLFlagConstants TrtmFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027108)]
+        int Typ { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027109)]
+        SQLFlagConstants TypFlag { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027078)]
+        int User { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027079)]
+        SQLFlagConstants UserFlag { get; set; }
     }
 }

@@ -1,7 +1,7 @@
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
-namespace quameTo;
+namespace BelviMex.Interop.quameTo;
 
 /// <summary>
 /// Flags 4304 give a hidden, dual, non-extensible, dispatchable interface. Its vtable order is
@@ -89,4 +89,49 @@ public interface _SmplReq
     [DispId(1610809395)]
     [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
     bool LastRec();
+
+    // Record fields with their SQL flags, and the other members the VB callers use;
+    // DispIds where the VB copies give them.
+    string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants AbbrFlag { get; set; }
+    string App { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants AppFlag { get; set; }
+    [DispId(1745027106)]
+    int Buffer { get; set; }
+    string Cfg { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants CfgFlag { get; set; }
+    [DispId(1745027072)]
+    object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+    System.DateTime Crtm { get; set; }
+    SQLFlagConstants CrtmFlag { get; set; }
+    System.DateTime Edtm { get; set; }
+    SQLFlagConstants EdtmFlag { get; set; }
+    string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants NameFlag { get; set; }
+    int Ndx { get; set; }
+    SQLFlagConstants NdxFlag { get; set; }
+    int Owner { get; set; }
+    SQLFlagConstants OwnerFlag { get; set; }
+    int Smpl_Init { get; set; }
+    SQLFlagConstants Smpl_InitFlag { get; set; }
+    int Smpl_Max { get; set; }
+    SQLFlagConstants Smpl_MaxFlag { get; set; }
+    int Smpl_Min { get; set; }
+    SQLFlagConstants Smpl_MinFlag { get; set; }
+    int Smpl_Size { get; set; }
+    SQLFlagConstants Smpl_SizeFlag { get; set; }
+    int Smpl_Tar { get; set; }
+    SQLFlagConstants Smpl_TarFlag { get; set; }
+    [DispId(1745027104)]
+    int Sreq { get; set; }
+    [DispId(1745027105)]
+    SQLFlagConstants SreqFlag { get; set; }
+    string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+    SQLFlagConstants TextFlag { get; set; }
+    [DispId(1745027128)]
+    System.DateTime Trtm { get; set; }
+    [DispId(1745027129)]
+    SQLFlagConstants TrtmFlag { get; set; }
+    int User { get; set; }
+    SQLFlagConstants UserFlag { get; set; }
 }

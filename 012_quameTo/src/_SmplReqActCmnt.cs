@@ -2,7 +2,7 @@ using System;
 using System.Runtime.InteropServices;
 using System.Runtime.CompilerServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
 	/// <summary>
 	/// Member order must match the vtable of the COM interface. ComImport interfaces bind as dual
@@ -90,5 +90,13 @@ namespace quameTo
 		[DispId(1610809379)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		bool LastRec();
+
+		// Record fields with their SQL flags, and the other members the VB callers use;
+		// DispIds where the VB copies give them.
+		int Buffer { get; set; }
+		int Coac { get; set; }
+		SQLFlagConstants CoacFlag { get; set; }
+		int Ndx { get; set; }
+		int Opt { get; set; }
 	}
 }

@@ -2,7 +2,7 @@ using System;
 using System.Runtime.InteropServices;
 using System.Runtime.CompilerServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
 	/// <summary>
 	/// Calls bind to vtable slots in declaration order, so the members must stay in this order.
@@ -87,5 +87,15 @@ namespace quameTo
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1610809383)]
 		bool LastRec();
+
+		// Record fields with their SQL flags, and the other members the VB callers use;
+		// DispIds where the VB copies give them.
+		int Buffer { get; set; }
+		int Coac { get; set; }
+		SQLFlagConstants CoacFlag { get; set; }
+		int Doc { get; set; }
+		int Ndx { get; set; }
+		int Opt { get; set; }
+		int Wkst { get; set; }
 	}
 }

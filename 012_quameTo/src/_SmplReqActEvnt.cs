@@ -2,7 +2,7 @@ using System;
 using System.Runtime.InteropServices;
 using System.Runtime.CompilerServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
 	/// <summary>
 	/// The COM side resolves early-bound calls by declaration order, so reordering members breaks
@@ -86,5 +86,15 @@ namespace quameTo
 		[DispId(1610809383)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		bool LastRec();
+
+		// Record fields with their SQL flags, and the other members the VB callers use;
+		// DispIds where the VB copies give them.
+		int Buffer { get; set; }
+		int Coac { get; set; }
+		SQLFlagConstants CoacFlag { get; set; }
+		string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+		int Ndx { get; set; }
+		int Opt { get; set; }
+		int Typ { get; set; }
 	}
 }

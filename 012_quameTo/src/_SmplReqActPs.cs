@@ -2,7 +2,7 @@ using System;
 using System.Runtime.InteropServices;
 using System.Runtime.CompilerServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
 	/// <summary>
 	/// Declaration order fixes each member's vtable slot, so the members must stay in the order the
@@ -86,5 +86,16 @@ namespace quameTo
 		[DispId(1610809385)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		bool LastRec();
+
+		// Record fields with their SQL flags, and the other members the VB callers use;
+		// DispIds where the VB copies give them.
+		int Buffer { get; set; }
+		int Coac { get; set; }
+		SQLFlagConstants CoacFlag { get; set; }
+		int Ndx { get; set; }
+		int Opt { get; set; }
+		int Part { get; set; }
+		int Prcs { get; set; }
+		int State { get; set; }
 	}
 }

@@ -1,4 +1,4 @@
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     using System;
     
@@ -71,5 +71,13 @@ namespace quameTo
         
         [System.Runtime.InteropServices.DispIdAttribute(1610809381)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Lstr { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        int Ndx { get; set; }
+        int Sreq_Test { get; set; }
+        SQLFlagConstants Sreq_TestFlag { get; set; }
+        int Typ { get; set; }
     }
 }

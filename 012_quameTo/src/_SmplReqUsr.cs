@@ -1,4 +1,4 @@
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     using System;
     
@@ -77,5 +77,15 @@ namespace quameTo
         
         [System.Runtime.InteropServices.DispIdAttribute(1610809385)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        int Empl { get; set; }
+        DateTime Fntm { get; set; }
+        int Opt { get; set; }
+        int Sreq { get; set; }
+        SQLFlagConstants SreqFlag { get; set; }
+        DateTime Sttm { get; set; }
     }
 }

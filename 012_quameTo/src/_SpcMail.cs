@@ -1,4 +1,4 @@
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     using System;
     
@@ -76,5 +76,39 @@ namespace quameTo
         
         [System.Runtime.InteropServices.DispIdAttribute(1610809391)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        int Empl { get; set; }
+        SQLFlagConstants EmplFlag { get; set; }
+        int Flag { get; set; }
+        SQLFlagConstants FlagFlag { get; set; }
+        int Mail { get; set; }
+        SQLFlagConstants MailFlag { get; set; }
+        int Part { get; set; }
+        SQLFlagConstants PartFlag { get; set; }
+        int Prcs { get; set; }
+        SQLFlagConstants PrcsFlag { get; set; }
+        int Prgp { get; set; }
+        SQLFlagConstants PrgpFlag { get; set; }
+        int Ptgp { get; set; }
+        SQLFlagConstants PtgpFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        int Test { get; set; }
+        SQLFlagConstants TestFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int Tsgp { get; set; }
+        SQLFlagConstants TsgpFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
 }

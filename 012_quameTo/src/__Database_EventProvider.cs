@@ -2,7 +2,7 @@ using System;
 using System.Collections;
 using System.Runtime.InteropServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     internal sealed partial class __Database_EventProvider : __Database_Event, IDisposable
     {
@@ -46,11 +46,13 @@ namespace quameTo
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
+        public event __Database_ConnectedEventHandler Connected
+        {
         /// <summary>
         /// Every subscription gets its own sink and its own Advise call. Adding the same handler
         /// twice therefore advises twice, and it must be removed twice.
         /// </summary>
-        public void add_Connected(__Database_ConnectedEventHandler handler)
+        add
         {
             lock (this)
             {
@@ -64,7 +66,7 @@ namespace quameTo
                 // passes it to Unadvise.
                 m_ConnectionPoint.Advise(sinkHelper, out cookie);
                 sinkHelper.m_dwCookie = cookie;
-                sinkHelper.m_ConnectedDelegate = handler;
+                sinkHelper.m_ConnectedDelegate = value;
                 m_aEventSinkHelpers.Add(sinkHelper);
             }
         }
@@ -73,7 +75,7 @@ namespace quameTo
         /// Removes only the first sink whose connected handler equals the given one. An unknown
         /// handler is ignored, and so is a call made before any subscription.
         /// </summary>
-        public void remove_Connected(__Database_ConnectedEventHandler handler)
+        remove
         {
             lock (this)
             {
@@ -85,7 +87,7 @@ namespace quameTo
                         __Database_SinkHelper sink = (__Database_SinkHelper)m_aEventSinkHelpers[sinkNumber];
                         if (sink.m_ConnectedDelegate != null)
                         {
-                            if (sink.m_ConnectedDelegate.Equals(handler))
+                            if (sink.m_ConnectedDelegate.Equals(value))
                             {
                                 m_aEventSinkHelpers.RemoveAt(sinkNumber);
                                 m_ConnectionPoint.Unadvise(sink.m_dwCookie);
@@ -107,12 +109,15 @@ namespace quameTo
                 }
             }
         }
+        }
 
+        public event __Database_DisconnectedEventHandler Disconnected
+        {
         /// <summary>
         /// Same pattern as Connected. Connected and Disconnected sinks share one list and one
         /// connection point, so either kind keeps it alive.
         /// </summary>
-        public void add_Disconnected(__Database_DisconnectedEventHandler handler)
+        add
         {
             lock (this)
             {
@@ -124,7 +129,7 @@ namespace quameTo
                 int cookie;
                 m_ConnectionPoint.Advise(sinkHelper, out cookie);
                 sinkHelper.m_dwCookie = cookie;
-                sinkHelper.m_DisconnectedDelegate = handler;
+                sinkHelper.m_DisconnectedDelegate = value;
                 m_aEventSinkHelpers.Add(sinkHelper);
             }
         }
@@ -132,7 +137,7 @@ namespace quameTo
         /// <summary>
         /// Mirrors remove_Connected, but matches only on the disconnected handler.
         /// </summary>
-        public void remove_Disconnected(__Database_DisconnectedEventHandler handler)
+        remove
         {
             lock (this)
             {
@@ -144,7 +149,7 @@ namespace quameTo
                         __Database_SinkHelper sink = (__Database_SinkHelper)m_aEventSinkHelpers[sinkNumber];
                         if (sink.m_DisconnectedDelegate != null)
                         {
-                            if (sink.m_DisconnectedDelegate.Equals(handler))
+                            if (sink.m_DisconnectedDelegate.Equals(value))
                             {
                                 m_aEventSinkHelpers.RemoveAt(sinkNumber);
                                 m_ConnectionPoint.Unadvise(sink.m_dwCookie);
@@ -161,6 +166,7 @@ namespace quameTo
                 }
             }
         }
+        }
 
         /// <summary>
         /// objImp must implement IConnectionPointContainer, or the cast throws
@@ -173,8 +179,36 @@ namespace quameTo
 
         public void Dispose()
         {
-            this.Finalize();
+            ReleaseSinks();
             GC.SuppressFinalize(this);
+        }
+
+        ~__Database_EventProvider()
+        {
+            ReleaseSinks();
+        }
+
+        /// <summary>
+        /// Unadvises every sink still on the list and releases the connection point; called by
+        /// Dispose and by the finalizer.
+        /// </summary>
+        private void ReleaseSinks()
+        {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    int count = m_aEventSinkHelpers.Count;
+                    for (int sinkNumber = 0; sinkNumber < count; sinkNumber++)
+                    {
+                        __Database_SinkHelper sink = (__Database_SinkHelper)m_aEventSinkHelpers[sinkNumber];
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
     }
 }

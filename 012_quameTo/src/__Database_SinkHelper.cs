@@ -1,4 +1,4 @@
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// Hidden sink object handed to the connection point. Each instance carries at most one

@@ -1,6 +1,6 @@
 #pragma warning disable 1591
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// DatabaseInformationClass implements the interface
@@ -33,7 +33,7 @@ namespace quameTo
     }
 }
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// DatabaseManagerClass implements the interface
@@ -185,7 +185,7 @@ namespace quameTo
     }
 }
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// DbInfClass implements the interface
@@ -352,10 +352,26 @@ namespace quameTo
         [System.Runtime.CompilerServices.MethodImpl(
             System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Buffer { get; set; }
+        public virtual extern string Str1 { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants Str1Flag { get; set; }
+        public virtual extern string Str2 { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants Str2Flag { get; set; }
+        public virtual extern int Typ { get; set; }
+        public virtual extern SQLFlagConstants TypFlag { get; set; }
+        public virtual extern int Var1 { get; set; }
+        public virtual extern SQLFlagConstants Var1Flag { get; set; }
+        public virtual extern int Var2 { get; set; }
+        public virtual extern SQLFlagConstants Var2Flag { get; set; }
+        public virtual extern int Var3 { get; set; }
+        public virtual extern int Var4 { get; set; }
+        public virtual extern SQLFlagConstants Var4Flag { get; set; }
     }
 }
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// DefDatClass implements the interface
@@ -522,10 +538,41 @@ namespace quameTo
         [System.Runtime.CompilerServices.MethodImpl(
             System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern string Abbr { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants AbbrFlag { get; set; }
+        public virtual extern int Buffer { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027072)]
+        public virtual extern object CountRec { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
+        public virtual extern System.DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+        public virtual extern int Def { get; set; }
+        public virtual extern SQLFlagConstants DefFlag { get; set; }
+        public virtual extern int Dfgp { get; set; }
+        public virtual extern SQLFlagConstants DfgpFlag { get; set; }
+        public virtual extern int Dsbl { get; set; }
+        public virtual extern SQLFlagConstants DsblFlag { get; set; }
+        public virtual extern System.DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+        public virtual extern double Fctr { get; set; }
+        public virtual extern SQLFlagConstants FctrFlag { get; set; }
+        public virtual extern string Name { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants NameFlag { get; set; }
+        public virtual extern int Rfc { get; set; }
+        public virtual extern SQLFlagConstants RfcFlag { get; set; }
+        public virtual extern string Text { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants TextFlag { get; set; }
+        public virtual extern System.DateTime Trtm { get; set; }
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        public virtual extern int User { get; set; }
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
+        public virtual extern double Val { get; set; }
+        public virtual extern SQLFlagConstants ValFlag { get; set; }
     }
 }
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// DefGrpClass implements the interface
@@ -692,10 +739,37 @@ namespace quameTo
         [System.Runtime.CompilerServices.MethodImpl(
             System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern string Abbr { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants AbbrFlag { get; set; }
+        public virtual extern int Buffer { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027072)]
+        public virtual extern object CountRec { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
+        public virtual extern System.DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+        public virtual extern int Dfgp { get; set; }
+        public virtual extern SQLFlagConstants DfgpFlag { get; set; }
+        public virtual extern int Dsbl { get; set; }
+        public virtual extern SQLFlagConstants DsblFlag { get; set; }
+        public virtual extern System.DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+        public virtual extern double Fctr { get; set; }
+        public virtual extern SQLFlagConstants FctrFlag { get; set; }
+        public virtual extern string Name { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants NameFlag { get; set; }
+        public virtual extern int Rfc { get; set; }
+        public virtual extern SQLFlagConstants RfcFlag { get; set; }
+        public virtual extern string Text { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        public virtual extern SQLFlagConstants TextFlag { get; set; }
+        public virtual extern System.DateTime Trtm { get; set; }
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        public virtual extern int User { get; set; }
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
     }
 }
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// DefOppClass implements the interface
@@ -862,5 +936,28 @@ namespace quameTo
         [System.Runtime.CompilerServices.MethodImpl(
             System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         public virtual extern bool LastRec();
+
+        // The members of the implemented interfaces that this class did not declare.
+        public virtual extern int Buffer { get; set; }
+        public virtual extern System.DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
+        public virtual extern int Dfop { get; set; }
+        public virtual extern SQLFlagConstants DfopFlag { get; set; }
+        public virtual extern int Dsbl { get; set; }
+        public virtual extern SQLFlagConstants DsblFlag { get; set; }
+        public virtual extern System.DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
+        public virtual extern int Opps { get; set; }
+        public virtual extern SQLFlagConstants OppsFlag { get; set; }
+        public virtual extern int Part { get; set; }
+        public virtual extern SQLFlagConstants PartFlag { get; set; }
+        public virtual extern int Rfc { get; set; }
+        public virtual extern SQLFlagConstants RfcFlag { get; set; }
+        public virtual extern int Test { get; set; }
+        public virtual extern SQLFlagConstants TestFlag { get; set; }
+        public virtual extern System.DateTime Trtm { get; set; }
+        public virtual extern SQLFlagConstants TrtmFlag { get; set; }
+        public virtual extern int User { get; set; }
+        public virtual extern SQLFlagConstants UserFlag { get; set; }
     }
 }

@@ -1,4 +1,4 @@
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     using System;
     using System.Runtime.CompilerServices;
@@ -69,6 +69,48 @@ namespace quameTo
         [DispId(1610809387)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        int Buffer { get; set; }
+        [DispId(1745027072)]
+        object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027094)]
+        DateTime Crtm { get; set; }
+        [DispId(1745027095)]
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dept { get; set; }
+        SQLFlagConstants DeptFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        [DispId(1745027092)]
+        DateTime Edtm { get; set; }
+        [DispId(1745027093)]
+        SQLFlagConstants EdtmFlag { get; set; }
+        string Email { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants EmailFlag { get; set; }
+        [DispId(1745027096)]
+        int Empl { get; set; }
+        [DispId(1745027097)]
+        SQLFlagConstants EmplFlag { get; set; }
+        [DispId(1745027086)]
+        string Epid { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027087)]
+        SQLFlagConstants EpidFlag { get; set; }
+        [DispId(1745027080)]
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        [DispId(1745027088)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants NameFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        int Stat { get; set; }
+        SQLFlagConstants StatFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
 
     /// <summary>
@@ -192,6 +234,63 @@ namespace quameTo
         [DispId(1610809391)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [DispId(1745027088)]
+        DateTime Actm { get; set; }
+        [DispId(1745027089)]
+        SQLFlagConstants ActmFlag { get; set; }
+        [DispId(1745027102)]
+        int Buffer { get; set; }
+        [DispId(1745027090)]
+        DateTime Chtm { get; set; }
+        [DispId(1745027091)]
+        SQLFlagConstants ChtmFlag { get; set; }
+        [DispId(1745027094)]
+        string Code { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027095)]
+        SQLFlagConstants CodeFlag { get; set; }
+        [DispId(1745027098)]
+        DateTime Crtm { get; set; }
+        [DispId(1745027099)]
+        SQLFlagConstants CrtmFlag { get; set; }
+        [DispId(1745027096)]
+        DateTime Edtm { get; set; }
+        [DispId(1745027097)]
+        SQLFlagConstants EdtmFlag { get; set; }
+        [DispId(1745027100)]
+        int Empl { get; set; }
+        [DispId(1745027101)]
+        SQLFlagConstants EmplFlag { get; set; }
+        [DispId(1745027080)]
+        DateTime Locked { get; set; }
+        [DispId(1745027081)]
+        SQLFlagConstants LockedFlag { get; set; }
+        [DispId(1745027092)]
+        string Pwd { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027093)]
+        SQLFlagConstants PwdFlag { get; set; }
+        [DispId(1745027084)]
+        int Rtry { get; set; }
+        [DispId(1745027085)]
+        SQLFlagConstants RtryFlag { get; set; }
+        [DispId(1745027082)]
+        DateTime Rttm { get; set; }
+        [DispId(1745027083)]
+        SQLFlagConstants RttmFlag { get; set; }
+        [DispId(1745027086)]
+        int Secu { get; set; }
+        [DispId(1745027087)]
+        SQLFlagConstants SecuFlag { get; set; }
+        [DispId(1745027120)]
+        DateTime Trtm { get; set; }
+        [DispId(1745027121)]
+        SQLFlagConstants TrtmFlag { get; set; }
+        [DispId(1745027078)]
+        int User { get; set; }
+        [DispId(1745027079)]
+        SQLFlagConstants UserFlag { get; set; }
     }
 
     [Guid("1814F710-AEC9-4FB4-8248-28E5388752C6")]
@@ -247,6 +346,31 @@ namespace quameTo
         [DispId(1610809391)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [DispId(1745027094)]
+        int Empl { get; set; }
+        [DispId(1745027095)]
+        SQLFlagConstants EmplFlag { get; set; }
+        [DispId(1745027082)]
+        string Str1 { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027083)]
+        SQLFlagConstants Str1Flag { get; set; }
+        [DispId(1745027092)]
+        int Typ { get; set; }
+        [DispId(1745027093)]
+        SQLFlagConstants TypFlag { get; set; }
+        [DispId(1745027090)]
+        int Var1 { get; set; }
+        [DispId(1745027091)]
+        SQLFlagConstants Var1Flag { get; set; }
+        [DispId(1745027088)]
+        int Var2 { get; set; }
+        [DispId(1745027089)]
+        SQLFlagConstants Var2Flag { get; set; }
+        [DispId(1745027100)]
+        int Xtra { get; set; }
     }
 
     /// <summary>
@@ -306,5 +430,25 @@ namespace quameTo
         [DispId(1610809379)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        [DispId(1745027090)]
+        int Buffer { get; set; }
+        [DispId(1745027073)]
+        [IndexerName("Count")]
+        object this[[In, MarshalAs(UnmanagedType.Interface)] Database DB] { [return: MarshalAs(UnmanagedType.Struct)] get; }
+        [DispId(1745027086)]
+        DateTime Crtm { get; set; }
+        [DispId(1745027084)]
+        DateTime Edtm { get; set; }
+        [DispId(1745027082)]
+        string Empl { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(1745027088)]
+        int Evnt { get; set; }
+        [DispId(1745027089)]
+        SQLFlagConstants EvntFlag { get; set; }
+        [DispId(1745027080)]
+        string Note { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
     }
 }

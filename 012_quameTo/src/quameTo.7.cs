@@ -1,7 +1,7 @@
 using System;
 using System.Runtime.InteropServices;
 
-namespace quameTo
+namespace BelviMex.Interop.quameTo
 {
     /// <summary>
     /// TypeLibType(4304) sets the flags Dispatchable, Dual and Nonextensible (4096 + 64 + 16 + 128
@@ -100,6 +100,34 @@ namespace quameTo
         [return: MarshalAs(UnmanagedType.VariantBool)]
         [DispId(1610809385)]
         bool LastRec();
+
+        // Record fields with their SQL flags, and the other members the VB callers use;
+        // DispIds where the VB copies give them.
+        string Abbr { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants AbbrFlag { get; set; }
+        int Area { get; set; }
+        SQLFlagConstants AreaFlag { get; set; }
+        int Buffer { get; set; }
+        DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
+        int Dsbl { get; set; }
+        SQLFlagConstants DsblFlag { get; set; }
+        DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
+        double Fctr { get; set; }
+        SQLFlagConstants FctrFlag { get; set; }
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants NameFlag { get; set; }
+        int Prut { get; set; }
+        SQLFlagConstants PrutFlag { get; set; }
+        int Rfc { get; set; }
+        SQLFlagConstants RfcFlag { get; set; }
+        string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        SQLFlagConstants TextFlag { get; set; }
+        DateTime Trtm { get; set; }
+        SQLFlagConstants TrtmFlag { get; set; }
+        int User { get; set; }
+        SQLFlagConstants UserFlag { get; set; }
     }
 
     /// <summary>

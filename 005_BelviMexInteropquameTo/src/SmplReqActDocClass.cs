@@ -1,0 +1,92 @@
+using System;
+using System.Runtime.CompilerServices;
+using System.Runtime.InteropServices;
+
+namespace BelviMex.Interop.quameTo
+{
+    // No copy of the type library holds this coclass's ID; the Guid is made up.
+    [ComImport]
+    [Guid("8972FA03-ACCC-5FFE-B31D-CD58E25434AF")]
+    [TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    [ClassInterface(ClassInterfaceType.None)]
+    public class SmplReqActDocClass : _SmplReqActDoc, SmplReqActDoc
+    {
+        [DispId(1610809368)]
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void Clear();
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809369)]
+        public virtual extern void InitializeFlags([In] SQLFlagConstants Value);
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809370)]
+        public virtual extern bool Add([In][MarshalAs(UnmanagedType.Interface)] Database DB, [In][Optional] DatabaseAddConstants Options);
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809371)]
+        public virtual extern bool AddBuffer([In][MarshalAs(UnmanagedType.Interface)] Database DB, [In][Optional] DatabaseAddConstants Options);
+
+        [DispId(1610809372)]
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern bool Edit([In][MarshalAs(UnmanagedType.Interface)] Database DB);
+
+        [DispId(1610809373)]
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern bool Delete([In][MarshalAs(UnmanagedType.Interface)] Database DB);
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809374)]
+        public virtual extern bool DeleteBuffer([In][MarshalAs(UnmanagedType.Interface)] Database DB);
+
+        [DispId(1610809375)]
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern bool Find([In][MarshalAs(UnmanagedType.Interface)] Database DB, [In][Optional] int Options);
+
+        [DispId(1610809376)]
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern bool FillList([In][MarshalAs(UnmanagedType.Interface)] Database DB, [In][MarshalAs(UnmanagedType.IDispatch)] object ListToFill);
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809377)]
+        public virtual extern void UpdateRec([In][MarshalAs(UnmanagedType.Interface)] SmplReqActDoc Value);
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809378)]
+        public virtual extern void AddRec([In][MarshalAs(UnmanagedType.Interface)] SmplReqActDoc Value);
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809379)]
+        public virtual extern bool GotoRec([In] int Index);
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809380)]
+        public virtual extern bool FirstRec();
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809381)]
+        public virtual extern bool NextRec();
+
+        [DispId(1610809382)]
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern bool PrevRec();
+
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(1610809383)]
+        public virtual extern bool LastRec();
+
+        public virtual extern int Buffer { get; set; }
+
+        public virtual extern int Coac { get; set; }
+
+        public virtual extern SQLFlagConstants CoacFlag { get; set; }
+
+        public virtual extern int Doc { get; set; }
+
+        public virtual extern int Ndx { get; set; }
+
+        public virtual extern int Opt { get; set; }
+
+        public virtual extern int Wkst { get; set; }
+    }
+}
