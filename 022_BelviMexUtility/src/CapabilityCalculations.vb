@@ -126,6 +126,8 @@ Public Class CapabilityCalculations
                 ElseIf IsLsl(SpecLimFlag) Then
                     If CplValue = 0 Then Exit Try
                     Result = 1 / CplValue
+                Else
+                    Exit Try
                 End If
                 Return True
             End If

@@ -21,7 +21,7 @@ Public Class EquationEditor
 
     Private mstrEquation As String
     Private moLanguage As Language
-    Private moDialog As dlgEquationEditor
+    Private WithEvents moDialog As dlgEquationEditor
     ''' <summary>
     ''' Keyed by EquationFunctionType.Key. A Collection rejects a second item with the same key, and
     ''' its keys compare case-insensitively, so each type key can be added only once per instance.
@@ -268,6 +268,13 @@ Public Class EquationEditor
                 Me.moLanguage.Import(Me.moLanguage.GetSystemLanguagePath())
             End If
             Me.moDialog.moLanguage = Me.moLanguage
+            ' The caller's header texts replace the dialog's defaults only when they were set.
+            If Me.mstrHeaderTitle IsNot Nothing Then
+                Me.moDialog.HeaderTitle = Me.mstrHeaderTitle
+            End If
+            If Me.mstrHeaderDescription IsNot Nothing Then
+                Me.moDialog.HeaderDescription = Me.mstrHeaderDescription
+            End If
             ' Must follow the language setup above, because LoadFactorFunctions calls
             ' moLanguage.Text and would fail on Nothing. Both loads add to the instance
             ' collections, whose keys must be unique.
@@ -288,6 +295,18 @@ Public Class EquationEditor
             Err.Raise(Err.Number, "EquationEditor.Show|" & Err.Source, Err.Description)
         End Try
     End Function
+
+    ''' <summary>
+    ''' Checks the equation the user confirmed with OK. An invalid one is refused with the
+    ''' equation's error shown, and the dialog stays open.
+    ''' </summary>
+    Private Sub moDialog_ValidateEquation(ByVal Equation As String, ByRef Cancel As Boolean) Handles moDialog.ValidateEquation
+        Dim oEquation As New Equation
+        If Not oEquation.Validate(Equation) Then
+            Cancel = True
+            MessageBox.Show(moDialog, oEquation.ErrorDescription, moDialog.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End If
+    End Sub
 
 #End Region
 

@@ -354,11 +354,12 @@ Friend Class dlgEquationEditor
 		' object with the new equation setting. If the contents are invalid, then
 		' display a message indicating as much
 		RaiseEvent ValidateEquation(txtEquation.Text, bCancel)
-		' Handlers set bCancel to True to reject the text. Equation only takes text that passed,
-		' and nothing here closes the form.
+		' Handlers set bCancel to True to reject the text; the form then stays open. Text that
+		' passed becomes Equation and closes the form.
 		If Not bCancel Then
 			Equation = txtEquation.Text
 			OKPressed = True
+			Close()
 		End If
 		
 	End Sub
