@@ -118,7 +118,7 @@ Public Class dlgIDEFFileProperties
             oEventLogger = New Diagnostics.EventLogger
             oEventLogger.ComponentName = "EIS\XPORT"
             ' The log gets the full exception, while the user only sees its message.
-            oEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, Description & vbCrLf & Exception.ToString, False)
+            oEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, Description & vbCrLf & Exception.ToString, False)
             oEventLogger.Dispose()
             oEventLogger = Nothing
             'write the error

@@ -97,8 +97,8 @@ Public Class dlgTextFileProperties
             With moConfiguration
                 txtConfigurationName.Text = .Name
                 txtConfigurationAddress.Text = .Address
-                ' SupportedExtensions is stored as the combo text, label included; such a value
-                ' falls to the Else branch and is shown unchanged.
+                ' SupportedExtensions is stored without the combo's label; a known list is shown
+                ' with its label, any other as stored.
                 ddlFileType.Text = GetFriendlyFileType(.SupportedExtensions)
                 txtFolder.Text = .Folder
             End With
@@ -241,8 +241,8 @@ Public Class dlgTextFileProperties
         'Set folder
         oConfiguration.Folder = txtFolder.Text
 
-        'Set extension
-        oConfiguration.SupportedExtensions = ddlFileType.Text
+        'Set extension; the combo's label, such as " (Text Files)", is not part of the list
+        oConfiguration.SupportedExtensions = Split(ddlFileType.Text, " (")(0)
 
         Return oConfiguration
     End Function

@@ -476,6 +476,13 @@ NextSection:
                 Case ActionCodes.Action_Start
                     moErrors = New Collection
                     moConfigurations = New Dictionary(Of String, Configuration)
+                    ' The cache is rebuilt from the stored configurations, so that the first
+                    ' pass finds them.
+                    For Each oSection As BelviMex.Utility.INI.Section In IniFile.GetSections( _
+                        INI.HiveConstants.HKEY_LOCAL_MACHINE, My.Resources.ConfigurationPath)
+                        Dim strName() As String = Split(oSection.SectionName, "\")
+                        GetConfiguration(strName(strName.GetUpperBound(0)))
+                    Next
                     mintTotalFilesTransfered = 0
                     mnuStartStop.Text = moLanguage.Text("929|Stop")
                     menumStatus = StatusCodes.Status_Running
@@ -832,7 +839,7 @@ NextSection:
             oLogger = New EventLogger()
             oLogger.ComponentName = "EIS\XPORT"
             strError = Exception.Message & vbNewLine & "(" & GetErrorCode(ErrorCode) & ")"
-            oLogger.LogEvent(EventLogger.EventSeverity.Critical, strError, False)
+            oLogger.LogEvent(EventLogger.EventSeverity.Failure, strError, False)
             oLogger.Dispose()
             oLogger = Nothing
         Catch ex As System.Exception

@@ -119,21 +119,27 @@ Namespace EmployeeSecurity
         End Property
 
         ''' <summary>
-        ''' Crtm is only set by Clear and by loading from XML; callers cannot assign it.
+        ''' Crtm is set by Clear, by loading from XML and by a reader that fills it from the database.
         ''' </summary>
-        Public ReadOnly Property Crtm As DateTime
+        Public Property Crtm As DateTime
             Get
                 Return mdatCrtm
             End Get
+            Set(ByVal value As DateTime)
+                mdatCrtm = value
+            End Set
         End Property
 
         ''' <summary>
-        ''' Edtm, like Crtm, is only set by Clear and by loading from XML.
+        ''' Edtm is set like Crtm.
         ''' </summary>
-        Public ReadOnly Property Edtm As DateTime
+        Public Property Edtm As DateTime
             Get
                 Return mdatEdtm
             End Get
+            Set(ByVal value As DateTime)
+                mdatEdtm = value
+            End Set
         End Property
 
         Private Function GetIDEFNode(ByVal Document As XmlDocument) As XmlNode

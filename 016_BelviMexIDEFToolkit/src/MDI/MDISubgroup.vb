@@ -277,17 +277,23 @@ Public Class MDISubgroup
 	End Property
 
 	''' <summary> Return the assigned edit time.</summary>
-	Public ReadOnly Property Edtm() As DateTime
+	Public Property Edtm() As DateTime
 		Get
 			Return mdatEdtmUTC
 		End Get
+		Set(ByVal value As DateTime)
+			mdatEdtmUTC = value
+		End Set
 	End Property
 
 	''' <summary> Return the assigned creation time.</summary>
-	Public ReadOnly Property Crtm() As DateTime
+	Public Property Crtm() As DateTime
 		Get
 			Return mdatCrtmUTC
 		End Get
+		Set(ByVal value As DateTime)
+			mdatCrtmUTC = value
+		End Set
 	End Property
 
 	''' <summary> The fractional date represents a 24 hour rotation of the earth stored as UTC. Storing the datestamp as 

@@ -217,16 +217,22 @@ Namespace ProcessEvent
 			End Set
 		End Property
 
-		Public ReadOnly Property Edtm() As DateTime
+		Public Property Edtm() As DateTime
 			Get
 				Return mdatEdtm
 			End Get
+			Set(ByVal value As DateTime)
+				mdatEdtm = value
+			End Set
 		End Property
 
-		Public ReadOnly Property Crtm() As DateTime
+		Public Property Crtm() As DateTime
 			Get
 				Return mdatCrtm
 			End Get
+			Set(ByVal value As DateTime)
+				mdatCrtm = value
+			End Set
 		End Property
 
 	End Class

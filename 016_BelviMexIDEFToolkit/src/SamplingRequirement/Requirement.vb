@@ -287,23 +287,29 @@ Public Class Requirement
 	End Property
 
 	''' <summary>
-	''' There is no setter. Crtm changes only through Clear, which resets it to 1 January 1970, or
-	''' through LoadObjectModel.
+	''' Clear resets Crtm to 1 January 1970; LoadObjectModel and a reader filling it from the
+	''' database set it.
 	''' </summary>
-	Public ReadOnly Property Crtm() As DateTime
+	Public Property Crtm() As DateTime
 		Get
 			Return mdatCrtm
 		End Get
+		Set(ByVal value As DateTime)
+			mdatCrtm = value
+		End Set
 	End Property
 
 	''' <summary>
-	''' There is no setter. Edtm changes only through Clear, which resets it to 1 January 1970, or
-	''' through LoadObjectModel.
+	''' Clear resets Edtm to 1 January 1970; LoadObjectModel and a reader filling it from the
+	''' database set it.
 	''' </summary>
-	Public ReadOnly Property Edtm() As DateTime
+	Public Property Edtm() As DateTime
 		Get
 			Return mdatEdtm
 		End Get
+		Set(ByVal value As DateTime)
+			mdatEdtm = value
+		End Set
 	End Property
 
 #Region "XML Serialization..."
@@ -1044,7 +1050,7 @@ Public Class Requirement
 
 		Public ReadOnly Property Type() As DescriptorTypes
 			Get
-				' The stored integer is cast without a check. A value outside 0 to 5 read from XML
+				' The stored integer is cast without a check. A value outside 0 to 6 read from XML
 				' comes back as an undefined DescriptorTypes value rather than failing.
 				Return CType(mintType, DescriptorTypes)
 			End Get
@@ -2518,6 +2524,7 @@ Public Class Requirement
 		Shift = 3
 		SerialNumber = 4
 		ComponentLot = 5
+		Process = 6
 	End Enum
 #End Region
 End Class

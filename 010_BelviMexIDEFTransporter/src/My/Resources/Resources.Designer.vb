@@ -74,7 +74,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Text File (*.txt;*.dat;*.csv)|*.txt;*.dat;*.csv|All Files (*.*)|*.*.
+        '''  Looks up a localized string similar to *.IDEF.*.
         '''</summary>
         Friend ReadOnly Property FileFilter() As String
             Get

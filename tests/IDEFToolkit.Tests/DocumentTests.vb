@@ -1,0 +1,53 @@
+Imports BelviMex.IDEF.Toolkit
+Imports Xunit
+
+''' <summary>
+''' The IDEF document models are built, written as XML and read back, the way the Transporter's
+''' senders and the IDEF engines exchange them.
+''' </summary>
+Public Class DocumentTests
+
+    <Fact>
+    Public Sub DocumentsAreBuiltSavedAndLoadedBack()
+        Dim datTime As New DateTime(2024, 3, 5, 14, 30, 15, DateTimeKind.Utc)
+
+        Dim oSubgroup As New MDI.MDISubgroup
+        oSubgroup.Part = "Bolt & Nut"
+        oSubgroup.Process = "Lathe 2"
+        oSubgroup.Size = 5
+        oSubgroup.DateTimeUTC = datTime
+        Dim oSubgroupRead As New MDI.MDISubgroup
+        oSubgroupRead.LoadXMLString(oSubgroup.GetXMLString)
+        Assert.Equal("Bolt & Nut", oSubgroupRead.Part)
+        Assert.Equal("Lathe 2", oSubgroupRead.Process)
+        Assert.Equal(5, oSubgroupRead.Size)
+        Assert.Equal(datTime, oSubgroupRead.DateTimeUTC)
+
+        Dim oLimit As New SpecificationLimits.Limit
+        oLimit.Part = "Bolt"
+        oLimit.Test = "Diameter"
+        oLimit.Factor = 1.5
+        Dim oLimitRead As New SpecificationLimits.Limit
+        oLimitRead.LoadXMLString(oLimit.GetXMLString)
+        Assert.Equal("Diameter", oLimitRead.Test)
+        Assert.Equal(1.5, oLimitRead.Factor)
+
+        Dim oRequest As New SampleRequest.Request("Bolt", "Lathe 2", "Hourly")
+        oRequest.Workstations.Add("PLANT", "WS01")
+        Dim oRequestRead As New SampleRequest.Request
+        oRequestRead.LoadXMLString(oRequest.GetXMLString)
+        Assert.Equal("Hourly", oRequestRead.Requirement)
+        Assert.Equal("WS01", oRequestRead.Workstations.Cast(Of SampleRequest.Workstation).Single.StationName)
+
+        Dim oRequirement As New SamplingRequirement.Requirement
+        oRequirement.Name = "Hourly"
+        oRequirement.SampleSize = 3
+        oRequirement.Parts.Add("17")
+        Dim oRequirementRead As New SamplingRequirement.Requirement
+        oRequirementRead.LoadXMLString(oRequirement.GetXMLString)
+        Assert.Equal("Hourly", oRequirementRead.Name)
+        Assert.Equal(3, oRequirementRead.SampleSize)
+        Assert.Equal(1, oRequirementRead.Parts.Count)
+    End Sub
+
+End Class
