@@ -220,6 +220,8 @@ namespace BelviMex.Interop.quameTo {
         public virtual extern int Sreq_Test { get; set; }
         public virtual extern SQLFlagConstants Sreq_TestFlag { get; set; }
         public virtual extern int Typ { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027073), System.Runtime.CompilerServices.IndexerName("Count")]
+        public virtual extern object this[[System.Runtime.InteropServices.In, System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Database DB] { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
     }
 
     /// <summary>
@@ -308,6 +310,8 @@ namespace BelviMex.Interop.quameTo {
         public virtual extern int Sreq { get; set; }
         public virtual extern SQLFlagConstants SreqFlag { get; set; }
         public virtual extern System.DateTime Sttm { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027073), System.Runtime.CompilerServices.IndexerName("Count")]
+        public virtual extern object this[[System.Runtime.InteropServices.In, System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Database DB] { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
     }
 
     /// <summary>

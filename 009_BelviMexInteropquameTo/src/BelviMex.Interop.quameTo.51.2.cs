@@ -531,9 +531,11 @@ namespace BelviMex.Interop.quameTo {
         DateTime Closed { get; set; }
         SQLFlagConstants ClosedFlag { get; set; }
         DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
         int Dsbl { get; set; }
         SQLFlagConstants DsblFlag { get; set; }
         DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
         int Jbop { get; set; }
         SQLFlagConstants JbopFlag { get; set; }
         int Job { get; set; }

@@ -117,6 +117,8 @@ namespace BelviMex.Interop.quameTo
 		public virtual extern int Opt { get; set; }
 		public virtual extern string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
 		public virtual extern int Wkst { get; set; }
+	    [System.Runtime.InteropServices.DispId(1745027073), System.Runtime.CompilerServices.IndexerName("Count")]
+	    public virtual extern object this[[System.Runtime.InteropServices.In, System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Database DB] { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
 	}
 	/// <summary>
 	/// This class has the same member set as SmplReqActMsgClass, but its DispIds start two higher:
@@ -202,6 +204,8 @@ namespace BelviMex.Interop.quameTo
 		public virtual extern int Part { get; set; }
 		public virtual extern int Prcs { get; set; }
 		public virtual extern int State { get; set; }
+	    [System.Runtime.InteropServices.DispId(1745027073), System.Runtime.CompilerServices.IndexerName("Count")]
+	    public virtual extern object this[[System.Runtime.InteropServices.In, System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Database DB] { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
 	}
 	/// <summary>
 	/// This class has the same member set, with ids from 1610809372 for Clear to 1610809387 for
@@ -287,6 +291,8 @@ namespace BelviMex.Interop.quameTo
 		public virtual extern int Prcs { get; set; }
 		public virtual extern int Sreq { get; set; }
 		public virtual extern int Wkst { get; set; }
+	    [System.Runtime.InteropServices.DispId(1745027073), System.Runtime.CompilerServices.IndexerName("Count")]
+	    public virtual extern object this[[System.Runtime.InteropServices.In, System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Database DB] { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
 	}
 	/// <summary>
 	/// This class has the same member set and the same ids as SmplReqActMsgClass, 1610809368 to
@@ -369,6 +375,8 @@ namespace BelviMex.Interop.quameTo
 		public virtual extern SQLFlagConstants CoacFlag { get; set; }
 		public virtual extern int Ndx { get; set; }
 		public virtual extern int Prcs { get; set; }
+	    [System.Runtime.InteropServices.DispId(1745027073), System.Runtime.CompilerServices.IndexerName("Count")]
+	    public virtual extern object this[[System.Runtime.InteropServices.In, System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Database DB] { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
 	}
 	/// <summary>
 	/// This class has the same member set, with ids starting twelve above SmplReqActMsgClass:

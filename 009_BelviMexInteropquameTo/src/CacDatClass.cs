@@ -61,9 +61,11 @@ namespace BelviMex.Interop.quameTo
         [DispId(1745027072)]
         public virtual extern object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
         public virtual extern DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
         public virtual extern int Dsbl { get; set; }
         public virtual extern SQLFlagConstants DsblFlag { get; set; }
         public virtual extern DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
         public virtual extern double Fctr { get; set; }
         public virtual extern SQLFlagConstants FctrFlag { get; set; }
         public virtual extern string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }

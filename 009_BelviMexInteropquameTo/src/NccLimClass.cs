@@ -75,9 +75,11 @@ namespace BelviMex.Interop.quameTo
         public virtual extern SQLFlagConstants AflagFlag { get; set; }
         public virtual extern int Buffer { get; set; }
         public virtual extern DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
         public virtual extern int Dsbl { get; set; }
         public virtual extern SQLFlagConstants DsblFlag { get; set; }
         public virtual extern DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
         public virtual extern int Eflag { get; set; }
         public virtual extern SQLFlagConstants EflagFlag { get; set; }
         public virtual extern double Fctr { get; set; }

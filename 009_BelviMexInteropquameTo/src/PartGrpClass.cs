@@ -114,9 +114,11 @@ namespace BelviMex.Interop.quameTo {
         [DispId(1745027072)]
         public virtual extern object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
         public virtual extern DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
         public virtual extern int Dsbl { get; set; }
         public virtual extern SQLFlagConstants DsblFlag { get; set; }
         public virtual extern DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
         public virtual extern double Fctr { get; set; }
         public virtual extern SQLFlagConstants FctrFlag { get; set; }
         public virtual extern string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
@@ -124,6 +126,7 @@ namespace BelviMex.Interop.quameTo {
         public virtual extern int Ptgp { get; set; }
         public virtual extern SQLFlagConstants PtgpFlag { get; set; }
         public virtual extern int Rfc { get; set; }
+        public virtual extern SQLFlagConstants RfcFlag { get; set; }
         public virtual extern string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
         public virtual extern SQLFlagConstants TextFlag { get; set; }
         public virtual extern DateTime Trtm { get; set; }

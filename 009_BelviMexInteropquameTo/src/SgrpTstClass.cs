@@ -103,4 +103,6 @@ public class SgrpTstClass : _SgrpTst, SgrpTst
 	public virtual extern int Tsno { get; set; }
 	public virtual extern SQLFlagConstants TsnoFlag { get; set; }
 	public virtual extern double Val { get; set; }
+    [System.Runtime.InteropServices.DispId(1745027072)]
+    public virtual extern object CountRec { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
 }

@@ -53,9 +53,11 @@ namespace BelviMex.Interop.quameTo
         [DispId(1745027072)]
         object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
         DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
         int Dsbl { get; set; }
         SQLFlagConstants DsblFlag { get; set; }
         DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
         double Fctr { get; set; }
         SQLFlagConstants FctrFlag { get; set; }
         string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }

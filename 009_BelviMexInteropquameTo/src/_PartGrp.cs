@@ -101,9 +101,11 @@ namespace BelviMex.Interop.quameTo
     [DispId(1745027072)]
     object CountRec { [return: MarshalAs(UnmanagedType.Struct)] get; }
     DateTime Crtm { get; set; }
+    SQLFlagConstants CrtmFlag { get; set; }
     int Dsbl { get; set; }
     SQLFlagConstants DsblFlag { get; set; }
     DateTime Edtm { get; set; }
+    SQLFlagConstants EdtmFlag { get; set; }
     double Fctr { get; set; }
     SQLFlagConstants FctrFlag { get; set; }
     string Name { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
@@ -111,6 +113,7 @@ namespace BelviMex.Interop.quameTo
     int Ptgp { get; set; }
     SQLFlagConstants PtgpFlag { get; set; }
     int Rfc { get; set; }
+    SQLFlagConstants RfcFlag { get; set; }
     string Text { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
     SQLFlagConstants TextFlag { get; set; }
     DateTime Trtm { get; set; }

@@ -107,5 +107,7 @@ namespace BelviMex.Interop.quameTo {
         int Tsno { get; set; }
         SQLFlagConstants TsnoFlag { get; set; }
         double Val { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027072)]
+        object CountRec { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
     }
 }

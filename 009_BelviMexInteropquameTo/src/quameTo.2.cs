@@ -378,6 +378,13 @@ namespace BelviMex.Interop.quameTo
         // Record fields with their SQL flags, and the other members the VB callers use;
         // DispIds where the VB copies give them.
         int Var2 { get; set; }
+        int Wkst { get; set; }
+        int Typ { get; set; }
+        int Var1 { get; set; }
+        int Var3 { get; set; }
+        int Var4 { get; set; }
+        string Str1 { [return: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
+        string Str2 { [return: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)] get; [param: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)] set; }
     }
     
     /// <summary>

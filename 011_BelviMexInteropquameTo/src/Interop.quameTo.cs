@@ -83,9 +83,11 @@ namespace BelviMex.Interop.quameTo
         public virtual extern DateTime Closed { get; set; }
         public virtual extern SQLFlagConstants ClosedFlag { get; set; }
         public virtual extern DateTime Crtm { get; set; }
+        public virtual extern SQLFlagConstants CrtmFlag { get; set; }
         public virtual extern int Dsbl { get; set; }
         public virtual extern SQLFlagConstants DsblFlag { get; set; }
         public virtual extern DateTime Edtm { get; set; }
+        public virtual extern SQLFlagConstants EdtmFlag { get; set; }
         public virtual extern int Jbop { get; set; }
         public virtual extern SQLFlagConstants JbopFlag { get; set; }
         public virtual extern int Job { get; set; }

@@ -254,6 +254,8 @@ namespace BelviMex.Interop.quameTo
         int Sreq { get; set; }
         SQLFlagConstants SreqFlag { get; set; }
         int State { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027073), System.Runtime.CompilerServices.IndexerName("Count")]
+        object this[[System.Runtime.InteropServices.In, System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Database DB] { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
     }
 
     /// <summary>

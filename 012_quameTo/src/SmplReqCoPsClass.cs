@@ -62,5 +62,7 @@ namespace BelviMex.Interop.quameTo
         public virtual extern SQLFlagConstants CoacFlag { get; set; }
         public virtual extern int Ndx { get; set; }
         public virtual extern int State { get; set; }
+        [System.Runtime.InteropServices.DispId(1745027073), System.Runtime.CompilerServices.IndexerName("Count")]
+        public virtual extern object this[[System.Runtime.InteropServices.In, System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Database DB] { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
     }
 }

@@ -55,5 +55,12 @@ namespace BelviMex.Interop.quameTo
 
         // The members of the implemented interfaces that this class did not declare.
         public virtual extern int Var2 { get; set; }
+        public virtual extern int Wkst { get; set; }
+        public virtual extern int Typ { get; set; }
+        public virtual extern int Var1 { get; set; }
+        public virtual extern int Var3 { get; set; }
+        public virtual extern int Var4 { get; set; }
+        public virtual extern string Str1 { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        public virtual extern string Str2 { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
     }
 }

@@ -81,9 +81,11 @@ namespace BelviMex.Interop.quameTo
         SQLFlagConstants AflagFlag { get; set; }
         int Buffer { get; set; }
         System.DateTime Crtm { get; set; }
+        SQLFlagConstants CrtmFlag { get; set; }
         int Dsbl { get; set; }
         SQLFlagConstants DsblFlag { get; set; }
         System.DateTime Edtm { get; set; }
+        SQLFlagConstants EdtmFlag { get; set; }
         int Eflag { get; set; }
         SQLFlagConstants EflagFlag { get; set; }
         double Fctr { get; set; }

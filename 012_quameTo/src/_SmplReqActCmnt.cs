@@ -98,5 +98,7 @@ namespace BelviMex.Interop.quameTo
 		SQLFlagConstants CoacFlag { get; set; }
 		int Ndx { get; set; }
 		int Opt { get; set; }
+	    [System.Runtime.InteropServices.DispId(1745027073), System.Runtime.CompilerServices.IndexerName("Count")]
+	    object this[[System.Runtime.InteropServices.In, System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Database DB] { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
 	}
 }

@@ -97,5 +97,7 @@ namespace BelviMex.Interop.quameTo
 		int Ndx { get; set; }
 		int Opt { get; set; }
 		int Wkst { get; set; }
+	    [System.Runtime.InteropServices.DispId(1745027073), System.Runtime.CompilerServices.IndexerName("Count")]
+	    object this[[System.Runtime.InteropServices.In, System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Database DB] { [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)] get; }
 	}
 }

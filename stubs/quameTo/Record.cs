@@ -34,7 +34,7 @@ namespace BelviMex.Interop.quameTo
             { "AccDat", "Acc" }, { "AccGrp", "Acgp" }, { "AccLink", "Link" }, { "AreaInf", "Area" }, { "CacDat", "Cac" },
             { "CacGrp", "Cagp" }, { "CoInf", "Co" }, { "CtrlLim", "Ctrl" }, { "DefDat", "Def" }, { "DefGrp", "Dfgp" },
             { "DefOpp", "Dfop" }, { "DeptInf", "Dept" }, { "DescDat", "Desc" }, { "DescGrp", "Dsgp" }, { "DetLim", "Id" },
-            { "DivInf", "Div" }, { "DocInf", "Id" }, { "EmplInf", "Empl" }, { "EvntInf", "Evnt" }, { "JobDat", "Job" },
+            { "DivInf", "Div" }, { "DocInf", "Id" }, { "EmplInf", "Empl" }, { "EmplXtr", "Xtra" }, { "SmplReqTest", "Id" }, { "EvntInf", "Evnt" }, { "JobDat", "Job" },
             { "JobDsc", "Jbds" }, { "JobGrp", "Jbgp" }, { "JobOp", "Jbop" }, { "JobOpDsc", "Jods" }, { "JobOpLot", "Jolt" },
             { "JobOpPrcs", "Jopr" }, { "JobSum", "Jbsm" }, { "LimTyp", "Ltyp" }, { "LotSum", "Ltsm" }, { "MeasTyp", "Mtyp" },
             { "NccLim", "Nccl" }, { "NetInf", "Net" }, { "PartDat", "Part" }, { "PartGrp", "Ptgp" }, { "PartLot", "Lot" },

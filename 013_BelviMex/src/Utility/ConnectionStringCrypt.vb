@@ -69,7 +69,7 @@ Namespace Utility
             Try
                 For ndx = 0 To UBound(Connections)
 
-                    Connection = Split(Connections(ndx), "=")
+                    Connection = Split(Connections(ndx), "=", 2)
                     If IsKeyPassword(Connection(0)) = True Then
                         '***THE PROBLEM WITH PASSWORDS IS THAT THEY CAN CONTAIN EQUAL SIGNS
                         arSecure = Split(Connection(1), Chr(34))
@@ -139,7 +139,7 @@ Namespace Utility
             Try
                 For ndx = 0 To UBound(Connections)  ' loops through each of the names
 
-                    Connection = Split(Connections(ndx), "=")
+                    Connection = Split(Connections(ndx), "=", 2)
                     If IsKeyPassword(Connection(0)) = True Then
 
                         arSecure = Split(Connection(1), Chr(34))
@@ -318,7 +318,7 @@ Namespace Utility
             Try
                 For ndx = 0 To UBound(Connections)  ' loops through each of the names
 
-                    Connection = Split(Connections(ndx), "=")
+                    Connection = Split(Connections(ndx), "=", 2)
                     If IsKeyPassword(Connection(0)) = True Then
                         arSecure = Split(Connection(1), Chr(34))
                         If UBound(arSecure) > 0 Then

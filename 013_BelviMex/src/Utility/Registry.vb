@@ -241,6 +241,10 @@ Public Class Registry
         Dim PointString As String = Point.X & "," & Point.Y
         RegistryKey.SetValue(ValueName, PointString, ValueKind)
 
+      ElseIf ValueKind = RegistryValueKind.String Then
+        ' Written as its text, as Windows does for a non-string value given the String kind (Mono
+        ' refuses the conversion).
+        RegistryKey.SetValue(ValueName, Value.ToString(), ValueKind)
       Else
         ' The value must be storable as ValueKind, otherwise SetValue throws and the Catch below
         ' swallows it.

@@ -114,8 +114,8 @@ Namespace ProFicient.PF4Support
             mstrGUID = ""
             meOwnerState = States.Unsuppressed
             mePartnerState = States.Unsuppressed
-            mintReadInterval = INI.IniFile.GetValue(Of Integer)(INI.HiveConstants.All, "IDEF", "StateManagerReadInterval", 10)
-            LogEvent(EventLogger.EventSeverity.Debug, "State Interval Set to '" & mintReadInterval.ToString & " seconds")
+            mintReadInterval = INI.IniFile.GetValue(Of Integer)(INI.HiveConstants.LocalMachine, "IDEF", "StateManagerReadInterval", 10)
+            LogEvent(EventLogger.EventSeverity.Information, "State Interval Set to '" & mintReadInterval.ToString & " seconds")
             mdatLastReadTime = Now()
 
             'Setup the timer objects
@@ -152,8 +152,8 @@ Namespace ProFicient.PF4Support
             Else
                 moSignatures.Load()
             End If
-            mintReadInterval = INI.IniFile.GetValue(Of Integer)(INI.HiveConstants.All, "IDEF", "StateManagerReadInterval", 10)
-            LogEvent(EventLogger.EventSeverity.Debug, "State Interval Set to '" & mintReadInterval.ToString & " seconds")
+            mintReadInterval = INI.IniFile.GetValue(Of Integer)(INI.HiveConstants.LocalMachine, "IDEF", "StateManagerReadInterval", 10)
+            LogEvent(EventLogger.EventSeverity.Information, "State Interval Set to '" & mintReadInterval.ToString & " seconds")
 
             'Setup the timer objects
             mblnEnableEvents = False
@@ -227,10 +227,10 @@ Namespace ProFicient.PF4Support
                 'Check the read timer
                 If (DateDiff(DateInterval.Second, mdatLastReadTime, Now) > mintReadInterval) Then
                     Me.Load()
-                    LogEvent(EventLogger.EventSeverity.Debug, "Owner State queried - Retrieved from Database" & vbCrLf & "Owner State = " & meOwnerState.ToString)
+                    LogEvent(EventLogger.EventSeverity.Information, "Owner State queried - Retrieved from Database" & vbCrLf & "Owner State = " & meOwnerState.ToString)
                     Return meOwnerState
                 Else
-                    LogEvent(EventLogger.EventSeverity.Debug, "Owner State Queried" & vbCrLf & "Owner State = " & meOwnerState.ToString)
+                    LogEvent(EventLogger.EventSeverity.Information, "Owner State Queried" & vbCrLf & "Owner State = " & meOwnerState.ToString)
                     Return meOwnerState
                 End If
 
@@ -260,9 +260,9 @@ Namespace ProFicient.PF4Support
                 'Check the read timer
                 If (DateDiff(DateInterval.Second, mdatLastReadTime, Now) > mintReadInterval) Then
                     Me.Load()
-                    LogEvent(EventLogger.EventSeverity.Debug, "Partner State queried - Retrieved from Database" & vbCrLf & "Partner State = " & mePartnerState.ToString)
+                    LogEvent(EventLogger.EventSeverity.Information, "Partner State queried - Retrieved from Database" & vbCrLf & "Partner State = " & mePartnerState.ToString)
                 Else
-                    LogEvent(EventLogger.EventSeverity.Debug, "Partner State queried" & vbCrLf & "Partner State = " & mePartnerState.ToString)
+                    LogEvent(EventLogger.EventSeverity.Information, "Partner State queried" & vbCrLf & "Partner State = " & mePartnerState.ToString)
                 End If
 
                 Return mePartnerState
@@ -287,7 +287,7 @@ Namespace ProFicient.PF4Support
         Public Property SignaturesRequired As Boolean
             Get
                 'Return object reference
-                LogEvent(EventLogger.EventSeverity.Debug, "Signature Requirement Queried" & vbCrLf & mblnSignaturesRequired.ToString)
+                LogEvent(EventLogger.EventSeverity.Information, "Signature Requirement Queried" & vbCrLf & mblnSignaturesRequired.ToString)
                 Return mblnSignaturesRequired
             End Get
             Set(ByVal value As Boolean)
@@ -315,10 +315,10 @@ Namespace ProFicient.PF4Support
                 mblnEnableEvents = Value
                 'Change the polling timer
                 If mblnEnableEvents Then
-                    LogEvent(EventLogger.EventSeverity.Debug, "Staring Event Handling")
+                    LogEvent(EventLogger.EventSeverity.Information, "Staring Event Handling")
                     mtmrReloadStates.Start()
                 Else
-                    LogEvent(EventLogger.EventSeverity.Debug, "Stopping Event Handling")
+                    LogEvent(EventLogger.EventSeverity.Information, "Stopping Event Handling")
                     mtmrReloadStates.Stop()
                 End If
             End Set
@@ -345,11 +345,11 @@ Namespace ProFicient.PF4Support
                 'Get the reception flag for this signature
                 Dim moSig As Signature
                 moSig = moSignatures.Item(ClientID)
-                LogEvent(EventLogger.EventSeverity.Debug, "Client ID Checked = " & moSig.ReceptionFlag.ToString)
+                LogEvent(EventLogger.EventSeverity.Information, "Client ID Checked = " & moSig.ReceptionFlag.ToString)
                 Return moSig.ReceptionFlag
             Else
                 'If signatures are not required, then just return accept
-                LogEvent(EventLogger.EventSeverity.Debug, "Client ID Checked = Accept")
+                LogEvent(EventLogger.EventSeverity.Information, "Client ID Checked = Accept")
                 Return Signature.ReceptionFlags.Accept
             End If
 
@@ -377,16 +377,16 @@ Namespace ProFicient.PF4Support
                         If Me.CheckClientID(ClientID) = Signature.ReceptionFlags.Decline Then
 
                             'Client is not being accepted, return DECLINE
-                            LogEvent(EventLogger.EventSeverity.Debug, "Client State is DECLINE")
+                            LogEvent(EventLogger.EventSeverity.Information, "Client State is DECLINE")
                             Return States.Declined
                         End If
                     End If
                     'Client is good to go, return UNSUPPRESSED
-                    LogEvent(EventLogger.EventSeverity.Debug, "Client State is UNSUPPRESSED")
+                    LogEvent(EventLogger.EventSeverity.Information, "Client State is UNSUPPRESSED")
                     Return States.Unsuppressed
                 Case Else
                     'Anything else we allow, return UNSUPPRESSED
-                    LogEvent(EventLogger.EventSeverity.Debug, "Client State is UNSUPPRESSED")
+                    LogEvent(EventLogger.EventSeverity.Information, "Client State is UNSUPPRESSED")
                     Return States.Unsuppressed
             End Select
 
@@ -406,7 +406,7 @@ Namespace ProFicient.PF4Support
             'This routine will populate the OwnerState and PartnerState
             'for member GUID based on the records in the IDEF database
 
-            LogEvent(EventLogger.EventSeverity.Debug, "Loading State Information")
+            LogEvent(EventLogger.EventSeverity.Information, "Loading State Information")
 
             Dim mblnClose As Boolean = False
             Dim moDbInf As Interop.quameTo.DbInf
@@ -418,7 +418,7 @@ Namespace ProFicient.PF4Support
                 'No need to lock the mdatLastReadTime as it will
                 'be handled with Load/Save operation.
                 mdatLastReadTime = Now()
-                LogEvent(EventLogger.EventSeverity.Debug, "Setting Last Read Time to Now '" & Now().ToString & "'")
+                LogEvent(EventLogger.EventSeverity.Information, "Setting Last Read Time to Now '" & Now().ToString & "'")
 
                 'Reset the error code to default blank
                 meErrorCode = ErrorCodes.None
@@ -463,7 +463,7 @@ Namespace ProFicient.PF4Support
                         ' state is forced to Suppressed whatever the low bits hold; otherwise the
                         ' low bits are copied. Example: Var1 = 6 reads as Suppressed, and Var1 = 2
                         ' reads as Declined.
-                        LogEvent(EventLogger.EventSeverity.Debug, "Record Retrieved for GUID '" & mstrGUID & "'" & vbCrLf _
+                        LogEvent(EventLogger.EventSeverity.Information, "Record Retrieved for GUID '" & mstrGUID & "'" & vbCrLf _
                                 & "Var1=" & moDbInf.Var1.ToString & vbCrLf _
                                 & "Var2=" & moDbInf.Var2.ToString & vbCrLf _
                                 & "Var3=" & moDbInf.Var3.ToString & vbCrLf _
@@ -474,37 +474,37 @@ Namespace ProFicient.PF4Support
                         'Owner state
 
                         If (moDbInf.Var1 And _DORVERIODisabled) = _DORVERIODisabled Then
-                            LogEvent(EventLogger.EventSeverity.Debug, "LOCKED by BelviMex")
+                            LogEvent(EventLogger.EventSeverity.Information, "LOCKED by BelviMex")
 
                             'Current state is DISABLED at the database.
                             'Assume the point is SUPPRESSED
                             If meOwnerState <> States.Suppressed Then
 
                                 'The local state is not in agreement with the database
-                                LogEvent(EventLogger.EventSeverity.Debug, "State Change - assumed SUPPRESSED based on Lock")
+                                LogEvent(EventLogger.EventSeverity.Information, "State Change - assumed SUPPRESSED based on Lock")
                                 meOwnerState = States.Suppressed
                                 RaiseEvent OwnerStateChanged(mstrGUID)
 
                             End If
 
                         ElseIf meOwnerState <> (moDbInf.Var1 And 3) Then
-                            LogEvent(EventLogger.EventSeverity.Debug, "OnwerState Changed from " & meOwnerState.ToString)
+                            LogEvent(EventLogger.EventSeverity.Information, "OnwerState Changed from " & meOwnerState.ToString)
                             ' The local state is not in agreement with the database
                             meOwnerState = moDbInf.Var1 And 3
-                            LogEvent(EventLogger.EventSeverity.Debug, "Current OwnerState is " & meOwnerState.ToString)
+                            LogEvent(EventLogger.EventSeverity.Information, "Current OwnerState is " & meOwnerState.ToString)
                             RaiseEvent OwnerStateChanged(mstrGUID)
                         Else
                             'The state has not been changed
-                            LogEvent(EventLogger.EventSeverity.Debug, "OwnerState Unchanged '" & meOwnerState.ToString & "'")
+                            LogEvent(EventLogger.EventSeverity.Information, "OwnerState Unchanged '" & meOwnerState.ToString & "'")
                         End If
 
                         'Partner state
                         If mePartnerState <> moDbInf.Var2 Then
                             'The local state is not in agreement with the database
-                            LogEvent(EventLogger.EventSeverity.Debug, "PartnerState Changed from " & mePartnerState.ToString)
+                            LogEvent(EventLogger.EventSeverity.Information, "PartnerState Changed from " & mePartnerState.ToString)
                             ' Var2 is copied whole, without the mask applied to Var1.
                             mePartnerState = moDbInf.Var2
-                            LogEvent(EventLogger.EventSeverity.Debug, "Current Partner State is " & mePartnerState.ToString)
+                            LogEvent(EventLogger.EventSeverity.Information, "Current Partner State is " & mePartnerState.ToString)
                             RaiseEvent PartnerStateChanged(mstrGUID)
                         End If
 
@@ -534,7 +534,7 @@ Namespace ProFicient.PF4Support
                         ' A missing record is created from the in-memory values, so a new GUID
                         ' starts with the current states. Var4 is set only when signatures are
                         ' required.
-                        LogEvent(EventLogger.EventSeverity.Debug, "Record not found - Creating new entry")
+                        LogEvent(EventLogger.EventSeverity.Information, "Record not found - Creating new entry")
                         'The record was not found, create it using the current member variables
                         moDbInf.Str1 = mstrGUID
                         moDbInf.Var1 = meOwnerState
@@ -580,7 +580,7 @@ Namespace ProFicient.PF4Support
             Dim moDbInf As Interop.quameTo.DbInf
             Dim mintResult As Integer
 
-            LogEvent(EventLogger.EventSeverity.Debug, "Saving State Information")
+            LogEvent(EventLogger.EventSeverity.Information, "Saving State Information")
 
             'Perform a Lock in the database
             SyncLock moSyncLockObject
@@ -621,7 +621,7 @@ Namespace ProFicient.PF4Support
 
                 'Try to find the record for this GUID
                 If moDbInf.Find(moDatabase, 0) Then
-                    LogEvent(EventLogger.EventSeverity.Debug, "Record Retrieved for GUID '" & mstrGUID & "'" & vbCrLf _
+                    LogEvent(EventLogger.EventSeverity.Information, "Record Retrieved for GUID '" & mstrGUID & "'" & vbCrLf _
                             & "Var1=" & moDbInf.Var1.ToString & vbCrLf _
                             & "Var2=" & moDbInf.Var2.ToString & vbCrLf _
                             & "Var3=" & moDbInf.Var3.ToString & vbCrLf _
@@ -641,7 +641,7 @@ Namespace ProFicient.PF4Support
                         ' owner state changed.
                         If (moDbInf.Var1 And 3) <> (mintResult And 3) Then
                             'Notify of the state change
-                            LogEvent(EventLogger.EventSeverity.Debug, "OwnerState has changed to " & meOwnerState.ToString)
+                            LogEvent(EventLogger.EventSeverity.Information, "OwnerState has changed to " & meOwnerState.ToString)
                             ' The event is raised before the record is written, so handlers see
                             ' the change even if Edit fails below.
                             RaiseEvent OwnerStateChanged(mstrGUID)
@@ -649,7 +649,7 @@ Namespace ProFicient.PF4Support
 
                         'Set Owner State
                         If moDbInf.Var1 <> mintResult Then
-                            LogEvent(EventLogger.EventSeverity.Debug, "OwnerState has changed to " & meOwnerState.ToString & " without suspension")
+                            LogEvent(EventLogger.EventSeverity.Information, "OwnerState has changed to " & meOwnerState.ToString & " without suspension")
                             moDbInf.Var1 = mintResult
                             moDbInf.Var1Flag = Interop.quameTo.SQLFlagConstants.UpdateField
                         End If
@@ -661,7 +661,7 @@ Namespace ProFicient.PF4Support
                         If moDbInf.Var2 <> mePartnerState Then
                             moDbInf.Var2 = mePartnerState
                             moDbInf.Var2Flag = Interop.quameTo.SQLFlagConstants.UpdateField
-                            LogEvent(EventLogger.EventSeverity.Debug, "PartnerState has changed to " & mePartnerState.ToString)
+                            LogEvent(EventLogger.EventSeverity.Information, "PartnerState has changed to " & mePartnerState.ToString)
                             RaiseEvent PartnerStateChanged(mstrGUID)
                         End If
 
@@ -722,7 +722,7 @@ Namespace ProFicient.PF4Support
                     End If
 
                     'Save the updated record to the database
-                    LogEvent(EventLogger.EventSeverity.Debug, "Updating Retrieved for GUID '" & mstrGUID & "'" & vbCrLf _
+                    LogEvent(EventLogger.EventSeverity.Information, "Updating Retrieved for GUID '" & mstrGUID & "'" & vbCrLf _
                             & "Var1=" & moDbInf.Var1.ToString & vbCrLf _
                             & "Var2=" & moDbInf.Var2.ToString & vbCrLf _
                             & "Var3=" & moDbInf.Var3.ToString & vbCrLf _
@@ -731,7 +731,7 @@ Namespace ProFicient.PF4Support
                             & "Str2=" & moDbInf.Str2)
                     If Not moDbInf.Edit(moDatabase) Then
                         meErrorCode = ErrorCodes.UpdateDBInfError
-                        LogEvent(EventLogger.EventSeverity.Error, "Unable to save record")
+                        LogEvent(EventLogger.EventSeverity.Failure, "Unable to save record")
                         If mblnClose Then
                             moDatabase.Disconnect()
                         End If
@@ -757,7 +757,7 @@ Namespace ProFicient.PF4Support
 
                     ' If the record has not been found in the database at all,
                     ' add the record based on the current owner and partner states
-                    LogEvent(EventLogger.EventSeverity.Debug, "Adding for GUID '" & mstrGUID & "'" & vbCrLf _
+                    LogEvent(EventLogger.EventSeverity.Information, "Adding for GUID '" & mstrGUID & "'" & vbCrLf _
                             & "Var1=" & moDbInf.Var1.ToString & vbCrLf _
                             & "Var2=" & moDbInf.Var2.ToString & vbCrLf _
                             & "Var3=" & moDbInf.Var3.ToString & vbCrLf _
@@ -804,7 +804,7 @@ Namespace ProFicient.PF4Support
                 Exit Sub
 
             Else 'Time to re-check the State Record
-                LogEvent(EventLogger.EventSeverity.Debug, "Time to re-check the State Record")
+                LogEvent(EventLogger.EventSeverity.Information, "Time to re-check the State Record")
 
                 'Reload the owner and partner states
                 Try
@@ -823,7 +823,7 @@ Namespace ProFicient.PF4Support
                     ' We don't want to cause a failure of this system; re-running
                     ' will correct the errors
                 End Try
-                LogEvent(EventLogger.EventSeverity.Debug, "State Records Updated!")
+                LogEvent(EventLogger.EventSeverity.Information, "State Records Updated!")
             End If
 
             'Re-start the evaluation timer if value

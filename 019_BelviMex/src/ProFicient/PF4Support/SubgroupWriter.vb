@@ -773,8 +773,8 @@ Namespace ProFicient.PF4Support
       strBuildNumber = CStr(objKey.GetValue("Build_Number"))
       strArray = Split(strBuildNumber, ".")
       If UBound(strArray) < 2 Then Return True
-      If Convert.ToDouble(strArray(0), Globalization.CultureInfo.InvariantCulture) < 4 Then Return False
-      If Convert.ToDouble(strArray(0), Globalization.CultureInfo.InvariantCulture) = 4 And Convert.ToDouble(strArray(1), Globalization.CultureInfo.InvariantCulture) < 5 Then Return False
+      If Convert.ToDouble(strArray(0), System.Globalization.CultureInfo.InvariantCulture) < 4 Then Return False
+      If Convert.ToDouble(strArray(0), System.Globalization.CultureInfo.InvariantCulture) = 4 And Convert.ToDouble(strArray(1), System.Globalization.CultureInfo.InvariantCulture) < 5 Then Return False
       Return True
     End Function
     ''' <summary>

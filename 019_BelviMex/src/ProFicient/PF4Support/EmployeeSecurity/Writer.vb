@@ -176,7 +176,7 @@ Namespace ProFicient.PF4Support.EmployeeSecurity
         ''' Returns the employee's Empl on success and 0 on any failure. On failure, StatusCode and
         ''' StatusDescription say which step stopped the save.
         ''' </summary>
-        Public Function Save(ByVal SecurityInformation As IDEF.EmployeeSecurity.SecurityInformation) As Integer
+        Public Function Save(ByVal SecurityInformation As Global.BelviMex.IDEF.Toolkit.EmployeeSecurity.SecurityInformation) As Integer
 
             ' Lookups write into this buffer, so it must exist before BuildTableObjects.
             If moResourceBuffer Is Nothing Then
@@ -246,7 +246,7 @@ Namespace ProFicient.PF4Support.EmployeeSecurity
             Return True
         End Function
 
-        Private Function BuildTableObjects(ByVal SecurityInformation As IDEF.EmployeeSecurity.SecurityInformation) As Boolean
+        Private Function BuildTableObjects(ByVal SecurityInformation As Global.BelviMex.IDEF.Toolkit.EmployeeSecurity.SecurityInformation) As Boolean
             moEmplSec.Clear()
 
             ' The employee must already exist. Otherwise the details name the missing value, for

@@ -535,6 +535,8 @@ Public Class Writer
                 Return Nothing
             End If
 
+            ' AddEventCmt stamps this Evnt into every note, so it is set first.
+            moEvntInf.Evnt = Evnt
             If AddEventCmt() = False Then
                 menumStatusCode = StatusCodes.scEditEvntInfFailed
                 Return Nothing
@@ -542,8 +544,7 @@ Public Class Writer
 
             menumStatusCode = StatusCodes.scEditSuccesful : mstrStatusDetails = CStr(moEvntCmt.Evnt)
 
-            '' Set the Evnt ID and flag
-            moEvntInf.Evnt = Evnt
+            '' Set the Evnt flag
             ' Evnt selects the row to change. Every other listed column is flagged UpdateField, so
             ' columns the input left empty are overwritten with whatever the cleared buffer holds,
             ' not kept.

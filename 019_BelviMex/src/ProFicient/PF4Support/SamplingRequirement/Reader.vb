@@ -307,7 +307,7 @@ Public Class Reader
           ' name.
           Select Case loDesc.Typ
 
-            Case DescriptorTypes.dtJobs
+            Case DescriptorTypes.Job
 
               ' Item non-zero gives a specific job plus its own group (Jbgp). Item zero with Group
               ' non-zero gives the group name only. Both zero leaves both names blank.
@@ -330,7 +330,7 @@ Public Class Reader
                 lsDataGroupName = ""
               End If
 
-            Case DescriptorTypes.dtShifts
+            Case DescriptorTypes.Shift
 
               ' Same three-way rule as jobs, using the shift's Shgp for its group.
               If loDesc.Item <> 0 Then
@@ -350,7 +350,7 @@ Public Class Reader
                 lsDataGroupName = ""
               End If
 
-            Case DescriptorTypes.dtParts
+            Case DescriptorTypes.Lot
 
               ' Item is looked up as a PartLot, and its name becomes the data name.
               loPartLot = DatabaseSupport.FindPartLot(moDatabase, loDesc.Item)
@@ -368,7 +368,7 @@ Public Class Reader
               Runtime.InteropServices.Marshal.ReleaseComObject(loPart)
               Runtime.InteropServices.Marshal.ReleaseComObject(loPartLot)
 
-            Case DescriptorTypes.dtDescriptors
+            Case DescriptorTypes.UserDefined
 
               loDescDat = DatabaseSupport.FindDescDat(moDatabase, loDesc.Item)
               lsDataName = loDescDat.Name

@@ -723,7 +723,7 @@ Public Class Writer
 
                     ' Group is a part RecID and must resolve. A lot RecID, when given, is looked
                     ' up within that part.
-                    Case Requirement.DescriptorTypes.Parts
+                    Case Requirement.DescriptorTypes.Lot
                         ' Lookup the part number from the database.
                         Dim oPartDat As BelviMex.Interop.quameTo.PartDat = DatabaseSupport.FindPartDat(moDatabase, DescriptorItem.Group)
                         oSmplReqDesc.Group = oPartDat.Part
@@ -751,7 +751,7 @@ Public Class Writer
 
                     ' A job RecID takes precedence, and both the job and its group come from the
                     ' job record. Without one, only the group is looked up, and it must exist.
-                    Case Requirement.DescriptorTypes.Jobs
+                    Case Requirement.DescriptorTypes.Job
 
                         ' Check if we have the Record Identifier
                         If DescriptorItem.RecID.Length Then
@@ -779,11 +779,11 @@ Public Class Writer
 
                     ' Process descriptors need no lookup. Only type, index and the two flags are
                     ' stored.
-                    Case Requirement.DescriptorTypes.Processes
+                    Case Requirement.DescriptorTypes.Process
 
                     ' The part group is optional. When it is named but not found, Exit Select
                     ' skips the serial lookup, so the failure is reported against the part.
-                    Case Requirement.DescriptorTypes.Serial
+                    Case Requirement.DescriptorTypes.SerialNumber
 
                         ' Find the part number, based on the group specified.
                         If DescriptorItem.Group.Length Then
@@ -808,7 +808,7 @@ Public Class Writer
 
                     ' Shifts follow the job rule: a RecID gives both the shift and its group, and
                     ' otherwise the group alone is looked up.
-                    Case Requirement.DescriptorTypes.Shifts
+                    Case Requirement.DescriptorTypes.Shift
 
                         ' Check if we have the Record Identifier
                         If DescriptorItem.RecID.Length Then
@@ -1773,6 +1773,7 @@ Public Class Writer
             If Not AddSmplReqPart() Then Return False
             If Not AddSmplReqPrcs() Then Return False
             If Not AddSmplReqTest() Then Return False
+            If Not AddSmplReqTestOpts() Then Return False
             If Not AddSmplReqDesc() Then Return False
             If Not AddSmplReqState() Then Return False
             If Not AddSmplReqUsr() Then Return False
@@ -2706,7 +2707,7 @@ Public Class Writer
 
         Try
             Do
-                moSmplReqTestopt.Sreq_Test = IDs(moSmplReqTestopt.Sreq_Test)
+                moSmplReqTestopt.Sreq_Test = IDs(moSmplReqTestopt.Sreq_Test - 1)
                 moSmplReqTestopt.UpdateRec(moSmplReqTestopt)
             Loop While moSmplReqTestopt.NextRec()
 

@@ -1,0 +1,75 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports BelviMex.Forms.Tools
+Imports BelviMex.Utility
+Imports BelviMex.Utility.INI
+Imports Xunit
+
+Public Class UtilityTests
+    <Fact>
+    Public Sub TokensExpandWindowsAndBelviMexFolders()
+        Dim strBase As String = ""
+        FileUtilities.GetSpecialDirectory(FileUtilities.SpecialDirectoryConstant.sdc_BelviMex, strBase)
+        Assert.Equal(Path.Combine(strBase, "Language") & "\de.LNG", Tokens.Resolve("%LANGUAGE%\de.LNG"))
+        Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\x", Tokens.Resolve("%common_appdata%\x"))
+        Assert.True(Tokens.Contains("%EIS%\in", Tokens.TokenName.EIS))
+    End Sub
+
+    <Fact>
+    Public Sub PathsSectionOverridesABelviMexFolderAndUnknownTokensStopExpansion()
+        IniFile.SetValue(Of String)(HiveConstants.LocalMachine, "PATHS", "GraphicsFolder", "G:\Graphics")
+        Try
+            Assert.Equal("G:\Graphics\logo.png", Tokens.Resolve("%GRAPHICS%\logo.png"))
+        Finally
+            IniFile.DeleteValue(HiveConstants.LocalMachine, "PATHS", "GraphicsFolder")
+        End Try
+        ' Expansion stops at the first placeholder it does not know.
+        Assert.Equal("%FOO%\%APPDATA%", Tokens.Resolve("%FOO%\%APPDATA%"))
+        Assert.Equal("50%", Tokens.Resolve("50%"))
+    End Sub
+
+    <Fact>
+    Public Sub CompressionRoundTripsText()
+        Dim strText As String = String.Concat(Enumerable.Repeat("IDEF document text äöü ", 50))
+        Dim strPacked As String = Compression.CompressToBase64String(strText, Text.Encoding.UTF8)
+        Assert.True(strPacked.Length < strText.Length)
+        Assert.Equal(strText, Compression.DeCompressFromBase64String(strPacked, Text.Encoding.UTF8))
+    End Sub
+
+    <Fact>
+    Public Sub TimeSyncRaisesTimeElapsedEachInterval()
+        Dim oSync As New TimeSync
+        Dim intCount As Integer = 0
+        AddHandler oSync.TimeElapsed, Sub(sender, e) Threading.Interlocked.Increment(intCount)
+        oSync.TimeUnit = TimeSync.TimeUnitConstants.Seconds
+        oSync.TimeInterval = 1
+        oSync.Enabled = True
+        Dim dtEnd As Date = Now.AddSeconds(5)
+        Do Until intCount >= 2 OrElse Now > dtEnd
+            Threading.Thread.Sleep(50)
+        Loop
+        oSync.Enabled = False
+        Assert.True(intCount >= 2)
+    End Sub
+
+    <Fact>
+    Public Sub ListViewColumnSorterOrdersRowsByColumnText()
+        Dim aItems() As ListViewItem = {New ListViewItem({"x", "beta"}), New ListViewItem({"x", "Alpha"}), New ListViewItem({"x", "gamma"})}
+        Array.Sort(aItems, New ListViewColumnSorter With {.SortColumn = 1, .Order = SortOrder.Descending})
+        Assert.Equal({"gamma", "beta", "Alpha"}, aItems.Select(Function(i) i.SubItems(1).Text).ToArray())
+        ' A row without the sort column compares equal to every row.
+        Assert.Equal(0, New ListViewColumnSorter With {.SortColumn = 3, .Order = SortOrder.Ascending}.Compare(aItems(0), aItems(1)))
+    End Sub
+
+    <Fact>
+    Public Sub AppSettingsFindsTheSettingsFileAndItsFolders()
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "BelviMexTestsApp")
+        Directory.CreateDirectory(strFolder)
+        Dim strFile As String = Path.Combine(strFolder, "belvimex.ini")
+        IO.File.WriteAllText(strFile, "[Core]" & vbCrLf & "Server=127.0.0.1" & vbCrLf)
+        Using oSettings As New AppSettings(strFile)
+            Assert.Equal("belvimex.ini", oSettings.ShortFilename)
+            Assert.Contains(oSettings.SettingFolders, Function(f) f.Internal.TrimEnd("\"c, "/"c) = strFolder)
+        End Using
+    End Sub
+End Class
