@@ -73,7 +73,7 @@ Public Class SystemManager
 
          Try
             logger = New EventLogger(System.Reflection.Assembly.GetExecutingAssembly.GetName.Name)
-            logger.LogEvent(EventLogger.EventSeverity.Error, ex.Message, False)
+            logger.LogEvent(EventLogger.EventSeverity.Failure, ex.Message, False)
          Finally
             logger.Dispose()
          End Try

@@ -1673,7 +1673,7 @@ Friend Class UserTokenManager
                                                        ByVal NewPassword As String, _
                                                        ByRef EmployeeID As Integer, _
                                                        ByRef FailureResult As Security.Tokens.AuthenticationResults) As Boolean
-        ' Get the last password change.
+        ' Get the last time the new password was set before.
         ' If the current time is past the last change time plus the no-reuse period, then the password is ok.
         Dim db_table As SQLDatastore = Nothing
         Dim tbl As DataTable = Nothing
@@ -1703,6 +1703,7 @@ Friend Class UserTokenManager
             db_table.Fields.Add(FLD_SignInName, DBDataTypes.SQL_CHAR, ALIAS_SignInName, TBL_Account)
             ' Set search conditions.
             db_table.Conditions.AddEqual(Of String)(FLD_SignInName, DBDataTypes.SQL_CHAR, SignInName, TBL_Account)
+            db_table.Conditions.AddEqual(Of String)(FLD_Password, DBDataTypes.SQL_CHAR, HashPassword(NewPassword), "EMPL_PCH")
             db_table.Conditions.AddJoin(TBL_Account, FLD_Employee, SQLDatastoreEnums.SQLDSOperators.SQL_DS_EQUAL, "EMPL_PCH", FLD_Employee, DBDataTypes.SQL_INTEGER)
             db_table.OrderBy.Add(FLD_ChangeTime, True, "EMPL_PCH")
             '
@@ -1733,13 +1734,15 @@ Friend Class UserTokenManager
                 FailureResult = (FailureResult Or Security.Tokens.AuthenticationResults.AuthenticationResultFailedNewPasswordinHistory)
                 Return False
             End If
+            ' The password is not in the datastore.
+            Return RecordCount = 0
         Catch ex As Exception
         Finally
             If tbl IsNot Nothing Then
                 tbl.Dispose()
             End If
         End Try
-        ' The password is not in the datastore or an error occurred.
+        ' An error occurred.
         Return False
     End Function
 
@@ -1768,13 +1771,13 @@ Friend Class UserTokenManager
             Dim intnTimeChangeSec As Integer
             Dim Record As DataRow = db_table.Records.NewRow
             intnTimeChangeSec = CInt(DateDiff(DateInterval.Second, #1/1/1970#, Date.UtcNow))
-            Record(FLD_Employee) = EmployeeID
-            Record(FLD_ChangeTime) = intnTimeChangeSec
-            Record(FLD_Created) = intnTimeChangeSec
-            Record(FLD_Edited) = intnTimeChangeSec
-            Record(FLD_Password) = HashPassword(NewPassword)
-            Record(FLD_User) = EmployeeID
-            Record(FLD_Disabled) = 0
+            Record(field_EmployeeID) = EmployeeID
+            Record(field_LastChangeTime) = intnTimeChangeSec
+            Record(field_Created) = intnTimeChangeSec
+            Record(field_Edited) = intnTimeChangeSec
+            Record(field_PWD) = HashPassword(NewPassword)
+            Record(field_User) = EmployeeID
+            Record(field_Disabled) = 0
             db_table.Records.Rows.Add(Record)
             '
             If DataBase.Insert(db_table) > 0 Then

@@ -209,6 +209,7 @@ Namespace Dialogs
                     Dim username As String = _userToken.Token
                     My.Settings.LastEmployeeName = username
                     My.Settings.LastEmployeeID = _userToken.EmployeeID
+                    My.Settings.Save()
                 End If
 
             Else
@@ -219,6 +220,7 @@ Namespace Dialogs
 
                     My.Settings.LastEmployeeName = String.Empty
                     My.Settings.LastEmployeeID = 0
+                    My.Settings.Save()
 
                     'Clear the selection
                     Me.SelectedConnectionInfo = Nothing
@@ -489,7 +491,7 @@ Namespace Dialogs
 
                 ' Old password is not valid so ask for old password again
                 Dim lng As LanguageAwareMessageBox = New LanguageAwareMessageBox(SystemManager.CreateLanguage())
-                lng.IconStyle = LanguageAwareMessageBox.LanguageAwareMessageBoxIconStyle.Error
+                lng.IconStyle = LanguageAwareMessageBox.LanguageAwareMessageBoxIconStyle.Critical
                 lng.Caption = "22|Error"
                 lng.Message = "3565|Invalid Password"
                 lng.ShowMessageBox()
