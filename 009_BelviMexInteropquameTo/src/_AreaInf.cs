@@ -6,7 +6,7 @@ namespace BelviMex.Interop.quameTo
     /// Dispatch-only interface (TypeLibType 4112 sets the dispatchable and dual flags), so calls
     /// bind by DispId and the member order here does not fix a vtable layout.
     /// </summary>
-    [TypeLibType((short)4112), Guid("3DBE5B81-59BF-4844-8760-5A210740F73A")]
+    [ComImport, TypeLibType((short)4112), Guid("3DBE5B81-59BF-4844-8760-5A210740F73A")]
     public interface _AreaInf
     {
         /// <summary>

@@ -6,7 +6,7 @@ namespace BelviMex.Interop.quameTo
     /// Dispatch interface for cached-data records with the same record and cursor methods as
     /// _AreaInf.
     /// </summary>
-    [TypeLibType((short)4112), Guid("03FCF96B-E79E-450B-948C-42EC2B3C186D")]
+    [ComImport, TypeLibType((short)4112), Guid("03FCF96B-E79E-450B-948C-42EC2B3C186D")]
     public interface _CacDat
     {
         void Clear();

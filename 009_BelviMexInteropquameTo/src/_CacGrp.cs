@@ -5,7 +5,7 @@ namespace BelviMex.Interop.quameTo
     /// <summary>
     /// Dispatch interface for cache-group records with the same record and cursor methods.
     /// </summary>
-    [TypeLibType((short)4112), Guid("03F0123E-6A82-47C9-B2F3-9DBB66CB59B2")]
+    [ComImport, TypeLibType((short)4112), Guid("03F0123E-6A82-47C9-B2F3-9DBB66CB59B2")]
     public interface _CacGrp
     {
         void Clear();

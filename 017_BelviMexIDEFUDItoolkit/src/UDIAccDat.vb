@@ -102,11 +102,11 @@ Friend Class UDIAccDat
         mblnRetryDocument = False
 
         '* Log the start of processing for the record.
-        EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "Processing AccDat record!", False)
+        EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Processing AccDat record!", False)
 
         ' A document without this record counts as success, with no error and no retry.
         If IDEFAccDat Is Nothing Then
-            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat record not available", False)
+            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat record not available", False)
             Return True
         End If
 
@@ -152,14 +152,14 @@ Friend Class UDIAccDat
                 mstrLastMessage = "Missing Required Keys for AccDat record"
 
                 '* Log the error message
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, mstrLastMessage, False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 '* Cannot process this record don't try again
                 Process = False
 
             Case UDIToolkit.FindResults.RecordNotFound
                 '* don't add if sourced from another table
                 If SubType.Length > 0 And StrComp(SubType, "AccDat", CompareMethod.Text) <> 0 Then
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "Add Record Skipped for AccDat because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for AccDat because it was sourced from " & SubType & " table", False)
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
                     ' Not an error, since mblnError stays False. The retry flag and
                     ' scReferenceNotFound let the caller resend the document, because a
@@ -176,7 +176,7 @@ Friend Class UDIAccDat
             Case UDIToolkit.FindResults.Success
                 '* don't update if sourced from another table
                 If SubType.Length > 0 And StrComp(SubType, "AccDat", CompareMethod.Text) <> 0 Then
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "Update Record Skipped for AccDat because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for AccDat because it was sourced from " & SubType & " table", False)
                     '* don't overwrite existing AccDat after rolling up values from derived tables
                     IDEFAccDat.AddRec(DBAccDat)
                     Process = True
@@ -203,7 +203,7 @@ Friend Class UDIAccDat
                 ' permanent, so no retry is requested.
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escError, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 Process = False
 
@@ -239,7 +239,7 @@ Friend Class UDIAccDat
                 ' scMissingForeignKey.
                 If DBAccGrp Is Nothing OrElse DBAccGrp.Acgp = 0 Then
                     mstrLastMessage = "Missing Required key AccDat.Acgp"
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, mstrLastMessage & vbCrLf & "Parsed " & Me.GetRecordDetail("AccDat.FindRecord", "Parsed from XML", IDEFAccDat) & vbCrLf & "Search " & Me.GetRecordDetail("AccDat.FindRecord", "Parsed from XML", DBAccDat), False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & Me.GetRecordDetail("AccDat.FindRecord", "Parsed from XML", IDEFAccDat) & vbCrLf & "Search " & Me.GetRecordDetail("AccDat.FindRecord", "Parsed from XML", DBAccDat), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey
                     Return UDIToolkit.FindResults.MissingRequiredKey
                 Else
@@ -249,7 +249,7 @@ Friend Class UDIAccDat
                     If IDEFAccDat.Name.Length > 0 Then
                         DBAccDat.Name = IDEFAccDat.Name
                         DBAccDat.NameFlag = Interop.quameTo.SQLFlagConstants.WhereEqual
-                        EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "Setting AccDat.Name = '" & IDEFAccDat.Name.ToString & "'", False)
+                        EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Setting AccDat.Name = '" & IDEFAccDat.Name.ToString & "'", False)
                     Else
                         ' An empty Name is still used as an equality key, so a search for the
                         ' own type would match only a row with an empty name.
@@ -261,7 +261,7 @@ Friend Class UDIAccDat
                             Return UDIToolkit.FindResults.Success
                         Else
                             mstrLastMessage = "Missing unique key AccDat.Name"
-                            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, mstrLastMessage & vbCrLf & "Parsed " & Me.GetRecordDetail("AccDat.FindRecord", "Parsed from XML", IDEFAccDat) & vbCrLf & "Search " & Me.GetRecordDetail("AccDat.FindRecord", "Parsed from XML", DBAccDat), False)
+                            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & Me.GetRecordDetail("AccDat.FindRecord", "Parsed from XML", IDEFAccDat) & vbCrLf & "Search " & Me.GetRecordDetail("AccDat.FindRecord", "Parsed from XML", DBAccDat), False)
                             ' For the own type or an empty SubType, an empty Name is a missing
                             ' unique key and the record is not processed.
                             meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
@@ -277,14 +277,14 @@ Friend Class UDIAccDat
                 mstrLastMessage = "Record not found in AccDat table"
                 ' Both the parsed record and the search record are logged so the keys actually
                 ' searched can be compared with the parsed ones.
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, mstrLastMessage & vbCrLf & "Parsed " & Me.GetRecordDetail("AccDat.FindRecord", "Parsed from XML", IDEFAccDat) & vbCrLf & "Search " & Me.GetRecordDetail("AccDat.FindRecord", "Parsed from XML", DBAccDat), False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & Me.GetRecordDetail("AccDat.FindRecord", "Parsed from XML", IDEFAccDat) & vbCrLf & "Search " & Me.GetRecordDetail("AccDat.FindRecord", "Parsed from XML", DBAccDat), False)
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 Return UDIToolkit.FindResults.RecordNotFound
 
             Else
                 '* Log the success message
                 mstrLastMessage = "Record found in AccDat table"
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, mstrLastMessage, False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Return UDIToolkit.FindResults.Success
             End If
 
@@ -362,7 +362,7 @@ Friend Class UDIAccDat
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat record successfully added to database", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat record successfully added to database", False)
                 End If
             ElseIf IDEFAccDat.Add(Database, Interop.quameTo.DatabaseAddConstants.NoAutomaticDate) = False Then
                 ' The retry is requested because a failed Add is treated as a transient lock
@@ -376,7 +376,7 @@ Friend Class UDIAccDat
                 Return False
             End If
 
-            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "Record successfully saved to AccDat table.", False)
+            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to AccDat table.", False)
             Return True
 
         Catch ex As Exception
@@ -429,7 +429,7 @@ Friend Class UDIAccDat
             ' resent.
             If IDEFAccDat.Edtm <= DBAccDat.Edtm Then
                 mstrLastMessage = "Stale AccDat data detected - Update Aborted"
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFAccDat.Edtm.ToString & "] <= DB[" & DBAccDat.Edtm.ToString & "]", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFAccDat.Edtm.ToString & "] <= DB[" & DBAccDat.Edtm.ToString & "]", False)
                 Return True
             End If
         End If
@@ -439,7 +439,7 @@ Friend Class UDIAccDat
             ' Checked after the stale test, so a stale document is reported as stale even when
             ' updates are disabled.
             mstrLastMessage = "AccDat record found - Updates Disabled!"
-            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, mstrLastMessage, False)
+            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -467,7 +467,7 @@ Friend Class UDIAccDat
                     blnChanges = True
                     DBAccDat.Crtm = IDEFAccDat.Crtm
                     DBAccDat.CrtmFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat.Crtm field updated!", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat.Crtm field updated!", False)
                 End If
             End If
 
@@ -478,7 +478,7 @@ Friend Class UDIAccDat
                     blnChanges = True
                     DBAccDat.Edtm = IDEFAccDat.Edtm
                     DBAccDat.EdtmFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat.Edtm field updated!", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat.Edtm field updated!", False)
                 End If
             End If
 
@@ -488,7 +488,7 @@ Friend Class UDIAccDat
                     blnChanges = True
                     DBAccDat.Text = IDEFAccDat.Text
                     DBAccDat.TextFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat.Text field updated!", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat.Text field updated!", False)
                 End If
             End If
 
@@ -498,7 +498,7 @@ Friend Class UDIAccDat
                     blnChanges = True
                     DBAccDat.Abbr = IDEFAccDat.Abbr
                     DBAccDat.AbbrFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat.Abbr field updated!", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat.Abbr field updated!", False)
                 End If
             End If
 
@@ -508,7 +508,7 @@ Friend Class UDIAccDat
                     blnChanges = True
                     DBAccDat.Cagp = IDEFAccDat.Cagp
                     DBAccDat.CagpFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat.Cagp field updated!", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat.Cagp field updated!", False)
                 End If
             End If
 
@@ -518,7 +518,7 @@ Friend Class UDIAccDat
                     blnChanges = True
                     DBAccDat.Fctr = IDEFAccDat.Fctr
                     DBAccDat.FctrFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat.Fctr field updated!", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat.Fctr field updated!", False)
                 End If
             End If
 
@@ -528,7 +528,7 @@ Friend Class UDIAccDat
                     blnChanges = True
                     DBAccDat.User = IDEFAccDat.User
                     DBAccDat.UserFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat.User field updated!", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat.User field updated!", False)
                 End If
             End If
 
@@ -538,7 +538,7 @@ Friend Class UDIAccDat
                     blnChanges = True
                     DBAccDat.Dsbl = IDEFAccDat.Dsbl
                     DBAccDat.DsblFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat.Dsbl field updated!", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat.Dsbl field updated!", False)
                 End If
             End If
 
@@ -549,7 +549,7 @@ Friend Class UDIAccDat
                     blnChanges = True
                     DBAccDat.Rfc = IDEFAccDat.Rfc
                     DBAccDat.RfcFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat.Rfc field updated!", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat.Rfc field updated!", False)
                 End If
             End If
 
@@ -559,19 +559,19 @@ Friend Class UDIAccDat
                     blnChanges = True
                     DBAccDat.User = IDEFAccDat.User
                     DBAccDat.UserFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat.User field updated!", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat.User field updated!", False)
                 End If
             End If
 
             '* Did we find any updatable fields?
             If blnChanges = False Then
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "The AccDat record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "The AccDat record matches the record in the database - no update performed", False)
                 Return True
             End If
 
             '* Attempt to update the values in the database
             If UpdateFields = False Then
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "The AccDat table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "The AccDat table not updated - UpdateFields Flag is False", False)
                 Return True
             End If
 
@@ -588,7 +588,7 @@ Friend Class UDIAccDat
             End If
 
             '* Successfully applied updates
-            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.escDetailedDebug, "AccDat record successfully updated", False)
+            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "AccDat record successfully updated", False)
             Return True
 
         Catch ex As Exception

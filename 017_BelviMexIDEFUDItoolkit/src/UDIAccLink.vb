@@ -56,11 +56,11 @@ Friend Class UDIAccLink
 		mstrLastMessage = ""
 		mblnRetryDocument = False
 
-		EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "Processing AccLink record!", False)
+		EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing AccLink record!", False)
 
 		'if no reference data available, then no references to resolve, skip to add
 		If IDEFAccLink Is Nothing Then
-			EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "AccLink record not available", False)
+			EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "AccLink record not available", False)
 			Return True
 		End If
 
@@ -107,7 +107,7 @@ Friend Class UDIAccLink
 			Case UDIToolkit.FindResults.MissingRequiredKey 'Missing Required Keys For AccLink Record
 				mblnError = True
 				mstrLastMessage = "Missing Required Keys for AccLink record"
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, mstrLastMessage, False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
 				blnResult = False
 
 			Case UDIToolkit.FindResults.RecordNotFound
@@ -116,7 +116,7 @@ Friend Class UDIAccLink
 				If SubType.Length > 0 And Not (StrComp(SubType, "AccLink", CompareMethod.Text) = 0) Then
 					'if coming from a sub-object like TestSpec or VariableGroup at this point we don't have enough information to go on
 					'so retry and hope the main object gets added.
-					EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "Add Record Skipped for AccLink because it was sourced from " & SubType & " table", False)
+					EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for AccLink because it was sourced from " & SubType & " table", False)
 					' Retry is requested without setting mblnError, so the caller sees a
 					' deferred reference rather than a failure.
 					meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
@@ -149,7 +149,7 @@ Friend Class UDIAccLink
 				If SubType.Length > 0 And Not (StrComp(SubType, "AccLink", CompareMethod.Text) = 0) Then
 					'don't update Acc Links while in TestSpec or VariableGroup because of link conflicts
 					'we will update when the top level TestSpec and VariableGroup objects get processed 
-					EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "Update Record Skipped for AccLink because it was sourced from " & SubType & " table", False)
+					EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for AccLink because it was sourced from " & SubType & " table", False)
 					IDEFAccLink.AddRec(DBAccLink)
 					' A skipped update still returns True so the sub-object import carries on;
 					' the found record is passed on through AddRec.
@@ -194,7 +194,7 @@ Friend Class UDIAccLink
 			Case Else
 				mblnError = True
 				mblnRetryDocument = False
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsCritical, "Unrecognized FindResult Processed!", False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
 				meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
 				blnResult = False
 
@@ -230,7 +230,7 @@ Friend Class UDIAccLink
 				' An Acgp of 0 is treated the same as a missing access group.
 				If DBAccGrp Is Nothing OrElse DBAccGrp.Acgp = 0 Then
 					mstrLastMessage = "Missing Required key AccLink.Acgp"
-					EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("AccLink.FindRecord", "Parsed from XML", IDEFAccLink) & vbNewLine & "Search " & GetRecordDetail("AccLink.FindRecord", "Parsed from XML", DBAccLink), False)
+					EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("AccLink.FindRecord", "Parsed from XML", IDEFAccLink) & vbNewLine & "Search " & GetRecordDetail("AccLink.FindRecord", "Parsed from XML", DBAccLink), False)
 					meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey
 					Return UDIToolkit.FindResults.MissingRequiredKey
 				End If
@@ -266,14 +266,14 @@ Friend Class UDIAccLink
 			If (Not DBAccLink.Find(Database, 0)) Then
 				' record not found - try adding
 				mstrLastMessage = "Record not found in AccLink table"
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("AccLink.FindRecord", "Parsed from XML", IDEFAccLink) & vbNewLine & "Search " & GetRecordDetail("AccLink.FindRecord", "Parsed from XML", DBAccLink), False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("AccLink.FindRecord", "Parsed from XML", IDEFAccLink) & vbNewLine & "Search " & GetRecordDetail("AccLink.FindRecord", "Parsed from XML", DBAccLink), False)
 				meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
 				Return UDIToolkit.FindResults.RecordNotFound
 			End If
 
 			' this record exists - do update
 			mstrLastMessage = "Record found in AccLink table"
-			EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, mstrLastMessage, False)
+			EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
 			Return UDIToolkit.FindResults.Success
 
 		Catch ex As Exception
@@ -354,7 +354,7 @@ Friend Class UDIAccLink
 					meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
 					Return False
 				Else
-					EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "AccLink record successfully added to database", False)
+					EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "AccLink record successfully added to database", False)
 				End If
 			Else
 				If Not IDEFAccLink.Add(Database, DatabaseAddConstants.NoAutomaticDate) Then
@@ -367,7 +367,7 @@ Friend Class UDIAccLink
 				End If
 			End If
 
-			EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "Record successfully saved to AccLink table.", False)
+			EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to AccLink table.", False)
 
 			Return True
 
@@ -404,7 +404,7 @@ Friend Class UDIAccLink
 			' continues. An abort returns True, so the document is neither failed nor retried.
 			If (IDEFAccLink.Edtm <= DBAccLink.Edtm) Then
 				mstrLastMessage = "Stale AccLink data detected - Update Aborted"
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, mstrLastMessage & vbNewLine & "Edit Times: IDEF[" & IDEFAccLink.Edtm.ToString & "] <= DB[" & DBAccLink.Edtm.ToString() & "]", False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Edit Times: IDEF[" & IDEFAccLink.Edtm.ToString & "] <= DB[" & DBAccLink.Edtm.ToString() & "]", False)
 				Return True
 			End If
 		End If
@@ -414,7 +414,7 @@ Friend Class UDIAccLink
 		If UpdateFields = False Then
 			' Not DidUpdateFields - the import standard says do not update fields
 			mstrLastMessage = "AccLink record found - Updates Disabled!"
-			EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, mstrLastMessage, False)
+			EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
 			Return True
 		End If
 
@@ -461,7 +461,7 @@ Friend Class UDIAccLink
 				blnDoUpdate = True
 				DBAccLink.Crtm = IDEFAccLink.Crtm
 				DBAccLink.CrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "AccLink.Crtm field updated!", False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "AccLink.Crtm field updated!", False)
 			End If
 
 			'Edtm Field
@@ -469,7 +469,7 @@ Friend Class UDIAccLink
 				blnDoUpdate = True
 				DBAccLink.Edtm = IDEFAccLink.Edtm
 				DBAccLink.EdtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "AccLink.Edtm field updated!", False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "AccLink.Edtm field updated!", False)
 			End If
 
 			'Flag Field
@@ -477,7 +477,7 @@ Friend Class UDIAccLink
 				blnDoUpdate = True
 				DBAccLink.Flag = IDEFAccLink.Flag
 				DBAccLink.FlagFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "AccLink.Flag field updated!", False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "AccLink.Flag field updated!", False)
 			End If
 
 			'User Field
@@ -485,7 +485,7 @@ Friend Class UDIAccLink
 				blnDoUpdate = True
 				DBAccLink.User = IDEFAccLink.User
 				DBAccLink.UserFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "AccLink.User field updated!", False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "AccLink.User field updated!", False)
 			End If
 
 			'Dsbl Field
@@ -493,7 +493,7 @@ Friend Class UDIAccLink
 				blnDoUpdate = True
 				DBAccLink.Dsbl = IDEFAccLink.Dsbl
 				DBAccLink.DsblFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "AccLink.Dsbl field updated!", False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "AccLink.Dsbl field updated!", False)
 			End If
 
 			'Rfc Field
@@ -501,7 +501,7 @@ Friend Class UDIAccLink
 				blnDoUpdate = True
 				DBAccLink.Rfc = IDEFAccLink.Rfc
 				DBAccLink.RfcFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "AccLink.Rfc field updated!", False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "AccLink.Rfc field updated!", False)
 			End If
 
 			'User Field
@@ -509,18 +509,18 @@ Friend Class UDIAccLink
 				blnDoUpdate = True
 				DBAccLink.User = IDEFAccLink.User
 				DBAccLink.UserFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "AccLink.User field updated!", False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "AccLink.User field updated!", False)
 			End If
 
 			' When no flagged field differs, the database is not touched and the result is
 			' success.
 			If (Not blnDoUpdate) Then
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "The AccLink record matches the record in the database - no update performed", False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The AccLink record matches the record in the database - no update performed", False)
 				Return True
 			End If
 
 			If UpdateFields = False Then
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "The AccLink table not updated - UpdateFields Flag is False", False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The AccLink table not updated - UpdateFields Flag is False", False)
 				Return True
 			End If
 
@@ -534,7 +534,7 @@ Friend Class UDIAccLink
 				meStatusCode = UDIToolkit.StatusCodes.scUpdateFailure
 				Return False
 			Else
-				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.evsNote, "AccLink record successfully updated", False)
+				EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "AccLink record successfully updated", False)
 				Return True
 			End If
 

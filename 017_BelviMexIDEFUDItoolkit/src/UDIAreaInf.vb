@@ -128,7 +128,7 @@ Friend Class UDIAreaInf
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 Process = False
         End Select

@@ -56,12 +56,12 @@ Friend Class UDICacGrp
 
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "Processing CacGrp record!", False)
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing CacGrp record!", False)
 
         ' A document without this record is not a failure; True lets the rest of the document
         ' continue.
         If IDEFCacGrp Is Nothing Then
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "CacGrp record not available", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "CacGrp record not available", False)
             Return True
         End If
 
@@ -95,7 +95,7 @@ Friend Class UDICacGrp
             Case UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for CacGrp record"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, mstrLastMessage, False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Process = False
             Case UDIToolkit.FindResults.RecordNotFound
                 ' A non-empty SubType other than "CacGrp" means the group was reached as a
@@ -104,7 +104,7 @@ Friend Class UDICacGrp
                 ' insert. SubType must not be Nothing here, because .Length is evaluated and And
                 ' does not short-circuit.
                 If SubType.Length > 0 And Not StrComp(SubType, "CacGrp", vbTextCompare) = 0 Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "Add Record Skipped for CacGrp because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for CacGrp because it was sourced from " & SubType & " table", False)
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
                     mblnRetryDocument = True
                     Process = False
@@ -115,7 +115,7 @@ Friend Class UDICacGrp
                 End If
             Case UDIToolkit.FindResults.Success
                 If SubType.Length > 0 And Not StrComp(SubType, "CacGrp", vbTextCompare) = 0 Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "Update Record Skipped for CacGrp because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for CacGrp because it was sourced from " & SubType & " table", False)
                     ' A referenced group that already exists is never changed. The found row is
                     ' handed to AddRec and the call reports success.
                     IDEFCacGrp.AddRec(DBCacGrp)
@@ -138,7 +138,7 @@ Friend Class UDICacGrp
                 'Not supposed to be here
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(diagnostics.EventLogger.EventSeverity.eseError, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 Process = False
         End Select
@@ -163,7 +163,7 @@ Friend Class UDICacGrp
             ElseIf IDEFCacGrp.Name.Length > 0 Then
                 DBCacGrp.Name = IDEFCacGrp.Name
                 DBCacGrp.NameFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereEqual
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.eseInformation, "Setting CacGrp.Name = '" & IDEFCacGrp.Name.ToString & "'", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Setting CacGrp.Name = '" & IDEFCacGrp.Name.ToString & "'", False)
             Else
                 DBCacGrp.Name = ""
                 DBCacGrp.NameFlag = Interop.quameTo.SQLFlagConstants.WhereEqual
@@ -173,7 +173,7 @@ Friend Class UDICacGrp
                     Return UDIToolkit.FindResults.Success
                 Else
                     mstrLastMessage = "Missing unique key CacGrp.Name"
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.eseInformation, mstrLastMessage & vbNewLine & "Parsed " & Me.GetRecordDetail("CacGrp.FindRecord", "Parsed from XML", IDEFCacGrp) & vbNewLine & "Search " & Me.GetRecordDetail("CacGrp.FindRecord", "Parsed from XML", DBCacGrp), False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & Me.GetRecordDetail("CacGrp.FindRecord", "Parsed from XML", IDEFCacGrp) & vbNewLine & "Search " & Me.GetRecordDetail("CacGrp.FindRecord", "Parsed from XML", DBCacGrp), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
                     Return UDIToolkit.FindResults.MissingRequiredKey
                 End If
@@ -182,12 +182,12 @@ Friend Class UDICacGrp
             ' a successful Find.
             If Not CType(DBCacGrp, Interop.quameTo._CacGrp).Find(Database, 0) Then
                 mstrLastMessage = "Record not found in CacGrp table"
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.eseInformation, mstrLastMessage & vbNewLine & "Parsed " & Me.GetRecordDetail("CacGrp.FindRecord", "Parsed from XML", IDEFCacGrp) & vbNewLine & "Search " & Me.GetRecordDetail("CacGrp.FindRecord", "Parsed from XML", DBCacGrp), False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & Me.GetRecordDetail("CacGrp.FindRecord", "Parsed from XML", IDEFCacGrp) & vbNewLine & "Search " & Me.GetRecordDetail("CacGrp.FindRecord", "Parsed from XML", DBCacGrp), False)
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 Return UDIToolkit.FindResults.RecordNotFound
             Else
                 mstrLastMessage = "Record found in CacGrp table"
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.eseInformation, mstrLastMessage, False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Return UDIToolkit.FindResults.Success
             End If
         Catch ex As Exception
@@ -228,7 +228,7 @@ Friend Class UDICacGrp
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "CacGrp record successfully added to database", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "CacGrp record successfully added to database", False)
                 End If
             Else
                 If Not CType(IDEFCacGrp, Interop.quameTo._CacGrp).Add(Database, Interop.quameTo.DatabaseAddConstants.NoAutomaticDate) Then
@@ -239,7 +239,7 @@ Friend Class UDICacGrp
                     Return False
                 End If
             End If
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "Record successfully saved to CacGrp table.", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to CacGrp table.", False)
             Return True
         Catch ex As Exception
             ' Insert exceptions are retried and get their own status, so they can be told apart
@@ -267,7 +267,7 @@ Friend Class UDICacGrp
         If (IDEFCacGrp.EdtmFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField AndAlso _
             IDEFCacGrp.Edtm <= DBCacGrp.Edtm Then
             mstrLastMessage = "Stale CacGrp data detected - Update Aborted"
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, mstrLastMessage & vbNewLine & "Edit Times: IDEF[" & IDEFCacGrp.Edtm.ToString & "] <= DB[" & DBCacGrp.Edtm.ToString & "]", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Edit Times: IDEF[" & IDEFCacGrp.Edtm.ToString & "] <= DB[" & DBCacGrp.Edtm.ToString & "]", False)
             Return True
         End If
 
@@ -275,7 +275,7 @@ Friend Class UDICacGrp
         ' when updates are disabled.
         If Not UpdateFields Then
             mstrLastMessage = "CacGrp record found - Updates Disabled!"
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, mstrLastMessage, False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -290,7 +290,7 @@ Friend Class UDICacGrp
                 blnUpdateThisTable = True
                 DBCacGrp.Crtm = IDEFCacGrp.Crtm
                 DBCacGrp.CrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "CacGrp.Crtm field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "CacGrp.Crtm field updated!", False)
             End If
 
             If (IDEFCacGrp.EdtmFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField AndAlso _
@@ -299,7 +299,7 @@ Friend Class UDICacGrp
                 blnUpdateThisTable = True
                 DBCacGrp.Edtm = IDEFCacGrp.Edtm
                 DBCacGrp.EdtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "CacGrp.Edtm field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "CacGrp.Edtm field updated!", False)
             End If
 
             If (IDEFCacGrp.TextFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField AndAlso _
@@ -308,7 +308,7 @@ Friend Class UDICacGrp
                 blnUpdateThisTable = True
                 DBCacGrp.Text = IDEFCacGrp.Text
                 DBCacGrp.TextFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "CacGrp.Text field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "CacGrp.Text field updated!", False)
             End If
 
             If (IDEFCacGrp.AbbrFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField AndAlso _
@@ -317,7 +317,7 @@ Friend Class UDICacGrp
                 blnUpdateThisTable = True
                 DBCacGrp.Abbr = IDEFCacGrp.Abbr
                 DBCacGrp.AbbrFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "CacGrp.Abbr field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "CacGrp.Abbr field updated!", False)
             End If
 
             If (IDEFCacGrp.FctrFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField AndAlso _
@@ -326,7 +326,7 @@ Friend Class UDICacGrp
                 blnUpdateThisTable = True
                 DBCacGrp.Fctr = IDEFCacGrp.Fctr
                 DBCacGrp.FctrFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "CacGrp.Fctr field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "CacGrp.Fctr field updated!", False)
             End If
 
             If (IDEFCacGrp.UserFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField AndAlso _
@@ -335,7 +335,7 @@ Friend Class UDICacGrp
                 blnUpdateThisTable = True
                 DBCacGrp.User = IDEFCacGrp.User
                 DBCacGrp.UserFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "CacGrp.User field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "CacGrp.User field updated!", False)
             End If
 
             If (IDEFCacGrp.DsblFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField AndAlso _
@@ -344,7 +344,7 @@ Friend Class UDICacGrp
                 blnUpdateThisTable = True
                 DBCacGrp.Dsbl = IDEFCacGrp.Dsbl
                 DBCacGrp.DsblFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "CacGrp.Dsbl field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "CacGrp.Dsbl field updated!", False)
             End If
 
             If (IDEFCacGrp.RfcFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField AndAlso _
@@ -353,7 +353,7 @@ Friend Class UDICacGrp
                 blnUpdateThisTable = True
                 DBCacGrp.Rfc = IDEFCacGrp.Rfc
                 DBCacGrp.RfcFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "CacGrp.Rfc field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "CacGrp.Rfc field updated!", False)
             End If
 
             If (IDEFCacGrp.UserFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField AndAlso _
@@ -362,17 +362,17 @@ Friend Class UDICacGrp
                 blnUpdateThisTable = True
                 DBCacGrp.User = IDEFCacGrp.User
                 DBCacGrp.UserFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "CacGrp.User field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "CacGrp.User field updated!", False)
             End If
 
 
             ' When no field differs, Edit is never called and the result is success.
             If Not blnUpdateThisTable Then
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "The CacGrp record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The CacGrp record matches the record in the database - no update performed", False)
                 Return True
             End If
             If Not UpdateFields Then
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "The CacGrp table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The CacGrp table not updated - UpdateFields Flag is False", False)
                 Return True
             End If
             ' A failed Edit sets both the error and the retry flag. Exceptions below are treated
@@ -384,7 +384,7 @@ Friend Class UDICacGrp
                 meStatusCode = UDIToolkit.StatusCodes.scUpdateFailure
                 Return False
             Else
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.eseInformation, "CacGrp record successfully updated", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "CacGrp record successfully updated", False)
             End If
 
             Return True

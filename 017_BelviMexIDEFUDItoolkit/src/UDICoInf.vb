@@ -175,7 +175,7 @@ Friend Class UDICoInf
                 'initialize
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = StatusCodes.scFindRecordException
                 blnResult = False
         End Select
@@ -283,7 +283,7 @@ Friend Class UDICoInf
             ' assigns Co. Both calls pass NoAutomaticDate.
             If IDEFCoInf.Co <> 0 Then
                 'Seed specified, use it to create the new record
-                If Not IDEFCoInf.Add(Database, BelviMex.Interop.quameTo.DatabaseAddConstants.NoAutomaticDate Or BelviMex.Interop.quameTo.DatabaseAddConstants.SpecifyUnique) Then
+                If Not IDEFCoInf.Add(Database, BelviMex.Interop.quameTo.DatabaseAddConstants.NoAutomaticDate Or BelviMex.Interop.quameTo.DatabaseAddConstants.NoAutomaticID) Then
                     mblnError = True
                     ' A failed insert sets both Error and RetryDocument.
                     mblnRetryDocument = True

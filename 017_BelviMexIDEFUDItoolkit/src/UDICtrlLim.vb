@@ -63,11 +63,11 @@ Friend Class UDICtrlLim
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "Processing CtrlLim record!", False)
+        EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing CtrlLim record!", False)
 
         ' A missing parsed record is treated as nothing to do and reported as success.
         If IDEFCtrlLim Is Nothing Then
-            EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim record not available", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim record not available", False)
             Return True
         End If
 
@@ -119,7 +119,7 @@ Friend Class UDICtrlLim
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for CtrlLim record"
 
-                EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, mstrLastMessage, False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
 
                 Process = False
 
@@ -127,7 +127,7 @@ Friend Class UDICtrlLim
                 ' Empty SubType is handled the same as "CtrlLim". SubType must not be Nothing,
                 ' because its Length is read before the comparison and And does not short-circuit.
                 If SubType.Length > 0 And Not (StrComp(SubType, "CtrlLim", CompareMethod.Text) = 0) Then
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "Add Record Skipped for CtrlLim because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Add Record Skipped for CtrlLim because it was sourced from " & SubType & " table", False)
                     ' set to this statuscode so we dont trigger a flatline however this record wont be saving.
                     meStatusCode = StatusCodes.scReferenceNotFound
                     ' No insert happens for a record sourced from another table. Retry is
@@ -146,7 +146,7 @@ Friend Class UDICtrlLim
             ' record is handed to the parsed record and the call reports success.
             Case FindResults.Success
                 If SubType.Length > 0 And Not (StrComp(SubType, "CtrlLim", CompareMethod.Text) = 0) Then
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "Update Record Skipped for CtrlLim because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Update Record Skipped for CtrlLim because it was sourced from " & SubType & " table", False)
                     IDEFCtrlLim.AddRec(DBCtrlLim)
                     Process = True
                 Else
@@ -171,7 +171,7 @@ Friend Class UDICtrlLim
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(EventLogger.EventSeverity.Err, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = StatusCodes.scFindRecordException
                 Process = False
 
@@ -222,7 +222,7 @@ Friend Class UDICtrlLim
                 'Ensure the required foreign keys are present
                 If DBPartDat Is Nothing OrElse DBPartDat.Part = 0 Then
                     mstrLastMessage = "Missing Required key CtrlLim.Part"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & _
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & _
                                                 "Search " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", DBCtrlLim), False)
                     meStatusCode = StatusCodes.scMissingForeignKey
                     Return FindResults.MissingRequiredKey
@@ -233,7 +233,7 @@ Friend Class UDICtrlLim
 
                 If DBPrcsDat Is Nothing OrElse DBPrcsDat.Prcs = 0 Then
                     mstrLastMessage = "Missing Required key CtrlLim.Prcs"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & _
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & _
                                                 "Search " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", DBCtrlLim), False)
                     meStatusCode = StatusCodes.scMissingForeignKey
                     Return FindResults.MissingRequiredKey
@@ -244,7 +244,7 @@ Friend Class UDICtrlLim
 
                 If DBTestDat Is Nothing OrElse DBTestDat.Test = 0 Then
                     mstrLastMessage = "Missing Required key CtrlLim.Test"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & _
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & _
                                                 "Search " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", DBCtrlLim), False)
                     meStatusCode = StatusCodes.scMissingForeignKey
                     Return FindResults.MissingRequiredKey
@@ -272,7 +272,7 @@ Friend Class UDICtrlLim
                     ' Eftm becomes part of the unique search along with Part, Prcs and Test.
                     DBCtrlLim.Eftm = IDEFCtrlLim.Eftm
                     DBCtrlLim.EftmFlag = quameTo.SQLFlagConstants.WhereEqual
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "Setting CtrlLim.Eftm = '" & IDEFCtrlLim.Eftm.ToString & "'", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Setting CtrlLim.Eftm = '" & IDEFCtrlLim.Eftm.ToString & "'", False)
                 Else
                     DBCtrlLim.Eftm = DefaultDate()
                     DBCtrlLim.EftmFlag = quameTo.SQLFlagConstants.WhereEqual
@@ -284,7 +284,7 @@ Friend Class UDICtrlLim
                         ' A CtrlLim-sourced or unsourced record without an effective date cannot
                         ' be matched and is rejected as a missing unique key.
                         mstrLastMessage = "Missing unique key CtrlLim.Eftm"
-                        EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & _
+                        EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & _
                                                     "Search " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", DBCtrlLim), False)
                         meStatusCode = StatusCodes.scMissingUniqueKey
                         Return FindResults.MissingRequiredKey
@@ -296,7 +296,7 @@ Friend Class UDICtrlLim
             'Attempt to find the record.
             If Not DBCtrlLim.Find(Database, 0) Then
                 mstrLastMessage = "Record not found in CtrlLim table"
-                EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & _
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & _
                                                 "Search " & GetRecordDetail("CtrlLim.FindRecord", "Parsed from XML", DBCtrlLim), False)
                 ' RecordNotFound leads Process to an insert for "CtrlLim" or empty SubType. Other
                 ' SubTypes give a skipped insert with retry.
@@ -306,7 +306,7 @@ Friend Class UDICtrlLim
 
             'Success
             mstrLastMessage = "Record found in CtrlLim table"
-            EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, mstrLastMessage, False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return FindResults.Success
 
         Catch ex As Exception
@@ -403,7 +403,7 @@ Friend Class UDICtrlLim
                     meStatusCode = StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim record successfully added to database", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim record successfully added to database", False)
                 End If
             Else ' GLOBAL ADD
                 ' Ctrl is zero, so no ID from the package is passed and the add call supplies
@@ -417,7 +417,7 @@ Friend Class UDICtrlLim
                 End If
             End If
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "Record successfully saved to CtrlLim table.", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to CtrlLim table.", False)
             Return True
 
         Catch ex As Exception
@@ -454,7 +454,7 @@ Friend Class UDICtrlLim
             ' Edtm. It returns True, so stale data is neither an error nor a retry.
             If IDEFCtrlLim.Edtm <= DBCtrlLim.Edtm Then
                 mstrLastMessage = "Stale CtrlLim data detected - Update Aborted"
-                EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFCtrlLim.Edtm.ToString & "] <= DB[" & DBCtrlLim.Edtm.ToString & "]", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFCtrlLim.Edtm.ToString & "] <= DB[" & DBCtrlLim.Edtm.ToString & "]", False)
                 Return True
             End If
         End If
@@ -466,7 +466,7 @@ Friend Class UDICtrlLim
             'Updates are disabled - the record has been found
             'so we can abort the call
             mstrLastMessage = "CtrlLim record found - Updates Disabled!"
-            EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, mstrLastMessage, False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -501,7 +501,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.Crtm = IDEFCtrlLim.Crtm
                     DBCtrlLim.CrtmFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.Crtm field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.Crtm field updated!", False)
                 End If
             End If
 
@@ -510,7 +510,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.Edtm = IDEFCtrlLim.Edtm
                     DBCtrlLim.EdtmFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.Edtm field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.Edtm field updated!", False)
                 End If
             End If
 
@@ -519,7 +519,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.Mean = IDEFCtrlLim.Mean
                     DBCtrlLim.MeanFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.Mean field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.Mean field updated!", False)
                 End If
             End If
 
@@ -528,7 +528,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.Sp = IDEFCtrlLim.Sp
                     DBCtrlLim.SpFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.Sp field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.Sp field updated!", False)
                 End If
             End If
 
@@ -537,7 +537,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.Spl = IDEFCtrlLim.Spl
                     DBCtrlLim.SplFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.Spl field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.Spl field updated!", False)
                 End If
             End If
 
@@ -546,7 +546,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.Sw = IDEFCtrlLim.Sw
                     DBCtrlLim.SwFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.Sw field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.Sw field updated!", False)
                 End If
             End If
 
@@ -555,7 +555,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.Swl = IDEFCtrlLim.Swl
                     DBCtrlLim.SwlFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.Swl field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.Swl field updated!", False)
                 End If
             End If
 
@@ -564,7 +564,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.Sttm = IDEFCtrlLim.Sttm
                     DBCtrlLim.SttmFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.Sttm field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.Sttm field updated!", False)
                 End If
             End If
 
@@ -573,7 +573,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.Fntm = IDEFCtrlLim.Fntm
                     DBCtrlLim.FntmFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.Fntm field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.Fntm field updated!", False)
                 End If
             End If
 
@@ -582,7 +582,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.Fctr = IDEFCtrlLim.Fctr
                     DBCtrlLim.FctrFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.Fctr field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.Fctr field updated!", False)
                 End If
             End If
 
@@ -591,7 +591,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.User = IDEFCtrlLim.User
                     DBCtrlLim.UserFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.User field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.User field updated!", False)
                 End If
             End If
 
@@ -600,7 +600,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.Dsbl = IDEFCtrlLim.Dsbl
                     DBCtrlLim.DsblFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.Dsbl field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.Dsbl field updated!", False)
                 End If
             End If
 
@@ -609,7 +609,7 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.Rfc = IDEFCtrlLim.Rfc
                     DBCtrlLim.RfcFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.Rfc field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.Rfc field updated!", False)
                 End If
             End If
 
@@ -619,20 +619,20 @@ Friend Class UDICtrlLim
                     blnRecordChanged = True
                     DBCtrlLim.User = IDEFCtrlLim.User
                     DBCtrlLim.UserFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim.User field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim.User field updated!", False)
                 End If
             End If
 
             'We should now have a DatClass param and DBCtrlLim;  Test for changes:
             If blnRecordChanged = False Then
                 'The DBCtrlLim is identical to the values in the database; no need to update
-                EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "The CtrlLim record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The CtrlLim record matches the record in the database - no update performed", False)
                 Return True
             End If
 
             'If updates have been disabled, don't update
             If Not UpdateFields Then
-                EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "The CtrlLim table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The CtrlLim table not updated - UpdateFields Flag is False", False)
                 Return True
             End If
 
@@ -645,7 +645,7 @@ Friend Class UDICtrlLim
                 meStatusCode = StatusCodes.scUpdateFailure
                 Return False
             Else
-                EventLogger.LogEvent(EventLogger.EventSeverity.DebugInfo, "CtrlLim record successfully updated", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "CtrlLim record successfully updated", False)
                 Return True
             End If
 

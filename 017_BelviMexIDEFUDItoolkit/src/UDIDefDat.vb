@@ -71,11 +71,11 @@ Friend Class UDIDefDat
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "Processing DefDat record!", False)
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing DefDat record!", False)
 
         'cancel processing if the Measurement record is not defined
         If IDEFDefDat Is Nothing Then
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat record not available", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat record not available", False)
             ' An absent DefDat is optional and counts as success, with all result flags
             ' cleared.
             Return True
@@ -120,7 +120,7 @@ Friend Class UDIDefDat
                 ' scMissingUniqueKey).
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for DefDat record"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, mstrLastMessage, False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 blnResult = False
 
             Case UDIToolkit.FindResults.RecordNotFound
@@ -130,7 +130,7 @@ Friend Class UDIDefDat
                     ' A record referenced from another table is never created here. The
                     ' document is marked for retry with scReferenceNotFound so it can be
                     ' processed again once the DefDat row exists.
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "Add Record Skipped for DefDat because it was sourced from " + SubType + " table", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for DefDat because it was sourced from " + SubType + " table", False)
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
                     mblnRetryDocument = True
                     blnResult = False
@@ -144,7 +144,7 @@ Friend Class UDIDefDat
                 ' if this was not EDEF, 
                 If SubType.Length > 0 _
                 And Not (StrComp(SubType, "DefDat", CompareMethod.Text) = 0) Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "Update Record Skipped for DefDat because it was sourced from " + SubType + " table", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for DefDat because it was sourced from " + SubType + " table", False)
                     ' Found through another table: the database row is passed to AddRec and no
                     ' update is made.
                     IDEFDefDat.AddRec(DBDefDat)
@@ -171,7 +171,7 @@ Friend Class UDIDefDat
                 ' scFindRecordException.
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esError, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 blnResult = False
         End Select
@@ -202,7 +202,7 @@ Friend Class UDIDefDat
                 'IDEF SPC - if ddd.Dfgp IS PASSED TO US FROM THE CALLER
                 If (DBDefGrp Is Nothing) OrElse (DBDefGrp.Dfgp = 0) Then
                     mstrLastMessage = "Missing Required key DefDat.Dfgp"
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, mstrLastMessage + vbCrLf + "Parsed " + GetRecordDetail("DefDat.FindRecord", "Parsed from XML", IDEFDefDat) + vbCrLf + "Search " + GetRecordDetail("DefDat.FindRecord", "Parsed from XML", DBDefDat), False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage + vbCrLf + "Parsed " + GetRecordDetail("DefDat.FindRecord", "Parsed from XML", IDEFDefDat) + vbCrLf + "Search " + GetRecordDetail("DefDat.FindRecord", "Parsed from XML", DBDefDat), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey
                     Return UDIToolkit.FindResults.MissingRequiredKey
                 Else
@@ -212,7 +212,7 @@ Friend Class UDIDefDat
                     If (IDEFDefDat.Name.Length > 0) Then
                         DBDefDat.Name = IDEFDefDat.Name
                         DBDefDat.NameFlag = SQLFlagConstants.WhereEqual
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "Setting DefDat.Name = '" + IDEFDefDat.Name.ToString + "'", False)
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Setting DefDat.Name = '" + IDEFDefDat.Name.ToString + "'", False)
                     Else
                         DBDefDat.Name = ""
                         DBDefDat.NameFlag = SQLFlagConstants.WhereEqual
@@ -230,7 +230,7 @@ Friend Class UDIDefDat
                         'DefDat is required to be unique if it is
                         'defined as a child of DefGrp
                         mstrLastMessage = "Missing unique key DefDat.Name"
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, mstrLastMessage + vbCrLf + "Parsed " + GetRecordDetail("DefDat.FindRecord", "Parsed from XML", IDEFDefDat) + vbCrLf + "Search " + GetRecordDetail("DefDat.FindRecord", "Parsed from XML", DBDefDat), False)
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage + vbCrLf + "Parsed " + GetRecordDetail("DefDat.FindRecord", "Parsed from XML", IDEFDefDat) + vbCrLf + "Search " + GetRecordDetail("DefDat.FindRecord", "Parsed from XML", DBDefDat), False)
                         meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
                         Return UDIToolkit.FindResults.MissingRequiredKey
                     End If
@@ -240,13 +240,13 @@ Friend Class UDIDefDat
             'Get the matching record from the database
             If Not DBDefDat.Find(Database, 0) Then
                 mstrLastMessage = "Record not found in DefDat table"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, mstrLastMessage + vbCrLf + "Parsed " + GetRecordDetail("DefDat.FindRecord", "Parsed from XML", IDEFDefDat) + vbCrLf + "Search " + GetRecordDetail("DefDat.FindRecord", "Parsed from XML", DBDefDat), False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage + vbCrLf + "Parsed " + GetRecordDetail("DefDat.FindRecord", "Parsed from XML", IDEFDefDat) + vbCrLf + "Search " + GetRecordDetail("DefDat.FindRecord", "Parsed from XML", DBDefDat), False)
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 Return UDIToolkit.FindResults.RecordNotFound
             Else
                 'SUCCESS:  Found a Matching Record in the database
                 mstrLastMessage = "Record found in DefDat table"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, mstrLastMessage, False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Return UDIToolkit.FindResults.Success
             End If
 
@@ -294,14 +294,14 @@ Friend Class UDIDefDat
                 ' PreserveKey keeps the parsed Def as the primary key. NoAutomaticDate is
                 ' passed in both branches, matching the explicit Crtm and Edtm set above or in
                 ' Process.
-                If Not IDEFDefDat.Add(Database, DatabaseAddConstants.PreserveKey Or DatabaseAddConstants.NoAutomaticDate) Then
+                If Not IDEFDefDat.Add(Database, DatabaseAddConstants.NoAutomaticID Or DatabaseAddConstants.NoAutomaticDate) Then
                     mblnError = True
                     mblnRetryDocument = True
                     mstrLastMessage = "Failure adding DefDat record.  Will Retry." + vbCrLf + GetRecordDetail("DefDat.AddRecord", "Parsed from XML", IDEFDefDat) + vbCrLf + mstrLastMessage
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 End If
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat record successfully added to database", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat record successfully added to database", False)
             Else
                 If Not IDEFDefDat.Add(Database, DatabaseAddConstants.NoAutomaticDate) Then
                     mblnError = True
@@ -311,7 +311,7 @@ Friend Class UDIDefDat
                     Return False
                 End If
             End If
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "Record successfully saved to DefDat table.", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to DefDat table.", False)
             Return True
 
         Catch exErr As Exception
@@ -341,7 +341,7 @@ Friend Class UDIDefDat
             ' Process sets for SubType "DefDat" with a non-default Edtm.
             If (IDEFDefDat.Edtm <= DBDefDat.Edtm) Then
                 mstrLastMessage = "Stale DefDat data detected - Update Aborted"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, mstrLastMessage + vbCrLf + "Edit Times: IDEF[" + IDEFDefDat.Edtm.ToString + "] <= DB[" + DBDefDat.Edtm.ToString + "]", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage + vbCrLf + "Edit Times: IDEF[" + IDEFDefDat.Edtm.ToString + "] <= DB[" + DBDefDat.Edtm.ToString + "]", False)
                 Return True
             End If
         End If
@@ -351,7 +351,7 @@ Friend Class UDIDefDat
             ' Disabled updates still report success. This test follows the stale check, so a
             ' stale record logs the stale message even when updates are disabled.
             mstrLastMessage = "DefDat record found - Updates Disabled!"
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, mstrLastMessage, False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -372,7 +372,7 @@ Friend Class UDIDefDat
                     blnRecordChanged = True
                     DBDefDat.Crtm = IDEFDefDat.Crtm
                     DBDefDat.CrtmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat.Crtm field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat.Crtm field updated!", False)
                 End If
             End If
 
@@ -381,7 +381,7 @@ Friend Class UDIDefDat
                     blnRecordChanged = True
                     DBDefDat.Edtm = IDEFDefDat.Edtm
                     DBDefDat.EdtmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat.Edtm field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat.Edtm field updated!", False)
                 End If
             End If
 
@@ -390,7 +390,7 @@ Friend Class UDIDefDat
                     blnRecordChanged = True
                     DBDefDat.Text = IDEFDefDat.Text
                     DBDefDat.TextFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat.Text field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat.Text field updated!", False)
                 End If
             End If
 
@@ -399,7 +399,7 @@ Friend Class UDIDefDat
                     blnRecordChanged = True
                     DBDefDat.Abbr = IDEFDefDat.Abbr
                     DBDefDat.AbbrFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat.Abbr field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat.Abbr field updated!", False)
                 End If
             End If
 
@@ -408,7 +408,7 @@ Friend Class UDIDefDat
                     blnRecordChanged = True
                     DBDefDat.Val = IDEFDefDat.Val
                     DBDefDat.ValFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat.Val field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat.Val field updated!", False)
                 End If
             End If
 
@@ -417,7 +417,7 @@ Friend Class UDIDefDat
                     blnRecordChanged = True
                     DBDefDat.Fctr = IDEFDefDat.Fctr
                     DBDefDat.FctrFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat.Fctr field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat.Fctr field updated!", False)
                 End If
             End If
 
@@ -426,7 +426,7 @@ Friend Class UDIDefDat
                     blnRecordChanged = True
                     DBDefDat.User = IDEFDefDat.User
                     DBDefDat.UserFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat.User field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat.User field updated!", False)
                 End If
             End If
 
@@ -435,7 +435,7 @@ Friend Class UDIDefDat
                     blnRecordChanged = True
                     DBDefDat.Dsbl = IDEFDefDat.Dsbl
                     DBDefDat.DsblFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat.Dsbl field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat.Dsbl field updated!", False)
                 End If
             End If
 
@@ -444,7 +444,7 @@ Friend Class UDIDefDat
                     blnRecordChanged = True
                     DBDefDat.Rfc = IDEFDefDat.Rfc
                     DBDefDat.RfcFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat.Rfc field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat.Rfc field updated!", False)
                 End If
             End If
 
@@ -453,7 +453,7 @@ Friend Class UDIDefDat
                     blnRecordChanged = True
                     DBDefDat.User = IDEFDefDat.User
                     DBDefDat.UserFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat.User field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat.User field updated!", False)
                 End If
             End If
 
@@ -461,11 +461,11 @@ Friend Class UDIDefDat
             'save changes if any
             If Not blnRecordChanged Then
                 ' Nothing differed, so no Edit is issued and the call still succeeds.
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "The DefDat record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The DefDat record matches the record in the database - no update performed", False)
                 Return True
             End If
             If Not UpdateFields Then
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "The DefDat table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The DefDat table not updated - UpdateFields Flag is False", False)
                 Return True
             End If
 
@@ -478,7 +478,7 @@ Friend Class UDIDefDat
             End If
 
             'SUCCESS:  The DefDat Record was updated successfully
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformation, "DefDat record successfully updated", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefDat record successfully updated", False)
             Return True
 
         Catch exErr As Exception

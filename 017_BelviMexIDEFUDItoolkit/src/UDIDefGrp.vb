@@ -62,11 +62,11 @@ Friend Class UDIDefGrp
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "Processing DefGrp record!", False)
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing DefGrp record!", False)
 
         ' A missing record is not an error: it returns True with no error and no retry set.
         If IDEFDefGrp Is Nothing Then
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "DefGrp record not available", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefGrp record not available", False)
             Return True
         End If
 
@@ -107,14 +107,14 @@ Friend Class UDIDefGrp
             Case UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for DefGrp record"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, mstrLastMessage, False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 blnResult = False
             Case UDIToolkit.FindResults.RecordNotFound
                 ' A record referenced from another table is never inserted here. The miss is
                 ' reported as a missing reference and the document is marked for retry, so a later
                 ' pass can succeed once the DefGrp record exists.
                 If SubType.Length > 0 And StrComp(SubType, "DefGrp", CompareMethod.Text) <> 0 Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "Add Record Skipped for DefGrp because it was sourced from " + SubType + " table", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for DefGrp because it was sourced from " + SubType + " table", False)
                     Me.meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
                     mblnRetryDocument = True
                     blnResult = False
@@ -130,7 +130,7 @@ Friend Class UDIDefGrp
                 ' With another SubType the stored row is left untouched. It is still handed back
                 ' through AddRec so dependent records can resolve their foreign keys.
                 If SubType.Length > 0 And StrComp(SubType, "DefGrp", CompareMethod.Text) <> 0 Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "Update Record Skipped for DefGrp because it was sourced from " + SubType + " table", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for DefGrp because it was sourced from " + SubType + " table", False)
 
                     '' skip update, but add the dbdefgrp parent values, because other records may depend on this data for foreign keys
                     IDEFDefGrp.AddRec(DBDefGrp)
@@ -154,7 +154,7 @@ Friend Class UDIDefGrp
                 '' This should never happen
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esError, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 blnResult = False
         End Select
@@ -183,7 +183,7 @@ Friend Class UDIDefGrp
             ElseIf IDEFDefGrp.Name.Length > 0 Then
                 DBDefGrp.Name = IDEFDefGrp.Name
                 DBDefGrp.NameFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereEqual
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "Setting DefGrp.Name = '" + IDEFDefGrp.Name.ToString() + "'", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Setting DefGrp.Name = '" + IDEFDefGrp.Name.ToString() + "'", False)
 
             Else
                 ' With no key at all, the search is set up on an empty Name.
@@ -199,7 +199,7 @@ Friend Class UDIDefGrp
 
                 Else
                     mstrLastMessage = "Missing unique key DefGrp.Name"
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, mstrLastMessage + ControlChars.NewLine + "Parsed " + GetRecordDetail("DefGrp.FindRecord", "Parsed from XML", IDEFDefGrp) + ControlChars.NewLine + "Search " + GetRecordDetail("DefGrp.FindRecord", "Parsed from XML", DBDefGrp), False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage + ControlChars.NewLine + "Parsed " + GetRecordDetail("DefGrp.FindRecord", "Parsed from XML", IDEFDefGrp) + ControlChars.NewLine + "Search " + GetRecordDetail("DefGrp.FindRecord", "Parsed from XML", DBDefGrp), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
                     Return UDIToolkit.FindResults.MissingRequiredKey
 
@@ -209,12 +209,12 @@ Friend Class UDIDefGrp
             ' The Find call loads the stored values into DBDefGrp only when it returns True.
             If Not DBDefGrp.Find(Database, 0) Then
                 mstrLastMessage = "Record not found in DefGrp table"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, mstrLastMessage + ControlChars.NewLine + "Parsed " + GetRecordDetail("DefGrp.FindRecord", "Parsed from XML", IDEFDefGrp) + ControlChars.NewLine + "Search " + GetRecordDetail("DefGrp.FindRecord", "Parsed from XML", DBDefGrp), False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage + ControlChars.NewLine + "Parsed " + GetRecordDetail("DefGrp.FindRecord", "Parsed from XML", IDEFDefGrp) + ControlChars.NewLine + "Search " + GetRecordDetail("DefGrp.FindRecord", "Parsed from XML", DBDefGrp), False)
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 Return UDIToolkit.FindResults.RecordNotFound
             Else
                 mstrLastMessage = "Record found in DefGrp table"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, mstrLastMessage, False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Return UDIToolkit.FindResults.Success
             End If
         Catch Ex As Exception
@@ -259,7 +259,7 @@ Friend Class UDIDefGrp
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "DefGrp record successfully added to database", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefGrp record successfully added to database", False)
                 End If
             Else
                 '' DefGrp record does not contain Dfgp field (IDEF data source is something like VC-Factor)
@@ -274,7 +274,7 @@ Friend Class UDIDefGrp
             End If
 
             '' The record has been successfully inserted
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "Record successfully saved to DefGrp table.", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to DefGrp table.", False)
             Return True
 
         Catch Ex As Exception
@@ -300,7 +300,7 @@ Friend Class UDIDefGrp
                 '' in the database and therefore we should not alter the record.
 
                 mstrLastMessage = "Stale DefGrp data detected - Update Aborted"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, mstrLastMessage + ControlChars.NewLine + "Edit Times: IDEF[" + IDEFDefGrp.Edtm.ToString + "] <= DB[" + DBDefGrp.Edtm.ToString + "]", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage + ControlChars.NewLine + "Edit Times: IDEF[" + IDEFDefGrp.Edtm.ToString + "] <= DB[" + DBDefGrp.Edtm.ToString + "]", False)
                 Return True
 
             End If
@@ -312,7 +312,7 @@ Friend Class UDIDefGrp
 
         If Not UpdateFields Then
             mstrLastMessage = "DefGrp record found - Updates Disabled!"
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, mstrLastMessage, False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -333,7 +333,7 @@ Friend Class UDIDefGrp
                     blnFound = True
                     DBDefGrp.Crtm = IDEFDefGrp.Crtm
                     DBDefGrp.CrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "DefGrp.Crtm field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefGrp.Crtm field updated!", False)
                 End If
             End If
 
@@ -343,7 +343,7 @@ Friend Class UDIDefGrp
                     blnFound = True
                     DBDefGrp.Edtm = IDEFDefGrp.Edtm
                     DBDefGrp.EdtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "DefGrp.Edtm field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefGrp.Edtm field updated!", False)
                 End If
             End If
 
@@ -353,7 +353,7 @@ Friend Class UDIDefGrp
                     blnFound = True
                     DBDefGrp.Text = IDEFDefGrp.Text
                     DBDefGrp.TextFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "DefGrp.Text field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefGrp.Text field updated!", False)
                 End If
             End If
 
@@ -363,7 +363,7 @@ Friend Class UDIDefGrp
                     blnFound = True
                     DBDefGrp.Abbr = IDEFDefGrp.Abbr
                     DBDefGrp.AbbrFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "DefGrp.Abbr field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefGrp.Abbr field updated!", False)
                 End If
             End If
 
@@ -373,7 +373,7 @@ Friend Class UDIDefGrp
                     blnFound = True
                     DBDefGrp.Fctr = IDEFDefGrp.Fctr
                     DBDefGrp.FctrFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "DefGrp.Fctr field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefGrp.Fctr field updated!", False)
                 End If
             End If
 
@@ -383,7 +383,7 @@ Friend Class UDIDefGrp
                     blnFound = True
                     DBDefGrp.User = IDEFDefGrp.User
                     DBDefGrp.UserFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "DefGrp.User field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefGrp.User field updated!", False)
                 End If
             End If
 
@@ -393,7 +393,7 @@ Friend Class UDIDefGrp
                     blnFound = True
                     DBDefGrp.Dsbl = IDEFDefGrp.Dsbl
                     DBDefGrp.DsblFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "DefGrp.Dsbl field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefGrp.Dsbl field updated!", False)
                 End If
             End If
 
@@ -403,7 +403,7 @@ Friend Class UDIDefGrp
                     blnFound = True
                     DBDefGrp.Rfc = IDEFDefGrp.Rfc
                     DBDefGrp.RfcFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "DefGrp.Rfc field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefGrp.Rfc field updated!", False)
                 End If
             End If
 
@@ -413,7 +413,7 @@ Friend Class UDIDefGrp
                     blnFound = True
                     DBDefGrp.User = IDEFDefGrp.User
                     DBDefGrp.UserFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "DefGrp.User field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefGrp.User field updated!", False)
                 End If
             End If
 
@@ -422,12 +422,12 @@ Friend Class UDIDefGrp
 
             If Not blnFound Then
                 ''The IDEF Document contained no Fields that we wish to update
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "The DefGrp record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The DefGrp record matches the record in the database - no update performed", False)
                 Return True
             Else
                 '' Check Fields Update Flag
                 If Not (UpdateFields) Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "The DefGrp table not updated - UpdateFields Flag is False", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The DefGrp table not updated - UpdateFields Flag is False", False)
                     '' No problem here, So the return type should be true
                     Return True
                 Else
@@ -447,7 +447,7 @@ Friend Class UDIDefGrp
                 End If
             End If
 
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esDetailedStepsDebug, "DefGrp record successfully updated", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefGrp record successfully updated", False)
             '' If we get to this point the record was updated
             Return True
 

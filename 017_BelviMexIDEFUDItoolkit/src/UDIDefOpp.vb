@@ -56,11 +56,11 @@ Friend Class UDIDefOpp
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "Processing DefOpp record!", False)
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing DefOpp record!", False)
 
         ' A missing record is not an error. It returns True with no retry.
         If IDEFDefOpp Is Nothing Then
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "DefOpp record not available", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefOpp record not available", False)
             Return True
         End If
 
@@ -98,7 +98,7 @@ Friend Class UDIDefOpp
             Case UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for DefOpp record"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, mstrLastMessage, False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Process = False
             Case UDIToolkit.FindResults.RecordNotFound
                 'if record doesn't exist and the subtype isn't null,
@@ -106,7 +106,7 @@ Friend Class UDIDefOpp
                 'in the hierarchy of tables and only needs to be updated.
 
                 If SubType.Length > 0 And Not StrComp(SubType, "DefOpp", CompareMethod.Text) = 0 Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "Add Record Skipped for DefOpp because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for DefOpp because it was sourced from " & SubType & " table", False)
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
                     mblnRetryDocument = True
                     Process = False
@@ -119,7 +119,7 @@ Friend Class UDIDefOpp
             Case UDIToolkit.FindResults.Success
                 'record found should be updated
                 If SubType.Length > 0 And Not StrComp(SubType, "DefOpp", CompareMethod.Text) = 0 Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "Update Record Skipped for DefOpp because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for DefOpp because it was sourced from " & SubType & " table", False)
                     ' The stored row is handed to the parsed record through AddRec, and nothing is
                     ' written. Because it returns True, a record sourced from another table never
                     ' changes an existing row.
@@ -144,7 +144,7 @@ Friend Class UDIDefOpp
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 Process = False
         End Select
@@ -165,7 +165,7 @@ Friend Class UDIDefOpp
                 'Part
                 If DBPartDat Is Nothing OrElse DBPartDat.Part = 0 Then
                     mstrLastMessage = "Missing Required key DefOpp.Part"
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, _
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                                          mstrLastMessage & vbCrLf & _
                                          "Parsed " & GetRecordDetail("DefOpp.FindRecord", "Parsed from XML", IDEFDefOpp) & vbCrLf & _
                                          "Search " & GetRecordDetail("DefOpp.FindRecord", "Parsed from XML", DBDefOpp), _
@@ -179,7 +179,7 @@ Friend Class UDIDefOpp
                 'Test
                 If DBTestDat Is Nothing OrElse DBTestDat.Test = 0 Then
                     mstrLastMessage = "Missing Required key DefOpp.Test"
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, _
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                                          mstrLastMessage & vbCrLf & _
                                          "Parsed " & GetRecordDetail("DefOpp.FindRecord", "Parsed from XML", IDEFDefOpp) & vbCrLf & _
                                          "Search " & GetRecordDetail("DefOpp.FindRecord", "Parsed from XML", DBDefOpp), _
@@ -195,7 +195,7 @@ Friend Class UDIDefOpp
             ' keys used can be compared.
             If DBDefOpp.Find(Database, 0) = False Then
                 mstrLastMessage = "Record not found in DefOpp table"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, _
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                                      mstrLastMessage & vbCrLf & _
                                      "Parsed " & GetRecordDetail("DefOpp.FindRecord", "Parsed from XML", IDEFDefOpp) & vbCrLf & _
                                      "Search " & GetRecordDetail("DefOpp.FindRecord", "Parsed from XML", DBDefOpp), _
@@ -206,7 +206,7 @@ Friend Class UDIDefOpp
 
             'found the record
             mstrLastMessage = "Record found in DefOpp table"
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, mstrLastMessage, False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return UDIToolkit.FindResults.Success
 
         Catch ex As Exception
@@ -265,7 +265,7 @@ Friend Class UDIDefOpp
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "DefOpp record successfully added to database", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefOpp record successfully added to database", False)
                 End If
             Else
                 ' With Dfop zero, the parsed record is added using NoAutomaticDate. The
@@ -283,7 +283,7 @@ Friend Class UDIDefOpp
                 End If
             End If
 
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "Record successfully saved to DefOpp table.", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to DefOpp table.", False)
 
             Return True
 
@@ -315,7 +315,7 @@ Friend Class UDIDefOpp
             If IDEFDefOpp.Edtm <= DBDefOpp.Edtm Then
                 'not newer data - don't do the updates
                 mstrLastMessage = "Stale DefOpp data detected - Update Aborted"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, _
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                                      mstrLastMessage & vbCrLf & _
                                      "Edit Times: IDEF[" & IDEFDefOpp.Edtm.ToString & "] <= DB[" & DBDefOpp.Edtm.ToString & "]", _
                                      False)
@@ -327,7 +327,7 @@ Friend Class UDIDefOpp
         If Not UpdateFields Then
             'not supposed to update this record - exit
             mstrLastMessage = "DefOpp record found - Updates Disabled!"
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, mstrLastMessage, False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -354,7 +354,7 @@ Friend Class UDIDefOpp
                     blnUpdateRec = True
                     DBDefOpp.Crtm = IDEFDefOpp.Crtm
                     DBDefOpp.CrtmFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "DefOpp.Crtm field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefOpp.Crtm field updated!", False)
                 End If
             End If
 
@@ -363,7 +363,7 @@ Friend Class UDIDefOpp
                     blnUpdateRec = True
                     DBDefOpp.Edtm = IDEFDefOpp.Edtm
                     DBDefOpp.EdtmFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "DefOpp.Edtm field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefOpp.Edtm field updated!", False)
                 End If
             End If
 
@@ -372,7 +372,7 @@ Friend Class UDIDefOpp
                     blnUpdateRec = True
                     DBDefOpp.Opps = IDEFDefOpp.Opps
                     DBDefOpp.OppsFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "DefOpp.Opps field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefOpp.Opps field updated!", False)
                 End If
             End If
 
@@ -381,7 +381,7 @@ Friend Class UDIDefOpp
                     blnUpdateRec = True
                     DBDefOpp.User = IDEFDefOpp.User
                     DBDefOpp.UserFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "DefOpp.User field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefOpp.User field updated!", False)
                 End If
             End If
 
@@ -390,7 +390,7 @@ Friend Class UDIDefOpp
                     blnUpdateRec = True
                     DBDefOpp.Dsbl = IDEFDefOpp.Dsbl
                     DBDefOpp.DsblFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "DefOpp.Dsbl field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefOpp.Dsbl field updated!", False)
                 End If
             End If
 
@@ -399,7 +399,7 @@ Friend Class UDIDefOpp
                     blnUpdateRec = True
                     DBDefOpp.Rfc = IDEFDefOpp.Rfc
                     DBDefOpp.RfcFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "DefOpp.Rfc field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefOpp.Rfc field updated!", False)
                 End If
             End If
 
@@ -408,17 +408,17 @@ Friend Class UDIDefOpp
                     blnUpdateRec = True
                     DBDefOpp.User = IDEFDefOpp.User
                     DBDefOpp.UserFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "DefOpp.User field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefOpp.User field updated!", False)
                 End If
             End If
 
             ' If no sent field differs, the method returns success without calling Edit.
             If blnUpdateRec = False Then
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "The DefOpp record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The DefOpp record matches the record in the database - no update performed", False)
                 Return True
             Else
                 If UpdateFields = False Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "The DefOpp table not updated - UpdateFields Flag is False", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The DefOpp table not updated - UpdateFields Flag is False", False)
                     Return True
                 Else
                     ' A failed Edit sets both Error and RetryDocument. The new text is placed
@@ -434,7 +434,7 @@ Friend Class UDIDefOpp
                         meStatusCode = UDIToolkit.StatusCodes.scUpdateFailure
                         Return False
                     Else
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Low, "DefOpp record successfully updated", False)
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "DefOpp record successfully updated", False)
                         Return True
                     End If
 

@@ -126,7 +126,7 @@ Friend Class UDIDeptInf
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 Process = False
         End Select
@@ -276,7 +276,7 @@ Friend Class UDIDeptInf
             If IDEFDeptInf.Dept <> 0 Then
                 '---- The optional key was located on the record, use the DBDeptInf.Dept value.
                 If IDEFDeptInf.Add(Database, BelviMex.Interop.quameTo.DatabaseAddConstants.NoAutomaticDate Or _
-                                             BelviMex.Interop.quameTo.DatabaseAddConstants._ReturnKey) = False Then
+                                             BelviMex.Interop.quameTo.DatabaseAddConstants.NoAutomaticID) = False Then
                     mblnError = True
                     mblnRetryDocument = True
                     ' The earlier message is appended after the new text, so the log still

@@ -56,7 +56,7 @@ Friend Class UDIDescGrp
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Informational, "Processing DescGrp record!", False)
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing DescGrp record!", False)
 
         'First, check if the record exists in database and if we need to update it (based on time stamps)
         If Not IDEFDescGrp Is Nothing Then
@@ -108,7 +108,7 @@ Friend Class UDIDescGrp
                 Case UDIToolkit.FindResults.MissingRequiredKey
                     mblnError = True
                     mstrLastMessage = "Missing Required Keys for DescGrp record"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Informational, mstrLastMessage, False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
                     blnRC = False
                 Case UDIToolkit.FindResults.RecordNotFound
                     ' An empty SubType falls through to the insert. Any other non-DescGrp
@@ -116,7 +116,7 @@ Friend Class UDIDescGrp
                     ' is reported as scReferenceNotFound and the document is flagged for retry
                     ' instead of inserting a record built from partial data.
                     If SubType.Length > 0 And (StrComp(SubType, "DescGrp", CompareMethod.Text) <> 0) Then
-                        EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Add Record Skipped for DescGrp because it was sourced from " & SubType & " table", False)
+                        EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Add Record Skipped for DescGrp because it was sourced from " & SubType & " table", False)
                         meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
                         mblnRetryDocument = True
                         blnRC = False
@@ -127,7 +127,7 @@ Friend Class UDIDescGrp
                     End If
                 Case UDIToolkit.FindResults.Success
                     If SubType.Length > 0 And (StrComp(SubType, "DescGrp", CompareMethod.Text) <> 0) Then
-                        EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Update Record Skipped for DescGrp because it was sourced from " & SubType & " table", False)
+                        EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Update Record Skipped for DescGrp because it was sourced from " & SubType & " table", False)
                         ' Found through a reference: the database row is passed to the parsed
                         ' record through AddRec, and nothing is written to the table.
                         IDEFDescGrp.AddRec(DBDescGrp)
@@ -148,7 +148,7 @@ Friend Class UDIDescGrp
                 Case Else
                     mblnError = True
                     mblnRetryDocument = False
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Critical, "Unrecognized FindResult Processed!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                     meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                     blnRC = False
             End Select
@@ -156,7 +156,7 @@ Friend Class UDIDescGrp
             'Release our temp object
             Runtime.InteropServices.Marshal.ReleaseComObject(DBDescGrp)
         Else
-            EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "DescGrp record not available", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp record not available", False)
             blnRC = True
         End If
 
@@ -180,7 +180,7 @@ Friend Class UDIDescGrp
             ElseIf IDEFDescGrp.Name.Length > 0 Then
                 DBDescGrp.Name = IDEFDescGrp.Name
                 DBDescGrp.NameFlag = SQLFlagConstants.WhereEqual
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Setting DescGrp.Name = '" & IDEFDescGrp.Name.ToString() & "'", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Setting DescGrp.Name = '" & IDEFDescGrp.Name.ToString() & "'", False)
             Else
                 DBDescGrp.Name = ""
                 DBDescGrp.NameFlag = SQLFlagConstants.WhereEqual
@@ -188,7 +188,7 @@ Friend Class UDIDescGrp
                     Return UDIToolkit.FindResults.Success
                 Else
                     mstrLastMessage = "Missing unique key DescGrp.Name"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Informational, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("DescGrp.FindRecord", "Parsed from XML", IDEFDescGrp) & vbNewLine & "Search " & GetRecordDetail("DescGrp.FindRecord", "Parsed from XML", DBDescGrp), False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("DescGrp.FindRecord", "Parsed from XML", IDEFDescGrp) & vbNewLine & "Search " & GetRecordDetail("DescGrp.FindRecord", "Parsed from XML", DBDescGrp), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
                     Return UDIToolkit.FindResults.MissingRequiredKey
                 End If
@@ -196,13 +196,13 @@ Friend Class UDIDescGrp
 
             If Not DBDescGrp.Find(Database, 0) Then
                 mstrLastMessage = "Record not found in DescGrp table"
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("DescGrp.FindRecord", "Parsed from XML", IDEFDescGrp) & vbNewLine & "Search " & GetRecordDetail("DescGrp.FindRecord", "Parsed from XML", DBDescGrp), False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("DescGrp.FindRecord", "Parsed from XML", IDEFDescGrp) & vbNewLine & "Search " & GetRecordDetail("DescGrp.FindRecord", "Parsed from XML", DBDescGrp), False)
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 Return UDIToolkit.FindResults.RecordNotFound
             End If
 
             mstrLastMessage = "Record found in DescGrp table"
-            EventLogger.LogEvent(EventLogger.EventSeverity.Informational, mstrLastMessage, False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
 
             Return UDIToolkit.FindResults.Success
         Catch ex As Exception
@@ -237,14 +237,14 @@ Friend Class UDIDescGrp
             ' A nonzero incoming id adds SpecifyDsgp so that id is kept. With Dsgp zero the
             ' flag is left out.
             If IDEFDescGrp.Dsgp <> 0 Then
-                If Not IDEFDescGrp.Add(Database, DatabaseAddConstants.NoAutomaticDate Or DatabaseAddConstants.SpecifyDsgp) Then
+                If Not IDEFDescGrp.Add(Database, DatabaseAddConstants.NoAutomaticDate Or DatabaseAddConstants.NoAutomaticID) Then
                     mblnError = True
                     mblnRetryDocument = True
                     mstrLastMessage = "Failure adding DescGrp record.  Will Retry." & vbNewLine & GetRecordDetail("DescGrp.AddRecord", "Parsed from XML", IDEFDescGrp) & vbNewLine & mstrLastMessage
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "DescGrp record successfully added to database", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp record successfully added to database", False)
                 End If
             Else
                 If Not IDEFDescGrp.Add(Database, DatabaseAddConstants.NoAutomaticDate) Then
@@ -256,7 +256,7 @@ Friend Class UDIDescGrp
                 End If
             End If
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Record successfully saved to DescGrp table.", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to DescGrp table.", False)
             Return True
         Catch ex As Exception
             mblnRetryDocument = True
@@ -290,7 +290,7 @@ Friend Class UDIDescGrp
             ' The staleness test applies only when the document flagged Edtm, and equal times
             ' count as stale. For example, a document Edtm of 10:00 against a DB Edtm of 10:00
             ' aborts, and 10:01 proceeds. A document without Edtm skips this test entirely.
-            EventLogger.LogEvent(EventLogger.EventSeverity.Informational, mstrLastMessage & vbNewLine & "Edit Times: IDEF[" & IDEFDescGrp.Edtm.ToString & "] <= DB[" & DBDescGrp.Edtm.ToString & "]", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Edit Times: IDEF[" & IDEFDescGrp.Edtm.ToString & "] <= DB[" & DBDescGrp.Edtm.ToString & "]", False)
             ' A stale record returns True so the document is neither failed nor retried. It is
             ' only logged.
             Return True
@@ -302,7 +302,7 @@ Friend Class UDIDescGrp
             ' Disabled updates still return True, so the caller treats the record as
             ' processed.
             mstrLastMessage = "DescGrp record found - Updates Disabled!"
-            EventLogger.LogEvent(EventLogger.EventSeverity.Informational, mstrLastMessage, False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -313,7 +313,7 @@ Friend Class UDIDescGrp
                 blnUpdate = True
                 DBDescGrp.Crtm = IDEFDescGrp.Crtm
                 DBDescGrp.CrtmFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "DescGrp.Crtm field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp.Crtm field updated!", False)
             End If
 
             ' When Edtm is flagged, the staleness test has already proved it strictly newer
@@ -322,7 +322,7 @@ Friend Class UDIDescGrp
                 blnUpdate = True
                 DBDescGrp.Edtm = IDEFDescGrp.Edtm
                 DBDescGrp.EdtmFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "DescGrp.Edtm field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp.Edtm field updated!", False)
             End If
 
             'Text
@@ -330,7 +330,7 @@ Friend Class UDIDescGrp
                 blnUpdate = True
                 DBDescGrp.Text = IDEFDescGrp.Text
                 DBDescGrp.TextFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "DescGrp.Text field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp.Text field updated!", False)
             End If
 
             'Abbr
@@ -338,7 +338,7 @@ Friend Class UDIDescGrp
                 blnUpdate = True
                 DBDescGrp.Abbr = IDEFDescGrp.Abbr
                 DBDescGrp.AbbrFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "DescGrp.Abbr field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp.Abbr field updated!", False)
             End If
 
             'Fctr
@@ -346,7 +346,7 @@ Friend Class UDIDescGrp
                 blnUpdate = True
                 DBDescGrp.Fctr = IDEFDescGrp.Fctr
                 DBDescGrp.FctrFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "DescGrp.Fctr field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp.Fctr field updated!", False)
             End If
 
             'User
@@ -354,7 +354,7 @@ Friend Class UDIDescGrp
                 blnUpdate = True
                 DBDescGrp.User = IDEFDescGrp.User
                 DBDescGrp.UserFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "DescGrp.User field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp.User field updated!", False)
             End If
 
             ' Dsbl and Rfc follow the same flag-and-differ rule as the fields above.
@@ -362,14 +362,14 @@ Friend Class UDIDescGrp
                 blnUpdate = True
                 DBDescGrp.Dsbl = IDEFDescGrp.Dsbl
                 DBDescGrp.DsblFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "DescGrp.Dsbl field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp.Dsbl field updated!", False)
             End If
 
             If ((IDEFDescGrp.RfcFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) AndAlso (DBDescGrp.Rfc <> IDEFDescGrp.Rfc) Then
                 blnUpdate = True
                 DBDescGrp.Rfc = IDEFDescGrp.Rfc
                 DBDescGrp.RfcFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "DescGrp.Rfc field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp.Rfc field updated!", False)
             End If
 
             'Update user field - ONLY if a change was made
@@ -377,17 +377,17 @@ Friend Class UDIDescGrp
                 blnUpdate = True
                 DBDescGrp.User = IDEFDescGrp.User
                 DBDescGrp.UserFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "DescGrp.User field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp.User field updated!", False)
             End If
 
             ' When nothing differs, Edit is not called and the result is True.
             If Not blnUpdate Then
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "The DescGrp record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The DescGrp record matches the record in the database - no update performed", False)
                 Return True
             End If
 
             If Not UpdateFields Then
-                EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "The DescGrp table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The DescGrp table not updated - UpdateFields Flag is False", False)
                 Return True
             End If
 
@@ -401,7 +401,7 @@ Friend Class UDIDescGrp
                 Return False
             End If
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.Informational, "DescGrp record successfully updated", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp record successfully updated", False)
             blnRC = True
 
         Catch ex As Exception

@@ -56,7 +56,7 @@ Friend Class UDIDetLim
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(EventLogger.EventSeverity.Info, _
+        EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                 "Processing DetLim record!")
 
         ' Upon entry to this Process Method, the structure exists within the XML
@@ -109,14 +109,14 @@ Friend Class UDIDetLim
                 Case FindResults.MissingRequiredKey
                     mblnError = True
                     mstrLastMessage = "Missing Required Keys for DetLim record"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, mstrLastMessage)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage)
                     Process = False
 
                 Case FindResults.RecordNotFound
                     If SubType.Length > 0 And (StrComp(SubType, "DetLim", CompareMethod.Text) <> 0) Then
                         ' if a subtype was passed to this document runner, and the subtype is 
                         ' not a Detlim subtype, skip this detail
-                        EventLogger.LogEvent(EventLogger.EventSeverity.Info, _
+                        EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                 "Add Record Skipped for DetLim because it was sourced from " + SubType + " table")
                         meStatusCode = StatusCodes.scReferenceNotFound
                         mblnRetryDocument = True
@@ -141,7 +141,7 @@ Friend Class UDIDetLim
                     If SubType.Length > 0 And (StrComp(SubType, "DetLim", CompareMethod.Text) <> 0) Then
                         ' if a subtype was passed to this document runner, and the subtype is 
                         ' not a DetLim subtype, skip this detail
-                        EventLogger.LogEvent(EventLogger.EventSeverity.Info, _
+                        EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                 "Update Record Skipped for DetLim because it was sourced from " + SubType + " table")
 
                         ' Copy the resultant DBDetLim record into the object
@@ -175,7 +175,7 @@ Friend Class UDIDetLim
                     ' unable to process this record
                     mblnError = True
                     mblnRetryDocument = False
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unrecognized FindResult Processed!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!")
                     meStatusCode = StatusCodes.scFindRecordException
                     Process = False
             End Select
@@ -184,7 +184,7 @@ Friend Class UDIDetLim
 
         Else
             ' no detlist record available
-            EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim record not available")
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim record not available")
             Process = True
         End If
 
@@ -220,7 +220,7 @@ Friend Class UDIDetLim
                 ' no primary key present, check alta keys
                 If (DBPartDat Is Nothing OrElse DBPartDat.Part = 0) Then
                     mstrLastMessage = "Missing Required key DetLim.Part"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, mstrLastMessage + vbCrLf + "Parsed " + _
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage + vbCrLf + "Parsed " + _
                             GetRecordDetail("DetLim.FindRecord", _
                                     "Parsed from XML", _
                                     IDEFDetLim) + vbCrLf + "Search " + _
@@ -236,7 +236,7 @@ Friend Class UDIDetLim
 
                 If (DBTestDat Is Nothing OrElse DBTestDat.Test = 0) Then
                     mstrLastMessage = "Missing Required key DetLim.Test"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, mstrLastMessage + vbCrLf + "Parsed " + _
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage + vbCrLf + "Parsed " + _
                             GetRecordDetail("DetLim.FindRecord", _
                                     "Parsed from XML", _
                                     IDEFDetLim) + vbCrLf + "Search " + _
@@ -258,7 +258,7 @@ Friend Class UDIDetLim
             If Not DBDetLim.Find(Database) Then
                 ' No recordset found
                 mstrLastMessage = "Record not found in DetLim table"
-                EventLogger.LogEvent(EventLogger.EventSeverity.Info, mstrLastMessage + vbCrLf + "Parsed " + _
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage + vbCrLf + "Parsed " + _
                         GetRecordDetail("DetLim.FindRecord", _
                                 "Parsed from XML", _
                                 IDEFDetLim) + vbCrLf + "Search " + _
@@ -269,7 +269,7 @@ Friend Class UDIDetLim
                 Return FindResults.RecordNotFound
             Else
                 mstrLastMessage = "Record found in DetLim table"
-                EventLogger.LogEvent(EventLogger.EventSeverity.Info, mstrLastMessage)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage)
                 Return FindResults.Success
             End If
 
@@ -352,7 +352,7 @@ Friend Class UDIDetLim
                     meStatusCode = StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim record successfully added to database")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim record successfully added to database")
                 End If
 
             Else
@@ -372,7 +372,7 @@ Friend Class UDIDetLim
                     Return False
                 End If
             End If
-            EventLogger.LogEvent(EventLogger.EventSeverity.Info, "Record successfully saved to DetLim table.")
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to DetLim table.")
             Return True
 
         Catch objException
@@ -420,7 +420,7 @@ Friend Class UDIDetLim
                 ' Reset our last message to indicate that the MES data we have is stale
                 ' and therefore can not be put in the database
                 mstrLastMessage = "Stale DetLim data detected - Update Aborted"
-                EventLogger.LogEvent(EventLogger.EventSeverity.Info, _
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         mstrLastMessage + _
                         vbCrLf + _
                         "Edit Times: IDEF[" + IDEFDetLim.Edtm.ToString + "] <= DB[" + DBDetLim.Edtm.ToString + "]")
@@ -436,7 +436,7 @@ Friend Class UDIDetLim
 
         If (Not UpdateFields) Then
             mstrLastMessage = "DetLim record found - Updates Disabled!"
-            EventLogger.LogEvent(EventLogger.EventSeverity.Info, mstrLastMessage)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage)
             Return True
         End If
 
@@ -461,7 +461,7 @@ Friend Class UDIDetLim
                     ' in the XML database
                     DBDetLim.Crtm = IDEFDetLim.Crtm
                     DBDetLim.CrtmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim.Crtm field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim.Crtm field updated!")
                 End If
             End If
 
@@ -477,7 +477,7 @@ Friend Class UDIDetLim
                     ' in the XML database
                     DBDetLim.Edtm = IDEFDetLim.Edtm
                     DBDetLim.EdtmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim.Edtm field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim.Edtm field updated!")
 
                 End If
             End If
@@ -488,7 +488,7 @@ Friend Class UDIDetLim
                     Dirty = True
                     DBDetLim.Ldl = IDEFDetLim.Ldl
                     DBDetLim.LdlFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim.Ldl field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim.Ldl field updated!")
                 End If
             End If
 
@@ -498,7 +498,7 @@ Friend Class UDIDetLim
                     Dirty = True
                     DBDetLim.Udl = IDEFDetLim.Udl
                     DBDetLim.UdlFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim.Udl field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim.Udl field updated!")
                 End If
             End If
 
@@ -508,7 +508,7 @@ Friend Class UDIDetLim
                     Dirty = True
                     DBDetLim.Eflag = IDEFDetLim.Eflag
                     DBDetLim.EflagFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim.Eflag field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim.Eflag field updated!")
                 End If
             End If
 
@@ -518,7 +518,7 @@ Friend Class UDIDetLim
                     Dirty = True
                     DBDetLim.Aflag = IDEFDetLim.Aflag
                     DBDetLim.AflagFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim.Aflag field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim.Aflag field updated!")
                 End If
             End If
 
@@ -528,7 +528,7 @@ Friend Class UDIDetLim
                     Dirty = True
                     DBDetLim.User = IDEFDetLim.User
                     DBDetLim.UserFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim.User field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim.User field updated!")
                 End If
             End If
 
@@ -538,7 +538,7 @@ Friend Class UDIDetLim
                     Dirty = True
                     DBDetLim.Dsbl = IDEFDetLim.Dsbl
                     DBDetLim.DsblFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim.Dsbl field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim.Dsbl field updated!")
                 End If
             End If
 
@@ -548,7 +548,7 @@ Friend Class UDIDetLim
                     Dirty = True
                     DBDetLim.Rfc = IDEFDetLim.Rfc
                     DBDetLim.RfcFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim.Rfc field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim.Rfc field updated!")
                 End If
             End If
 
@@ -558,14 +558,14 @@ Friend Class UDIDetLim
                     Dirty = True
                     DBDetLim.User = IDEFDetLim.User
                     DBDetLim.UserFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim.User field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim.User field updated!")
                 End If
             End If
 
             ' Check to see if we have identified any modification to an existing record
             If Not Dirty _
                     Then
-                EventLogger.LogEvent(EventLogger.EventSeverity.Info, _
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "The DetLim record matches the record in the database - no update performed")
                 Return True
 
@@ -573,7 +573,7 @@ Friend Class UDIDetLim
                 ' Since the record has been modified, we know that we want to commit the update
                 ' to the database
                 If Not UpdateFields Then
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Info, _
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                             "The DetLim table not updated - UpdateFields Flag is False")
                     Return True
 
@@ -598,7 +598,7 @@ Friend Class UDIDetLim
                 End If
             End If
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.Info, "DetLim record successfully updated")
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim record successfully updated")
             Return True
 
         Catch ex As Exception

@@ -52,12 +52,12 @@ Friend Class UDIDivInf
         ' StatusCode is not cleared here; it keeps its last value until a path below sets it.
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "Processing DivInf record!", False)
+        EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing DivInf record!", False)
 
         ' --- Ensure we have a record to process ---
         If IDEFDivInf Is Nothing Then
             ' A missing record is not an error, so processing of the document continues.
-            EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "DivInf record not available", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DivInf record not available", False)
             Return True
         End If
 
@@ -90,14 +90,14 @@ Friend Class UDIDivInf
             Case UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for DivInf record"
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, mstrLastMessage, False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Process = False
             Case UDIToolkit.FindResults.RecordNotFound
                 ' An empty SubType is treated like "DivInf" and falls through to the insert.
                 ' Any other subtype never inserts. It reports a missing reference and asks for
                 ' the document to be retried.
                 If SubType.Length > 0 And StrComp(SubType, "DivInf", vbTextCompare) <> 0 Then
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "Add Record Skipped for DivInf because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Add Record Skipped for DivInf because it was sourced from " & SubType & " table", False)
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
                     mblnRetryDocument = True
                     Process = False
@@ -110,7 +110,7 @@ Friend Class UDIDivInf
                 End If
             Case UDIToolkit.FindResults.Success
                 If SubType.Length > 0 And StrComp(SubType, "DivInf", vbTextCompare) <> 0 Then
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "Update Record Skipped for DivInf because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Update Record Skipped for DivInf because it was sourced from " & SubType & " table", False)
                     ' A record referenced from another table is attached as it is in the
                     ' database and never modified.
                     IDEFDivInf.AddRec(DBDivInf)
@@ -135,7 +135,7 @@ Friend Class UDIDivInf
                 '      --- Should not be possible ---
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(EventLogger.EventSeverity.esErr, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 Process = False
         End Select
@@ -162,7 +162,7 @@ Friend Class UDIDivInf
                     mstrLastMessage = "Missing Required key DivInf.Co"
                     ' The parsed and search records are both logged so the missing key can be
                     ' traced.
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("DivInf.FindRecord", "Parsed from XML", IDEFDivInf) & vbCrLf & "Search " & GetRecordDetail("DivInf.FindRecord", "Parsed from XML", DBDivInf), False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("DivInf.FindRecord", "Parsed from XML", IDEFDivInf) & vbCrLf & "Search " & GetRecordDetail("DivInf.FindRecord", "Parsed from XML", DBDivInf), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey
                     FindRecord = UDIToolkit.FindResults.MissingRequiredKey
                     Exit Function
@@ -174,7 +174,7 @@ Friend Class UDIDivInf
                 If IDEFDivInf.Name.Length > 0 Then
                     DBDivInf.Name = IDEFDivInf.Name
                     DBDivInf.NameFlag = SQLFlagConstants.WhereEqual
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "Setting DivInf.Name = '" & IDEFDivInf.Name.ToString & "'", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Setting DivInf.Name = '" & IDEFDivInf.Name.ToString & "'", False)
                 Else
                     DBDivInf.Name = ""
                     DBDivInf.NameFlag = SQLFlagConstants.WhereEqual
@@ -186,7 +186,7 @@ Friend Class UDIDivInf
                         Exit Function
                     Else
                         mstrLastMessage = "Missing unique key DivInf.Name"
-                        EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("DivInf.FindRecord", "Parsed from XML", IDEFDivInf) & vbCrLf & "Search " & GetRecordDetail("DivInf.FindRecord", "Parsed from XML", DBDivInf), False)
+                        EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("DivInf.FindRecord", "Parsed from XML", IDEFDivInf) & vbCrLf & "Search " & GetRecordDetail("DivInf.FindRecord", "Parsed from XML", DBDivInf), False)
                         meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
                         FindRecord = UDIToolkit.FindResults.MissingRequiredKey
                         Exit Function
@@ -197,13 +197,13 @@ Friend Class UDIDivInf
             ' --- find the record ---
             If Not DBDivInf.Find(Database, 0) Then
                 mstrLastMessage = "Record not found in DivInf table"
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("DivInf.FindRecord", "Parsed from XML", IDEFDivInf) & vbCrLf & "Search " & GetRecordDetail("DivInf.FindRecord", "Parsed from XML", DBDivInf), False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("DivInf.FindRecord", "Parsed from XML", IDEFDivInf) & vbCrLf & "Search " & GetRecordDetail("DivInf.FindRecord", "Parsed from XML", DBDivInf), False)
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 ' Process decides by subtype whether this leads to an insert or to a retry.
                 Return UDIToolkit.FindResults.RecordNotFound
             Else
                 mstrLastMessage = "Record found in DivInf table"
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, mstrLastMessage, False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Return UDIToolkit.FindResults.Success
             End If
 
@@ -255,7 +255,7 @@ Friend Class UDIDivInf
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "DivInf record successfully added to database", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DivInf record successfully added to database", False)
                 End If
             Else
                 If Not IDEFDivInf.Add(Database, DatabaseAddConstants.NoAutomaticDate) Then
@@ -266,7 +266,7 @@ Friend Class UDIDivInf
                     Return False
                 End If
             End If
-            EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "Record successfully saved to DivInf table.", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to DivInf table.", False)
 
             Return True
 
@@ -291,7 +291,7 @@ Friend Class UDIDivInf
             ' Skipping returns True because a stale record is not an error.
             If IDEFDivInf.Edtm <= DBDivInf.Edtm Then
                 mstrLastMessage = "Stale DivInf data detected - Update Aborted"
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFDivInf.Edtm.ToString & "] <= DB[" & DBDivInf.Edtm.ToString & "]", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFDivInf.Edtm.ToString & "] <= DB[" & DBDivInf.Edtm.ToString & "]", False)
                 Return True
             End If
         End If
@@ -299,7 +299,7 @@ Friend Class UDIDivInf
         '  --- Check for editing disallowed ---
         If Not UpdateFields Then
             mstrLastMessage = "DivInf record found - Updates Disabled!"
-            EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, mstrLastMessage, False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -320,7 +320,7 @@ Friend Class UDIDivInf
                     fUpdated = True
                     DBDivInf.Crtm = IDEFDivInf.Crtm
                     DBDivInf.CrtmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "DivInf.Crtm field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DivInf.Crtm field updated!", False)
                 End If
             End If
 
@@ -329,7 +329,7 @@ Friend Class UDIDivInf
                     fUpdated = True
                     DBDivInf.Edtm = IDEFDivInf.Edtm
                     DBDivInf.EdtmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "DivInf.Edtm field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DivInf.Edtm field updated!", False)
                 End If
             End If
 
@@ -338,7 +338,7 @@ Friend Class UDIDivInf
                     fUpdated = True
                     DBDivInf.Text = IDEFDivInf.Text
                     DBDivInf.TextFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "DivInf.Text field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DivInf.Text field updated!", False)
                 End If
             End If
 
@@ -347,7 +347,7 @@ Friend Class UDIDivInf
                     fUpdated = True
                     DBDivInf.Abbr = IDEFDivInf.Abbr
                     DBDivInf.AbbrFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "DivInf.Abbr field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DivInf.Abbr field updated!", False)
                 End If
             End If
 
@@ -356,7 +356,7 @@ Friend Class UDIDivInf
                     fUpdated = True
                     DBDivInf.Fctr = IDEFDivInf.Fctr
                     DBDivInf.FctrFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "DivInf.Fctr field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DivInf.Fctr field updated!", False)
                 End If
             End If
 
@@ -365,7 +365,7 @@ Friend Class UDIDivInf
                     fUpdated = True
                     DBDivInf.User = IDEFDivInf.User
                     DBDivInf.UserFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "DivInf.User field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DivInf.User field updated!", False)
                 End If
             End If
 
@@ -374,7 +374,7 @@ Friend Class UDIDivInf
                     fUpdated = True
                     DBDivInf.Dsbl = IDEFDivInf.Dsbl
                     DBDivInf.DsblFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "DivInf.Dsbl field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DivInf.Dsbl field updated!", False)
                 End If
             End If
 
@@ -383,7 +383,7 @@ Friend Class UDIDivInf
                     fUpdated = True
                     DBDivInf.Rfc = IDEFDivInf.Rfc
                     DBDivInf.RfcFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "DivInf.Rfc field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DivInf.Rfc field updated!", False)
                 End If
             End If
 
@@ -392,17 +392,17 @@ Friend Class UDIDivInf
                     fUpdated = True
                     DBDivInf.User = IDEFDivInf.User
                     DBDivInf.UserFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "DivInf.User field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DivInf.User field updated!", False)
                 End If
             End If
 
 
             ' --- perform the database update ---
             If Not fUpdated Then
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "The DivInf record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The DivInf record matches the record in the database - no update performed", False)
                 Return True
             ElseIf Not UpdateFields Then
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "The DivInf table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The DivInf table not updated - UpdateFields Flag is False", False)
                 Return True
             ElseIf Not DBDivInf.Edit(Database) Then
                 mblnError = True
@@ -411,7 +411,7 @@ Friend Class UDIDivInf
                 meStatusCode = UDIToolkit.StatusCodes.scUpdateFailure
                 Return False
             Else
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDetailed, "DivInf record successfully updated", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "DivInf record successfully updated", False)
                 Return True
             End If
 

@@ -50,9 +50,9 @@ mblnError = False
 mstrLastMessage = ""
 mblnRetryDocument = False
 
-EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "Processing EmplInf record!", False)
+EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing EmplInf record!", False)
 If IDEFEmplInf Is Nothing Then
-EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf record not available", False)
+EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf record not available", False)
 Return True
 End If
 
@@ -86,7 +86,7 @@ Case UDIToolkit.FindResults.MissingRequiredKey
 
 	mblnError = True
 	mstrLastMessage = "Missing Required Keys for EmplInf record"
-	EventLogger.LogEvent(EventLogger.EventSeverity.Trace, mstrLastMessage, False)
+	EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
 	Process = False
 
 Case UDIToolkit.FindResults.RecordNotFound
@@ -94,7 +94,7 @@ Case UDIToolkit.FindResults.RecordNotFound
 	' A missing referenced record is not inserted. The call returns False with
 	' RetryDocument set and scReferenceNotFound, but Error stays False.
 	If SubType.Length > 0 And StrComp(SubType, "EmplInf", CompareMethod.Text) <> 0 Then
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "Add Record Skipped for EmplInf because it was sourced from " & SubType & " table", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Add Record Skipped for EmplInf because it was sourced from " & SubType & " table", False)
 		meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
 		mblnRetryDocument = True
 		Process = False
@@ -107,7 +107,7 @@ Case UDIToolkit.FindResults.RecordNotFound
 Case UDIToolkit.FindResults.Success
 
 	If SubType.Length > 0 And StrComp(SubType, "EmplInf", CompareMethod.Text) <> 0 Then
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "Update Record Skipped for EmplInf because it was sourced from " & SubType & " table", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Update Record Skipped for EmplInf because it was sourced from " & SubType & " table", False)
 		' A referenced record that was found is handed to AddRec. Nothing is
 		' written to the database and the call succeeds.
 		IDEFEmplInf.AddRec(objEmplInf)
@@ -130,7 +130,7 @@ Case UDIToolkit.FindResults.FindException
 Case Else
 	mblnError = True
 	mblnRetryDocument = False
-	EventLogger.LogEvent(EventLogger.EventSeverity.Err, "Unrecognized FindResult Processed!", False)
+	EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
 	meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
 	Process = False
 
@@ -153,7 +153,7 @@ If IDEFEmplInf.Empl <> 0 Then
 ElseIf IDEFEmplInf.Epid.Length > 0 Then
 	DBEmplInf.Epid = IDEFEmplInf.Epid
 	DBEmplInf.EpidFlag = SQLFlagConstants.WhereEqual
-	EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "Setting EmplInf.Epid = '" + IDEFEmplInf.Epid.ToString + "'", False)
+	EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Setting EmplInf.Epid = '" + IDEFEmplInf.Epid.ToString + "'", False)
 Else
 	DBEmplInf.Epid = ""
 	DBEmplInf.EpidFlag = SQLFlagConstants.WhereEqual
@@ -161,7 +161,7 @@ Else
 		Return UDIToolkit.FindResults.Success
 	End If
 	mstrLastMessage = "Missing unique key EmplInf.Epid"
-	EventLogger.LogEvent(EventLogger.EventSeverity.Trace, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("EmplInf.FindRecord", "Parsed from XML", IDEFEmplInf) & vbCrLf & "Search " & GetRecordDetail("EmplInf.FindRecord", "Parsed from XML", DBEmplInf), False)
+	EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("EmplInf.FindRecord", "Parsed from XML", IDEFEmplInf) & vbCrLf & "Search " & GetRecordDetail("EmplInf.FindRecord", "Parsed from XML", DBEmplInf), False)
 	meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
 	Return UDIToolkit.FindResults.MissingRequiredKey
 End If
@@ -169,13 +169,13 @@ End If
 ' check for this record in the database
 If DBEmplInf.Find(Database, 0) = False Then
 	mstrLastMessage = "Record not found in EmplInf table"
-	EventLogger.LogEvent(EventLogger.EventSeverity.Trace, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("EmplInf.FindRecord", "Parsed from XML", IDEFEmplInf) & vbCrLf & "Search " & GetRecordDetail("EmplInf.FindRecord", "Parsed from XML", DBEmplInf), False)
+	EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("EmplInf.FindRecord", "Parsed from XML", IDEFEmplInf) & vbCrLf & "Search " & GetRecordDetail("EmplInf.FindRecord", "Parsed from XML", DBEmplInf), False)
 	meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
 	Return UDIToolkit.FindResults.RecordNotFound
 End If
 
 mstrLastMessage = "Record found in EmplInf table"
-EventLogger.LogEvent(EventLogger.EventSeverity.Trace, mstrLastMessage, False)
+EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
 Return UDIToolkit.FindResults.Success
 
 Catch eException As Exception
@@ -232,7 +232,7 @@ If IDEFEmplInf.Empl <> 0 Then
 		meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
 		Return False
 	End If
-	EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf record successfully added to database", False)
+	EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf record successfully added to database", False)
 Else
 	If IDEFEmplInf.Add(Database, DatabaseAddConstants.NoAutomaticDate) = False Then
 		mblnError = True
@@ -243,7 +243,7 @@ Else
 	End If
 End If
 
-EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "Record successfully saved to EmplInf table.", False)
+EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to EmplInf table.", False)
 
 Return True
 
@@ -270,7 +270,7 @@ Dim blnRecordChanged As Boolean
 If (IDEFEmplInf.EdtmFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField Then
 If IDEFEmplInf.Edtm <= DBEmplInf.Edtm Then
 	mstrLastMessage = "Stale EmplInf data detected - Update Aborted"
-	EventLogger.LogEvent(EventLogger.EventSeverity.Trace, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFEmplInf.Edtm.ToString & "] <= DB[" & DBEmplInf.Edtm.ToString & "]", False)
+	EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFEmplInf.Edtm.ToString & "] <= DB[" & DBEmplInf.Edtm.ToString & "]", False)
 	Return True
 End If
 End If
@@ -278,7 +278,7 @@ End If
 ' should we update the database or just insert it?
 If UpdateFields = False Then
 mstrLastMessage = "EmplInf record found - Updates Disabled!"
-EventLogger.LogEvent(EventLogger.EventSeverity.Trace, mstrLastMessage, False)
+EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
 Return True
 End If
 
@@ -300,7 +300,7 @@ If (IDEFEmplInf.CrtmFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.Up
 		blnRecordChanged = True
 		DBEmplInf.Crtm = IDEFEmplInf.Crtm
 		DBEmplInf.CrtmFlag = SQLFlagConstants.UpdateField
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf.Crtm field updated!", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf.Crtm field updated!", False)
 	End If
 End If
 
@@ -309,7 +309,7 @@ If (IDEFEmplInf.EdtmFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.Up
 		blnRecordChanged = True
 		DBEmplInf.Edtm = IDEFEmplInf.Edtm
 		DBEmplInf.EdtmFlag = SQLFlagConstants.UpdateField
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf.Edtm field updated!", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf.Edtm field updated!", False)
 	End If
 End If
 
@@ -318,7 +318,7 @@ If (IDEFEmplInf.DeptFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.Up
 		blnRecordChanged = True
 		DBEmplInf.Dept = IDEFEmplInf.Dept
 		DBEmplInf.DeptFlag = SQLFlagConstants.UpdateField
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf.Dept field updated!", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf.Dept field updated!", False)
 	End If
 End If
 
@@ -327,7 +327,7 @@ If (IDEFEmplInf.NameFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.Up
 		blnRecordChanged = True
 		DBEmplInf.Name = IDEFEmplInf.Name
 		DBEmplInf.NameFlag = SQLFlagConstants.UpdateField
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf.Name field updated!", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf.Name field updated!", False)
 	End If
 End If
 
@@ -336,7 +336,7 @@ If (IDEFEmplInf.EmailFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.U
 		blnRecordChanged = True
 		DBEmplInf.Email = IDEFEmplInf.Email
 		DBEmplInf.EmailFlag = SQLFlagConstants.UpdateField
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf.Email field updated!", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf.Email field updated!", False)
 	End If
 End If
 
@@ -345,7 +345,7 @@ If (IDEFEmplInf.StatFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.Up
 		blnRecordChanged = True
 		DBEmplInf.Stat = IDEFEmplInf.Stat
 		DBEmplInf.StatFlag = SQLFlagConstants.UpdateField
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf.Stat field updated!", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf.Stat field updated!", False)
 	End If
 End If
 
@@ -354,7 +354,7 @@ If (IDEFEmplInf.FctrFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.Up
 		blnRecordChanged = True
 		DBEmplInf.Fctr = IDEFEmplInf.Fctr
 		DBEmplInf.FctrFlag = SQLFlagConstants.UpdateField
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf.Fctr field updated!", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf.Fctr field updated!", False)
 	End If
 End If
 
@@ -363,7 +363,7 @@ If (IDEFEmplInf.UserFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.Up
 		blnRecordChanged = True
 		DBEmplInf.User = IDEFEmplInf.User
 		DBEmplInf.UserFlag = SQLFlagConstants.UpdateField
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf.User field updated!", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf.User field updated!", False)
 	End If
 End If
 
@@ -372,7 +372,7 @@ If (IDEFEmplInf.DsblFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.Up
 		blnRecordChanged = True
 		DBEmplInf.Dsbl = IDEFEmplInf.Dsbl
 		DBEmplInf.DsblFlag = SQLFlagConstants.UpdateField
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf.Dsbl field updated!", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf.Dsbl field updated!", False)
 	End If
 End If
 
@@ -381,7 +381,7 @@ If (IDEFEmplInf.RfcFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.Upd
 		blnRecordChanged = True
 		DBEmplInf.Rfc = IDEFEmplInf.Rfc
 		DBEmplInf.RfcFlag = SQLFlagConstants.UpdateField
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf.Rfc field updated!", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf.Rfc field updated!", False)
 	End If
 End If
 
@@ -390,18 +390,18 @@ If (IDEFEmplInf.UserFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.Up
 		blnRecordChanged = True
 		DBEmplInf.User = IDEFEmplInf.User
 		DBEmplInf.UserFlag = SQLFlagConstants.UpdateField
-		EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf.User field updated!", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf.User field updated!", False)
 	End If
 End If
 
 ' When no flagged field differs, Edit is never called.
 If blnRecordChanged = False Then
-	EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "The EmplInf record matches the record in the database - no update performed", False)
+	EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The EmplInf record matches the record in the database - no update performed", False)
 	Return True
 End If
 
 If UpdateFields = False Then
-	EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "The EmplInf table not updated - UpdateFields Flag is False", False)
+	EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The EmplInf table not updated - UpdateFields Flag is False", False)
 	Return True
 End If
 
@@ -414,7 +414,7 @@ If DBEmplInf.Edit(Database) = False Then
 	Return False
 End If
 
-EventLogger.LogEvent(EventLogger.EventSeverity.Trace, "EmplInf record successfully updated", False)
+EventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf record successfully updated", False)
 
 Return True
 

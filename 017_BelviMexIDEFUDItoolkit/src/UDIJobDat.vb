@@ -79,12 +79,12 @@ Friend Class UDIJobDat
         mblnRetryDocument = False
 
         'See if we have anything to do...bail out if not
-        EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "Processing JobDat record!", False)
+        EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing JobDat record!", False)
 
         ' A missing record is not an error. It returns True with no flags set so the caller
         ' can carry on.
         If IDEFJobDat Is Nothing Then
-            EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat record not available", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat record not available", False)
             Return True
         End If
 
@@ -134,7 +134,7 @@ Friend Class UDIJobDat
                 '*****************************************************************
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for JobDat record"
-                EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, mstrLastMessage, False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 blnResult = False
 
             Case UDIToolkit.FindResults.RecordNotFound
@@ -145,7 +145,7 @@ Friend Class UDIJobDat
                 '* request a retry if so...otherwise add the root record
                 '*****************************************************************
                 If SubType.Length > 0 And StrComp(SubType, "JobDat", CompareMethod.Text) <> 0 Then
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "Add Record Skipped for JobDat because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Add Record Skipped for JobDat because it was sourced from " & SubType & " table", False)
                     ' A subtype document arrived before its root row exists. It reports
                     ' scReferenceNotFound and asks for a retry, so the root insert from
                     ' another document can land first.
@@ -166,7 +166,7 @@ Friend Class UDIJobDat
                 '* from the subtype tables for this index. Simply return true
                 '*****************************************************************
                 If SubType.Length > 0 And StrComp(SubType, "JobDat", CompareMethod.Text) <> 0 Then
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "Update Record Skipped for JobDat because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Update Record Skipped for JobDat because it was sourced from " & SubType & " table", False)
                     ' The root row is left untouched. The found row is only passed to
                     ' IDEFJobDat.AddRec.
                     IDEFJobDat.AddRec(DBJobDat)
@@ -190,7 +190,7 @@ Friend Class UDIJobDat
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(EventLogger.EventSeverity.seError, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 blnResult = False
 
@@ -222,7 +222,7 @@ Friend Class UDIJobDat
             ElseIf IDEFJobDat.Name.Length > 0 Then
                 DBJobDat.Name = IDEFJobDat.Name
                 DBJobDat.NameFlag = SQLFlagConstants.WhereEqual
-                EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "Setting JobDat.Name = '" + IDEFJobDat.Name.ToString + "'", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Setting JobDat.Name = '" + IDEFJobDat.Name.ToString + "'", False)
             Else 'Don't fall out if we are using subtype tables
                 ' A subtype-sourced document with neither Job nor Name reports Success without
                 ' calling Find. Process then takes its subtype branch and hands AddRec a
@@ -234,7 +234,7 @@ Friend Class UDIJobDat
                 End If
 
                 mstrLastMessage = "Missing unique key JobDat.Name"
-                EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobDat.FindRecord", "Parsed from XML", IDEFJobDat) & vbCrLf & "Search " & GetRecordDetail("JobDat.FindRecord", "Parsed from XML", DBJobDat), False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobDat.FindRecord", "Parsed from XML", IDEFJobDat) & vbCrLf & "Search " & GetRecordDetail("JobDat.FindRecord", "Parsed from XML", DBJobDat), False)
                 meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
                 Return UDIToolkit.FindResults.MissingRequiredKey
 
@@ -242,13 +242,13 @@ Friend Class UDIJobDat
 
             If CType(DBJobDat, _JobDat).Find(Database, 0) = False Then
                 mstrLastMessage = "Record not found in JobDat table"
-                EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobDat.FindRecord", "Parsed from XML", IDEFJobDat) & vbCrLf & "Search " & GetRecordDetail("JobDat.FindRecord", "Parsed from XML", DBJobDat), False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobDat.FindRecord", "Parsed from XML", IDEFJobDat) & vbCrLf & "Search " & GetRecordDetail("JobDat.FindRecord", "Parsed from XML", DBJobDat), False)
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 Return UDIToolkit.FindResults.RecordNotFound
             End If
 
             mstrLastMessage = "Record found in JobDat table"
-            EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, mstrLastMessage, False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return UDIToolkit.FindResults.Success
 
         Catch exp As Exception
@@ -325,7 +325,7 @@ Friend Class UDIJobDat
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 End If
-                EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat record successfully added to database", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat record successfully added to database", False)
             Else
                 'Not Key Record(default Dates should be used)
                 If CType(IDEFJobDat, _JobDat).Add(Database, DatabaseAddConstants.NoAutomaticDate) = False Then
@@ -338,7 +338,7 @@ Friend Class UDIJobDat
             End If
 
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "Record successfully saved to JobDat table.", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to JobDat table.", False)
             Return True
 
         Catch exp As Exception
@@ -363,7 +363,7 @@ Friend Class UDIJobDat
         If (IDEFJobDat.EdtmFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField Then
             If IDEFJobDat.Edtm <= DBJobDat.Edtm Then
                 mstrLastMessage = "Stale JobDat data detected - Update Aborted"
-                EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFJobDat.Edtm.ToString & "] <= DB[" & DBJobDat.Edtm.ToString & "]", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFJobDat.Edtm.ToString & "] <= DB[" & DBJobDat.Edtm.ToString & "]", False)
                 Return True
             End If
         End If
@@ -373,7 +373,7 @@ Friend Class UDIJobDat
         If UpdateFields = False Then
             'Record already present and not updateable
             mstrLastMessage = "JobDat record found - Updates Disabled!"
-            EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, mstrLastMessage, False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -400,7 +400,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Crtm = IDEFJobDat.Crtm
                     DBJobDat.CrtmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Crtm field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Crtm field updated!", False)
                 End If
             End If
 
@@ -409,7 +409,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Edtm = IDEFJobDat.Edtm
                     DBJobDat.EdtmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Edtm field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Edtm field updated!", False)
                 End If
             End If
 
@@ -418,7 +418,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Site = IDEFJobDat.Site
                     DBJobDat.SiteFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Site field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Site field updated!", False)
                 End If
             End If
 
@@ -427,7 +427,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Jbgp = IDEFJobDat.Jbgp
                     DBJobDat.JbgpFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Jbgp field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Jbgp field updated!", False)
                 End If
             End If
 
@@ -436,7 +436,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Text = IDEFJobDat.Text
                     DBJobDat.TextFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Text field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Text field updated!", False)
                 End If
             End If
 
@@ -445,7 +445,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Abbr = IDEFJobDat.Abbr
                     DBJobDat.AbbrFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Abbr field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Abbr field updated!", False)
                 End If
             End If
 
@@ -454,7 +454,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Sttm = IDEFJobDat.Sttm
                     DBJobDat.SttmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Sttm field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Sttm field updated!", False)
                 End If
             End If
 
@@ -463,7 +463,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Fntm = IDEFJobDat.Fntm
                     DBJobDat.FntmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Fntm field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Fntm field updated!", False)
                 End If
             End If
 
@@ -472,7 +472,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Hold = IDEFJobDat.Hold
                     DBJobDat.HoldFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Hold field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Hold field updated!", False)
                 End If
             End If
 
@@ -481,7 +481,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Stat = IDEFJobDat.Stat
                     DBJobDat.StatFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Stat field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Stat field updated!", False)
                 End If
             End If
 
@@ -490,7 +490,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Fctr = IDEFJobDat.Fctr
                     DBJobDat.FctrFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Fctr field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Fctr field updated!", False)
                 End If
             End If
 
@@ -499,7 +499,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.User = IDEFJobDat.User
                     DBJobDat.UserFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.User field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.User field updated!", False)
                 End If
             End If
 
@@ -508,7 +508,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Dsbl = IDEFJobDat.Dsbl
                     DBJobDat.DsblFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Dsbl field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Dsbl field updated!", False)
                 End If
             End If
 
@@ -517,7 +517,7 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.Rfc = IDEFJobDat.Rfc
                     DBJobDat.RfcFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.Rfc field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.Rfc field updated!", False)
                 End If
             End If
 
@@ -526,19 +526,19 @@ Friend Class UDIJobDat
                     blnRecordChanged = True
                     DBJobDat.User = IDEFJobDat.User
                     DBJobDat.UserFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat.User field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat.User field updated!", False)
                 End If
             End If
 
             ' No Edit call is made when every flagged field already matches.
             If blnRecordChanged = False Then
-                EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "The JobDat record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The JobDat record matches the record in the database - no update performed", False)
                 Return True
             End If
 
             'Updates Disabled...but records do not match so indicate to user
             If UpdateFields = False Then
-                EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "The JobDat table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The JobDat table not updated - UpdateFields Flag is False", False)
                 Return True
             End If
 
@@ -551,7 +551,7 @@ Friend Class UDIJobDat
                 Return False
             End If
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.seMessage, "JobDat record successfully updated", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobDat record successfully updated", False)
             Return True
 
         Catch exp As Exception

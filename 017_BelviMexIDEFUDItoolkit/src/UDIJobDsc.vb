@@ -62,12 +62,12 @@ Friend Class UDIJobDsc
     mstrLastMessage = ""
     mblnRetryDocument = False
 
-    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                          "Processing JobDsc record!", _
                          False)
 
     If IDEFJobDsc Is Nothing Then
-      EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+      EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                            "JobDsc record not available", _
                            False)
       Return True
@@ -104,7 +104,7 @@ Friend Class UDIJobDsc
       Case FindResults.MissingRequiredKey
         mblnError = True
         mstrLastMessage = "Missing Required Keys for JobDsc record"
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                              mstrLastMessage, _
                              False)
         Process = False
@@ -113,7 +113,7 @@ Friend Class UDIJobDsc
       Case FindResults.RecordNotFound
         'If the SubType is a foreign table, then skip add.
         If SubType.Length > 0 And (StrComp(SubType, "JobDsc", vbTextCompare) <> 0) Then
-          EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+          EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                                "Add Record Skipped for JobDsc because it was sourced from " & _
                                SubType & " table", _
                                False)
@@ -131,7 +131,7 @@ Friend Class UDIJobDsc
       Case FindResults.Success
         'If the SubType is ne JobDsc, then assume that no update is necessary.
         If SubType.Length > 0 And (StrComp(SubType, "JobDsc", vbTextCompare) <> 0) Then
-          EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+          EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                                "Update Record Skipped for JobDsc because it was sourced from " & _
                                SubType & " table", _
                                False)
@@ -158,7 +158,7 @@ Friend Class UDIJobDsc
       Case Else
         mblnError = True
         mblnRetryDocument = False
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Errors, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                              "Unrecognized FindResult Processed!", _
                              False)
         meStatusCode = StatusCodes.scFindRecordException
@@ -189,7 +189,7 @@ Friend Class UDIJobDsc
         'find the foreign key reference.
         If DBJobDat Is Nothing OrElse DBJobDat.Job = 0 Then
           mstrLastMessage = "Missing Required key JobDsc.Job"
-          EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+          EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                                mstrLastMessage & vbCrLf & _
                                "Parsed " & GetRecordDetail("JobDsc.FindRecord", "Parsed from XML", IDEFJobDsc) & vbCrLf & _
                                "Search " & GetRecordDetail("JobDsc.FindRecord", "Parsed from XML", DBJobDsc), _
@@ -203,7 +203,7 @@ Friend Class UDIJobDsc
 
         If DBDescDat Is Nothing OrElse DBDescDat.Desc = 0 Then
           mstrLastMessage = "Missing Required key JobDsc.Desc"
-          EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+          EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                                mstrLastMessage & vbCrLf & _
                                "Parsed " & GetRecordDetail("JobDsc.FindRecord", "Parsed from XML", IDEFJobDsc) & vbCrLf & _
                                "Search " & GetRecordDetail("JobDsc.FindRecord", "Parsed from XML", DBJobDsc), _
@@ -219,7 +219,7 @@ Friend Class UDIJobDsc
       'find the record.
       If Not DBJobDsc.Find(Database, 0) Then
         mstrLastMessage = "Record not found in JobDsc table"
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                              mstrLastMessage & vbCrLf & _
                              "Parsed " & GetRecordDetail("JobDsc.FindRecord", "Parsed from XML", IDEFJobDsc) & vbCrLf & _
                              "Search " & GetRecordDetail("JobDsc.FindRecord", "Parsed from XML", DBJobDsc), _
@@ -228,7 +228,7 @@ Friend Class UDIJobDsc
         Return FindResults.RecordNotFound
       Else
         mstrLastMessage = "Record found in JobDsc table"
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                              mstrLastMessage, _
                              False)
         Return FindResults.Success
@@ -289,7 +289,7 @@ Friend Class UDIJobDsc
           Return False
         End If
 
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                              "JobDsc record successfully added to database", _
                              False)
       Else
@@ -304,7 +304,7 @@ Friend Class UDIJobDsc
         End If
       End If
 
-      EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+      EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                            "Record successfully saved to JobDsc table.", _
                            False)
       Return True
@@ -335,7 +335,7 @@ Friend Class UDIJobDsc
     If (IDEFJobDsc.EdtmFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso IDEFJobDsc.Edtm <= DBJobDsc.Edtm Then
       mstrLastMessage = "Stale JobDsc data detected - Update Aborted"
       '-- this is a stale record, and should not be used to update the IDEF record.
-      EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+      EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                            mstrLastMessage & vbCrLf & _
                            "Edit Times: IDEF[" & IDEFJobDsc.Edtm.ToString & "] <= DB[" & DBJobDsc.Edtm.ToString & "]", _
                            False)
@@ -345,7 +345,7 @@ Friend Class UDIJobDsc
     'UpdateFields flag
     If UpdateFields = False Then
       mstrLastMessage = "JobDsc record found - Updates Disabled!"
-      EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+      EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                            mstrLastMessage, _
                            False)
       Return True
@@ -368,7 +368,7 @@ Friend Class UDIJobDsc
         IsDirty = True
         DBJobDsc.Crtm = IDEFJobDsc.Crtm
         DBJobDsc.CrtmFlag = SQLFlagConstants.UpdateField
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                              "JobDsc.Crtm field updated!", _
                              False)
       End If
@@ -377,7 +377,7 @@ Friend Class UDIJobDsc
         IsDirty = True
         DBJobDsc.Edtm = IDEFJobDsc.Edtm
         DBJobDsc.EdtmFlag = SQLFlagConstants.UpdateField
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                              "JobDsc.Edtm field updated!", _
                              False)
       End If
@@ -386,7 +386,7 @@ Friend Class UDIJobDsc
         IsDirty = True
         DBJobDsc.User = IDEFJobDsc.User
         DBJobDsc.UserFlag = SQLFlagConstants.UpdateField
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                              "JobDsc.User field updated!", _
                              False)
       End If
@@ -395,7 +395,7 @@ Friend Class UDIJobDsc
         IsDirty = True
         DBJobDsc.Dsbl = IDEFJobDsc.Dsbl
         DBJobDsc.DsblFlag = SQLFlagConstants.UpdateField
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                              "JobDsc.Dsbl field updated!", _
                              False)
       End If
@@ -404,7 +404,7 @@ Friend Class UDIJobDsc
         IsDirty = True
         DBJobDsc.Rfc = IDEFJobDsc.Rfc
         DBJobDsc.RfcFlag = SQLFlagConstants.UpdateField
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                              "JobDsc.Rfc field updated!", _
                              False)
       End If
@@ -413,14 +413,14 @@ Friend Class UDIJobDsc
         IsDirty = True
         DBJobDsc.User = IDEFJobDsc.User
         DBJobDsc.UserFlag = SQLFlagConstants.UpdateField
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                              "JobDsc.User field updated!", _
                              False)
       End If
 
       'Don't update if the record is not dirty.
       If Not IsDirty Then
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                              "The JobDsc record matches the record in the database - no update performed", _
                              False)
         Return True
@@ -428,7 +428,7 @@ Friend Class UDIJobDsc
 
       'don't update if the flag indicates we cannot do so.
       If Not UpdateFields Then
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                              "The JobDsc table not updated - UpdateFields Flag is False", _
                              False)
         Return True
@@ -446,7 +446,7 @@ Friend Class UDIJobDsc
         Return False
       End If
 
-      EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detailed, _
+      EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                            "JobDsc record successfully updated", _
                            False)
 

@@ -1,6 +1,7 @@
 Option Explicit On
 
 Imports BelviMex.Interop
+Imports BelviMex.IDEF.UDItoolkit.UDIToolkit
 
 ''' <summary>
 ''' Applies one JobGrp record from an imported document to the database. It finds by serial number
@@ -64,12 +65,12 @@ Friend Class UDIJobGrp
         mblnRetryDocument = False
 
         'Log Start of Process
-        EventLogger.LogEvent(EventFunctions.Severity.Debug, "Processing JobGrp record!", False)
+        EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing JobGrp record!", False)
 
         'Check if record is Nothing
         If (IDEFJobGrp Is Nothing) Then
             'Exit Here because there is no record to look for
-            EventLogger.LogEvent(EventFunctions.Severity.Debug, "JobGrp record not available", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobGrp record not available", False)
             ' A missing record is not an error. There is nothing to apply, so the call succeeds.
             Return True
         End If
@@ -108,13 +109,13 @@ Friend Class UDIJobGrp
             Case FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for JobGrp record"
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, mstrLastMessage, False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 blnResult = False
 
             Case FindResults.RecordNotFound
                 'If this is a sub-type then skip instead of Add.  The sub-type will be added later on when we process the main document
                 If (SubType.Length > 0) And Not (StrComp(SubType, "JobGrp", CompareMethod.Text) = 0) Then
-                    EventLogger.LogEvent(EventFunctions.Severity.Debug, "Add Record Skipped for JobGrp because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Add Record Skipped for JobGrp because it was sourced from " & SubType & " table", False)
                     ' A sub-type record not yet in the database requests a retry, because the main
                     ' document adds it. Error is not set on this path.
                     meStatusCode = StatusCodes.scReferenceNotFound
@@ -129,7 +130,7 @@ Friend Class UDIJobGrp
             Case FindResults.Success
                 'If this is a sub-type then skip instead of Update.  The sub-type will be handled later on when we process the main document
                 If (SubType.Length > 0) And Not (StrComp(SubType, "JobGrp", CompareMethod.Text) = 0) Then
-                    EventLogger.LogEvent(EventFunctions.Severity.Debug, "Update Record Skipped for JobGrp because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Update Record Skipped for JobGrp because it was sourced from " & SubType & " table", False)
                     ' The database copy is handed to the document record for the main document's
                     ' later pass. Nothing is written here.
                     IDEFJobGrp.AddRec(DBJobGrp)  'merge record for later processing
@@ -155,7 +156,7 @@ Friend Class UDIJobGrp
                 'Unrecognized return value from FindRecord...
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(EventFunctions.Severity.Error, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = StatusCodes.scFindRecordException
                 blnResult = False
         End Select
@@ -186,7 +187,7 @@ Friend Class UDIJobGrp
                 DBJobGrp.Name = IDEFJobGrp.Name
                 ' Name is used only when Jbgp is 0.
                 DBJobGrp.NameFlag = quameTo.SQLFlagConstants.WhereEqual
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, "Setting JobGrp.Name = '" & IDEFJobGrp.Name.ToString & "'", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Setting JobGrp.Name = '" & IDEFJobGrp.Name.ToString & "'", False)
             Else
                 'required record is missing!
                 DBJobGrp.Name = ""
@@ -200,7 +201,7 @@ Friend Class UDIJobGrp
                 Else
                     'error
                     mstrLastMessage = "Missing unique key JobGrp.Name"
-                    EventLogger.LogEvent(EventFunctions.Severity.Debug, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobGrp.FindRecord", "Parsed from XML", IDEFJobGrp) & vbCrLf & "Search " & GetRecordDetail("JobGrp.FindRecord", "Parsed from XML", DBJobGrp), False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobGrp.FindRecord", "Parsed from XML", IDEFJobGrp) & vbCrLf & "Search " & GetRecordDetail("JobGrp.FindRecord", "Parsed from XML", DBJobGrp), False)
                     meStatusCode = StatusCodes.scMissingUniqueKey
                     ' A missing key is not retried, since the retry flag stays False. Re-running
                     ' the same document would fail the same way.
@@ -212,7 +213,7 @@ Friend Class UDIJobGrp
             If (DBJobGrp.Find(Database, 0) = False) Then
                 'Record does not exist
                 mstrLastMessage = "Record not found in JobGrp table"
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobGrp.FindRecord", "Parsed from XML", IDEFJobGrp) & vbCrLf & "Search " & GetRecordDetail("JobGrp.FindRecord", "Parsed from XML", DBJobGrp), False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobGrp.FindRecord", "Parsed from XML", IDEFJobGrp) & vbCrLf & "Search " & GetRecordDetail("JobGrp.FindRecord", "Parsed from XML", DBJobGrp), False)
                 meStatusCode = StatusCodes.scRecordNotFound
                 ' Process decides whether to insert or defer, depending on SubType.
                 Return FindResults.RecordNotFound
@@ -220,7 +221,7 @@ Friend Class UDIJobGrp
 
             'Record Found
             mstrLastMessage = "Record found in JobGrp table"
-            EventLogger.LogEvent(EventFunctions.Severity.Debug, mstrLastMessage, False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return FindResults.Success
 
         Catch ex As Exception
@@ -256,7 +257,7 @@ Friend Class UDIJobGrp
             'Check for serial number
             If Not (IDEFJobGrp.Jbgp = 0) Then
                 'Add the record
-                If Not (IDEFJobGrp.Add(Database, (quameTo.DatabaseAddConstants.NoAutomaticDate Or quameTo.DatabaseAddConstants.Automatic))) Then
+                If Not (IDEFJobGrp.Add(Database, (quameTo.DatabaseAddConstants.NoAutomaticDate Or quameTo.DatabaseAddConstants.NoAutomaticID))) Then
                     mblnError = True
                     mblnRetryDocument = True
                     ' The earlier message is appended so the find result that led to this insert
@@ -265,7 +266,7 @@ Friend Class UDIJobGrp
                     meStatusCode = StatusCodes.scInsertFailure
                     Return (False)
                 Else
-                    EventLogger.LogEvent(EventFunctions.Severity.Debug, "JobGrp record successfully added to database", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobGrp record successfully added to database", False)
                 End If
             Else
                 'Add the record
@@ -279,7 +280,7 @@ Friend Class UDIJobGrp
             End If
 
             'Record successfully added
-            EventLogger.LogEvent(EventFunctions.Severity.Debug, "Record successfully saved to JobGrp table.", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to JobGrp table.", False)
             Return (True)
 
         Catch ex As Exception
@@ -307,7 +308,7 @@ Friend Class UDIJobGrp
             ' document 10:00 UTC against database 10:00 UTC is skipped, and 10:01 goes on. It
             ' returns True, so there is no error and no retry.
             mstrLastMessage = "Stale JobGrp data detected - Update Aborted"
-            EventLogger.LogEvent(EventFunctions.Severity.Debug, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFJobGrp.Edtm.ToString & "] <= DB[" & DBJobGrp.Edtm.ToString & "]", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFJobGrp.Edtm.ToString & "] <= DB[" & DBJobGrp.Edtm.ToString & "]", False)
             Return True
         End If
 
@@ -316,7 +317,7 @@ Friend Class UDIJobGrp
             ' The stale check runs first, so a stale record reports stale even when updates are
             ' disabled. The record is left untouched and the call counts as success.
             mstrLastMessage = "JobGrp record found - Updates Disabled!"
-            EventLogger.LogEvent(EventFunctions.Severity.Debug, mstrLastMessage, False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -332,7 +333,7 @@ Friend Class UDIJobGrp
                 ' The UpdateField flag on DBJobGrp marks the columns Edit writes.
                 DBJobGrp.Crtm = IDEFJobGrp.Crtm
                 DBJobGrp.CrtmFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, "JobGrp.Crtm field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobGrp.Crtm field updated!", False)
             End If
             'Edtm - Record Edit Time, 1969-12-31T23:59:59 = empty time
             If ((IDEFJobGrp.EdtmFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobGrp.Edtm <> IDEFJobGrp.Edtm) Then
@@ -340,7 +341,7 @@ Friend Class UDIJobGrp
                 blnChangesMade = True
                 DBJobGrp.Edtm = IDEFJobGrp.Edtm
                 DBJobGrp.EdtmFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, "JobGrp.Edtm field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobGrp.Edtm field updated!", False)
             End If
             'Text - Foreign Language
             If ((IDEFJobGrp.TextFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobGrp.Text <> IDEFJobGrp.Text) Then
@@ -348,7 +349,7 @@ Friend Class UDIJobGrp
                 blnChangesMade = True
                 DBJobGrp.Text = IDEFJobGrp.Text
                 DBJobGrp.TextFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, "JobGrp.Text field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobGrp.Text field updated!", False)
             End If
             'Abbr - Abbreviation
             If ((IDEFJobGrp.AbbrFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobGrp.Abbr <> IDEFJobGrp.Abbr) Then
@@ -356,7 +357,7 @@ Friend Class UDIJobGrp
                 blnChangesMade = True
                 DBJobGrp.Abbr = IDEFJobGrp.Abbr
                 DBJobGrp.AbbrFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, "JobGrp.Abbr field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobGrp.Abbr field updated!", False)
             End If
             'Fctr - Factor
             If ((IDEFJobGrp.FctrFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobGrp.Fctr <> IDEFJobGrp.Fctr) Then
@@ -364,7 +365,7 @@ Friend Class UDIJobGrp
                 blnChangesMade = True
                 DBJobGrp.Fctr = IDEFJobGrp.Fctr
                 DBJobGrp.FctrFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, "JobGrp.Fctr field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobGrp.Fctr field updated!", False)
             End If
             'User - Last User
             If ((IDEFJobGrp.UserFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobGrp.User <> IDEFJobGrp.User) Then
@@ -372,7 +373,7 @@ Friend Class UDIJobGrp
                 blnChangesMade = True
                 DBJobGrp.User = IDEFJobGrp.User
                 DBJobGrp.UserFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, "JobGrp.User field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobGrp.User field updated!", False)
             End If
             'Dsbl - Disable
             If ((IDEFJobGrp.DsblFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobGrp.Dsbl <> IDEFJobGrp.Dsbl) Then
@@ -380,7 +381,7 @@ Friend Class UDIJobGrp
                 blnChangesMade = True
                 DBJobGrp.Dsbl = IDEFJobGrp.Dsbl
                 DBJobGrp.DsblFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, "JobGrp.Dsbl field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobGrp.Dsbl field updated!", False)
             End If
             'Rfc - Configuration Change
             If ((IDEFJobGrp.RfcFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobGrp.Rfc <> IDEFJobGrp.Rfc) Then
@@ -388,7 +389,7 @@ Friend Class UDIJobGrp
                 blnChangesMade = True
                 DBJobGrp.Rfc = IDEFJobGrp.Rfc
                 DBJobGrp.RfcFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, "JobGrp.Rfc field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobGrp.Rfc field updated!", False)
             End If
             'User - Last User
             If ((IDEFJobGrp.UserFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobGrp.User <> IDEFJobGrp.User) Then
@@ -396,17 +397,17 @@ Friend Class UDIJobGrp
                 blnChangesMade = True
                 DBJobGrp.User = IDEFJobGrp.User
                 DBJobGrp.UserFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, "JobGrp.User field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobGrp.User field updated!", False)
             End If
 
 
             'Determine if we have updates to save
             If (blnChangesMade = False) Then
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, "The JobGrp record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The JobGrp record matches the record in the database - no update performed", False)
                 Return (True)
             End If
             If (UpdateFields = False) Then
-                EventLogger.LogEvent(EventFunctions.Severity.Debug, "The JobGrp table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The JobGrp table not updated - UpdateFields Flag is False", False)
                 Return (True)
             End If
 
@@ -422,7 +423,7 @@ Friend Class UDIJobGrp
             End If
 
             'Everything is updated Successfully.  Lets exit
-            EventLogger.LogEvent(EventFunctions.Severity.Debug, "JobGrp record successfully updated", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobGrp record successfully updated", False)
             Return (True)
 
         Catch ex As Exception

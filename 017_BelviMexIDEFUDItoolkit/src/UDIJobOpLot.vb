@@ -69,13 +69,13 @@ Friend Class UDIJobOpLot
 		mblnRetryDocument = False
 
 		' Create the JobOpLot objects
-		EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "Processing JobOpLot record!", False)
+		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing JobOpLot record!", False)
 
 		' JobOpLot data check
 		If IDEFJobOpLot Is Nothing Then
 			' A missing parsed record is not an error. It returns True and leaves the status
 			' and retry state cleared.
-			EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "JobOpLot record not available", False)
+			EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobOpLot record not available", False)
 			Return True
 		End If
 
@@ -111,14 +111,14 @@ Friend Class UDIJobOpLot
 			Case UDIToolkit.FindResults.MissingRequiredKey
 				mblnError = True
 				mstrLastMessage = "Missing Required Keys for JobOpLot record"
-				EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, mstrLastMessage, False)
+				EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
 				lblnBlnOK = False
 
 			Case UDIToolkit.FindResults.RecordNotFound
 				' When sub-component sources can build a JobOpLot record - add JobOpLot only if 
 				' the Section is 'JobOpLot'
 				If (SubType.Length > 0) And (StrComp(SubType, "JobOpLot", CompareMethod.Text) <> 0) Then
-					EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "Add Record Skipped for JobOpLot because it was sourced from " & SubType & " table", False)
+					EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Add Record Skipped for JobOpLot because it was sourced from " & SubType & " table", False)
 					meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
 					mblnRetryDocument = True
 					lblnBlnOK = False
@@ -135,7 +135,7 @@ Friend Class UDIJobOpLot
 					' At this point, IDEFJobOp has extra data from the schema that needs to be
 					' carried through to subsequent documents. Add the DBJobOpLot record to the
 					' IDEFJobOpLot collection for output to the next document type. SCR 24335
-					EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "Update Record Skipped for JobOpLot because it was sourced from " & SubType & " table", False)
+					EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Update Record Skipped for JobOpLot because it was sourced from " & SubType & " table", False)
 					' The database record is left unchanged. Its values are appended to the
 					' parsed record so later documents can use them, and the result is
 					' success.
@@ -163,7 +163,7 @@ Friend Class UDIJobOpLot
 			Case Else
 				mblnError = True
 				mblnRetryDocument = False
-				EventLogger.LogEvent(EventLogger.EventSeverity.esError, "Unrecognized FindResult Processed!", False)
+				EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
 				meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
 				lblnBlnOK = False
 		End Select
@@ -199,7 +199,7 @@ Friend Class UDIJobOpLot
 				' If we were unable to read a JobOp from the database.
 				If DBJobOp Is Nothing OrElse DBJobOp.Jbop = 0 Then
 					mstrLastMessage = "Missing Required key JobOpLot.Jbop"
-					EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, mstrLastMessage & vbCrLf & _
+					EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & _
 					 "Parsed " & GetRecordDetail("JobOpLot.FindRecord", "Parsed from XML",
 					 IDEFJobOpLot) & vbCrLf & _
 					 "Search " & GetRecordDetail("JobOpLot.FindRecord", "Parsed from XML", DBJobOpLot),
@@ -217,7 +217,7 @@ Friend Class UDIJobOpLot
 					' Jbop is already set on the search record at this point, but the search
 					' never runs without a Lot.
 					mstrLastMessage = "Missing Required key JobOpLot.Lot"
-					EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, mstrLastMessage & vbCrLf & _
+					EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & _
 					 "Parsed " & GetRecordDetail("JobOpLot.FindRecord", "Parsed from XML",
 					 IDEFJobOpLot) & vbCrLf & _
 					 "Search " & GetRecordDetail("JobOpLot.FindRecord", "Parsed from XML", DBJobOpLot),
@@ -234,7 +234,7 @@ Friend Class UDIJobOpLot
 			'------------------------------Look for the record.
 			If DBJobOpLot.Find(Database, 0) = False Then
 				mstrLastMessage = "Record not found in JobOpLot table"
-				EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, mstrLastMessage & vbCrLf & _
+				EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & _
 				 "Parsed " & GetRecordDetail("JobOpLot.FindRecord", "Parsed from XML", IDEFJobOpLot) &
 				 vbCrLf & _
 				 "Search " & GetRecordDetail("JobOpLot.FindRecord", "Parsed from XML", DBJobOpLot),
@@ -246,7 +246,7 @@ Friend Class UDIJobOpLot
 				Exit Function
 			Else
 				mstrLastMessage = "Record found in JobOpLot table"
-				EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, mstrLastMessage, False)
+				EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
 				FindRecord = UDIToolkit.FindResults.Success
 				Exit Function
 			End If
@@ -312,7 +312,7 @@ Friend Class UDIJobOpLot
 			'                              schema. 
 			If IDEFJobOpLot.Jolt <> 0 Then
 				If IDEFJobOpLot.Add(Database, DatabaseAddConstants.NoAutomaticDate Or _
-				 DatabaseAddConstants.ForceGivenID) = False Then
+				 DatabaseAddConstants.NoAutomaticID) = False Then
 					mblnError = True
 					mblnRetryDocument = True
 					mstrLastMessage = "Failure adding JobOpLot record.  Will Retry." & vbCrLf &
@@ -322,7 +322,7 @@ Friend Class UDIJobOpLot
 					AddRecord = False
 					Exit Function
 				Else
-					EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "JobOpLot record successfully added to database", False)
+					EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobOpLot record successfully added to database", False)
 				End If
 			Else
 				' Without a given ID, the add relies on the Jbop and Lot keys set above. If
@@ -341,7 +341,7 @@ Friend Class UDIJobOpLot
 			End If
 
 			'------------------------------Indicate the successful addition.
-			EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "Record successfully saved to JobOpLot table.", False)
+			EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to JobOpLot table.", False)
 			AddRecord = True
 
 		Catch lExcp As System.Exception
@@ -380,7 +380,7 @@ Friend Class UDIJobOpLot
 		If ((IDEFJobOpLot.EdtmFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso
 		 IDEFJobOpLot.Edtm() <= DBJobOpLot.Edtm()) Then
 			mstrLastMessage = "Stale JobOpLot data detected - Update Aborted"
-			EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, mstrLastMessage & vbCrLf & _
+			EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & _
 			 "Edit Times: IDEF[" & IDEFJobOpLot.Edtm().ToString & "] <= DB[" &
 			 DBJobOpLot.Edtm().ToString & "]", False)
 			Return True
@@ -390,7 +390,7 @@ Friend Class UDIJobOpLot
 		' stale check, so stale data is still logged as stale.
 		If UpdateFields = False Then
 			mstrLastMessage = "JobOpLot record found - Updates Disabled!"
-			EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, mstrLastMessage, False)
+			EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
 			Return True
 		End If
 
@@ -414,7 +414,7 @@ Friend Class UDIJobOpLot
 				blnDirty = True
 				DBJobOpLot.Crtm = IDEFJobOpLot.Crtm
 				DBJobOpLot.CrtmFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "JobOpLot.Crtm field updated!", False)
+				EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobOpLot.Crtm field updated!", False)
 			End If
 
 			'------------------------------Update the edit timestamp.
@@ -423,7 +423,7 @@ Friend Class UDIJobOpLot
 				blnDirty = True
 				DBJobOpLot.Edtm = IDEFJobOpLot.Edtm
 				DBJobOpLot.EdtmFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "JobOpLot.Edtm field updated!", False)
+				EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobOpLot.Edtm field updated!", False)
 			End If
 
 			'------------------------------Update the user ID.
@@ -432,7 +432,7 @@ Friend Class UDIJobOpLot
 				blnDirty = True
 				DBJobOpLot.User = IDEFJobOpLot.User
 				DBJobOpLot.UserFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "JobOpLot.User field updated!", False)
+				EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobOpLot.User field updated!", False)
 			End If
 
 			'------------------------------Update the disable indicator.
@@ -441,7 +441,7 @@ Friend Class UDIJobOpLot
 				blnDirty = True
 				DBJobOpLot.Dsbl = IDEFJobOpLot.Dsbl
 				DBJobOpLot.DsblFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "JobOpLot.Dsbl field updated!", False)
+				EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobOpLot.Dsbl field updated!", False)
 			End If
 
 			'------------------------------Update the force recomputation indicator.
@@ -450,7 +450,7 @@ Friend Class UDIJobOpLot
 				blnDirty = True
 				DBJobOpLot.Rfc = IDEFJobOpLot.Rfc
 				DBJobOpLot.RfcFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "JobOpLot.Rfc field updated!", False)
+				EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobOpLot.Rfc field updated!", False)
 			End If
 
 			'------------------------------Update the user ID.
@@ -459,17 +459,17 @@ Friend Class UDIJobOpLot
 				blnDirty = True
 				DBJobOpLot.User = IDEFJobOpLot.User
 				DBJobOpLot.UserFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "JobOpLot.User field updated!", False)
+				EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobOpLot.User field updated!", False)
 			End If
 
 			'------------------------------Determine if we have anything to update.
 			If blnDirty = False Then
-				EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "The JobOpLot record matches the record in the database - no update performed", False)
+				EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The JobOpLot record matches the record in the database - no update performed", False)
 				Return True
 			End If
 
 			If UpdateFields = False Then
-				EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "The JobOpLot table not updated - UpdateFields Flag is False", False)
+				EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The JobOpLot table not updated - UpdateFields Flag is False", False)
 				Return True
 			End If
 
@@ -485,7 +485,7 @@ Friend Class UDIJobOpLot
 			End If
 
 			'------------------------------Indicate the successful update.
-			EventLogger.LogEvent(EventLogger.EventSeverity.esInformation, "JobOpLot record successfully updated", False)
+			EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobOpLot record successfully updated", False)
 			Return True
 
 		Catch lExcp As System.Exception

@@ -42,9 +42,9 @@ Friend Class UDIJobOpPrcs
 		mstrLastMessage = ""
 		mblnRetryDocument = False
 		
-		EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "Processing JobOpPrcs record!")
+		EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Processing JobOpPrcs record!")
 		If IDEFJobOpPrcs Is Nothing Then
-			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "JobOpPrcs record not available")
+			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "JobOpPrcs record not available")
 			Return True
 		End If
 		
@@ -75,14 +75,14 @@ Friend Class UDIJobOpPrcs
 			Case UDIToolkit.FindResults.MissingRequiredKey
 				mblnError = True
 				mstrLastMessage = "Missing Required Keys for JobOpPrcs record"
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, mstrLastMessage)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
 				Process = False
 			Case UDIToolkit.FindResults.RecordNotFound
 				' A record sourced from another table's SubType is never inserted here. It is
 				' reported as a missing reference and the document is flagged for retry. An empty
 				' SubType falls through to the insert.
 				If SubType.Length > 0 And StrComp(SubType, "JobOpPrcs", CompareMethod.Text) <> 0 Then
-					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "Add Record Skipped for JobOpPrcs because it was sourced from " & SubType & " table")
+					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for JobOpPrcs because it was sourced from " & SubType & " table")
 					meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
 					mblnRetryDocument = True
 					Process = False
@@ -95,7 +95,7 @@ Friend Class UDIJobOpPrcs
 				' When sourced from another table, a found record is not updated, and the call
 				' still counts as success.
 				If SubType.Length > 0 And StrComp(SubType, "JobOpPrcs", CompareMethod.Text) <> 0 Then
-					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "Update Record Skipped for JobOpPrcs because it was sourced from " & SubType & " table")
+					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for JobOpPrcs because it was sourced from " & SubType & " table")
 					Call IDEFJobOpPrcs.AddRec(DBJobOpPrcs)
 					Process = True
 				Else
@@ -115,7 +115,7 @@ Friend Class UDIJobOpPrcs
 			Case Else
 				mblnError = True
 				mblnRetryDocument = False
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.criticalerror, "Unrecognized FindResult Processed!")
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!")
 				meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
 				Process = False
 		End Select
@@ -133,7 +133,7 @@ Friend Class UDIJobOpPrcs
 				DBJobOpPrcs.JoprFlag = Interop.quameTo.SQLFlagConstants.WhereEqual
 			ElseIf ((DBJobOp Is Nothing) OrElse (DBJobOp.Jbop = 0)) Then
 				mstrLastMessage = "Missing Required key JobOpPrcs.Jbop"
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("JobOpPrcs.FindRecord", "Parsed from XML", IDEFJobOpPrcs) & vbNewLine & "Search " & GetRecordDetail("JobOpPrcs.FindRecord", "Parsed from XML", DBJobOpPrcs))
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("JobOpPrcs.FindRecord", "Parsed from XML", IDEFJobOpPrcs) & vbNewLine & "Search " & GetRecordDetail("JobOpPrcs.FindRecord", "Parsed from XML", DBJobOpPrcs))
 				meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey
 				Return UDIToolkit.FindResults.MissingRequiredKey
 			Else
@@ -143,7 +143,7 @@ Friend Class UDIJobOpPrcs
 				DBJobOpPrcs.JbopFlag = Interop.quameTo.SQLFlagConstants.WhereEqual
 				If ((DBPrcsDat Is Nothing) OrElse (DBPrcsDat.Prcs = 0)) Then
 					mstrLastMessage = "Missing Required key JobOpPrcs.Prcs"
-					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("JobOpPrcs.FindRecord", "Parsed from XML", IDEFJobOpPrcs) & vbNewLine & "Search " & GetRecordDetail("JobOpPrcs.FindRecord", "Parsed from XML", DBJobOpPrcs))
+					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("JobOpPrcs.FindRecord", "Parsed from XML", IDEFJobOpPrcs) & vbNewLine & "Search " & GetRecordDetail("JobOpPrcs.FindRecord", "Parsed from XML", DBJobOpPrcs))
 					meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey
 					Return UDIToolkit.FindResults.MissingRequiredKey
 				Else
@@ -153,12 +153,12 @@ Friend Class UDIJobOpPrcs
 			End If
 			If Not DBJobOpPrcs.Find(Database) Then
 				mstrLastMessage = "Record not found in JobOpPrcs table"
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("JobOpPrcs.FindRecord", "Parsed from XML", IDEFJobOpPrcs) & vbNewLine & "Search " & GetRecordDetail("JobOpPrcs.FindRecord", "Parsed from XML", DBJobOpPrcs))
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("JobOpPrcs.FindRecord", "Parsed from XML", IDEFJobOpPrcs) & vbNewLine & "Search " & GetRecordDetail("JobOpPrcs.FindRecord", "Parsed from XML", DBJobOpPrcs))
 				meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
 				Return UDIToolkit.FindResults.RecordNotFound
 			Else
 				mstrLastMessage = "Record found in JobOpPrcs table"
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, mstrLastMessage)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
 				Return UDIToolkit.FindResults.Success
 			End If
 		Catch ex As Exception
@@ -197,14 +197,14 @@ Friend Class UDIJobOpPrcs
 			' A known Jopr is inserted with AddSpecifyKey. Without one, the add is called without
 			' that option. Both paths pass NoAutomaticDate.
 			If IDEFJobOpPrcs.Jopr <> 0 Then
-				If Not IDEFJobOpPrcs.Add(Database, Interop.quameTo.DatabaseAddConstants.AddSpecifyKey Or Interop.quameTo.DatabaseAddConstants.NoAutomaticDate) Then
+				If Not IDEFJobOpPrcs.Add(Database, Interop.quameTo.DatabaseAddConstants.NoAutomaticID Or Interop.quameTo.DatabaseAddConstants.NoAutomaticDate) Then
 					mblnError = True
 					mblnRetryDocument = True
 					mstrLastMessage = "Failure adding JobOpPrcs record.  Will Retry." & vbNewLine & GetRecordDetail("JobOpPrcs.AddRecord", "Parsed from XML", IDEFJobOpPrcs) & vbNewLine & mstrLastMessage
 					meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
 					Return False
 				Else
-					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "JobOpPrcs record successfully added to database")
+					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "JobOpPrcs record successfully added to database")
 				End If
 			ElseIf Not IDEFJobOpPrcs.Add(Database, Interop.quameTo.DatabaseAddConstants.NoAutomaticDate) Then
 				mblnError = True
@@ -213,7 +213,7 @@ Friend Class UDIJobOpPrcs
 				meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
 				Return False
 			End If
-			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "Record successfully saved to JobOpPrcs table.")
+			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to JobOpPrcs table.")
 			Return True
 		Catch ex As Exception
 			mblnRetryDocument = True
@@ -236,13 +236,13 @@ Friend Class UDIJobOpPrcs
 		' when the incoming Edtm is flagged for update.
 		If ((IDEFJobOpPrcs.EdtmFlag And Interop.quameTo.SQLFlagConstants.UpdateField) = Interop.quameTo.SQLFlagConstants.UpdateField) AndAlso (IDEFJobOpPrcs.Edtm <= DBJobOpPrcs.Edtm) Then
 			mstrLastMessage = "Stale JobOpPrcs data detected - Update Aborted"
-			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, mstrLastMessage & vbNewLine & "Edit Times: IDEF[" & IDEFJobOpPrcs.Edtm.ToString & "] <= DB[" & DBJobOpPrcs.Edtm.ToString & "]")
+			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Edit Times: IDEF[" & IDEFJobOpPrcs.Edtm.ToString & "] <= DB[" & DBJobOpPrcs.Edtm.ToString & "]")
 			Return True
 		End If
 		
 		If Not UpdateFields Then
 			mstrLastMessage = "JobOpPrcs record found - Updates Disabled!"
-			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, mstrLastMessage)
+			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
 			Return True
 		End If
 		
@@ -265,47 +265,47 @@ Friend Class UDIJobOpPrcs
 				changesMade = True
 				DBJobOpPrcs.Crtm = IDEFJobOpPrcs.Crtm
 				DBJobOpPrcs.CrtmFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "JobOpPrcs.Crtm field updated!")
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "JobOpPrcs.Crtm field updated!")
 			End If
 			If ((IDEFJobOpPrcs.EdtmFlag And Interop.quameTo.SQLFlagConstants.UpdateField) = Interop.quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobOpPrcs.Edtm <> IDEFJobOpPrcs.Edtm) Then
 				changesMade = True
 				DBJobOpPrcs.Edtm = IDEFJobOpPrcs.Edtm
 				DBJobOpPrcs.EdtmFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "JobOpPrcs.Edtm field updated!")
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "JobOpPrcs.Edtm field updated!")
 			End If
 			If ((IDEFJobOpPrcs.UserFlag And Interop.quameTo.SQLFlagConstants.UpdateField) = Interop.quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobOpPrcs.User <> IDEFJobOpPrcs.User) Then
 				changesMade = True
 				DBJobOpPrcs.User = IDEFJobOpPrcs.User
 				DBJobOpPrcs.UserFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "JobOpPrcs.User field updated!")
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "JobOpPrcs.User field updated!")
 			End If
 			If ((IDEFJobOpPrcs.DsblFlag And Interop.quameTo.SQLFlagConstants.UpdateField) = Interop.quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobOpPrcs.Dsbl <> IDEFJobOpPrcs.Dsbl) Then
 				changesMade = True
 				DBJobOpPrcs.Dsbl = IDEFJobOpPrcs.Dsbl
 				DBJobOpPrcs.DsblFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "JobOpPrcs.Dsbl field updated!")
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "JobOpPrcs.Dsbl field updated!")
 			End If
 			If ((IDEFJobOpPrcs.RfcFlag And Interop.quameTo.SQLFlagConstants.UpdateField) = Interop.quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobOpPrcs.Rfc <> IDEFJobOpPrcs.Rfc) Then
 				changesMade = True
 				DBJobOpPrcs.Rfc = IDEFJobOpPrcs.Rfc
 				DBJobOpPrcs.RfcFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "JobOpPrcs.Rfc field updated!")
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "JobOpPrcs.Rfc field updated!")
 			End If
 			If ((IDEFJobOpPrcs.UserFlag And Interop.quameTo.SQLFlagConstants.UpdateField) = Interop.quameTo.SQLFlagConstants.UpdateField) AndAlso (DBJobOpPrcs.User <> IDEFJobOpPrcs.User) Then
 				changesMade = True
 				DBJobOpPrcs.User = IDEFJobOpPrcs.User
 				DBJobOpPrcs.UserFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "JobOpPrcs.User field updated!")
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "JobOpPrcs.User field updated!")
 			End If
 			
 			' When nothing differs, the database is not touched and the call still succeeds.
 			If Not changesMade Then
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "The JobOpPrcs record matches the record in the database - no update performed")
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "The JobOpPrcs record matches the record in the database - no update performed")
 				Return True
 			End If
 			
 			If Not UpdateFields Then
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "The JobOpPrcs table not updated - UpdateFields Flag is False")
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "The JobOpPrcs table not updated - UpdateFields Flag is False")
 				Return True
 			End If
 			
@@ -318,7 +318,7 @@ Friend Class UDIJobOpPrcs
 				meStatusCode = UDIToolkit.StatusCodes.scUpdateFailure
 				Return False
 			Else
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.databaseoperation, "JobOpPrcs record successfully updated")
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "JobOpPrcs record successfully updated")
 				Return True
 			End If
 			

@@ -81,10 +81,10 @@ Friend Class UDIJobSum
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
-        EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "Processing JobSum record!", False)
+        EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing JobSum record!", False)
 
         If IDEFJobSum Is Nothing Then
-            EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum record not available", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum record not available", False)
             ' A document without a JobSum record is not counted as a failure.
             Return True 'Nothing to do
         End If
@@ -119,7 +119,7 @@ Friend Class UDIJobSum
                 mblnError = True
                 ' Not retried, since the same document would be missing the same key again.
                 mstrLastMessage = "Missing Required Keys for JobSum record"
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, mstrLastMessage, False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Result = False    'failed to add record
 
             Case UDIToolkit.FindResults.RecordNotFound
@@ -128,7 +128,7 @@ Friend Class UDIJobSum
                 'Check to see if the SubType is something other than JobSum
                 If SubType.Length > 0 And Not (StrComp(SubType, "JobSum", vbTextCompare) = 0) Then
                     'Cannot insert from anything but JobSum
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "Add Record Skipped for JobSum because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Add Record Skipped for JobSum because it was sourced from " & SubType & " table", False)
                     ' A record from another table cannot create the JobSum row, so the document is
                     ' flagged for retry. The row may exist by the time it is processed again.
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
@@ -147,7 +147,7 @@ Friend Class UDIJobSum
                 'first, make sure we're not deleting an impact
                 If SubType.Length > 0 And Not (StrComp(SubType, "JobSum", vbTextCompare) = 0) Then
                     'Cannot merge from anything but JobSum, so skip
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "Update Record Skipped for JobSum because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Update Record Skipped for JobSum because it was sourced from " & SubType & " table", False)
                     IDEFJobSum.AddRec(DBJobSum)
                     Result = True
                 Else
@@ -169,7 +169,7 @@ Friend Class UDIJobSum
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(EventLogger.EventSeverity.esCritical, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 Result = False    'failed to update record
         End Select
@@ -204,7 +204,7 @@ Friend Class UDIJobSum
                 If DBJobDat Is Nothing OrElse DBJobDat.Job = 0 Then
                     mstrLastMessage = "Missing Required key JobSum.Job"
                     ' The search template logged here holds only the keys set so far.
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", IDEFJobSum) & vbCrLf & "Search " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", DBJobSum), False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", IDEFJobSum) & vbCrLf & "Search " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", DBJobSum), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey
                     Return UDIToolkit.FindResults.MissingRequiredKey
                 Else
@@ -213,7 +213,7 @@ Friend Class UDIJobSum
                 End If
                 If DBPartDat Is Nothing OrElse DBPartDat.Part = 0 Then
                     mstrLastMessage = "Missing Required key JobSum.Part"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", IDEFJobSum) & vbCrLf & "Search " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", DBJobSum), False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", IDEFJobSum) & vbCrLf & "Search " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", DBJobSum), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey
                     Return UDIToolkit.FindResults.MissingRequiredKey
                 Else
@@ -222,7 +222,7 @@ Friend Class UDIJobSum
                 End If
                 If DBTestDat Is Nothing OrElse DBTestDat.Test = 0 Then
                     mstrLastMessage = "Missing Required key JobSum.Test"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", IDEFJobSum) & vbCrLf & "Search " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", DBJobSum), False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", IDEFJobSum) & vbCrLf & "Search " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", DBJobSum), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey
                     Return UDIToolkit.FindResults.MissingRequiredKey
                 Else
@@ -236,11 +236,11 @@ Friend Class UDIJobSum
             ' copy for MergeRecords and UpdateRecord. On Success meStatusCode is not set here.
             If DBJobSum.Find(Database, 0) = True Then
                 mstrLastMessage = "Record found in JobSum table"
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, mstrLastMessage, False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Return UDIToolkit.FindResults.Success
             Else
                 mstrLastMessage = "Record not found in JobSum table"
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", IDEFJobSum) & vbCrLf & "Search " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", DBJobSum), False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", IDEFJobSum) & vbCrLf & "Search " & GetRecordDetail("JobSum.FindRecord", "Parsed from XML", DBJobSum), False)
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 Return UDIToolkit.FindResults.RecordNotFound
             End If
@@ -294,14 +294,14 @@ Friend Class UDIJobSum
 
             'Attempt to add the record to the database
             If IDEFJobSum.Jbsm <> 0 Then
-                If IDEFJobSum.Add(Database, quameTo.DatabaseAddConstants.ForceExactJbsm) = False Then
+                If IDEFJobSum.Add(Database, quameTo.DatabaseAddConstants.NoAutomaticID) = False Then
                     mblnError = True
                     mblnRetryDocument = True
                     mstrLastMessage = "Failure adding JobSum record.  Will Retry." & vbCrLf & GetRecordDetail("JobSum.AddRecord", "Parsed from XML", IDEFJobSum) & vbCrLf & mstrLastMessage
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False    'failed to update record
                 Else
-                    EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum record successfully added to database", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum record successfully added to database", False)
                 End If
             ElseIf IDEFJobSum.Add(Database, quameTo.DatabaseAddConstants.NoAutomaticDate) = False Then
                 mblnError = True
@@ -311,7 +311,7 @@ Friend Class UDIJobSum
                 Return False    'failed to update record
             End If
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "Record successfully saved to JobSum table.", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to JobSum table.", False)
             Return True
 
         Catch ex As Exception
@@ -345,7 +345,7 @@ Friend Class UDIJobSum
         If (IDEFJobSum.EdtmFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField _
                 AndAlso IDEFJobSum.Edtm <= DBJobSum.Edtm Then
             mstrLastMessage = "Stale JobSum data detected - Update Aborted"
-            EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFJobSum.Edtm.ToString & "] <= DB[" & DBJobSum.Edtm.ToString & "]", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFJobSum.Edtm.ToString & "] <= DB[" & DBJobSum.Edtm.ToString & "]", False)
             Return True 'No need to do anything (already updated or IDEF is older than a known - should log)
         End If
 
@@ -353,7 +353,7 @@ Friend Class UDIJobSum
         If UpdateFields = False Then
             ' Database Updates are disabled!
             mstrLastMessage = "JobSum record found - Updates Disabled!"
-            EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, mstrLastMessage, False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -393,7 +393,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Crtm = IDEFJobSum.Crtm
                 DBJobSum.CrtmFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Crtm field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Crtm field updated!", False)
             End If
 
             'Check Edtm field
@@ -403,7 +403,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Edtm = IDEFJobSum.Edtm
                 DBJobSum.EdtmFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Edtm field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Edtm field updated!", False)
             End If
 
             'Check Usl field
@@ -413,7 +413,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Usl = IDEFJobSum.Usl
                 DBJobSum.UslFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Usl field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Usl field updated!", False)
             End If
 
             'Check Tar field
@@ -423,7 +423,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Tar = IDEFJobSum.Tar
                 DBJobSum.TarFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Tar field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Tar field updated!", False)
             End If
 
             'Check Lsl field
@@ -433,7 +433,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Lsl = IDEFJobSum.Lsl
                 DBJobSum.LslFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Lsl field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Lsl field updated!", False)
             End If
 
             'Check Url field
@@ -443,7 +443,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Url = IDEFJobSum.Url
                 DBJobSum.UrlFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Url field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Url field updated!", False)
             End If
 
             'Check Lrl field
@@ -453,7 +453,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Lrl = IDEFJobSum.Lrl
                 DBJobSum.LrlFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Lrl field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Lrl field updated!", False)
             End If
 
             'Check Eflag field
@@ -463,7 +463,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Eflag = IDEFJobSum.Eflag
                 DBJobSum.EflagFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Eflag field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Eflag field updated!", False)
             End If
 
             'Check Size field
@@ -473,7 +473,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Size = IDEFJobSum.Size
                 DBJobSum.SizeFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Size field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Size field updated!", False)
             End If
 
             'Check Cnt field
@@ -483,7 +483,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Cnt = IDEFJobSum.Cnt
                 DBJobSum.CntFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Cnt field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Cnt field updated!", False)
             End If
 
             'Check Mean field
@@ -493,7 +493,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Mean = IDEFJobSum.Mean
                 DBJobSum.MeanFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Mean field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Mean field updated!", False)
             End If
 
             'Check Sp field
@@ -503,7 +503,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Sp = IDEFJobSum.Sp
                 DBJobSum.SpFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Sp field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Sp field updated!", False)
             End If
 
             'Check Min field
@@ -513,7 +513,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Min = IDEFJobSum.Min
                 DBJobSum.MinFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Min field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Min field updated!", False)
             End If
 
             'Check Max field
@@ -523,7 +523,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Max = IDEFJobSum.Max
                 DBJobSum.MaxFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Max field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Max field updated!", False)
             End If
 
             'Check Oos field
@@ -533,7 +533,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Oos = IDEFJobSum.Oos
                 DBJobSum.OosFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Oos field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Oos field updated!", False)
             End If
 
             'Check Oor field
@@ -543,7 +543,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Oor = IDEFJobSum.Oor
                 DBJobSum.OorFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Oor field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Oor field updated!", False)
             End If
 
             'Check Evct field
@@ -553,7 +553,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Evct = IDEFJobSum.Evct
                 DBJobSum.EvctFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Evct field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Evct field updated!", False)
             End If
 
             'Check Pp field
@@ -563,7 +563,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Pp = IDEFJobSum.Pp
                 DBJobSum.PpFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Pp field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Pp field updated!", False)
             End If
 
             'Check Ppk field
@@ -573,7 +573,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Ppk = IDEFJobSum.Ppk
                 DBJobSum.PpkFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Ppk field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Ppk field updated!", False)
             End If
 
             'Check Sttm field
@@ -583,7 +583,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Sttm = IDEFJobSum.Sttm
                 DBJobSum.SttmFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Sttm field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Sttm field updated!", False)
             End If
 
             'Check Fntm field
@@ -593,7 +593,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Fntm = IDEFJobSum.Fntm
                 DBJobSum.FntmFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Fntm field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Fntm field updated!", False)
             End If
 
             'Check User field
@@ -603,7 +603,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.User = IDEFJobSum.User
                 DBJobSum.UserFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.User field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.User field updated!", False)
             End If
 
             'Check Dsbl field
@@ -613,7 +613,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Dsbl = IDEFJobSum.Dsbl
                 DBJobSum.DsblFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Dsbl field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Dsbl field updated!", False)
             End If
 
             'Check Rfc field
@@ -623,7 +623,7 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.Rfc = IDEFJobSum.Rfc
                 DBJobSum.RfcFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.Rfc field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.Rfc field updated!", False)
             End If
 
             'Check User field
@@ -633,18 +633,18 @@ Friend Class UDIJobSum
                 ForceUpdate = True
                 DBJobSum.User = IDEFJobSum.User
                 DBJobSum.UserFlag = quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum.User field updated!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum.User field updated!", False)
             End If
 
 
             'Attempt to update the record if changes exist
             If ForceUpdate = False Then
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "The JobSum record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The JobSum record matches the record in the database - no update performed", False)
                 Return True
             End If
 
             If UpdateFields = False Then
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "The JobSum table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The JobSum table not updated - UpdateFields Flag is False", False)
                 Return True
             End If
 
@@ -661,7 +661,7 @@ Friend Class UDIJobSum
 
             Else
 
-                EventLogger.LogEvent(EventLogger.EventSeverity.esDiagnostic1, "JobSum record successfully updated", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum record successfully updated", False)
                 Return True
 
             End If

@@ -64,7 +64,7 @@ Friend Class UDILimTyp
       mstrLastMessage = ""
       mblnRetryDocument = False
 
-      EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+      EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                            "Processing LimTyp record!", False)
 
       ' A document without LimTyp data counts as success, and nothing is written.
@@ -72,7 +72,7 @@ Friend Class UDILimTyp
 
          ' The XML does not specify any LimTyp data
 
-         EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+         EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                               "LimTyp record not available", False)
 
          Return True
@@ -127,7 +127,7 @@ Friend Class UDILimTyp
 
             mblnError = True
             mstrLastMessage = "Missing Required Keys for LimTyp record"
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, mstrLastMessage, False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
 
             ' Process is assigned here rather than returned, as in the other branches, so that
             ' execution falls through to the ReleaseComObject call after the Select.
@@ -143,7 +143,7 @@ Friend Class UDILimTyp
                '  LimTypid from LimTyp. No sense in sourcing it and then adding a new record
                '  with a brand new LimTypID
 
-               EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+               EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                     "Add Record Skipped for LimTyp because it was sourced from " & _
                                     SubType & " table", False)
 
@@ -185,7 +185,7 @@ Friend Class UDILimTyp
                '  LimTypid from LimTyp. No sense in sourcing it and then updating the record
                'based on the information sourced from some other table
 
-               EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+               EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                     "Update Record Skipped for LimTyp because it was sourced from " & _
                                     SubType & " table", False)
 
@@ -234,7 +234,7 @@ Friend Class UDILimTyp
             mblnError = True
             mblnRetryDocument = False
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esError, "Unrecognized FindResult Processed!", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
 
             meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
 
@@ -289,7 +289,7 @@ Friend Class UDILimTyp
             'We are searching on LimTyp.Name
             DBLimTyp.NameFlag = quameTo.SQLFlagConstants.WhereEqual
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                  "Setting LimTyp.Name = '" & _
                                  IDEFLimTyp.Name.ToString & "'", False)
 
@@ -315,7 +315,7 @@ Friend Class UDILimTyp
 
             mstrLastMessage = "Missing unique key LimTyp.Name"
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                  mstrLastMessage & vbNewLine & _
                                  "Parsed " & GetRecordDetail("LimTyp.FindRecord", "Parsed from XML", IDEFLimTyp) & vbNewLine & _
                                  "Search " & GetRecordDetail("LimTyp.FindRecord", "Parsed from XML", DBLimTyp), False)
@@ -334,7 +334,7 @@ Friend Class UDILimTyp
 
             mstrLastMessage = "Record found in LimTyp table"
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                  mstrLastMessage, False)
 
             Return UDIToolkit.FindResults.Success
@@ -345,7 +345,7 @@ Friend Class UDILimTyp
 
             mstrLastMessage = "Record not found in LimTyp table"
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                  mstrLastMessage & vbNewLine & _
                                  "Parsed " & GetRecordDetail("LimTyp.FindRecord", "Parsed from XML", IDEFLimTyp) & vbNewLine & _
                                  "Search " & GetRecordDetail("LimTyp.FindRecord", "Parsed from XML", DBLimTyp), False)
@@ -430,7 +430,7 @@ Friend Class UDILimTyp
 
             Else
 
-               EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+               EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                "LimTyp record successfully added to database", False)
 
             End If
@@ -455,7 +455,7 @@ Friend Class UDILimTyp
 
          End If
 
-         EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+         EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                               "Record successfully saved to LimTyp table.", False)
          Return True
 
@@ -508,7 +508,7 @@ Friend Class UDILimTyp
          ' the caller treats the skip as success.
          mstrLastMessage = "Stale LimTyp data detected - Update Aborted"
 
-         EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+         EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                 mstrLastMessage & vbNewLine & _
                                 "Edit Times: IDEF[" & IDEFLimTyp.Edtm.ToString & _
                                 "] <= DB[" & DBLimTyp.Edtm.ToString & "]", False)
@@ -521,7 +521,7 @@ Friend Class UDILimTyp
 
          mstrLastMessage = "LimTyp record found - Updates Disabled!"
 
-         EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+         EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                               mstrLastMessage, False)
 
          ' this is not an error we simply want to exit as if nothing has happened
@@ -547,7 +547,7 @@ Friend Class UDILimTyp
             DBLimTyp.Crtm = IDEFLimTyp.Crtm
             DBLimTyp.CrtmFlag = quameTo.SQLFlagConstants.UpdateField
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                  "LimTyp.Crtm field updated!", False)
 
          End If
@@ -566,7 +566,7 @@ Friend Class UDILimTyp
             DBLimTyp.Edtm = IDEFLimTyp.Edtm
             DBLimTyp.EdtmFlag = quameTo.SQLFlagConstants.UpdateField
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                  "LimTyp.Edtm field updated!", False)
 
          End If
@@ -584,7 +584,7 @@ Friend Class UDILimTyp
             DBLimTyp.Text = IDEFLimTyp.Text
             DBLimTyp.TextFlag = quameTo.SQLFlagConstants.UpdateField
             
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                  "LimTyp.Text field updated!", False)
          
          End If
@@ -602,7 +602,7 @@ Friend Class UDILimTyp
             DBLimTyp.Abbr = IDEFLimTyp.Abbr
             DBLimTyp.AbbrFlag = quameTo.SQLFlagConstants.UpdateField
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                  "LimTyp.Abbr field updated!", False)
 
          End If
@@ -620,7 +620,7 @@ Friend Class UDILimTyp
             DBLimTyp.Fctr = IDEFLimTyp.Fctr
             DBLimTyp.FctrFlag = quameTo.SQLFlagConstants.UpdateField
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                             "LimTyp.Fctr field updated!", False)
 
          End If
@@ -638,7 +638,7 @@ Friend Class UDILimTyp
             DBLimTyp.User = IDEFLimTyp.User
             DBLimTyp.UserFlag = quameTo.SQLFlagConstants.UpdateField
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                             "LimTyp.User field updated!", False)
 
          End If
@@ -656,7 +656,7 @@ Friend Class UDILimTyp
             DBLimTyp.Dsbl = IDEFLimTyp.Dsbl
             DBLimTyp.DsblFlag = quameTo.SQLFlagConstants.UpdateField
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                             "LimTyp.Dsbl field updated!", False)
 
          End If
@@ -674,7 +674,7 @@ Friend Class UDILimTyp
             DBLimTyp.Rfc = IDEFLimTyp.Rfc
             DBLimTyp.RfcFlag = quameTo.SQLFlagConstants.UpdateField
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                             "LimTyp.Rfc field updated!", False)
 
          End If
@@ -692,7 +692,7 @@ Friend Class UDILimTyp
             DBLimTyp.User = IDEFLimTyp.User
             DBLimTyp.UserFlag = quameTo.SQLFlagConstants.UpdateField
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                "LimTyp.User field updated!", False)
 
          End If
@@ -702,7 +702,7 @@ Friend Class UDILimTyp
 
             ' after checking everything there are no changes exit
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                  "The LimTyp record matches the record in the database - no update performed", False)
 
             ' this is not an error. 
@@ -717,7 +717,7 @@ Friend Class UDILimTyp
             ' if the UpdateFields Flag is false we don't want to update
             ' the database
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                                  "The LimTyp table not updated - UpdateFields Flag is False", False)
 
             ' this is not an error. 
@@ -751,7 +751,7 @@ Friend Class UDILimTyp
          End If
 
          'Record updated
-         EventLogger.LogEvent(EventLogger.EventSeverity.esVerbose, _
+         EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                               "LimTyp record successfully updated", False)
 
          'this is not an error we are setting the local LimTypID

@@ -147,7 +147,7 @@ Friend Class UDILotSum
       Case Else
         mblnError = True
         mblnRetryDocument = False
-        EventLogger.LogEvent(EventLogger.EventSeverity.Errors, "Unrecognized FindResult Processed!", False)
+        EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
         meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
         blnSuccess = False
     End Select

@@ -60,14 +60,14 @@ Friend Class UDIMeasTyp
     mblnRetryDocument = False
 
     EventLogger.LogEvent( _
-      BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+      BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
       "Processing MeasTyp record!" _
       )
 
     ' An absent record is not an error: Process returns True with nothing written.
     If IDEFMeasTyp Is Nothing Then
       EventLogger.LogEvent( _
-        BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+        BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
         "MeasTyp record not available" _
         )
       Process = True
@@ -105,14 +105,14 @@ Friend Class UDIMeasTyp
         'Can't find record due to missing required keys
         mblnError = True
         mstrLastMessage = "Missing Required Keys for MeasTyp record"
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, mstrLastMessage)
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
         Process = False
 
       Case UDIToolkit.FindResults.RecordNotFound
         'Write a new MeasTyp record
         If SubType.Length > 0 And (StrComp(SubType, "MeasTyp", CompareMethod.Text) <> 0) Then
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             "Add Record Skipped for MeasTyp because it was sourced from " & SubType & " table" _
             )
           meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
@@ -129,7 +129,7 @@ Friend Class UDIMeasTyp
         ' and Process reports success.
         If SubType.Length > 0 And (StrComp(SubType, "MeasTyp", CompareMethod.Text) <> 0) Then
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             "Update Record Skipped for MeasTyp because it was sourced from " & SubType & " table" _
             )
           IDEFMeasTyp.AddRec(DBMeasTyp)
@@ -152,7 +152,7 @@ Friend Class UDIMeasTyp
       Case Else
         mblnError = True
         mblnRetryDocument = False
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, "Unrecognized FindResult Processed!")
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!")
         meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
         Process = False
     End Select
@@ -193,7 +193,7 @@ Friend Class UDIMeasTyp
           DBMeasTyp.Name = .Name
           DBMeasTyp.NameFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereEqual
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             "Setting MeasTyp.Name = '" & .Name.ToString & "'" _
             )
 
@@ -211,7 +211,7 @@ Friend Class UDIMeasTyp
           Else
             mstrLastMessage = "Missing unique key MeasTyp.Name"
             EventLogger.LogEvent( _
-              BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+              BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
               mstrLastMessage & vbCrLf & _
               "Parsed " & GetRecordDetail("MeasTyp.FindRecord", "Parsed from XML", IDEFMeasTyp) & vbCrLf & _
               "Search " & GetRecordDetail("MeasTyp.FindRecord", "Parsed from XML", DBMeasTyp) _
@@ -229,7 +229,7 @@ Friend Class UDIMeasTyp
 
           mstrLastMessage = "Record not found in MeasTyp table"
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             mstrLastMessage & vbCrLf & _
             "Parsed " & GetRecordDetail("MeasTyp.FindRecord", "Parsed from XML", IDEFMeasTyp) & vbCrLf & _
             "Search " & GetRecordDetail("MeasTyp.FindRecord", "Parsed from XML", DBMeasTyp) _
@@ -240,7 +240,7 @@ Friend Class UDIMeasTyp
         Else
           mstrLastMessage = "Record found in MeasTyp table"
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             mstrLastMessage _
             )
           FindRecord = UDIToolkit.FindResults.Success
@@ -301,7 +301,7 @@ Friend Class UDIMeasTyp
         End If
 
         EventLogger.LogEvent( _
-          BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+          BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
           "MeasTyp record successfully added to database" _
           )
       Else
@@ -317,7 +317,7 @@ Friend Class UDIMeasTyp
         End If
       End If
       EventLogger.LogEvent( _
-        BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+        BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
         "Record successfully saved to MeasTyp table." _
         )
       Return (True)
@@ -359,7 +359,7 @@ Friend Class UDIMeasTyp
       If IDEFMeasTyp.Edtm <= DBMeasTyp.Edtm Then
         mstrLastMessage = "Stale MeasTyp data detected - Update Aborted"
         EventLogger.LogEvent( _
-          BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+          BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
           mstrLastMessage & vbCrLf & _
           "Edit Times: IDEF[" & IDEFMeasTyp.Edtm.ToString & "] <= DB[" & DBMeasTyp.Edtm.ToString & "]" _
           )
@@ -370,7 +370,7 @@ Friend Class UDIMeasTyp
     If UpdateFields = False Then
       mstrLastMessage = "MeasTyp record found - Updates Disabled!"
       EventLogger.LogEvent( _
-        BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+        BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
         mstrLastMessage _
         )
       Return (True)
@@ -386,7 +386,7 @@ Friend Class UDIMeasTyp
           DBMeasTyp.Crtm = IDEFMeasTyp.Crtm
           DBMeasTyp.CrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             "MeasTyp.Crtm field updated!" _
             )
         End If
@@ -397,7 +397,7 @@ Friend Class UDIMeasTyp
           DBMeasTyp.Edtm = IDEFMeasTyp.Edtm
           DBMeasTyp.EdtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             "MeasTyp.Edtm field updated!" _
             )
         End If
@@ -408,7 +408,7 @@ Friend Class UDIMeasTyp
           DBMeasTyp.Text = IDEFMeasTyp.Text
           DBMeasTyp.TextFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             "MeasTyp.Text field updated!" _
             )
         End If
@@ -419,7 +419,7 @@ Friend Class UDIMeasTyp
           DBMeasTyp.Abbr = IDEFMeasTyp.Abbr
           DBMeasTyp.AbbrFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             "MeasTyp.Abbr field updated!" _
             )
         End If
@@ -430,7 +430,7 @@ Friend Class UDIMeasTyp
           DBMeasTyp.Fctr = IDEFMeasTyp.Fctr
           DBMeasTyp.FctrFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             "MeasTyp.Fctr field updated!" _
             )
         End If
@@ -441,7 +441,7 @@ Friend Class UDIMeasTyp
           DBMeasTyp.User = IDEFMeasTyp.User
           DBMeasTyp.UserFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             "MeasTyp.User field updated!" _
             )
         End If
@@ -452,7 +452,7 @@ Friend Class UDIMeasTyp
           DBMeasTyp.Dsbl = IDEFMeasTyp.Dsbl
           DBMeasTyp.DsblFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             "MeasTyp.Dsbl field updated!" _
             )
         End If
@@ -463,7 +463,7 @@ Friend Class UDIMeasTyp
           DBMeasTyp.Rfc = IDEFMeasTyp.Rfc
           DBMeasTyp.RfcFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             "MeasTyp.Rfc field updated!" _
             )
         End If
@@ -474,7 +474,7 @@ Friend Class UDIMeasTyp
           DBMeasTyp.User = IDEFMeasTyp.User
           DBMeasTyp.UserFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
           EventLogger.LogEvent( _
-            BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+            BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
             "MeasTyp.User field updated!" _
             )
         End If
@@ -483,7 +483,7 @@ Friend Class UDIMeasTyp
       ' When nothing changed, no Edit call is made and the result counts as success.
       If blnNewData = False Then
         EventLogger.LogEvent( _
-          BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+          BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
           "The MeasTyp record matches the record in the database - no update performed" _
           )
         Return (True)
@@ -491,7 +491,7 @@ Friend Class UDIMeasTyp
 
       If UpdateFields = False Then
         EventLogger.LogEvent( _
-          BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+          BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
           "The MeasTyp table not updated - UpdateFields Flag is False" _
           )
         Return (True)
@@ -510,7 +510,7 @@ Friend Class UDIMeasTyp
       End If
 
       EventLogger.LogEvent( _
-        BelviMex.Diagnostics.EventLogger.EventSeverity.Detail, _
+        BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
         "MeasTyp record successfully updated" _
         )
 

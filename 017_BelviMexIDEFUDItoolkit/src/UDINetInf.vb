@@ -55,11 +55,11 @@ Class UDINetInf
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Processing NetInf record!")
+        EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing NetInf record!")
 
         ' Are there any NetInf records for this part?
         If IDEFNetInf Is Nothing Then
-            EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "NetInf record not available")
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "NetInf record not available")
             ' A document without a NetInf record is not a failure.
             Return True
         End If
@@ -103,7 +103,7 @@ Class UDINetInf
                 ' Record failed missing unique key test    
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for NetInf record"
-                EventLogger.LogEvent(EventLogger.EventSeverity.Debug, mstrLastMessage)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage)
                 blnResult = False
 
             Case UDIToolkit.FindResults.RecordNotFound
@@ -116,7 +116,7 @@ Class UDINetInf
                 If SubType.Length > 0 And Not (StrComp(SubType, "NetInf", CompareMethod.Text) = 0) Then
                     ' This record is being sourced from another table and CrTm is not set.
                     ' Therefore, we have not added the origin record yet.  Skip this record for now.
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Add Record Skipped for NetInf because it was sourced from " + SubType + " table")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Add Record Skipped for NetInf because it was sourced from " + SubType + " table")
                     ' This is a retry, not an error. Error stays False and RetryDocument is set,
                     ' because the source row in the other table may not have been added yet.
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
@@ -141,7 +141,7 @@ Class UDINetInf
                 If SubType.Length > 0 And Not (StrComp(SubType, "NetInf", CompareMethod.Text) = 0) Then
                     ' This record is being sourced from another table and CrTm is not set.
                     ' Therefore, update will be overridden.
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Update Record Skipped for NetInf because it was sourced from " + SubType + " table")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Update Record Skipped for NetInf because it was sourced from " + SubType + " table")
                     ' Nothing is written to the database on this path. Process returns True, so
                     ' the document is not retried for this record.
                     IDEFNetInf.AddRec(DBNetInf)
@@ -164,7 +164,7 @@ Class UDINetInf
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(EventLogger.EventSeverity.Critical, "Unrecognized FindResult Processed!")
+                EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!")
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 blnResult = False
         End Select
@@ -200,7 +200,7 @@ Class UDINetInf
             ElseIf Not IDEFNetInf.Name.Length = 0 Then
                 DBNetInf.Name = IDEFNetInf.Name
                 DBNetInf.NameFlag = SQLFlagConstants.WhereEqual
-                EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Setting NetInf.Name = '" & IDEFNetInf.Name.ToString & "'")
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Setting NetInf.Name = '" & IDEFNetInf.Name.ToString & "'")
 
             Else
                 DBNetInf.Name = ""
@@ -213,7 +213,7 @@ Class UDINetInf
                     Return UDIToolkit.FindResults.Success
                 Else
                     mstrLastMessage = "Missing unique key NetInf.Name"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Debug, mstrLastMessage & ControlChars.CrLf & "Parsed " & GetRecordDetail("NetInf.FindRecord", "Parsed from XML", IDEFNetInf) & ControlChars.CrLf & "Search " & GetRecordDetail("NetInf.FindRecord", "Parsed from XML", DBNetInf))
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & ControlChars.CrLf & "Parsed " & GetRecordDetail("NetInf.FindRecord", "Parsed from XML", IDEFNetInf) & ControlChars.CrLf & "Search " & GetRecordDetail("NetInf.FindRecord", "Parsed from XML", DBNetInf))
                     meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
                     Return UDIToolkit.FindResults.MissingRequiredKey
                 End If
@@ -224,13 +224,13 @@ Class UDINetInf
             ' instead.
             If DBNetInf.Find(Database) = False Then
                 mstrLastMessage = "Record not found in NetInf table"
-                EventLogger.LogEvent(EventLogger.EventSeverity.Debug, mstrLastMessage & ControlChars.CrLf & "Parsed " & GetRecordDetail("NetInf.FindRecord", "Parsed from XML", IDEFNetInf) & ControlChars.CrLf & "Search " & GetRecordDetail("NetInf.FindRecord", "Parsed from XML", DBNetInf))
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & ControlChars.CrLf & "Parsed " & GetRecordDetail("NetInf.FindRecord", "Parsed from XML", IDEFNetInf) & ControlChars.CrLf & "Search " & GetRecordDetail("NetInf.FindRecord", "Parsed from XML", DBNetInf))
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 Return UDIToolkit.FindResults.RecordNotFound
             End If
 
             mstrLastMessage = "Record found in NetInf table"
-            EventLogger.LogEvent(EventLogger.EventSeverity.Debug, mstrLastMessage)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage)
             Return UDIToolkit.FindResults.Success
 
         Catch ex As Exception
@@ -282,7 +282,7 @@ Class UDINetInf
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 End If
-                EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "NetInf record successfully added to database")
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "NetInf record successfully added to database")
             Else
                 'set the NetInf.Crtm and the NetInf.Edtm
                 If Not IDEFNetInf.Add(Database, DatabaseAddConstants.NoAutomaticDate) Then
@@ -294,7 +294,7 @@ Class UDINetInf
                 End If
             End If
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Record successfully saved to NetInf table.")
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to NetInf table.")
             Return True
 
         Catch ex As Exception
@@ -332,7 +332,7 @@ Class UDINetInf
             ' The check only runs when the incoming Edtm was flagged.
             If IDEFNetInf.Edtm <= DBNetInf.Edtm Then
                 mstrLastMessage = "Stale NetInf data detected - Update Aborted"
-                EventLogger.LogEvent(EventLogger.EventSeverity.Debug, mstrLastMessage & ControlChars.CrLf & "Edit Times: IDEF[" & IDEFNetInf.Edtm.ToString & "] <= DB[" & DBNetInf.Edtm.ToString & "]")
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & ControlChars.CrLf & "Edit Times: IDEF[" & IDEFNetInf.Edtm.ToString & "] <= DB[" & DBNetInf.Edtm.ToString & "]")
                 Return True
             End If
         End If
@@ -342,7 +342,7 @@ Class UDINetInf
         If UpdateFields = False Then
             ' exit here if not to update existing records
             mstrLastMessage = "NetInf record found - Updates Disabled!"
-            EventLogger.LogEvent(EventLogger.EventSeverity.Debug, mstrLastMessage)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage)
             Return True
         End If
 
@@ -354,7 +354,7 @@ Class UDINetInf
                     ' The flag on the database side marks this column as changed for the Edit
                     ' call. The same pattern repeats for each field below.
                     DBNetInf.CrtmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "NetInf.Crtm field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "NetInf.Crtm field updated!")
                 End If
             End If
 
@@ -363,7 +363,7 @@ Class UDINetInf
                     mblnRecordChanged = True
                     DBNetInf.Edtm = IDEFNetInf.Edtm
                     DBNetInf.EdtmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "NetInf.Edtm field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "NetInf.Edtm field updated!")
                 End If
             End If
 
@@ -372,7 +372,7 @@ Class UDINetInf
                     mblnRecordChanged = True
                     DBNetInf.Text = IDEFNetInf.Text
                     DBNetInf.TextFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "NetInf.Text field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "NetInf.Text field updated!")
                 End If
             End If
 
@@ -381,7 +381,7 @@ Class UDINetInf
                     mblnRecordChanged = True
                     DBNetInf.Abbr = IDEFNetInf.Abbr
                     DBNetInf.AbbrFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "NetInf.Abbr field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "NetInf.Abbr field updated!")
                 End If
             End If
 
@@ -390,7 +390,7 @@ Class UDINetInf
                     mblnRecordChanged = True
                     DBNetInf.Fctr = IDEFNetInf.Fctr
                     DBNetInf.FctrFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "NetInf.Fctr field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "NetInf.Fctr field updated!")
                 End If
             End If
 
@@ -402,7 +402,7 @@ Class UDINetInf
                     mblnRecordChanged = True
                     DBNetInf.User = IDEFNetInf.User
                     DBNetInf.UserFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "NetInf.User field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "NetInf.User field updated!")
                 End If
             End If
 
@@ -411,7 +411,7 @@ Class UDINetInf
                     mblnRecordChanged = True
                     DBNetInf.Dsbl = IDEFNetInf.Dsbl
                     DBNetInf.DsblFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "NetInf.Dsbl field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "NetInf.Dsbl field updated!")
                 End If
             End If
 
@@ -420,7 +420,7 @@ Class UDINetInf
                     mblnRecordChanged = True
                     DBNetInf.Rfc = IDEFNetInf.Rfc
                     DBNetInf.RfcFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "NetInf.Rfc field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "NetInf.Rfc field updated!")
                 End If
             End If
 
@@ -432,7 +432,7 @@ Class UDINetInf
                     mblnRecordChanged = True
                     DBNetInf.User = IDEFNetInf.User
                     DBNetInf.UserFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "NetInf.User field updated!")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "NetInf.User field updated!")
                 End If
             End If
 
@@ -440,13 +440,13 @@ Class UDINetInf
             If Not mblnRecordChanged Then
                 ' No changes found to write back to the database.
                 ' Don't force the update.
-                EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "The NetInf record matches the record in the database - no update performed")
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The NetInf record matches the record in the database - no update performed")
                 Return True
             End If
 
             If UpdateFields = False Then
                 ' Changes required while ovveride is set.  Do not update if ovveride is set.
-                EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "The NetInf table not updated - UpdateFields Flag is False")
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The NetInf table not updated - UpdateFields Flag is False")
                 Return True
             End If
 
@@ -459,7 +459,7 @@ Class UDINetInf
                 Return False
             End If
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.Debug, "NetInf record successfully updated")
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "NetInf record successfully updated")
             Return True
 
         Catch ex As Exception

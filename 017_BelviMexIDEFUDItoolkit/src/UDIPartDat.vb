@@ -52,11 +52,11 @@ Friend Class UDIPartDat
 		mstrLastMessage = ""
 		mblnRetryDocument = False
 
-		EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "Processing PartDat record!", False)
+		EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Processing PartDat record!", False)
 
 		' An absent record is reported as success so the rest of the document can go on.
 		If IDEFPartDat Is Nothing Then
-			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat record not available", False)
+			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat record not available", False)
 			Return True
 		End If
 
@@ -89,7 +89,7 @@ Friend Class UDIPartDat
 			Case UDIToolkit.FindResults.MissingRequiredKey
 				mblnError = True
 				mstrLastMessage = "Missing Required Keys for PartDat record"
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, mstrLastMessage, False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
 
 				Process = False
 
@@ -98,7 +98,7 @@ Friend Class UDIPartDat
 				' inserted here. It sets ReferenceNotFound and RetryDocument without setting
 				' Error, so the caller can process the document again later.
 				If SubType.Length > 0 And StrComp(SubType, "PartDat", CompareMethod.Text) <> 0 Then
-					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "Add Record Skipped for PartDat because it was sourced from " & SubType & " table", False)
+					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for PartDat because it was sourced from " & SubType & " table", False)
 					meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
 					mblnRetryDocument = True
 					Process = False
@@ -112,7 +112,7 @@ Friend Class UDIPartDat
 				' Found through another table, so the stored record is attached to the document
 				' record and no update is made.
 				If SubType.Length > 0 And StrComp(SubType, "PartDat", CompareMethod.Text) <> 0 Then
-					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "Update Record Skipped for PartDat because it was sourced from " & SubType & " table", False)
+					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for PartDat because it was sourced from " & SubType & " table", False)
 
 					IDEFPartDat.AddRec(DBPartDat)
 					Process = True
@@ -134,7 +134,7 @@ Friend Class UDIPartDat
 			Case Else
 				mblnError = True
 				mblnRetryDocument = False
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seError, "Unrecognized FindResult Processed!", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
 				meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
 				Process = False
 		End Select
@@ -151,7 +151,7 @@ Friend Class UDIPartDat
 				If IDEFPartDat.Name.Length > 0 Then
 					DBPartDat.Name = IDEFPartDat.Name
 					DBPartDat.NameFlag = SQLFlagConstants.WhereEqual
-					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "Setting PartDat.Name = '" & IDEFPartDat.Name.ToString & "'", False)
+					EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Setting PartDat.Name = '" & IDEFPartDat.Name.ToString & "'", False)
 				Else
 					DBPartDat.Name = ""
 					DBPartDat.NameFlag = SQLFlagConstants.WhereEqual
@@ -163,7 +163,7 @@ Friend Class UDIPartDat
 						Return UDIToolkit.FindResults.Success
 					Else
 						mstrLastMessage = "Missing unique key PartDat.Name"
-						EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PartDat.FindRecord", "Parsed from XML", IDEFPartDat) & vbCrLf & "Search " & GetRecordDetail("PartDat.FindRecord", "Parsed from XML", DBPartDat), False)
+						EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PartDat.FindRecord", "Parsed from XML", IDEFPartDat) & vbCrLf & "Search " & GetRecordDetail("PartDat.FindRecord", "Parsed from XML", DBPartDat), False)
 						meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
 						Return UDIToolkit.FindResults.MissingRequiredKey
 					End If
@@ -175,12 +175,12 @@ Friend Class UDIPartDat
 
 			If DBPartDat.Find(Database, 0) = False Then
 				mstrLastMessage = "Record not found in PartDat table"
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PartDat.FindRecord", "Parsed from XML", IDEFPartDat) & vbCrLf & "Search " & GetRecordDetail("PartDat.FindRecord", "Parsed from XML", DBPartDat), False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PartDat.FindRecord", "Parsed from XML", IDEFPartDat) & vbCrLf & "Search " & GetRecordDetail("PartDat.FindRecord", "Parsed from XML", DBPartDat), False)
 				meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
 				Return UDIToolkit.FindResults.RecordNotFound
 			Else
 				mstrLastMessage = "Record found in PartDat table"
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, mstrLastMessage, False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
 				Return UDIToolkit.FindResults.Success
 			End If
 		Catch ex As Exception
@@ -237,14 +237,14 @@ Friend Class UDIPartDat
             If IDEFPartDat.Part <> 0 Then
                 ' A document Part number is inserted as the key. When Part is 0, the add below
                 ' runs without AllowSpecifiedKey.
-                If IDEFPartDat.Add(Database, DatabaseAddConstants.AllowSpecifiedKey Or DatabaseAddConstants.NoAutomaticDate) = False Then
+                If IDEFPartDat.Add(Database, DatabaseAddConstants.NoAutomaticID Or DatabaseAddConstants.NoAutomaticDate) = False Then
                     mblnError = True
                     mblnRetryDocument = True
                     mstrLastMessage = "Failure adding PartDat record.  Will Retry." & vbCrLf & GetRecordDetail("PartDat.AddRecord", "Parsed from XML", IDEFPartDat) & vbCrLf & mstrLastMessage
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat record successfully added to database", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat record successfully added to database", False)
                 End If
             Else
                 If IDEFPartDat.Add(Database, DatabaseAddConstants.NoAutomaticDate) = False Then
@@ -256,7 +256,7 @@ Friend Class UDIPartDat
                 End If
             End If
 
-			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "Record successfully saved to PartDat table.", False)
+			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to PartDat table.", False)
 			Return True
 		Catch ex As Exception
 			mblnRetryDocument = True
@@ -274,14 +274,14 @@ Friend Class UDIPartDat
 		' no retry is set. The check applies only when the document supplied Edtm.
 		If (IDEFPartDat.EdtmFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso IDEFPartDat.Edtm <= DBPartDat.Edtm Then
 			mstrLastMessage = "Stale PartDat data detected - Update Aborted"
-			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFPartDat.Edtm.ToString & "] <= DB[" & DBPartDat.Edtm.ToString & "]", False)
+			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFPartDat.Edtm.ToString & "] <= DB[" & DBPartDat.Edtm.ToString & "]", False)
 			Return True
 		End If
 
 		' With updates disabled, a found record is left as stored and counted as success.
 		If UpdateFields = False Then
 			mstrLastMessage = "PartDat record found - Updates Disabled!"
-			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, mstrLastMessage, False)
+			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
 			Return True
 		End If
 
@@ -303,88 +303,88 @@ Friend Class UDIPartDat
 				blnRecordUpdated = True
 				DBPartDat.Crtm = IDEFPartDat.Crtm
 				DBPartDat.CrtmFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat.Crtm field updated!", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat.Crtm field updated!", False)
 			End If
 
 			If (IDEFPartDat.EdtmFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso DBPartDat.Edtm <> IDEFPartDat.Edtm Then
 				blnRecordUpdated = True
 				DBPartDat.Edtm = IDEFPartDat.Edtm
 				DBPartDat.EdtmFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat.Edtm field updated!", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat.Edtm field updated!", False)
 			End If
 
 			If (IDEFPartDat.DivFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso DBPartDat.Div <> IDEFPartDat.Div Then
 				blnRecordUpdated = True
 				DBPartDat.Div = IDEFPartDat.Div
 				DBPartDat.DivFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat.Div field updated!", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat.Div field updated!", False)
 			End If
 
 			If (IDEFPartDat.PtgpFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso DBPartDat.Ptgp <> IDEFPartDat.Ptgp Then
 				blnRecordUpdated = True
 				DBPartDat.Ptgp = IDEFPartDat.Ptgp
 				DBPartDat.PtgpFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat.Ptgp field updated!", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat.Ptgp field updated!", False)
 			End If
 
 			If (IDEFPartDat.TextFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso DBPartDat.Text <> IDEFPartDat.Text Then
 				blnRecordUpdated = True
 				DBPartDat.Text = IDEFPartDat.Text
 				DBPartDat.TextFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat.Text field updated!", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat.Text field updated!", False)
 			End If
 
 			If (IDEFPartDat.AbbrFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso DBPartDat.Abbr <> IDEFPartDat.Abbr Then
 				blnRecordUpdated = True
 				DBPartDat.Abbr = IDEFPartDat.Abbr
 				DBPartDat.AbbrFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat.Abbr field updated!", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat.Abbr field updated!", False)
 			End If
 
 			If (IDEFPartDat.FctrFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso DBPartDat.Fctr <> IDEFPartDat.Fctr Then
 				blnRecordUpdated = True
 				DBPartDat.Fctr = IDEFPartDat.Fctr
 				DBPartDat.FctrFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat.Fctr field updated!", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat.Fctr field updated!", False)
 			End If
 
 			If (IDEFPartDat.UserFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso DBPartDat.User <> IDEFPartDat.User Then
 				blnRecordUpdated = True
 				DBPartDat.User = IDEFPartDat.User
 				DBPartDat.UserFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat.User field updated!", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat.User field updated!", False)
 			End If
 
 			If (IDEFPartDat.DsblFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso DBPartDat.Dsbl <> IDEFPartDat.Dsbl Then
 				blnRecordUpdated = True
 				DBPartDat.Dsbl = IDEFPartDat.Dsbl
 				DBPartDat.DsblFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat.Dsbl field updated!", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat.Dsbl field updated!", False)
 			End If
 
 			If (IDEFPartDat.RfcFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso DBPartDat.Rfc <> IDEFPartDat.Rfc Then
 				blnRecordUpdated = True
 				DBPartDat.Rfc = IDEFPartDat.Rfc
 				DBPartDat.RfcFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat.Rfc field updated!", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat.Rfc field updated!", False)
 			End If
 
 			If (IDEFPartDat.UserFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso DBPartDat.User <> IDEFPartDat.User Then
 				blnRecordUpdated = True
 				DBPartDat.User = IDEFPartDat.User
 				DBPartDat.UserFlag = SQLFlagConstants.UpdateField
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat.User field updated!", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat.User field updated!", False)
 			End If
 
 			' No edit is issued when nothing differs, which avoids a write for every repeat
 			' document.
 			If blnRecordUpdated = False Then
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "The PartDat record matches the record in the database - no update performed", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "The PartDat record matches the record in the database - no update performed", False)
 				Return True
 			End If
 
 			If UpdateFields = False Then
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "The PartDat table not updated - UpdateFields Flag is False", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "The PartDat table not updated - UpdateFields Flag is False", False)
 				Return True
 			End If
 
@@ -396,7 +396,7 @@ Friend Class UDIPartDat
 				meStatusCode = UDIToolkit.StatusCodes.scUpdateFailure
 				Return False
 			Else
-				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.seDebug, "PartDat record successfully updated", False)
+				EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartDat record successfully updated", False)
 			End If
 
 			Return True

@@ -2,6 +2,7 @@ Imports BelviMex
 Imports BelviMex.IDEF
 Imports BelviMex.Interop.quameTo
 Imports BelviMex.Diagnostics.EventLogger.EventSeverity
+Imports BelviMex.IDEF.UDItoolkit.UDIToolkit
 
 
 ''' <summary>
@@ -60,10 +61,10 @@ Friend Class UDIPartLot
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(eiuInformation, "Processing PartLot record!", False)
+        EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing PartLot record!", False)
         ' A missing record is not a failure: it returns True with no error or retry.
         If (IDEFPartLot Is Nothing) Then
-            EventLogger.LogEvent(eiuInformation, "PartLot record not available", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot record not available", False)
             Return True
         End If
 
@@ -109,7 +110,7 @@ Friend Class UDIPartLot
                 '+-----------------------------------------------------------------------------+
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for PartLot record"
-                EventLogger.LogEvent(eiuInformation, mstrLastMessage, False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Process = False
             Case FindResults.RecordNotFound
                 '+-----------------------------------------------------------------------------+
@@ -120,7 +121,7 @@ Friend Class UDIPartLot
                     ' reached from another table fails here with RetryDocument set and
                     ' scReferenceNotFound, so a later pass can look for the row again. Error stays
                     ' False.
-                    EventLogger.LogEvent(eiuInformation, "Add Record Skipped for PartLot because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Add Record Skipped for PartLot because it was sourced from " & SubType & " table", False)
                     meStatusCode = StatusCodes.scReferenceNotFound
                     mblnRetryDocument = True
                     Process = False
@@ -142,7 +143,7 @@ Friend Class UDIPartLot
                 If SubType.Length > 0 And StrComp(SubType, "PartLot", CompareMethod.Text) <> 0 Then
                     ' A lot reached from another table is never edited. The found row is passed to
                     ' IDEFPartLot.AddRec and the call reports success.
-                    EventLogger.LogEvent(eiuInformation, "Update Record Skipped for PartLot because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Update Record Skipped for PartLot because it was sourced from " & SubType & " table", False)
 
                     '+-----------------------------------------------------------------------------+
                     '| Add VisionPQ PartLot and TimeStamp to RecordSet                             |
@@ -180,7 +181,7 @@ Friend Class UDIPartLot
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(eiuError, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = StatusCodes.scFindRecordException
                 Process = False
         End Select
@@ -219,7 +220,7 @@ Friend Class UDIPartLot
                         ' a part must be specified in order for
                         ' the lot name to be resolved
                         mstrLastMessage = "Missing Required key PartLot.Part"
-                        EventLogger.LogEvent(eiuInformation, mstrLastMessage & vbCrLf & _
+                        EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & _
                             "Parsed " & GetRecordDetail("PartLot.FindRecord", "Parsed from XML", IDEFPartLot) & vbCrLf & _
                             "Search " & GetRecordDetail("PartLot.FindRecord", "Parsed from XML", DBPartLot), False)
                         meStatusCode = StatusCodes.scMissingForeignKey
@@ -232,7 +233,7 @@ Friend Class UDIPartLot
                             ' to find the lot, compare the name
                             DBPartLot.Name = IDEFPartLot.Name
                             DBPartLot.NameFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereEqual
-                            EventLogger.LogEvent(eiuInformation, "Setting PartLot.Name = '" & IDEFPartLot.Name.ToString & "'", False)
+                            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Setting PartLot.Name = '" & IDEFPartLot.Name.ToString & "'", False)
                         Else
                             ' The name becomes an empty search value, but for a record reached
                             ' from another table the method returns Success before Find runs, so
@@ -250,7 +251,7 @@ Friend Class UDIPartLot
                                 Return FindResults.Success
                             End If
                             mstrLastMessage = "Missing unique key PartLot.Name"
-                            EventLogger.LogEvent(eiuInformation, mstrLastMessage & vbCrLf & _
+                            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & _
                                 "Parsed " & GetRecordDetail("PartLot.FindRecord", "Parsed from XML", IDEFPartLot) & vbCrLf & _
                                 "Search " & GetRecordDetail("PartLot.FindRecord", "Parsed from XML", DBPartLot), False)
                             meStatusCode = StatusCodes.scMissingUniqueKey
@@ -260,7 +261,7 @@ Friend Class UDIPartLot
                 Else
                     ' no part dat? it's a required field!
                     mstrLastMessage = "Missing Required key PartLot.Part"
-                    EventLogger.LogEvent(eiuInformation, mstrLastMessage & vbCrLf & _
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & _
                         "Parsed " & GetRecordDetail("PartLot.FindRecord", "Parsed from XML", IDEFPartLot) & vbCrLf & _
                         "Search " & GetRecordDetail("PartLot.FindRecord", "Parsed from XML", DBPartLot), False)
                     meStatusCode = StatusCodes.scMissingForeignKey
@@ -274,7 +275,7 @@ Friend Class UDIPartLot
                 '| Record was not found in the datanase                                    |
                 '+-----------------------------------------------------------------------------+
                 mstrLastMessage = "Record not found in PartLot table"
-                EventLogger.LogEvent(eiuInformation, mstrLastMessage & vbCrLf & _
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & _
                     "Parsed " & GetRecordDetail("PartLot.FindRecord", "Parsed from XML", IDEFPartLot) & vbCrLf & _
                     "Search " & GetRecordDetail("PartLot.FindRecord", "Parsed from XML", DBPartLot), False)
                 meStatusCode = StatusCodes.scRecordNotFound
@@ -285,7 +286,7 @@ Friend Class UDIPartLot
                 '+-----------------------------------------------------------------------------+
             Else
                 mstrLastMessage = "Record found in PartLot table"
-                EventLogger.LogEvent(eiuInformation, mstrLastMessage, False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Return FindResults.Success
             End If
         Catch exc As System.Exception
@@ -376,7 +377,7 @@ Friend Class UDIPartLot
                     meStatusCode = StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(eiuInformation, "PartLot record successfully added to database", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot record successfully added to database", False)
                 End If
             Else
                 If Not IDEFPartLot.Add(Database, DatabaseAddConstants.NoAutomaticDate) Then
@@ -389,7 +390,7 @@ Friend Class UDIPartLot
             End If
 
             'the record has been successfully saved to the database
-            EventLogger.LogEvent(eiuInformation, "Record successfully saved to PartLot table.", False)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to PartLot table.", False)
 
             Return True
 
@@ -427,7 +428,7 @@ Friend Class UDIPartLot
             ' is treated as handled. The incoming Edtm was converted to UTC in Process when the
             ' caller supplied it; the stored value is compared as read.
             mstrLastMessage = "Stale PartLot data detected - Update Aborted"
-            EventLogger.LogEvent(eiuInformation, mstrLastMessage & vbCrLf & _
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & _
                 "Edit Times: IDEF[" & IDEFPartLot.Edtm.ToString & "] <= DB[" & DBPartLot.Edtm.ToString & "]", False)
             Return True
         Else
@@ -438,7 +439,7 @@ Friend Class UDIPartLot
                 ' Disabled updates return before any comparison and report success with no error
                 ' or retry.
                 mstrLastMessage = "PartLot record found - Updates Disabled!"
-                EventLogger.LogEvent(eiuInformation, mstrLastMessage, False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Return True
             End If
         End If
@@ -472,7 +473,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Crtm = IDEFPartLot.Crtm
                     DBPartLot.CrtmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Crtm field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Crtm field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.EdtmFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -480,7 +481,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Edtm = IDEFPartLot.Edtm
                     DBPartLot.EdtmFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Edtm field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Edtm field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.SiteFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -488,7 +489,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Site = IDEFPartLot.Site
                     DBPartLot.SiteFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Site field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Site field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.TextFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -496,7 +497,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Text = IDEFPartLot.Text
                     DBPartLot.TextFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Text field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Text field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.AbbrFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -504,7 +505,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Abbr = IDEFPartLot.Abbr
                     DBPartLot.AbbrFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Abbr field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Abbr field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.FctrFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -512,7 +513,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Fctr = IDEFPartLot.Fctr
                     DBPartLot.FctrFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Fctr field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Fctr field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.PrcsFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -520,7 +521,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Prcs = IDEFPartLot.Prcs
                     DBPartLot.PrcsFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Prcs field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Prcs field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.SizeFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -528,7 +529,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Size = IDEFPartLot.Size
                     DBPartLot.SizeFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Size field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Size field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.CostFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -536,7 +537,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Cost = IDEFPartLot.Cost
                     DBPartLot.CostFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Cost field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Cost field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.HoldFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -546,7 +547,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Hold = IDEFPartLot.Hold
                     DBPartLot.HoldFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Hold field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Hold field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.RtestFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -554,7 +555,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Rtest = IDEFPartLot.Rtest
                     DBPartLot.RtestFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Rtest field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Rtest field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.CtestFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -562,7 +563,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Ctest = IDEFPartLot.Ctest
                     DBPartLot.CtestFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Ctest field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Ctest field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.RcpntFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -570,7 +571,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Rcpnt = IDEFPartLot.Rcpnt
                     DBPartLot.RcpntFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Rcpnt field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Rcpnt field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.CcpntFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -578,7 +579,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Ccpnt = IDEFPartLot.Ccpnt
                     DBPartLot.CcpntFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Ccpnt field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Ccpnt field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.ClosedFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -586,7 +587,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Closed = IDEFPartLot.Closed
                     DBPartLot.ClosedFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Closed field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Closed field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.UserFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -594,7 +595,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.User = IDEFPartLot.User
                     DBPartLot.UserFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.User field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.User field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.DsblFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -602,7 +603,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Dsbl = IDEFPartLot.Dsbl
                     DBPartLot.DsblFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Dsbl field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Dsbl field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.RfcFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -610,7 +611,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Rfc = IDEFPartLot.Rfc
                     DBPartLot.RfcFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Rfc field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Rfc field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.QuantityFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -618,7 +619,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Quantity = IDEFPartLot.Quantity
                     DBPartLot.QuantityFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Quantity field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Quantity field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.UtypFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -626,7 +627,7 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.Utyp = IDEFPartLot.Utyp
                     DBPartLot.UtypFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.Utyp field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.Utyp field updated!", False)
                 End If
             End If
             If ((IDEFPartLot.UserFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) Then
@@ -634,18 +635,18 @@ Friend Class UDIPartLot
                     blnRecordDifferences = True
                     DBPartLot.User = IDEFPartLot.User
                     DBPartLot.UserFlag = SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(eiuInformation, "PartLot.User field updated!", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot.User field updated!", False)
                 End If
             End If
 
 
             ' When nothing differs, no Edit is issued and StatusCode keeps scNone.
             If Not blnRecordDifferences Then
-                EventLogger.LogEvent(eiuInformation, "The PartLot record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The PartLot record matches the record in the database - no update performed", False)
                 Return True
             Else
                 If Not UpdateFields Then
-                    EventLogger.LogEvent(eiuInformation, "The PartLot table not updated - UpdateFields Flag is False", False)
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The PartLot table not updated - UpdateFields Flag is False", False)
                     Return True
                 Else
                     ' A failed Edit sets Error, RetryDocument and scUpdateFailure.
@@ -660,7 +661,7 @@ Friend Class UDIPartLot
                         '+-----------------------------------------------------------------------------+
                         '| The record has been successfully updated in the Database                    |
                         '+-----------------------------------------------------------------------------+
-                        EventLogger.LogEvent(eiuInformation, "PartLot record successfully updated", False)
+                        EventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartLot record successfully updated", False)
                         Return True
                     End If
                 End If

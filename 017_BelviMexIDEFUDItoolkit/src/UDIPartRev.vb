@@ -141,7 +141,7 @@ Friend Class UDIPartRev
             Case Else                                               'Unrecognized Response...Error
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 blnResult = False
 
@@ -255,7 +255,7 @@ Friend Class UDIPartRev
             ' A nonzero Ptrv is the same key FindRecord searched by, so the insert passes
             ' NoIncrement to keep it. Otherwise only NoAutomaticDate is passed.
             If IDEFPartRev.Ptrv <> 0 Then   'User supplied their own Ptrv value
-                If Not IDEFPartRev.Add(Database, DatabaseAddConstants.NoAutomaticDate Or DatabaseAddConstants.NoIncrement) Then
+                If Not IDEFPartRev.Add(Database, DatabaseAddConstants.NoAutomaticDate Or DatabaseAddConstants.NoAutomaticID) Then
                     mblnError = True
                     mblnRetryDocument = True
                     ' The previous message is appended, so earlier context from FindRecord is

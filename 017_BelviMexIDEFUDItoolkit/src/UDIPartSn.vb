@@ -60,11 +60,11 @@ Friend Class UDIPartSn
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "Processing PartSn record!")
+        EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Processing PartSn record!")
 
         ' An absent record is not an error, so the call succeeds and does nothing.
         If IDEFPartSn Is Nothing Then
-            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "PartSn record not available")
+            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartSn record not available")
             Return True
         End If
         ' The header create and edit times and the user are stamped only when SubType is "PartSn"
@@ -103,7 +103,7 @@ Friend Class UDIPartSn
             Case UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for PartSn record"
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
                 blnResult = False
             Case UDIToolkit.FindResults.RecordNotFound
                 ' An empty SubType or "PartSn" means this record is the primary row. Any other
@@ -111,7 +111,7 @@ Friend Class UDIPartSn
                 If SubType.Length > 0 _
                  And StrComp(SubType, "PartSn", CompareMethod.Text) <> 0 Then
                     ' no add for referenced records
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "Add Record Skipped for PartSn because it was sourced from " & SubType & " table")
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for PartSn because it was sourced from " & SubType & " table")
                     ' A missing referenced row sets a retry and the scReferenceNotFound status but
                     ' does not set the Error flag.
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
@@ -127,7 +127,7 @@ Friend Class UDIPartSn
                 ' AddRec, and the step counts as success.
                 If SubType.Length > 0 _
                  And StrComp(SubType, "PartSn", CompareMethod.Text) <> 0 Then
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "Update Record Skipped for PartSn because it was sourced from " & SubType & " table")
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for PartSn because it was sourced from " & SubType & " table")
                     IDEFPartSn.AddRec(DBPartSn)
                     blnResult = True
                 Else
@@ -142,7 +142,7 @@ Friend Class UDIPartSn
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esError, "Unrecognized FindResult Processed!")
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!")
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 blnResult = False
         End Select
@@ -172,7 +172,7 @@ Friend Class UDIPartSn
                     ' as a missing foreign key and no retry is set.
                     If DBPartDat Is Nothing OrElse DBPartDat.Part = 0 Then
                         mstrLastMessage = "Missing Required key PartSn.Part"
-                        EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PartSn.FindRecord", "Parsed from XML", IDEFPartSn) & vbCrLf & "Search " & GetRecordDetail("PartSn.FindRecord", "Parsed from XML", DBPartSn))
+                        EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PartSn.FindRecord", "Parsed from XML", IDEFPartSn) & vbCrLf & "Search " & GetRecordDetail("PartSn.FindRecord", "Parsed from XML", DBPartSn))
                         meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey
                         Return UDIToolkit.FindResults.MissingRequiredKey
                     Else
@@ -181,7 +181,7 @@ Friend Class UDIPartSn
                         If IDEFPartSn.Name.Length > 0 Then
                             .Name = IDEFPartSn.Name
                             .NameFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereEqual
-                            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "Setting PartSn.Name = '" & IDEFPartSn.Name.ToString & "'")
+                            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Setting PartSn.Name = '" & IDEFPartSn.Name.ToString & "'")
                         Else
                             .Name = ""
                             .NameFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereEqual
@@ -195,7 +195,7 @@ Friend Class UDIPartSn
                                 ' A primary record with neither Sn nor Name cannot be identified,
                                 ' so it is reported as a missing unique key.
                                 mstrLastMessage = "Missing unique key PartSn.Name"
-                                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PartSn.FindRecord", "Parsed from XML", IDEFPartSn) & vbCrLf & "Search " & GetRecordDetail("PartSn.FindRecord", "Parsed from XML", DBPartSn))
+                                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PartSn.FindRecord", "Parsed from XML", IDEFPartSn) & vbCrLf & "Search " & GetRecordDetail("PartSn.FindRecord", "Parsed from XML", DBPartSn))
                                 meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
                                 Return UDIToolkit.FindResults.MissingRequiredKey
                             End If
@@ -207,12 +207,12 @@ Friend Class UDIPartSn
                 ' comparison work against.
                 If Not .Find(Database) Then
                     mstrLastMessage = "Record not found in PartSn table"
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PartSn.FindRecord", "Parsed from XML", IDEFPartSn) & vbCrLf & "Search " & GetRecordDetail("PartSn.FindRecord", "Parsed from XML", DBPartSn))
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PartSn.FindRecord", "Parsed from XML", IDEFPartSn) & vbCrLf & "Search " & GetRecordDetail("PartSn.FindRecord", "Parsed from XML", DBPartSn))
                     meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                     Return UDIToolkit.FindResults.RecordNotFound
                 End If
                 mstrLastMessage = "Record found in PartSn table"
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
                 Return UDIToolkit.FindResults.Success
             End With
         Catch ex As Exception
@@ -259,7 +259,7 @@ Friend Class UDIPartSn
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "PartSn record successfully added to database")
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartSn record successfully added to database")
                 End If
             Else
                 If Not IDEFPartSn.Add(Database, BelviMex.Interop.quameTo.DatabaseAddConstants.NoAutomaticDate) Then
@@ -270,7 +270,7 @@ Friend Class UDIPartSn
                     Return False
                 End If
             End If
-            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "Record successfully saved to PartSn table.")
+            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to PartSn table.")
             Return True
         Catch ex As Exception
             mblnRetryDocument = True
@@ -298,13 +298,13 @@ Friend Class UDIPartSn
         If (IDEFPartSn.EdtmFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField _
          AndAlso IDEFPartSn.Edtm <= DBPartSn.Edtm Then
             mstrLastMessage = "Stale PartSn data detected - Update Aborted"
-            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFPartSn.Edtm.ToString & "] <= DB[" & DBPartSn.Edtm.ToString & "]")
+            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFPartSn.Edtm.ToString & "] <= DB[" & DBPartSn.Edtm.ToString & "]")
             Return True
         End If
         ' With updates disabled, a found record is left unchanged and the call still succeeds.
         If Not UpdateFields Then
             mstrLastMessage = "PartSn record found - Updates Disabled!"
-            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage)
+            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
             Return True
         End If
 
@@ -322,7 +322,7 @@ Friend Class UDIPartSn
                     blnUpdated = True
                     .Crtm = IDEFPartSn.Crtm
                     .CrtmFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "PartSn.Crtm field updated!")
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartSn.Crtm field updated!")
                 End If
                 ' UPDATE :: PartSn.Edtm
                 If (IDEFPartSn.EdtmFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField _
@@ -330,7 +330,7 @@ Friend Class UDIPartSn
                     blnUpdated = True
                     .Edtm = IDEFPartSn.Edtm
                     .EdtmFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "PartSn.Edtm field updated!")
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartSn.Edtm field updated!")
                 End If
                 ' UPDATE :: PartSn.Flag
                 If (IDEFPartSn.FlagFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField _
@@ -338,7 +338,7 @@ Friend Class UDIPartSn
                     blnUpdated = True
                     .Flag = IDEFPartSn.Flag
                     .FlagFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "PartSn.Flag field updated!")
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartSn.Flag field updated!")
                 End If
                 ' UPDATE :: PartSn.User
                 If (IDEFPartSn.UserFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField _
@@ -346,7 +346,7 @@ Friend Class UDIPartSn
                     blnUpdated = True
                     .User = IDEFPartSn.User
                     .UserFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "PartSn.User field updated!")
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartSn.User field updated!")
                 End If
                 ' UPDATE :: PartSn.Dsbl
                 If (IDEFPartSn.DsblFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField _
@@ -354,7 +354,7 @@ Friend Class UDIPartSn
                     blnUpdated = True
                     .Dsbl = IDEFPartSn.Dsbl
                     .DsblFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "PartSn.Dsbl field updated!")
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartSn.Dsbl field updated!")
                 End If
                 ' UPDATE :: PartSn.Rfc
                 If (IDEFPartSn.RfcFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField _
@@ -362,7 +362,7 @@ Friend Class UDIPartSn
                     blnUpdated = True
                     .Rfc = IDEFPartSn.Rfc
                     .RfcFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "PartSn.Rfc field updated!")
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartSn.Rfc field updated!")
                 End If
                 ' UPDATE :: PartSn.User
                 If (IDEFPartSn.UserFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField _
@@ -370,15 +370,15 @@ Friend Class UDIPartSn
                     blnUpdated = True
                     .User = IDEFPartSn.User
                     .UserFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "PartSn.User field updated!")
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartSn.User field updated!")
                 End If
 
                 ' When no field differs, Edit is never called and the result is success.
                 If Not blnUpdated Then
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "The PartSn record matches the record in the database - no update performed")
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "The PartSn record matches the record in the database - no update performed")
                     Return True
                 ElseIf Not UpdateFields Then
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "The PartSn table not updated - UpdateFields Flag is False")
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "The PartSn table not updated - UpdateFields Flag is False")
                     Return True
                 ElseIf Not .Edit(Database) Then
                     mblnError = True
@@ -387,7 +387,7 @@ Friend Class UDIPartSn
                     meStatusCode = UDIToolkit.StatusCodes.scUpdateFailure
                     Return False
                 End If
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.esVerbose, "PartSn record successfully updated")
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "PartSn record successfully updated")
                 Return True
             End With
         Catch ex As Exception

@@ -1,3 +1,5 @@
+Imports BelviMex.IDEF.UDItoolkit.UDIToolkit
+
 ''' <summary>
 ''' Turns one imported PrcsDat record into an insert, an update or a skip. Error, ErrorMessage,
 ''' StatusCode and RetryDocument describe the most recent Process call, so read them before the next
@@ -65,11 +67,11 @@ Friend Class UDIPrcsDat
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "Processing PrcsDat record!")
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing PrcsDat record!")
 
         ' Validate that we have a valid PrcsDat instance
         If IDEFPrcsDat Is Nothing Then
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat record not available")
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat record not available")
             ' A missing record is treated as nothing to do rather than a failure, so Error and
             ' RetryDocument stay False.
             Return True
@@ -108,7 +110,7 @@ Friend Class UDIPrcsDat
             Case FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for PrcsDat record"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, mstrLastMessage)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
                 blnResult = False
 
             Case Is = FindResults.RecordNotFound
@@ -116,7 +118,7 @@ Friend Class UDIPrcsDat
                 ' table skips the insert. That path returns False with RetryDocument set but
                 ' leaves Error False, so callers must read both flags.
                 If SubType.Length > 0 And StrComp(SubType, "PrcsDat", CompareMethod.Text) <> 0 Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "Add Record Skipped for PrcsDat because it was sourced from " & SubType & " table")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for PrcsDat because it was sourced from " & SubType & " table")
                     meStatusCode = StatusCodes.scReferenceNotFound
                     mblnRetryDocument = True
                     blnResult = False
@@ -128,7 +130,7 @@ Friend Class UDIPrcsDat
 
             Case Is = FindResults.Success
                 If SubType.Length > 0 And StrComp(SubType, "PrcsDat", CompareMethod.Text) <> 0 Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "Update Record Skipped for PrcsDat because it was sourced from " & SubType & " table")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for PrcsDat because it was sourced from " & SubType & " table")
                     ' The database row is not modified for records from another source table, and
                     ' the result is True.
                     IDEFPrcsDat.AddRec(DBPrcsDat)
@@ -164,7 +166,7 @@ Friend Class UDIPrcsDat
 
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, "Unrecognized FindResult Processed!")
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!")
                 meStatusCode = StatusCodes.scFindRecordException
                 blnResult = False
         End Select
@@ -191,7 +193,7 @@ Friend Class UDIPrcsDat
                 If IDEFPrcsDat.Name.Length > 0 Then
                     DBPrcsDat.Name = IDEFPrcsDat.Name
                     DBPrcsDat.NameFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereEqual
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "Setting PrcsDat.Name = '" & IDEFPrcsDat.Name.ToString & "'")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Setting PrcsDat.Name = '" & IDEFPrcsDat.Name.ToString & "'")
                 Else
                     DBPrcsDat.Name = ""
                     DBPrcsDat.NameFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereEqual
@@ -203,7 +205,7 @@ Friend Class UDIPrcsDat
                         Return FindResults.Success
                     Else
                         mstrLastMessage = "Missing unique key PrcsDat.Name"
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, _
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                                                         mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PrcsDat.FindRecord", "Parsed from XML", IDEFPrcsDat) & vbCrLf & _
                                                                 "Search " & GetRecordDetail("PrcsDat.FindRecord", "Parsed from XML", DBPrcsDat))
                         meStatusCode = StatusCodes.scMissingUniqueKey
@@ -216,14 +218,14 @@ Friend Class UDIPrcsDat
                 ' when the id is 0.
                 If DBPrcsDat.Find(Database, 0) = False Then
                     mstrLastMessage = "Record not found in PrcsDat table"
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, _
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                             mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PrcsDat.FindRecord", "Parsed from XML", IDEFPrcsDat) & vbCrLf & _
                                                 "Search " & GetRecordDetail("PrcsDat.FindRecord", "Parsed from XML", DBPrcsDat))
                     meStatusCode = StatusCodes.scRecordNotFound
                     Return FindResults.RecordNotFound
                 Else
                     mstrLastMessage = "Record found in PrcsDat table"
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, mstrLastMessage)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
                     Return FindResults.Success
                 End If
             Catch ex As Exception
@@ -298,7 +300,7 @@ Friend Class UDIPrcsDat
                         Return False
                     End If
 
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat record successfully added to database")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat record successfully added to database")
                 Else
                 If Not IDEFPrcsDat.Add(Database, Interop.quameTo.DatabaseAddConstants.NoAutomaticDate) Then
                         mblnError = True
@@ -309,7 +311,7 @@ Friend Class UDIPrcsDat
                     End If
                 End If
 
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "Record successfully saved to PrcsDat table.")
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to PrcsDat table.")
                 Return True
             Catch ex As Exception
                 mblnRetryDocument = True
@@ -338,7 +340,7 @@ Friend Class UDIPrcsDat
                 ' database.
                 If IDEFPrcsDat.Edtm <= DBPrcsDat.Edtm Then
                     mstrLastMessage = "Stale PrcsDat data detected - Update Aborted"
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFPrcsDat.Edtm.ToString & "] <= DB[" & DBPrcsDat.Edtm.ToString & "]")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFPrcsDat.Edtm.ToString & "] <= DB[" & DBPrcsDat.Edtm.ToString & "]")
                     Return True
                 End If
             End If
@@ -347,7 +349,7 @@ Friend Class UDIPrcsDat
         ' success.
         If UpdateFields = False Then
             mstrLastMessage = "PrcsDat record found - Updates Disabled!"
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, mstrLastMessage)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
             Return True
         End If
 
@@ -370,7 +372,7 @@ Friend Class UDIPrcsDat
                         FieldDif = True
                         DBPrcsDat.Crtm = IDEFPrcsDat.Crtm
                         DBPrcsDat.CrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat.Crtm field updated!")
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat.Crtm field updated!")
                     End If
                 End If
 
@@ -380,7 +382,7 @@ Friend Class UDIPrcsDat
                         FieldDif = True
                         DBPrcsDat.Edtm = IDEFPrcsDat.Edtm
                         DBPrcsDat.EdtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat.Edtm field updated!")
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat.Edtm field updated!")
                     End If
                 End If
 
@@ -389,7 +391,7 @@ Friend Class UDIPrcsDat
                         FieldDif = True
                         DBPrcsDat.Prut = IDEFPrcsDat.Prut
                         DBPrcsDat.PrutFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat.Prut field updated!")
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat.Prut field updated!")
                     End If
                 End If
                 If (IDEFPrcsDat.PrgpFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField Then
@@ -397,7 +399,7 @@ Friend Class UDIPrcsDat
                         FieldDif = True
                         DBPrcsDat.Prgp = IDEFPrcsDat.Prgp
                         DBPrcsDat.PrgpFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat.Prgp field updated!")
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat.Prgp field updated!")
                     End If
                 End If
 
@@ -408,7 +410,7 @@ Friend Class UDIPrcsDat
                         FieldDif = True
                         DBPrcsDat.Text = IDEFPrcsDat.Text
                         DBPrcsDat.TextFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat.Text field updated!")
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat.Text field updated!")
                     End If
                 End If
 
@@ -417,7 +419,7 @@ Friend Class UDIPrcsDat
                         FieldDif = True
                         DBPrcsDat.Abbr = IDEFPrcsDat.Abbr
                         DBPrcsDat.AbbrFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat.Abbr field updated!")
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat.Abbr field updated!")
                     End If
                 End If
 
@@ -426,7 +428,7 @@ Friend Class UDIPrcsDat
                         FieldDif = True
                         DBPrcsDat.Fctr = IDEFPrcsDat.Fctr
                         DBPrcsDat.FctrFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat.Fctr field updated!")
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat.Fctr field updated!")
                     End If
                 End If
 
@@ -435,7 +437,7 @@ Friend Class UDIPrcsDat
                         FieldDif = True
                         DBPrcsDat.User = IDEFPrcsDat.User
                         DBPrcsDat.UserFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat.User field updated!")
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat.User field updated!")
                     End If
                 End If
 
@@ -444,7 +446,7 @@ Friend Class UDIPrcsDat
                         FieldDif = True
                         DBPrcsDat.Dsbl = IDEFPrcsDat.Dsbl
                         DBPrcsDat.DsblFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat.Dsbl field updated!")
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat.Dsbl field updated!")
                     End If
                 End If
 
@@ -453,7 +455,7 @@ Friend Class UDIPrcsDat
                         FieldDif = True
                         DBPrcsDat.Rfc = IDEFPrcsDat.Rfc
                         DBPrcsDat.RfcFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat.Rfc field updated!")
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat.Rfc field updated!")
                     End If
                 End If
 
@@ -462,19 +464,19 @@ Friend Class UDIPrcsDat
                         FieldDif = True
                         DBPrcsDat.User = IDEFPrcsDat.User
                         DBPrcsDat.UserFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat.User field updated!")
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat.User field updated!")
                     End If
                 End If
 
                 ' FieldDif stays False unless some flagged field differs. In that case Edit is not
                 ' called, so an import identical to the row causes no write.
                 If FieldDif = False Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "The PrcsDat record matches the record in the database - no update performed")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The PrcsDat record matches the record in the database - no update performed")
                     Return True
                 End If
 
                 If UpdateFields = False Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "The PrcsDat table not updated - UpdateFields Flag is False")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The PrcsDat table not updated - UpdateFields Flag is False")
                     Return True
                 End If
 
@@ -485,7 +487,7 @@ Friend Class UDIPrcsDat
                     meStatusCode = StatusCodes.scUpdateFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Debug, "PrcsDat record successfully updated")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsDat record successfully updated")
                 End If
 
                 Return True

@@ -59,10 +59,10 @@ Friend Class UDIPrcsGrp
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "Processing PrcsGrp record!", False)
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing PrcsGrp record!", False)
         ' An absent record is not an error; the document simply carries no process group.
         If (IDEFPrcsGrp Is Nothing) Then
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "PrcsGrp record not available", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsGrp record not available", False)
             Return True
         End If
 
@@ -96,14 +96,14 @@ Friend Class UDIPrcsGrp
             Case UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for PrcsGrp record"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage, False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Process = False
 
             Case UDIToolkit.FindResults.RecordNotFound
                 ' A reference from another table must never create the group. The document is
                 ' flagged for retry with scReferenceNotFound instead of inserting a partial row.
                 If SubType.Length > 0 And Not (StrComp(SubType, "PrcsGrp", CompareMethod.Text) = 0) Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "Add Record Skipped for PrcsGrp because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for PrcsGrp because it was sourced from " & SubType & " table", False)
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
                     mblnRetryDocument = True
                     Process = False
@@ -118,7 +118,7 @@ Friend Class UDIPrcsGrp
                 ' A reference from another table never changes the stored group. It only attaches
                 ' the found row through AddRec and reports success.
                 If SubType.Length > 0 And Not (StrComp(SubType, "PrcsGrp", CompareMethod.Text) = 0) Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "Update Record Skipped for PrcsGrp because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for PrcsGrp because it was sourced from " & SubType & " table", False)
                     IDEFPrcsGrp.AddRec(DBPrcsGrp)
                     Process = True
                 Else
@@ -141,7 +141,7 @@ Friend Class UDIPrcsGrp
                 'Error condition - unrecognized return from Find Routine
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esError, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 Process = False
         End Select
@@ -166,7 +166,7 @@ Friend Class UDIPrcsGrp
                 DBPrcsGrp.Name = IDEFPrcsGrp.Name
                 DBPrcsGrp.NameFlag = SQLFlagConstants.WhereEqual
 
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "Setting PrcsGrp.Name = '" & IDEFPrcsGrp.Name.ToString & "'", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Setting PrcsGrp.Name = '" & IDEFPrcsGrp.Name.ToString & "'", False)
             Else 'No keys setup
                 ' The empty Name key is still set, so the search record's contents are logged
                 ' consistently below.
@@ -177,7 +177,7 @@ Friend Class UDIPrcsGrp
                     Return UDIToolkit.FindResults.Success
                 Else
                     mstrLastMessage = "Missing unique key PrcsGrp.Name"
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PrcsGrp.FindRecord", "Parsed from XML", IDEFPrcsGrp) & vbCrLf & "Search " & GetRecordDetail("PrcsGrp.FindRecord", "Parsed from XML", DBPrcsGrp), False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PrcsGrp.FindRecord", "Parsed from XML", IDEFPrcsGrp) & vbCrLf & "Search " & GetRecordDetail("PrcsGrp.FindRecord", "Parsed from XML", DBPrcsGrp), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
                     Return UDIToolkit.FindResults.MissingRequiredKey
                 End If
@@ -188,13 +188,13 @@ Friend Class UDIPrcsGrp
             If DBPrcsGrp.Find(Database, 0) = False Then
                 'Record not found
                 mstrLastMessage = "Record not found in PrcsGrp table"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PrcsGrp.FindRecord", "Parsed from XML", IDEFPrcsGrp) & vbCrLf & "Search " & GetRecordDetail("PrcsGrp.FindRecord", "Parsed from XML", DBPrcsGrp), False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PrcsGrp.FindRecord", "Parsed from XML", IDEFPrcsGrp) & vbCrLf & "Search " & GetRecordDetail("PrcsGrp.FindRecord", "Parsed from XML", DBPrcsGrp), False)
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 Return UDIToolkit.FindResults.RecordNotFound
             Else
                 'Record found!
                 mstrLastMessage = "Record found in PrcsGrp table"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage, False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Return UDIToolkit.FindResults.Success
             End If
         Catch ex As Exception
@@ -240,7 +240,7 @@ Friend Class UDIPrcsGrp
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "PrcsGrp record successfully added to database", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsGrp record successfully added to database", False)
                 End If
             Else
                 ' Failures are retried because insert errors may be transient. The previous
@@ -255,7 +255,7 @@ Friend Class UDIPrcsGrp
             End If
 
             'Log add was successful
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "Record successfully saved to PrcsGrp table.", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to PrcsGrp table.", False)
             Return True
         Catch ex As Exception
             ' Exceptions here mark the document for retry but leave mblnError unchanged.
@@ -280,7 +280,7 @@ Friend Class UDIPrcsGrp
         'Check for stale record
         If (IDEFPrcsGrp.EdtmFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField AndAlso DateTime.Compare(IDEFPrcsGrp.Edtm, DBPrcsGrp.Edtm) <= 0 Then
             mstrLastMessage = "Stale PrcsGrp data detected - Update Aborted"
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFPrcsGrp.Edtm.ToString & "] <= DB[" & DBPrcsGrp.Edtm.ToString & "]", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFPrcsGrp.Edtm.ToString & "] <= DB[" & DBPrcsGrp.Edtm.ToString & "]", False)
 
             Return True
         End If
@@ -288,7 +288,7 @@ Friend Class UDIPrcsGrp
         'Check if we are not supposed to update fields.  If not, simply return successful.
         If UpdateFields = False Then
             mstrLastMessage = "PrcsGrp record found - Updates Disabled!"
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, mstrLastMessage, False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
 
             Return True
         End If
@@ -299,54 +299,54 @@ Friend Class UDIPrcsGrp
                 blnRecordChanged = True
                 DBPrcsGrp.Crtm = IDEFPrcsGrp.Crtm
                 DBPrcsGrp.CrtmFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "PrcsGrp.Crtm field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsGrp.Crtm field updated!", False)
             End If
 
             If ((IDEFPrcsGrp.EdtmFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) AndAlso DateTime.Compare(DBPrcsGrp.Edtm, IDEFPrcsGrp.Edtm) <> 0 Then
                 blnRecordChanged = True
                 DBPrcsGrp.Edtm = IDEFPrcsGrp.Edtm
                 DBPrcsGrp.EdtmFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "PrcsGrp.Edtm field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsGrp.Edtm field updated!", False)
             End If
 
             If ((IDEFPrcsGrp.TextFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) AndAlso DBPrcsGrp.Text <> IDEFPrcsGrp.Text Then
                 blnRecordChanged = True
                 DBPrcsGrp.Text = IDEFPrcsGrp.Text
                 DBPrcsGrp.TextFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "PrcsGrp.Text field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsGrp.Text field updated!", False)
             End If
 
             If ((IDEFPrcsGrp.AbbrFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) AndAlso DBPrcsGrp.Abbr <> IDEFPrcsGrp.Abbr Then
                 blnRecordChanged = True
                 DBPrcsGrp.Abbr = IDEFPrcsGrp.Abbr
                 DBPrcsGrp.AbbrFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "PrcsGrp.Abbr field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsGrp.Abbr field updated!", False)
             End If
 
             If ((IDEFPrcsGrp.FctrFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) AndAlso DBPrcsGrp.Fctr <> IDEFPrcsGrp.Fctr Then
                 blnRecordChanged = True
                 DBPrcsGrp.Fctr = IDEFPrcsGrp.Fctr
                 DBPrcsGrp.FctrFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "PrcsGrp.Fctr field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsGrp.Fctr field updated!", False)
             End If
 
             If ((IDEFPrcsGrp.UserFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) AndAlso DBPrcsGrp.User <> IDEFPrcsGrp.User Then
                 blnRecordChanged = True
                 DBPrcsGrp.User = IDEFPrcsGrp.User
                 DBPrcsGrp.UserFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "PrcsGrp.User field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsGrp.User field updated!", False)
             End If
             If ((IDEFPrcsGrp.DsblFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) AndAlso DBPrcsGrp.Dsbl <> IDEFPrcsGrp.Dsbl Then
                 blnRecordChanged = True
                 DBPrcsGrp.Dsbl = IDEFPrcsGrp.Dsbl
                 DBPrcsGrp.DsblFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "PrcsGrp.Dsbl field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsGrp.Dsbl field updated!", False)
             End If
             If ((IDEFPrcsGrp.RfcFlag And SQLFlagConstants.UpdateField) = SQLFlagConstants.UpdateField) AndAlso DBPrcsGrp.Rfc <> IDEFPrcsGrp.Rfc Then
                 blnRecordChanged = True
                 DBPrcsGrp.Rfc = IDEFPrcsGrp.Rfc
                 DBPrcsGrp.RfcFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "PrcsGrp.Rfc field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsGrp.Rfc field updated!", False)
             End If
 
             'Check for changes in record
@@ -354,19 +354,19 @@ Friend Class UDIPrcsGrp
                 blnRecordChanged = True
                 DBPrcsGrp.User = IDEFPrcsGrp.User
                 DBPrcsGrp.UserFlag = SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "PrcsGrp.User field updated!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsGrp.User field updated!", False)
             End If
 
             'Do not update if record has not changed
             If blnRecordChanged = False Then
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "The PrcsGrp record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The PrcsGrp record matches the record in the database - no update performed", False)
 
                 Return True
             End If
 
             'Do not update if the update flag is disabled
             If UpdateFields = False Then
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "The PrcsGrp table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The PrcsGrp table not updated - UpdateFields Flag is False", False)
 
                 Return True
             End If
@@ -381,7 +381,7 @@ Friend Class UDIPrcsGrp
                 Return False
             Else
                 'Log event and return successful
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esVerbose, "PrcsGrp record successfully updated", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsGrp record successfully updated", False)
                 Return True
             End If
         Catch ex As Exception

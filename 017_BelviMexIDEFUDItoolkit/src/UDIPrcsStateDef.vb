@@ -1,6 +1,4 @@
 Imports System.ComponentModel
-Imports BelviMex.ProcessAnalyst
-Imports BelviMex.ProcessAnalyst.Ipc.Implementation
 Imports BelviMex.Interop
 Imports BelviMex.Interop.quameTo
 Imports BelviMex.Diagnostics
@@ -157,7 +155,7 @@ Friend Class UDIPrcsStateDef
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 blnResult = False
 
@@ -247,7 +245,7 @@ Friend Class UDIPrcsStateDef
                 ' A nonzero State is inserted as the primary key, so the row keeps the key it
                 ' was found by. With State 0 the key is left to the database. NoAutomaticDate
                 ' keeps the Crtm/Edtm already set on the record.
-                If Not IDEFPrcsStateDef.Add(Database, DatabaseAddConstants.SpecifyPrimaryKey Or DatabaseAddConstants.NoAutomaticDate) Then
+                If Not IDEFPrcsStateDef.Add(Database, DatabaseAddConstants.NoAutomaticID Or DatabaseAddConstants.NoAutomaticDate) Then
                     mblnError = True
                     mblnRetryDocument = True
                     mstrLastMessage = "Failure adding PrcsStateDef record.  Will Retry." & vbCrLf & GetRecordDetail("PrcsStateDef.AddRecord", "Parsed from XML", IDEFPrcsStateDef) & vbCrLf & mstrLastMessage

@@ -60,11 +60,11 @@ Friend Class UDIPrcsStateLog
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "Processing PrcsStateLog record!")
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing PrcsStateLog record!")
 
         ' A document without this section is not an error and returns True.
         If IDEFPrcsStateLog Is Nothing Then
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsStateLog record not available")
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsStateLog record not available")
             Return True
         End If
 
@@ -101,7 +101,7 @@ Friend Class UDIPrcsStateLog
             Case UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for PrcsStateLog record"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, mstrLastMessage)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
                 Process = False
 
             Case UDIToolkit.FindResults.RecordNotFound
@@ -109,7 +109,7 @@ Friend Class UDIPrcsStateLog
                 ' table. No insert is done; the document is marked for retry with
                 ' scReferenceNotFound. An empty SubType is treated like PrcsStateLog.
                 If SubType.Length > 0 And StrComp(SubType, "PrcsStateLog", CompareMethod.Text) <> 0 Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "Add Record Skipped for PrcsStateLog because it was sourced from " & SubType & " table")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for PrcsStateLog because it was sourced from " & SubType & " table")
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
                     mblnRetryDocument = True
                     Process = False
@@ -124,7 +124,7 @@ Friend Class UDIPrcsStateLog
                 ' row.
                 If SubType.Length > 0 And StrComp(SubType, "PrcsStateLog", CompareMethod.Text) <> 0 Then
                     'Do not overwrite prcsstatelog with data retrieved from userprcs
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "Update Record Skipped for PrcsStateLog because it was sourced from " & SubType & " table")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for PrcsStateLog because it was sourced from " & SubType & " table")
                     'merge current state of prcs_state_log into IDEF structure to preserve data
                     IDEFPrcsStateLog.AddRec(DBPrcsStateLog)
                     Process = True
@@ -145,7 +145,7 @@ Friend Class UDIPrcsStateLog
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esError, "Unrecognized FindResult Processed!")
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!")
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 Process = False
 
@@ -184,7 +184,7 @@ Friend Class UDIPrcsStateLog
                 ' reported and no query runs.
                 If DBPrcsDat Is Nothing OrElse DBPrcsDat.Prcs = 0 Then
                     mstrLastMessage = "Missing Required key PrcsStateLog.Prcs"
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, _
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                     mstrLastMessage & vbCrLf & _
                     "Parsed " & GetRecordDetail("PrcsStateLog.FindRecord", "Parsed from XML", IDEFPrcsStateLog) & vbCrLf & _
                     "Search " & GetRecordDetail("PrcsStateLog.FindRecord", "Parsed from XML", DBPrcsStateLog))
@@ -205,7 +205,7 @@ Friend Class UDIPrcsStateLog
                 ' same result.
                 If IsDefaultDate(IDEFPrcsStateLog.Time) Then
                     If (IDEFPrcsStateLog.TimeFlag And quameTo.SQLFlagConstants.UpdateField) <> quameTo.SQLFlagConstants.UpdateField Then
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esWarning, "Date not included in XML package.  Default date assumed.")
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Warning, "Date not included in XML package.  Default date assumed.")
                     End If
                     IDEFPrcsStateLog.Time = DefaultDate()
                     IDEFPrcsStateLog.TimeFlag = quameTo.SQLFlagConstants.UpdateField
@@ -214,7 +214,7 @@ Friend Class UDIPrcsStateLog
                 If (IDEFPrcsStateLog.TimeFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
                     DBPrcsStateLog.Time = IDEFPrcsStateLog.Time
                     DBPrcsStateLog.TimeFlag = quameTo.SQLFlagConstants.WhereEqual
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "Setting PrcsStateLog.Time = '" & IDEFPrcsStateLog.Time.ToString & "'")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Setting PrcsStateLog.Time = '" & IDEFPrcsStateLog.Time.ToString & "'")
                 Else
                     DBPrcsStateLog.Time = DefaultDate()
                     DBPrcsStateLog.TimeFlag = quameTo.SQLFlagConstants.WhereEqual
@@ -224,7 +224,7 @@ Friend Class UDIPrcsStateLog
                         ' For PrcsStateLog sources Time is part of the unique key, so a record
                         ' without it cannot be matched.
                         mstrLastMessage = "Missing unique key PrcsStateLog.Time"
-                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, _
+                        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                         mstrLastMessage & vbCrLf & _
                         "Parsed " & GetRecordDetail("PrcsStateLog.FindRecord", "Parsed from XML", IDEFPrcsStateLog) & vbCrLf & _
                         "Search " & GetRecordDetail("PrcsStateLog.FindRecord", "Parsed from XML", DBPrcsStateLog))
@@ -238,7 +238,7 @@ Friend Class UDIPrcsStateLog
             ' insert.
             If Not DBPrcsStateLog.Find(Database) Then
                 mstrLastMessage = "Record not found in PrcsStateLog table"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, _
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                 mstrLastMessage & vbCrLf & _
                 "Parsed " & GetRecordDetail("PrcsStateLog.FindRecord", "Parsed from XML", IDEFPrcsStateLog) & vbCrLf & _
                 "Search " & GetRecordDetail("PrcsStateLog.FindRecord", "Parsed from XML", DBPrcsStateLog))
@@ -246,7 +246,7 @@ Friend Class UDIPrcsStateLog
                 Return UDIToolkit.FindResults.RecordNotFound
             Else
                 mstrLastMessage = "Record found in PrcsStateLog table"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, mstrLastMessage)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
                 Return UDIToolkit.FindResults.Success
             End If
 
@@ -328,7 +328,7 @@ Friend Class UDIPrcsStateLog
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsStateLog record successfully added to database")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsStateLog record successfully added to database")
                 End If
             Else
                 If Not IDEFPrcsStateLog.Add(Database, quameTo.DatabaseAddConstants.NoAutomaticDate) Then
@@ -339,7 +339,7 @@ Friend Class UDIPrcsStateLog
                     Return False
                 End If
             End If
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "Record successfully saved to PrcsStateLog table.")
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to PrcsStateLog table.")
 
             Return True
 
@@ -379,7 +379,7 @@ Friend Class UDIPrcsStateLog
             ' is neither an error nor a retry.
             If DateTime.Compare(IDEFPrcsStateLog.Edtm, DBPrcsStateLog.Edtm) <= 0 Then
                 mstrLastMessage = "Stale PrcsStateLog data detected - Update Aborted"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFPrcsStateLog.Edtm.ToString & "] <= DB[" & DBPrcsStateLog.Edtm.ToString & "]")
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFPrcsStateLog.Edtm.ToString & "] <= DB[" & DBPrcsStateLog.Edtm.ToString & "]")
                 Return True
             End If
         End If
@@ -388,7 +388,7 @@ Friend Class UDIPrcsStateLog
         ' as success.
         If Not UpdateFields Then
             mstrLastMessage = "PrcsStateLog record found - Updates Disabled!"
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, mstrLastMessage)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage)
             Return True
         End If
 
@@ -421,7 +421,7 @@ Friend Class UDIPrcsStateLog
                     blnChanged = True
                     DBPrcsStateLog.Crtm = IDEFPrcsStateLog.Crtm
                     DBPrcsStateLog.CrtmFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsStateLog.Crtm field updated!")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsStateLog.Crtm field updated!")
                 End If
             End If
 
@@ -430,7 +430,7 @@ Friend Class UDIPrcsStateLog
                     blnChanged = True
                     DBPrcsStateLog.Edtm = IDEFPrcsStateLog.Edtm
                     DBPrcsStateLog.EdtmFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsStateLog.Edtm field updated!")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsStateLog.Edtm field updated!")
                 End If
             End If
 
@@ -439,7 +439,7 @@ Friend Class UDIPrcsStateLog
                     blnChanged = True
                     DBPrcsStateLog.State = IDEFPrcsStateLog.State
                     DBPrcsStateLog.StateFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsStateLog.State field updated!")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsStateLog.State field updated!")
                 End If
             End If
 
@@ -448,7 +448,7 @@ Friend Class UDIPrcsStateLog
                     blnChanged = True
                     DBPrcsStateLog.Fntm = IDEFPrcsStateLog.Fntm
                     DBPrcsStateLog.FntmFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsStateLog.Fntm field updated!")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsStateLog.Fntm field updated!")
                 End If
             End If
 
@@ -457,7 +457,7 @@ Friend Class UDIPrcsStateLog
                     blnChanged = True
                     DBPrcsStateLog.Wkst = IDEFPrcsStateLog.Wkst
                     DBPrcsStateLog.WkstFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsStateLog.Wkst field updated!")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsStateLog.Wkst field updated!")
                 End If
             End If
 
@@ -466,7 +466,7 @@ Friend Class UDIPrcsStateLog
                     blnChanged = True
                     DBPrcsStateLog.User = IDEFPrcsStateLog.User
                     DBPrcsStateLog.UserFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsStateLog.User field updated!")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsStateLog.User field updated!")
                 End If
             End If
 
@@ -475,7 +475,7 @@ Friend Class UDIPrcsStateLog
                     blnChanged = True
                     DBPrcsStateLog.Dsbl = IDEFPrcsStateLog.Dsbl
                     DBPrcsStateLog.DsblFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsStateLog.Dsbl field updated!")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsStateLog.Dsbl field updated!")
                 End If
             End If
 
@@ -484,7 +484,7 @@ Friend Class UDIPrcsStateLog
                     blnChanged = True
                     DBPrcsStateLog.Rfc = IDEFPrcsStateLog.Rfc
                     DBPrcsStateLog.RfcFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsStateLog.Rfc field updated!")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsStateLog.Rfc field updated!")
                 End If
             End If
 
@@ -493,18 +493,18 @@ Friend Class UDIPrcsStateLog
                     blnChanged = True
                     DBPrcsStateLog.User = IDEFPrcsStateLog.User
                     DBPrcsStateLog.UserFlag = quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsStateLog.User field updated!")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsStateLog.User field updated!")
                 End If
             End If
 
             ' blnChanged starts False, so a document whose flagged fields all match the stored
             ' row writes nothing.
             If Not blnChanged Then
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "The PrcsStateLog record matches the record in the database - no update performed")
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The PrcsStateLog record matches the record in the database - no update performed")
                 Return True
             Else
                 If Not UpdateFields Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "The PrcsStateLog table not updated - UpdateFields Flag is False")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The PrcsStateLog table not updated - UpdateFields Flag is False")
                     Return True
                 End If
 
@@ -517,7 +517,7 @@ Friend Class UDIPrcsStateLog
                     meStatusCode = UDIToolkit.StatusCodes.scUpdateFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsStateLog record successfully updated")
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsStateLog record successfully updated")
                     Return True
                 End If
             End If

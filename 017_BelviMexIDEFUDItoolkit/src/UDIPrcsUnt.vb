@@ -60,11 +60,11 @@ Friend Class UDIPrcsUnt
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "Processing PrcsUnt record!", False)
+        EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing PrcsUnt record!", False)
 
         ' An absent record is not an error: nothing is done and the call succeeds.
         If IDEFPrcsUnt Is Nothing Then
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsUnt record not available", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsUnt record not available", False)
             Return True
         End If
 
@@ -95,7 +95,7 @@ Friend Class UDIPrcsUnt
             Case UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for PrcsUnt record"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, mstrLastMessage, False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Process = False
 
             Case UDIToolkit.FindResults.RecordNotFound
@@ -103,7 +103,7 @@ Friend Class UDIPrcsUnt
                 ' PrcsUnt (any case) means the record came from another table. An empty SubType
                 ' counts as the PrcsUnt table and goes on to insert.
                 If SubType.Length > 0 And StrComp(SubType, "PrcsUnt", CompareMethod.Text) <> 0 Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "Add Record Skipped for PrcsUnt because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Add Record Skipped for PrcsUnt because it was sourced from " & SubType & " table", False)
                     ' A missing row referenced from another table is not inserted here. The retry
                     ' flag is raised so the caller can reprocess the document.
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
@@ -117,7 +117,7 @@ Friend Class UDIPrcsUnt
 
             Case UDIToolkit.FindResults.Success
                 If SubType.Length > 0 And StrComp(SubType, "PrcsUnt", CompareMethod.Text) <> 0 Then
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "Update Record Skipped for PrcsUnt because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Update Record Skipped for PrcsUnt because it was sourced from " & SubType & " table", False)
                     ' The row exists but the data came from another table, so nothing is written.
                     ' The found record goes to AddRec and the call counts as success.
                     IDEFPrcsUnt.AddRec(DBPrcsUnt)
@@ -142,7 +142,7 @@ Friend Class UDIPrcsUnt
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esCritical, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 Process = False
 
@@ -175,7 +175,7 @@ Friend Class UDIPrcsUnt
                 'search by key/non-unique fields
                 If DBAreaInf Is Nothing OrElse DBAreaInf.Area = 0 Then
                     mstrLastMessage = "Missing Required key PrcsUnt.Area"
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PrcsUnt.FindRecord", "Parsed from XML", IDEFPrcsUnt) & vbCrLf & "Search " & GetRecordDetail("PrcsUnt.FindRecord", "Parsed from XML", DBPrcsUnt), False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PrcsUnt.FindRecord", "Parsed from XML", IDEFPrcsUnt) & vbCrLf & "Search " & GetRecordDetail("PrcsUnt.FindRecord", "Parsed from XML", DBPrcsUnt), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey
                     Return UDIToolkit.FindResults.MissingRequiredKey
                 End If
@@ -186,7 +186,7 @@ Friend Class UDIPrcsUnt
                 If IDEFPrcsUnt.Name.Length > 0 Then
                     DBPrcsUnt.Name = IDEFPrcsUnt.Name
                     DBPrcsUnt.NameFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereEqual
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "Setting PrcsUnt.Name = '" & IDEFPrcsUnt.Name.ToString & "'", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Setting PrcsUnt.Name = '" & IDEFPrcsUnt.Name.ToString & "'", False)
                 Else
                     DBPrcsUnt.Name = ""
                     DBPrcsUnt.NameFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereEqual
@@ -197,7 +197,7 @@ Friend Class UDIPrcsUnt
                         Return UDIToolkit.FindResults.Success
                     End If
                     mstrLastMessage = "Missing unique key PrcsUnt.Name"
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PrcsUnt.FindRecord", "Parsed from XML", IDEFPrcsUnt) & vbCrLf & "Search " & GetRecordDetail("PrcsUnt.FindRecord", "Parsed from XML", DBPrcsUnt), False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PrcsUnt.FindRecord", "Parsed from XML", IDEFPrcsUnt) & vbCrLf & "Search " & GetRecordDetail("PrcsUnt.FindRecord", "Parsed from XML", DBPrcsUnt), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
                     Return UDIToolkit.FindResults.MissingRequiredKey
                 End If
@@ -206,13 +206,13 @@ Friend Class UDIPrcsUnt
 
             If Not DBPrcsUnt.Find(Database, 0) Then
                 mstrLastMessage = "Record not found in PrcsUnt table"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PrcsUnt.FindRecord", "Parsed from XML", IDEFPrcsUnt) & vbCrLf & "Search " & GetRecordDetail("PrcsUnt.FindRecord", "Parsed from XML", DBPrcsUnt), False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Parsed " & GetRecordDetail("PrcsUnt.FindRecord", "Parsed from XML", IDEFPrcsUnt) & vbCrLf & "Search " & GetRecordDetail("PrcsUnt.FindRecord", "Parsed from XML", DBPrcsUnt), False)
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 Return UDIToolkit.FindResults.RecordNotFound
             End If
 
             mstrLastMessage = "Record found in PrcsUnt table"
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, mstrLastMessage, False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
 
             Return UDIToolkit.FindResults.Success
 
@@ -253,7 +253,7 @@ Friend Class UDIPrcsUnt
             ' A parsed record with its own Prut is inserted with AllowIdentityInsert so that id is
             ' kept. Without a Prut, the database assigns one. Both paths pass NoAutomaticDate.
             If IDEFPrcsUnt.Prut <> 0 Then
-                If Not IDEFPrcsUnt.Add(Database, (BelviMex.Interop.quameTo.DatabaseAddConstants.AllowIdentityInsert Or BelviMex.Interop.quameTo.DatabaseAddConstants.NoAutomaticDate)) Then
+                If Not IDEFPrcsUnt.Add(Database, (BelviMex.Interop.quameTo.DatabaseAddConstants.NoAutomaticID Or BelviMex.Interop.quameTo.DatabaseAddConstants.NoAutomaticDate)) Then
                     mblnError = True
                     mblnRetryDocument = True
                     ' Each failure message appends the previous mstrLastMessage, so the log shows
@@ -262,7 +262,7 @@ Friend Class UDIPrcsUnt
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsUnt record successfully added to database", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsUnt record successfully added to database", False)
                 End If
             Else
                 'add release situations
@@ -275,7 +275,7 @@ Friend Class UDIPrcsUnt
                 End If
             End If
 
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "Record successfully saved to PrcsUnt table.", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to PrcsUnt table.", False)
             Return True
 
         Catch ex As Exception
@@ -298,7 +298,7 @@ Friend Class UDIPrcsUnt
             ' edit. This returns True, so it is neither an error nor a retry.
             If IDEFPrcsUnt.Edtm <= DBPrcsUnt.Edtm Then
                 mstrLastMessage = "Stale PrcsUnt data detected - Update Aborted"
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFPrcsUnt.Edtm.ToString & "] <= DB[" & DBPrcsUnt.Edtm.ToString & "]", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & vbCrLf & "Edit Times: IDEF[" & IDEFPrcsUnt.Edtm.ToString & "] <= DB[" & DBPrcsUnt.Edtm.ToString & "]", False)
                 Return True
             End If
         End If
@@ -307,7 +307,7 @@ Friend Class UDIPrcsUnt
         ' compared or written.
         If Not UpdateFields Then
             mstrLastMessage = "PrcsUnt record found - Updates Disabled!"
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, mstrLastMessage, False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -323,7 +323,7 @@ Friend Class UDIPrcsUnt
                     blnIsUpdated = True
                     DBPrcsUnt.Crtm = IDEFPrcsUnt.Crtm
                     DBPrcsUnt.CrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsUnt.Crtm field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsUnt.Crtm field updated!", False)
                 End If
             End If
             If (IDEFPrcsUnt.EdtmFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField Then
@@ -331,7 +331,7 @@ Friend Class UDIPrcsUnt
                     blnIsUpdated = True
                     DBPrcsUnt.Edtm = IDEFPrcsUnt.Edtm
                     DBPrcsUnt.EdtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsUnt.Edtm field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsUnt.Edtm field updated!", False)
                 End If
             End If
             If (IDEFPrcsUnt.TextFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField Then
@@ -339,7 +339,7 @@ Friend Class UDIPrcsUnt
                     blnIsUpdated = True
                     DBPrcsUnt.Text = IDEFPrcsUnt.Text
                     DBPrcsUnt.TextFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsUnt.Text field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsUnt.Text field updated!", False)
                 End If
             End If
             If (IDEFPrcsUnt.AbbrFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField Then
@@ -347,7 +347,7 @@ Friend Class UDIPrcsUnt
                     blnIsUpdated = True
                     DBPrcsUnt.Abbr = IDEFPrcsUnt.Abbr
                     DBPrcsUnt.AbbrFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsUnt.Abbr field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsUnt.Abbr field updated!", False)
                 End If
             End If
             If (IDEFPrcsUnt.FctrFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField Then
@@ -355,7 +355,7 @@ Friend Class UDIPrcsUnt
                     blnIsUpdated = True
                     DBPrcsUnt.Fctr = IDEFPrcsUnt.Fctr
                     DBPrcsUnt.FctrFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsUnt.Fctr field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsUnt.Fctr field updated!", False)
                 End If
             End If
             If (IDEFPrcsUnt.UserFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField Then
@@ -363,7 +363,7 @@ Friend Class UDIPrcsUnt
                     blnIsUpdated = True
                     DBPrcsUnt.User = IDEFPrcsUnt.User
                     DBPrcsUnt.UserFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsUnt.User field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsUnt.User field updated!", False)
                 End If
             End If
             If (IDEFPrcsUnt.DsblFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField Then
@@ -371,7 +371,7 @@ Friend Class UDIPrcsUnt
                     blnIsUpdated = True
                     DBPrcsUnt.Dsbl = IDEFPrcsUnt.Dsbl
                     DBPrcsUnt.DsblFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsUnt.Dsbl field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsUnt.Dsbl field updated!", False)
                 End If
             End If
             If (IDEFPrcsUnt.RfcFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField Then
@@ -379,7 +379,7 @@ Friend Class UDIPrcsUnt
                     blnIsUpdated = True
                     DBPrcsUnt.Rfc = IDEFPrcsUnt.Rfc
                     DBPrcsUnt.RfcFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsUnt.Rfc field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsUnt.Rfc field updated!", False)
                 End If
             End If
             If (IDEFPrcsUnt.UserFlag And BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField) = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField Then
@@ -387,17 +387,17 @@ Friend Class UDIPrcsUnt
                     blnIsUpdated = True
                     DBPrcsUnt.User = IDEFPrcsUnt.User
                     DBPrcsUnt.UserFlag = BelviMex.Interop.quameTo.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsUnt.User field updated!", False)
+                    EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsUnt.User field updated!", False)
                 End If
             End If
 
             ' No flagged field differed, so no database write happens and the call succeeds.
             If Not blnIsUpdated Then
                 'Nothing needs updating
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "The PrcsUnt record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The PrcsUnt record matches the record in the database - no update performed", False)
                 Return True
             ElseIf Not UpdateFields Then
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "The PrcsUnt table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "The PrcsUnt table not updated - UpdateFields Flag is False", False)
                 Return True
 
             ElseIf Not DBPrcsUnt.Edit(Database) Then
@@ -408,7 +408,7 @@ Friend Class UDIPrcsUnt
                 Return False
             End If
 
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.esInformational, "PrcsUnt record successfully updated", False)
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PrcsUnt record successfully updated", False)
             Return True
 
         Catch ex As Exception

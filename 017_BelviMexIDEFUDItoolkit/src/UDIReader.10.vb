@@ -66,7 +66,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from CacDat.  Will retry."
-                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                         mstrErrorMessage & vbNewLine & ex.Message, _
                                         False)
                 If Not moStatusEngine Is Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -100,7 +100,7 @@ Partial Public Class UDIReader
                     'Connection problem
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
                 Return True
@@ -182,7 +182,7 @@ Partial Public Class UDIReader
                     If moFileHandler.CreateIDEFDocument(xCreation.OuterXml, "CacDat", "UDI", 0) = False Then
                         mblnFailure = True
                         mstrErrorMessage = "Error saving CacDat IDEF document to disk - Aborting!"
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         If Not moStatusEngine Is Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                         Return False
                     Else
@@ -212,7 +212,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [CacDat]"
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & ex.Message, False)
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & ex.Message, False)
 
             Return False
         End Try
@@ -275,7 +275,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from PrcsDat.  Will retry."
-                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                         mstrErrorMessage & vbNewLine & ex.Message, _
                                         False)
                 If Not moStatusEngine Is Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -306,7 +306,7 @@ Partial Public Class UDIReader
                     'Connection problem
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
                 Return True
@@ -373,7 +373,7 @@ Partial Public Class UDIReader
                     If moFileHandler.CreateIDEFDocument(xCreation.OuterXml, "PrcsDat", "UDI", 0) = False Then
                         mblnFailure = True
                         mstrErrorMessage = "Error saving PrcsDat IDEF document to disk - Aborting!"
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         If Not moStatusEngine Is Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                         Return False
                     Else
@@ -398,7 +398,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [PrcsDat]"
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & ex.Message, False)
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & ex.Message, False)
 
             Return False
         End Try
@@ -461,7 +461,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from CtrlLim.  Will retry."
-                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                         mstrErrorMessage & vbNewLine & ex.Message, _
                                         False)
                 If Not moStatusEngine Is Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -492,7 +492,7 @@ Partial Public Class UDIReader
                     'Connection problem
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
                 Return True
@@ -559,7 +559,7 @@ Partial Public Class UDIReader
                     If moFileHandler.CreateIDEFDocument(xCreation.OuterXml, "CtrlLim", "UDI", 0) = False Then
                         mblnFailure = True
                         mstrErrorMessage = "Error saving CtrlLim IDEF document to disk - Aborting!"
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         If Not moStatusEngine Is Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                         Return False
                     Else
@@ -584,7 +584,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [CtrlLim]"
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & ex.Message, False)
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & ex.Message, False)
 
             Return False
         End Try
@@ -647,7 +647,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from SpcMail.  Will retry."
-                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                         mstrErrorMessage & vbNewLine & ex.Message, _
                                         False)
                 If Not moStatusEngine Is Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -678,7 +678,7 @@ Partial Public Class UDIReader
                     'Connection problem
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
                 Return True
@@ -745,7 +745,7 @@ Partial Public Class UDIReader
                     If moFileHandler.CreateIDEFDocument(xCreation.OuterXml, "SpcMail", "UDI", 0) = False Then
                         mblnFailure = True
                         mstrErrorMessage = "Error saving SpcMail IDEF document to disk - Aborting!"
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         If Not moStatusEngine Is Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                         Return False
                     Else
@@ -770,7 +770,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [SpcMail]"
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & ex.Message, False)
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & ex.Message, False)
 
             Return False
         End Try

@@ -48,8 +48,8 @@ Partial Public Class UDIReader
                 ' Only the first matching row is read here, so a buffer of one is enough.
                 AccGrp.Buffer = 1
                 AccGrp.Trtm = lastDate
-                AccGrp.TrtmFlag = quameTo.SQLFlagConstants.sqfLESS_THAN Or _
-                    quameTo.SQLFlagConstants.sqfEQUAL_TO
+                AccGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or _
+                    quameTo.SQLFlagConstants.WhereEqual
                 If AccGrp.Find(moDatabase, 0) Then
                     AccGrp.FirstRec()
                     lastDate = AccGrp.Trtm
@@ -63,7 +63,7 @@ Partial Public Class UDIReader
                     If moDatabase.CheckConnection(False) = False Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Down"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.seWarning, mstrErrorMessage & "Unable to find last transaction time from AccGrp.  Using current time as start!", False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & "Unable to find last transaction time from AccGrp.  Using current time as start!", False)
                         Return False
                     End If
                 End If
@@ -77,7 +77,7 @@ Partial Public Class UDIReader
             Catch Excpt As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from AccGrp.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage & vbNewLine & Excpt.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & Excpt.Message, False)
                 If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -94,10 +94,10 @@ Partial Public Class UDIReader
             If PFVersion45() Then
                 AccGrp.Trtm = AccGrp.Trtm.ToUniversalTime()
             End If
-            AccGrp.TrtmFlag = quameTo.SQLFlagConstants.sqfGREATER_THAN Or quameTo.SQLFlagConstants.sqfEQUAL_TO
+            AccGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.WhereEqual
 
             If Me.mintLoggingLevel >= 4 Then _
-                moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, "Select AccGrp GE '" & AccGrp.Trtm.ToString & "'", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select AccGrp GE '" & AccGrp.Trtm.ToString & "'", False)
 
             ' False from Find has two meanings. With a live connection it means there are no new
             ' rows, and the call returns True. Otherwise the connection is lost, and the call
@@ -106,13 +106,13 @@ Partial Public Class UDIReader
                 ' No transactions found 
                 If Me.mintLoggingLevel >= 4 Then _
                   moEventLogger.LogEvent( _
-                  EventLogger.EventSeverity.seVerbose, _
+                  EventLogger.EventSeverity.Information, _
                   "Query AccGrp Transaction time GE '" & lastDate.ToString & "' returned no results.", False)
                 If moDatabase.CheckConnection(False) Then Return True
 
                 mblnFailure = True
                 mstrErrorMessage = "Database connection lost!"
-                moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                 Return False
             End If
 
@@ -148,7 +148,7 @@ Partial Public Class UDIReader
                 End If
 
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, _
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                     "AccGrp record retrieved for processing.  " & vbNewLine & _
                     logDate.ToString & vbNewLine & _
                     GetRecordDetail(AccGrp), False)
@@ -157,14 +157,14 @@ Partial Public Class UDIReader
                 If logDate >= mdatQueryTime Then
                     ' This ends the whole pass, not just this record. The record and those after
                     ' it are read again next pass from the saved time.
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, _
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "Transacted after query already started - Skipped until next query" & _
                         "AccGrp.Trtm(local): " & logDate.ToString & _
                         "Query Time(local): " & mdatQueryTime.ToString(), False)
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, "Creating AccGrp UDI XML document!" & vbNewLine & GetRecordDetail(AccGrp), False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating AccGrp UDI XML document!" & vbNewLine & GetRecordDetail(AccGrp), False)
 
                 Dim docread As XmlNode = CreateUDIXml(AccGrp)
 
@@ -173,7 +173,7 @@ Partial Public Class UDIReader
                 ' the next pass restarts from the last saved boundary.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.seWarning, mstrErrorMessage & vbNewLine & GetRecordDetail(AccGrp), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(AccGrp), False)
                     Return False    ' Bad configuration.  UDI reader can not continue
                 End If
 
@@ -184,7 +184,7 @@ Partial Public Class UDIReader
                     ' Usually when reader is reading what is being written
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.seWarning, mstrErrorMessage & vbNewLine & GetRecordDetail(AccGrp), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(AccGrp), False)
                     Return False    ' Bad configuration or bad record.  UDI reader is not in a good state!
                 End If
                 If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentRetrieved()
@@ -194,7 +194,7 @@ Partial Public Class UDIReader
                 If moFileHandler.CreateIDEFDocument(docread.OuterXml, "AccGrp", "UDI", 0) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving AccGrp IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If moStatusEngine Is Nothing = False Then _
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
@@ -225,7 +225,7 @@ Partial Public Class UDIReader
             ' Progress is not saved here, so the next pass resumes from the last boundary saved
             ' inside the loop.
             mstrErrorMessage = "Error selecting data from table [AccGrp]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage & vbNewLine & DbExcpt.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & DbExcpt.Message, False)
             Return False
         End Try
 
@@ -258,8 +258,8 @@ Partial Public Class UDIReader
 
                 AccLink.Buffer = 1
                 AccLink.Trtm = lastDate
-                AccLink.TrtmFlag = quameTo.SQLFlagConstants.sqfLESS_THAN Or _
-                    quameTo.SQLFlagConstants.sqfEQUAL_TO
+                AccLink.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or _
+                    quameTo.SQLFlagConstants.WhereEqual
                 If AccLink.Find(moDatabase, 0) Then
                     AccLink.FirstRec()
                     lastDate = AccLink.Trtm
@@ -271,7 +271,7 @@ Partial Public Class UDIReader
                     If moDatabase.CheckConnection(False) = False Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Down"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.seWarning, mstrErrorMessage & "Unable to find last transaction time from AccLink.  Using current time as start!", False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & "Unable to find last transaction time from AccLink.  Using current time as start!", False)
                         Return False
                     End If
                 End If
@@ -283,7 +283,7 @@ Partial Public Class UDIReader
             Catch Excpt As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from AccLink.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage & vbNewLine & Excpt.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & Excpt.Message, False)
                 If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -297,22 +297,22 @@ Partial Public Class UDIReader
             If PFVersion45() Then
                 AccLink.Trtm = AccLink.Trtm.ToUniversalTime()
             End If
-            AccLink.TrtmFlag = quameTo.SQLFlagConstants.sqfGREATER_THAN Or quameTo.SQLFlagConstants.sqfEQUAL_TO
+            AccLink.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.WhereEqual
 
             If Me.mintLoggingLevel >= 4 Then _
-                moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, "Select AccLink GE '" & AccLink.Trtm.ToString & "'", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select AccLink GE '" & AccLink.Trtm.ToString & "'", False)
 
             If AccLink.Find(moDatabase, 0) = False Then
                 ' No transactions found 
                 If Me.mintLoggingLevel >= 4 Then _
                   moEventLogger.LogEvent( _
-                  EventLogger.EventSeverity.seVerbose, _
+                  EventLogger.EventSeverity.Information, _
                   "Query AccLink Transaction time GE '" & lastDate.ToString & "' returned no results.", False)
                 If moDatabase.CheckConnection(False) Then Return True
 
                 mblnFailure = True
                 mstrErrorMessage = "Database connection lost!"
-                moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                 Return False
             End If
 
@@ -341,7 +341,7 @@ Partial Public Class UDIReader
                 End If
 
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, _
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                     "AccLink record retrieved for processing.  " & vbNewLine & _
                     logDate.ToString & vbNewLine & _
                     GetRecordDetail(AccLink), False)
@@ -350,14 +350,14 @@ Partial Public Class UDIReader
                 If logDate >= mdatQueryTime Then
                     ' This ends the pass. This record and later ones are read next pass from the
                     ' saved time.
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, _
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "Transacted after query already started - Skipped until next query" & _
                         "AccLink.Trtm(local): " & logDate.ToString & _
                         "Query Time(local): " & mdatQueryTime.ToString(), False)
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, "Creating AccLink UDI XML document!" & vbNewLine & GetRecordDetail(AccLink), False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating AccLink UDI XML document!" & vbNewLine & GetRecordDetail(AccLink), False)
 
                 Dim docread As XmlNode = CreateUDIXml(AccLink)
 
@@ -365,7 +365,7 @@ Partial Public Class UDIReader
                 ' both paths return without advancing progress.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.seWarning, mstrErrorMessage & vbNewLine & GetRecordDetail(AccLink), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(AccLink), False)
                     Return False    ' Bad configuration.  UDI reader can not continue
                 End If
 
@@ -374,7 +374,7 @@ Partial Public Class UDIReader
                     ' Usually when reader is reading what is being written
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.seWarning, mstrErrorMessage & vbNewLine & GetRecordDetail(AccLink), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(AccLink), False)
                     Return False    ' Bad configuration or bad record.  UDI reader is not in a good state!
                 End If
                 If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentRetrieved()
@@ -382,7 +382,7 @@ Partial Public Class UDIReader
                 If moFileHandler.CreateIDEFDocument(docread.OuterXml, "AccLink", "UDI", 0) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving AccLink IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If moStatusEngine Is Nothing = False Then _
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
@@ -410,7 +410,7 @@ Partial Public Class UDIReader
             ' We are at the mercy of iiSMs db connecitons
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [AccLink]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage & vbNewLine & DbExcpt.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & DbExcpt.Message, False)
             Return False
         End Try
 
@@ -443,8 +443,8 @@ Partial Public Class UDIReader
 
                 AccDat.Buffer = 1
                 AccDat.Trtm = lastDate
-                AccDat.TrtmFlag = quameTo.SQLFlagConstants.sqfLESS_THAN Or _
-                    quameTo.SQLFlagConstants.sqfEQUAL_TO
+                AccDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or _
+                    quameTo.SQLFlagConstants.WhereEqual
                 If AccDat.Find(moDatabase, 0) Then
                     AccDat.FirstRec()
                     lastDate = AccDat.Trtm
@@ -456,7 +456,7 @@ Partial Public Class UDIReader
                     If moDatabase.CheckConnection(False) = False Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Down"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.seWarning, mstrErrorMessage & "Unable to find last transaction time from AccDat.  Using current time as start!", False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & "Unable to find last transaction time from AccDat.  Using current time as start!", False)
                         Return False
                     End If
                 End If
@@ -468,7 +468,7 @@ Partial Public Class UDIReader
             Catch Excpt As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from AccDat.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage & vbNewLine & Excpt.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & Excpt.Message, False)
                 If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -482,22 +482,22 @@ Partial Public Class UDIReader
             If PFVersion45() Then
                 AccDat.Trtm = AccDat.Trtm.ToUniversalTime()
             End If
-            AccDat.TrtmFlag = quameTo.SQLFlagConstants.sqfGREATER_THAN Or quameTo.SQLFlagConstants.sqfEQUAL_TO
+            AccDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.WhereEqual
 
             If Me.mintLoggingLevel >= 4 Then _
-                moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, "Select AccDat GE '" & AccDat.Trtm.ToString & "'", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select AccDat GE '" & AccDat.Trtm.ToString & "'", False)
 
             If AccDat.Find(moDatabase, 0) = False Then
                 ' No transactions found 
                 If Me.mintLoggingLevel >= 4 Then _
                   moEventLogger.LogEvent( _
-                  EventLogger.EventSeverity.seVerbose, _
+                  EventLogger.EventSeverity.Information, _
                   "Query AccDat Transaction time GE '" & lastDate.ToString & "' returned no results.", False)
                 If moDatabase.CheckConnection(False) Then Return True
 
                 mblnFailure = True
                 mstrErrorMessage = "Database connection lost!"
-                moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                 Return False
             End If
 
@@ -526,7 +526,7 @@ Partial Public Class UDIReader
                 End If
 
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, _
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                     "AccDat record retrieved for processing.  " & vbNewLine & _
                     logDate.ToString & vbNewLine & _
                     GetRecordDetail(AccDat), False)
@@ -535,14 +535,14 @@ Partial Public Class UDIReader
                 If logDate >= mdatQueryTime Then
                     ' This ends the pass. This record and later ones are read next pass from the
                     ' saved time.
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, _
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "Transacted after query already started - Skipped until next query" & _
                         "AccDat.Trtm(local): " & logDate.ToString & _
                         "Query Time(local): " & mdatQueryTime.ToString(), False)
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, "Creating AccDat UDI XML document!" & vbNewLine & GetRecordDetail(AccDat), False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating AccDat UDI XML document!" & vbNewLine & GetRecordDetail(AccDat), False)
 
                 Dim docread As XmlNode = CreateUDIXml(AccDat)
 
@@ -550,7 +550,7 @@ Partial Public Class UDIReader
                 ' both paths return without advancing progress.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.seWarning, mstrErrorMessage & vbNewLine & GetRecordDetail(AccDat), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(AccDat), False)
                     Return False    ' Bad configuration.  UDI reader can not continue
                 End If
 
@@ -559,7 +559,7 @@ Partial Public Class UDIReader
                     ' Usually when reader is reading what is being written
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.seWarning, mstrErrorMessage & vbNewLine & GetRecordDetail(AccDat), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(AccDat), False)
                     Return False    ' Bad configuration or bad record.  UDI reader is not in a good state!
                 End If
                 If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentRetrieved()
@@ -567,7 +567,7 @@ Partial Public Class UDIReader
                 If moFileHandler.CreateIDEFDocument(docread.OuterXml, "AccDat", "UDI", 0) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving AccDat IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If moStatusEngine Is Nothing = False Then _
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
@@ -595,7 +595,7 @@ Partial Public Class UDIReader
             ' We are at the mercy of iiSMs db connecitons
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [AccDat]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage & vbNewLine & DbExcpt.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & DbExcpt.Message, False)
             Return False
         End Try
 
@@ -628,8 +628,8 @@ Partial Public Class UDIReader
 
                 PartLot.Buffer = 1
                 PartLot.Trtm = lastDate
-                PartLot.TrtmFlag = quameTo.SQLFlagConstants.sqfLESS_THAN Or _
-                    quameTo.SQLFlagConstants.sqfEQUAL_TO
+                PartLot.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or _
+                    quameTo.SQLFlagConstants.WhereEqual
                 If PartLot.Find(moDatabase, 0) Then
                     PartLot.FirstRec()
                     lastDate = PartLot.Trtm
@@ -641,7 +641,7 @@ Partial Public Class UDIReader
                     If moDatabase.CheckConnection(False) = False Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Down"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.seWarning, mstrErrorMessage & "Unable to find last transaction time from PartLot.  Using current time as start!", False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & "Unable to find last transaction time from PartLot.  Using current time as start!", False)
                         Return False
                     End If
                 End If
@@ -653,7 +653,7 @@ Partial Public Class UDIReader
             Catch Excpt As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from PartLot.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage & vbNewLine & Excpt.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & Excpt.Message, False)
                 If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -667,22 +667,22 @@ Partial Public Class UDIReader
             If PFVersion45() Then
                 PartLot.Trtm = PartLot.Trtm.ToUniversalTime()
             End If
-            PartLot.TrtmFlag = quameTo.SQLFlagConstants.sqfGREATER_THAN Or quameTo.SQLFlagConstants.sqfEQUAL_TO
+            PartLot.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.WhereEqual
 
             If Me.mintLoggingLevel >= 4 Then _
-                moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, "Select PartLot GE '" & PartLot.Trtm.ToString & "'", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select PartLot GE '" & PartLot.Trtm.ToString & "'", False)
 
             If PartLot.Find(moDatabase, 0) = False Then
                 ' No transactions found 
                 If Me.mintLoggingLevel >= 4 Then _
                   moEventLogger.LogEvent( _
-                  EventLogger.EventSeverity.seVerbose, _
+                  EventLogger.EventSeverity.Information, _
                   "Query PartLot Transaction time GE '" & lastDate.ToString & "' returned no results.", False)
                 If moDatabase.CheckConnection(False) Then Return True
 
                 mblnFailure = True
                 mstrErrorMessage = "Database connection lost!"
-                moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                 Return False
             End If
 
@@ -711,7 +711,7 @@ Partial Public Class UDIReader
                 End If
 
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, _
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                     "PartLot record retrieved for processing.  " & vbNewLine & _
                     logDate.ToString & vbNewLine & _
                     GetRecordDetail(PartLot), False)
@@ -720,14 +720,14 @@ Partial Public Class UDIReader
                 If logDate >= mdatQueryTime Then
                     ' This ends the pass. This record and later ones are read next pass from the
                     ' saved time.
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, _
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "Transacted after query already started - Skipped until next query" & _
                         "PartLot.Trtm(local): " & logDate.ToString & _
                         "Query Time(local): " & mdatQueryTime.ToString(), False)
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.seVerbose, "Creating PartLot UDI XML document!" & vbNewLine & GetRecordDetail(PartLot), False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating PartLot UDI XML document!" & vbNewLine & GetRecordDetail(PartLot), False)
 
                 Dim docread As XmlNode = CreateUDIXml(PartLot)
 
@@ -735,7 +735,7 @@ Partial Public Class UDIReader
                 ' both paths return without advancing progress.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.seWarning, mstrErrorMessage & vbNewLine & GetRecordDetail(PartLot), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(PartLot), False)
                     Return False    ' Bad configuration.  UDI reader can not continue
                 End If
 
@@ -744,7 +744,7 @@ Partial Public Class UDIReader
                     ' Usually when reader is reading what is being written
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.seWarning, mstrErrorMessage & vbNewLine & GetRecordDetail(PartLot), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(PartLot), False)
                     Return False    ' Bad configuration or bad record.  UDI reader is not in a good state!
                 End If
                 If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentRetrieved()
@@ -752,7 +752,7 @@ Partial Public Class UDIReader
                 If moFileHandler.CreateIDEFDocument(docread.OuterXml, "PartLot", "UDI", 0) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving PartLot IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If moStatusEngine Is Nothing = False Then _
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
@@ -780,7 +780,7 @@ Partial Public Class UDIReader
             ' We are at the mercy of iiSMs db connecitons
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [PartLot]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.seError, mstrErrorMessage & vbNewLine & DbExcpt.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & DbExcpt.Message, False)
             Return False
         End Try
 

@@ -84,7 +84,7 @@ Partial Public Class UDIReader
                 LotSum.Trtm = datStart
                 ' At or before now. The main query is strictly greater than, so the row found
                 ' here is not exported; only later rows are.
-                LotSum.TrtmFlag = SQLFlagConstants.SQLLE
+                LotSum.TrtmFlag = SQLFlagConstants.WhereLessEqual
 
                 ' find first lower record
                 If LotSum.Find(moDatabase, 0) Then
@@ -165,7 +165,7 @@ Partial Public Class UDIReader
             If PFVersion45() Then LotSum.Trtm = LotSum.Trtm.ToUniversalTime()
 
             ' query for records after start time
-            LotSum.TrtmFlag = SQLFlagConstants.SQLGT
+            LotSum.TrtmFlag = SQLFlagConstants.WhereGreater
 
             ' logging
             If mintLoggingLevel >= 4 Then
@@ -442,7 +442,7 @@ Partial Public Class UDIReader
                 JobOp.Buffer = 1
                 JobOp.Trtm = datStart
                 ' The single row at or before now sets the start; it is not itself exported.
-                JobOp.TrtmFlag = SQLFlagConstants.SQLLE
+                JobOp.TrtmFlag = SQLFlagConstants.WhereLessEqual
 
                 ' find first lower record
                 If JobOp.Find(moDatabase, 0) Then
@@ -519,7 +519,7 @@ Partial Public Class UDIReader
             If PFVersion45() Then JobOp.Trtm = JobOp.Trtm.ToUniversalTime()
 
             ' query for records after start time
-            JobOp.TrtmFlag = SQLFlagConstants.SQLGT
+            JobOp.TrtmFlag = SQLFlagConstants.WhereGreater
 
             ' logging
             If mintLoggingLevel >= 4 Then
@@ -777,7 +777,7 @@ Partial Public Class UDIReader
                 JobOpPrcs.Buffer = 1
                 JobOpPrcs.Trtm = datStart
                 ' The single row at or before now sets the start; it is not itself exported.
-                JobOpPrcs.TrtmFlag = SQLFlagConstants.SQLLE
+                JobOpPrcs.TrtmFlag = SQLFlagConstants.WhereLessEqual
 
                 ' find first lower record
                 If JobOpPrcs.Find(moDatabase, 0) Then
@@ -853,7 +853,7 @@ Partial Public Class UDIReader
             If PFVersion45() Then JobOpPrcs.Trtm = JobOpPrcs.Trtm.ToUniversalTime()
 
             ' query for records after start time
-            JobOpPrcs.TrtmFlag = SQLFlagConstants.SQLGT
+            JobOpPrcs.TrtmFlag = SQLFlagConstants.WhereGreater
 
             ' logging
             If mintLoggingLevel >= 4 Then
@@ -1110,7 +1110,7 @@ Partial Public Class UDIReader
                 JobOpLot.Buffer = 1
                 JobOpLot.Trtm = datStart
                 ' The single row at or before now sets the start; it is not itself exported.
-                JobOpLot.TrtmFlag = SQLFlagConstants.SQLLE
+                JobOpLot.TrtmFlag = SQLFlagConstants.WhereLessEqual
 
                 ' find first lower record
                 If JobOpLot.Find(moDatabase, 0) Then
@@ -1186,7 +1186,7 @@ Partial Public Class UDIReader
             If PFVersion45() Then JobOpLot.Trtm = JobOpLot.Trtm.ToUniversalTime()
 
             ' query for records after start time
-            JobOpLot.TrtmFlag = SQLFlagConstants.SQLGT
+            JobOpLot.TrtmFlag = SQLFlagConstants.WhereGreater
 
             ' logging
             If mintLoggingLevel >= 4 Then

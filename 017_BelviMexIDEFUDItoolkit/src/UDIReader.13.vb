@@ -52,7 +52,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                 ' kept. Records transacted before the first start are never exported.
                 JobOpDsc.Buffer = 1
                 JobOpDsc.Trtm = datLastRecordTime
-                JobOpDsc.TrtmFlag = quameTo.SQLFlagConstants.iiagt
+                JobOpDsc.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
 
                 ' A False here with a live connection means there is no later record, so the
                 ' current time stays the start.
@@ -84,7 +84,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from JobOpDsc.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & oErr.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & oErr.Message, False)
                 ' SetLastDate already received the current time at the top of this block, unless
                 ' it was the call that threw.
                 If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -111,9 +111,9 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             ' Greater-or-equal selects records at exactly the checkpoint time again. The last
             ' record written in an earlier pass is queued a second time. Records that share its
             ' time but were not reached are not lost.
-            JobOpDsc.TrtmFlag = quameTo.SQLFlagConstants.iiagtEq
+            JobOpDsc.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Select JobOpDsc GE '" & JobOpDsc.Trtm.ToString & "'", False)
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select JobOpDsc GE '" & JobOpDsc.Trtm.ToString & "'", False)
 
             '------------------------------------------------------------------------------------------
             ' Check to see if we got anything back.
@@ -121,7 +121,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             If JobOpDsc.Find(moDatabase, 0) = False Then
                 ' Logs the local checkpoint, while the message above logs the value sent to Find,
                 ' which is UTC under PFVersion45.
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Query JobOpDsc Transaction time GE '" & datLastRecordTime.ToString & "' returned no results.", False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query JobOpDsc Transaction time GE '" & datLastRecordTime.ToString & "' returned no results.", False)
 
                 '------------------------------------------------------------------------------------------
                 ' Check to see if we are connected - there may be no records to process.
@@ -129,7 +129,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                 If moDatabase.CheckConnection(False) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 Else
                     ' No records matched; the checkpoint is left unchanged.
@@ -189,18 +189,18 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                     datDefault = JobOpDsc.Trtm
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "JobOpDsc record retrieved for processing.  " & vbCrLf & datRecordTime.ToString & vbCrLf & GetRecordDetail(JobOpDsc), False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobOpDsc record retrieved for processing.  " & vbCrLf & datRecordTime.ToString & vbCrLf & GetRecordDetail(JobOpDsc), False)
 
                 '------------------------------------------------------------------------------------------
                 ' If we have come to a time in the database that is after our query started then skip out 
                 ' of the loop.
                 '------------------------------------------------------------------------------------------
                 If datRecordTime >= mdatQueryTime Then
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Transacted after query already started - Skipped until next query" & "JobOpDsc.Trtm(local): " & datRecordTime.ToString & "Query Time(local): " & mdatQueryTime.ToString, False)
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & "JobOpDsc.Trtm(local): " & datRecordTime.ToString & "Query Time(local): " & mdatQueryTime.ToString, False)
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Creating JobOpDsc UDI XML document!" & vbCrLf & GetRecordDetail(JobOpDsc), False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating JobOpDsc UDI XML document!" & vbCrLf & GetRecordDetail(JobOpDsc), False)
 
                 xmlDoc = CreateUDIXml(JobOpDsc)
 
@@ -239,7 +239,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                         '------------------------------------------------------------------------------------------
                         mblnFailure = True
                         mstrErrorMessage = "Error saving JobOpDsc IDEF document to disk - Aborting!"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                         Return False
                     Else
@@ -269,7 +269,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [JobOpDsc]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & oErr.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & oErr.Message, False)
             ' Checkpoints committed at earlier group boundaries in this pass stay, and records
             ' after them are selected again next pass.
             Return False
@@ -313,7 +313,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
                 PartRev.Buffer = 1
                 PartRev.Trtm = datLastRecordTime
-                PartRev.TrtmFlag = quameTo.SQLFlagConstants.iiagt
+                PartRev.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
 
                 If PartRev.Find(moDatabase, 0) Then
 
@@ -339,7 +339,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from PartRev.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & oErr.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & oErr.Message, False)
                 If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -358,15 +358,15 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             ' record times are converted back below.
             If PFVersion45() Then PartRev.Trtm = PartRev.Trtm.ToUniversalTime()
 
-            PartRev.TrtmFlag = quameTo.SQLFlagConstants.iiagtEq
+            PartRev.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Select PartRev GE '" & PartRev.Trtm.ToString & "'", False)
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select PartRev GE '" & PartRev.Trtm.ToString & "'", False)
 
             '------------------------------------------------------------------------------------------
             ' Check to see if we got anything back.
             '------------------------------------------------------------------------------------------
             If PartRev.Find(moDatabase, 0) = False Then
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Query PartRev Transaction time GE '" & datLastRecordTime.ToString & "' returned no results.", False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query PartRev Transaction time GE '" & datLastRecordTime.ToString & "' returned no results.", False)
 
                 '------------------------------------------------------------------------------------------
                 ' Check to see if we are connected - there may be no records to process.
@@ -374,7 +374,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                 If moDatabase.CheckConnection(False) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 Else
                     Return True
@@ -415,18 +415,18 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                     datDefault = PartRev.Trtm
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "PartRev record retrieved for processing.  " & vbCrLf & datRecordTime.ToString & vbCrLf & GetRecordDetail(PartRev), False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartRev record retrieved for processing.  " & vbCrLf & datRecordTime.ToString & vbCrLf & GetRecordDetail(PartRev), False)
 
                 '------------------------------------------------------------------------------------------
                 ' If we have come to a time in the database that is after our query started then skip out 
                 ' of the loop.
                 '------------------------------------------------------------------------------------------
                 If datRecordTime >= mdatQueryTime Then
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Transacted after query already started - Skipped until next query" & "PartRev.Trtm(local): " & datRecordTime.ToString & "Query Time(local): " & mdatQueryTime.ToString, False)
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & "PartRev.Trtm(local): " & datRecordTime.ToString & "Query Time(local): " & mdatQueryTime.ToString, False)
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Creating PartRev UDI XML document!" & vbCrLf & GetRecordDetail(PartRev), False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating PartRev UDI XML document!" & vbCrLf & GetRecordDetail(PartRev), False)
 
                 xmlDoc = CreateUDIXml(PartRev)
 
@@ -463,7 +463,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                         '------------------------------------------------------------------------------------------
                         mblnFailure = True
                         mstrErrorMessage = "Error saving PartRev IDEF document to disk - Aborting!"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                         Return False
                     Else
@@ -485,7 +485,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [PartRev]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & oErr.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & oErr.Message, False)
             Return False
 
         End Try
@@ -527,7 +527,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
                 LimTyp.Buffer = 1
                 LimTyp.Trtm = datLastRecordTime
-                LimTyp.TrtmFlag = quameTo.SQLFlagConstants.iiagt
+                LimTyp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
 
                 If LimTyp.Find(moDatabase, 0) Then
 
@@ -553,7 +553,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from LimTyp.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & oErr.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & oErr.Message, False)
                 If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -572,15 +572,15 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             ' record times are converted back below.
             If PFVersion45() Then LimTyp.Trtm = LimTyp.Trtm.ToUniversalTime()
 
-            LimTyp.TrtmFlag = quameTo.SQLFlagConstants.iiagtEq
+            LimTyp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Select LimTyp GE '" & LimTyp.Trtm.ToString & "'", False)
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select LimTyp GE '" & LimTyp.Trtm.ToString & "'", False)
 
             '------------------------------------------------------------------------------------------
             ' Check to see if we got anything back.
             '------------------------------------------------------------------------------------------
             If LimTyp.Find(moDatabase, 0) = False Then
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Query LimTyp Transaction time GE '" & datLastRecordTime.ToString & "' returned no results.", False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query LimTyp Transaction time GE '" & datLastRecordTime.ToString & "' returned no results.", False)
 
                 '------------------------------------------------------------------------------------------
                 ' Check to see if we are connected - there may be no records to process.
@@ -588,7 +588,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                 If moDatabase.CheckConnection(False) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 Else
                     Return True
@@ -629,18 +629,18 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                     datDefault = LimTyp.Trtm
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "LimTyp record retrieved for processing.  " & vbCrLf & datRecordTime.ToString & vbCrLf & GetRecordDetail(LimTyp), False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "LimTyp record retrieved for processing.  " & vbCrLf & datRecordTime.ToString & vbCrLf & GetRecordDetail(LimTyp), False)
 
                 '------------------------------------------------------------------------------------------
                 ' If we have come to a time in the database that is after our query started then skip out 
                 ' of the loop.
                 '------------------------------------------------------------------------------------------
                 If datRecordTime >= mdatQueryTime Then
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Transacted after query already started - Skipped until next query" & "LimTyp.Trtm(local): " & datRecordTime.ToString & "Query Time(local): " & mdatQueryTime.ToString, False)
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & "LimTyp.Trtm(local): " & datRecordTime.ToString & "Query Time(local): " & mdatQueryTime.ToString, False)
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Creating LimTyp UDI XML document!" & vbCrLf & GetRecordDetail(LimTyp), False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating LimTyp UDI XML document!" & vbCrLf & GetRecordDetail(LimTyp), False)
 
                 xmlDoc = CreateUDIXml(LimTyp)
 
@@ -677,7 +677,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                         '------------------------------------------------------------------------------------------
                         mblnFailure = True
                         mstrErrorMessage = "Error saving LimTyp IDEF document to disk - Aborting!"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                         Return False
                     Else
@@ -699,7 +699,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [LimTyp]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & oErr.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & oErr.Message, False)
             Return False
 
         End Try
@@ -741,7 +741,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
                 SpecLim.Buffer = 1
                 SpecLim.Trtm = datLastRecordTime
-                SpecLim.TrtmFlag = quameTo.SQLFlagConstants.iiagt
+                SpecLim.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
 
                 If SpecLim.Find(moDatabase, 0) Then
 
@@ -767,7 +767,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from SpecLim.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & oErr.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & oErr.Message, False)
                 If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -786,15 +786,15 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             ' record times are converted back below.
             If PFVersion45() Then SpecLim.Trtm = SpecLim.Trtm.ToUniversalTime()
 
-            SpecLim.TrtmFlag = quameTo.SQLFlagConstants.iiagtEq
+            SpecLim.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Select SpecLim GE '" & SpecLim.Trtm.ToString & "'", False)
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select SpecLim GE '" & SpecLim.Trtm.ToString & "'", False)
 
             '------------------------------------------------------------------------------------------
             ' Check to see if we got anything back.
             '------------------------------------------------------------------------------------------
             If SpecLim.Find(moDatabase, 0) = False Then
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Query SpecLim Transaction time GE '" & datLastRecordTime.ToString & "' returned no results.", False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query SpecLim Transaction time GE '" & datLastRecordTime.ToString & "' returned no results.", False)
 
                 '------------------------------------------------------------------------------------------
                 ' Check to see if we are connected - there may be no records to process.
@@ -802,7 +802,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                 If moDatabase.CheckConnection(False) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 Else
                     Return True
@@ -843,18 +843,18 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                     datDefault = SpecLim.Trtm
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "SpecLim record retrieved for processing.  " & vbCrLf & datRecordTime.ToString & vbCrLf & GetRecordDetail(SpecLim), False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim record retrieved for processing.  " & vbCrLf & datRecordTime.ToString & vbCrLf & GetRecordDetail(SpecLim), False)
 
                 '------------------------------------------------------------------------------------------
                 ' If we have come to a time in the database that is after our query started then skip out 
                 ' of the loop.
                 '------------------------------------------------------------------------------------------
                 If datRecordTime >= mdatQueryTime Then
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Transacted after query already started - Skipped until next query" & "SpecLim.Trtm(local): " & datRecordTime.ToString & "Query Time(local): " & mdatQueryTime.ToString, False)
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & "SpecLim.Trtm(local): " & datRecordTime.ToString & "Query Time(local): " & mdatQueryTime.ToString, False)
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Creating SpecLim UDI XML document!" & vbCrLf & GetRecordDetail(SpecLim), False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating SpecLim UDI XML document!" & vbCrLf & GetRecordDetail(SpecLim), False)
 
                 xmlDoc = CreateUDIXml(SpecLim)
 
@@ -891,7 +891,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                         '------------------------------------------------------------------------------------------
                         mblnFailure = True
                         mstrErrorMessage = "Error saving SpecLim IDEF document to disk - Aborting!"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         If moStatusEngine Is Nothing = False Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                         Return False
                     Else
@@ -913,7 +913,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [SpecLim]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & oErr.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & oErr.Message, False)
             Return False
 
         End Try

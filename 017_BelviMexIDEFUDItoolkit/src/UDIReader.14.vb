@@ -1,11 +1,8 @@
 Imports System
 Imports BelviMex.Diagnostics
 Imports BelviMex.IDEF
-Imports BelviMex.Timers
-Imports BelviMex.Utilities
 
 Imports iDA60 = BelviMex.Interop.quameTo
-Imports Idea60 = BelviMex.ProcessAnalyzer.Document60
 Imports EventSeverity = BelviMex.Diagnostics.EventLogger.EventSeverity
 
 Partial Public Class UDIReader
@@ -65,7 +62,7 @@ Partial Public Class UDIReader
                 ' converted to local under PFVersion45, replaces the current time as the
                 ' start.
                 NetInf.Trtm = datStartTime
-                NetInf.TrtmFlag = iDA60.SQLFlagConstants.iiSQL_EQ Or iDA60.SQLFlagConstants.iiSQL_GE
+                NetInf.TrtmFlag = iDA60.SQLFlagConstants.WhereEqual Or iDA60.SQLFlagConstants.WhereGreaterEqual
 
                 ' Find a record greater than Now.
                 If NetInf.Find(moDatabase, 0) Then
@@ -91,7 +88,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from NetInf.  Will retry."
-                moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage + vbNewLine + ex.Message, False)
+                moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage + vbNewLine + ex.Message, False)
                 If Not moStatusEngine Is Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 End If
@@ -113,15 +110,15 @@ Partial Public Class UDIReader
 
             ' GT Or EQ selects times at or after the checkpoint, so records stamped exactly at
             ' the saved time are selected again on the next pass.
-            NetInf.TrtmFlag = iDA60.SQLFlagConstants.iiSQL_GT Or iDA60.SQLFlagConstants.iiSQL_EQ
+            NetInf.TrtmFlag = iDA60.SQLFlagConstants.WhereGreater Or iDA60.SQLFlagConstants.WhereEqual
 
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventSeverity.Info, "Select NetInf GE '" & NetInf.Trtm.ToString() & "'", False)
+                moEventLogger.LogEvent(EventSeverity.Information, "Select NetInf GE '" & NetInf.Trtm.ToString() & "'", False)
             End If
 
             If Not NetInf.Find(moDatabase, 0) Then
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventSeverity.Info, "Query NetInf Transaction time GE '" & datStartTime.ToString() & "' returned no results.", False)
+                    moEventLogger.LogEvent(EventSeverity.Information, "Query NetInf Transaction time GE '" & datStartTime.ToString() & "' returned no results.", False)
                 End If
                 ' An empty result can also mean a lost connection. CheckConnection tells the
                 ' two apart, so only a real outage is reported as a failure.
@@ -129,7 +126,7 @@ Partial Public Class UDIReader
                     ' Database is down.  We cannot get an accurate start for our next run.  Sleep until the database is back up in hopes that there are no specification changes!
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
                 ' Nothing new counts as success and leaves the checkpoint as it is.
@@ -181,13 +178,13 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventSeverity.Info, "NetInf record retrieved for processing.  " & vbNewLine & datCheck.ToString() & vbNewLine & GetRecordDetail(NetInf), False)
+                    moEventLogger.LogEvent(EventSeverity.Information, "NetInf record retrieved for processing.  " & vbNewLine & datCheck.ToString() & vbNewLine & GetRecordDetail(NetInf), False)
                 End If
 
                 ' Skip any transactions that have occurred since we reset the start time.
                 If datCheck >= mdatQueryTime Then
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventSeverity.Info, "Transacted after query already started - Skipped until next query" & "NetInf.Trtm(local): " & datCheck.ToString() & "Query Time(local): " & mdatQueryTime.ToString(), False)
+                        moEventLogger.LogEvent(EventSeverity.Information, "Transacted after query already started - Skipped until next query" & "NetInf.Trtm(local): " & datCheck.ToString() & "Query Time(local): " & mdatQueryTime.ToString(), False)
                     End If
                     ' This exits the loop instead of skipping one record. datStartTime still
                     ' holds the last written time, so the save after the loop leaves this
@@ -196,7 +193,7 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventSeverity.Info, "Creating NetInf UDI XML document!" & vbNewLine & GetRecordDetail(NetInf), False)
+                    moEventLogger.LogEvent(EventSeverity.Information, "Creating NetInf UDI XML document!" & vbNewLine & GetRecordDetail(NetInf), False)
                 End If
 
                 xmlUDIDocument = CreateUDIXml(NetInf)
@@ -229,7 +226,7 @@ Partial Public Class UDIReader
                 If Not moFileHandler.CreateIDEFDocument(xmlUDIDocument.OuterXml, "NetInf", "UDI", 0) Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving NetInf IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage, False)
                     If Not moStatusEngine Is Nothing Then
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     End If
@@ -264,7 +261,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [NetInf]"
-            moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage & vbNewLine & ex.Message, False)
+            moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage & vbNewLine & ex.Message, False)
             Return False
         End Try
 
@@ -313,7 +310,7 @@ Partial Public Class UDIReader
                 ' Find a WkstInf transaction greater than "now".
                 WkstInf.Buffer = 1
                 WkstInf.Trtm = datStartTime
-                WkstInf.TrtmFlag = iDA60.SQLFlagConstants.iiSQL_EQ Or iDA60.SQLFlagConstants.iiSQL_GE
+                WkstInf.TrtmFlag = iDA60.SQLFlagConstants.WhereEqual Or iDA60.SQLFlagConstants.WhereGreaterEqual
 
                 ' Find a record greater than Now.
                 If WkstInf.Find(moDatabase, 0) Then
@@ -338,7 +335,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from WkstInf.  Will retry."
-                moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage + vbNewLine + ex.Message, False)
+                moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage + vbNewLine + ex.Message, False)
                 If Not moStatusEngine Is Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 End If
@@ -357,21 +354,21 @@ Partial Public Class UDIReader
 
             ' GT Or EQ selects times at or after the checkpoint, so WkstInf records at the
             ' saved time are selected again.
-            WkstInf.TrtmFlag = iDA60.SQLFlagConstants.iiSQL_GT Or iDA60.SQLFlagConstants.iiSQL_EQ
+            WkstInf.TrtmFlag = iDA60.SQLFlagConstants.WhereGreater Or iDA60.SQLFlagConstants.WhereEqual
 
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventSeverity.Info, "Select WkstInf GE '" & WkstInf.Trtm.ToString() & "'", False)
+                moEventLogger.LogEvent(EventSeverity.Information, "Select WkstInf GE '" & WkstInf.Trtm.ToString() & "'", False)
             End If
 
             If Not WkstInf.Find(moDatabase, 0) Then
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventSeverity.Info, "Query WkstInf Transaction time GE '" & datStartTime.ToString() & "' returned no results.", False)
+                    moEventLogger.LogEvent(EventSeverity.Information, "Query WkstInf Transaction time GE '" & datStartTime.ToString() & "' returned no results.", False)
                 End If
                 If Not moDatabase.CheckConnection(False) Then
                     ' Database is down.  We cannot get an accurate start for our next run.  Sleep until the database is back up in hopes that there are no specification changes!
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
                 Return True
@@ -410,13 +407,13 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventSeverity.Info, "WkstInf record retrieved for processing.  " & vbNewLine & datCheck.ToString() & vbNewLine & GetRecordDetail(WkstInf), False)
+                    moEventLogger.LogEvent(EventSeverity.Information, "WkstInf record retrieved for processing.  " & vbNewLine & datCheck.ToString() & vbNewLine & GetRecordDetail(WkstInf), False)
                 End If
 
                 ' Skip any transactions that have occurred since we reset the start time.
                 If datCheck >= mdatQueryTime Then
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventSeverity.Info, "Transacted after query already started - Skipped until next query" & "WkstInf.Trtm(local): " & datCheck.ToString() & "Query Time(local): " & mdatQueryTime.ToString(), False)
+                        moEventLogger.LogEvent(EventSeverity.Information, "Transacted after query already started - Skipped until next query" & "WkstInf.Trtm(local): " & datCheck.ToString() & "Query Time(local): " & mdatQueryTime.ToString(), False)
                     End If
                     ' Later records stay for the next pass, because the checkpoint after the
                     ' loop still holds the last written time.
@@ -424,7 +421,7 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventSeverity.Info, "Creating WkstInf UDI XML document!" & vbNewLine & GetRecordDetail(WkstInf), False)
+                    moEventLogger.LogEvent(EventSeverity.Information, "Creating WkstInf UDI XML document!" & vbNewLine & GetRecordDetail(WkstInf), False)
                 End If
 
                 xmlUDIDocument = CreateUDIXml(WkstInf)
@@ -452,7 +449,7 @@ Partial Public Class UDIReader
                 If Not moFileHandler.CreateIDEFDocument(xmlUDIDocument.OuterXml, "WkstInf", "UDI", 0) Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving WkstInf IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage, False)
                     If Not moStatusEngine Is Nothing Then
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     End If
@@ -481,7 +478,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [WkstInf]"
-            moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage & vbNewLine & ex.Message, False)
+            moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage & vbNewLine & ex.Message, False)
             Return False
         End Try
 
@@ -530,7 +527,7 @@ Partial Public Class UDIReader
                 ' Find a NccLim transaction greater than "now".
                 NccLim.Buffer = 1
                 NccLim.Trtm = datStartTime
-                NccLim.TrtmFlag = iDA60.SQLFlagConstants.iiSQL_EQ Or iDA60.SQLFlagConstants.iiSQL_GE
+                NccLim.TrtmFlag = iDA60.SQLFlagConstants.WhereEqual Or iDA60.SQLFlagConstants.WhereGreaterEqual
 
                 ' Find a record greater than Now.
                 If NccLim.Find(moDatabase, 0) Then
@@ -555,7 +552,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from NccLim.  Will retry."
-                moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage + vbNewLine + ex.Message, False)
+                moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage + vbNewLine + ex.Message, False)
                 If Not moStatusEngine Is Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 End If
@@ -574,21 +571,21 @@ Partial Public Class UDIReader
 
             ' GT Or EQ selects times at or after the checkpoint, so NccLim records at the
             ' saved time are selected again.
-            NccLim.TrtmFlag = iDA60.SQLFlagConstants.iiSQL_GT Or iDA60.SQLFlagConstants.iiSQL_EQ
+            NccLim.TrtmFlag = iDA60.SQLFlagConstants.WhereGreater Or iDA60.SQLFlagConstants.WhereEqual
 
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventSeverity.Info, "Select NccLim GE '" & NccLim.Trtm.ToString() & "'", False)
+                moEventLogger.LogEvent(EventSeverity.Information, "Select NccLim GE '" & NccLim.Trtm.ToString() & "'", False)
             End If
 
             If Not NccLim.Find(moDatabase, 0) Then
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventSeverity.Info, "Query NccLim Transaction time GE '" & datStartTime.ToString() & "' returned no results.", False)
+                    moEventLogger.LogEvent(EventSeverity.Information, "Query NccLim Transaction time GE '" & datStartTime.ToString() & "' returned no results.", False)
                 End If
                 If Not moDatabase.CheckConnection(False) Then
                     ' Database is down.  We cannot get an accurate start for our next run.  Sleep until the database is back up in hopes that there are no specification changes!
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
                 Return True
@@ -627,13 +624,13 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventSeverity.Info, "NccLim record retrieved for processing.  " & vbNewLine & datCheck.ToString() & vbNewLine & GetRecordDetail(NccLim), False)
+                    moEventLogger.LogEvent(EventSeverity.Information, "NccLim record retrieved for processing.  " & vbNewLine & datCheck.ToString() & vbNewLine & GetRecordDetail(NccLim), False)
                 End If
 
                 ' Skip any transactions that have occurred since we reset the start time.
                 If datCheck >= mdatQueryTime Then
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventSeverity.Info, "Transacted after query already started - Skipped until next query" & "NccLim.Trtm(local): " & datCheck.ToString() & "Query Time(local): " & mdatQueryTime.ToString(), False)
+                        moEventLogger.LogEvent(EventSeverity.Information, "Transacted after query already started - Skipped until next query" & "NccLim.Trtm(local): " & datCheck.ToString() & "Query Time(local): " & mdatQueryTime.ToString(), False)
                     End If
                     ' Later records stay for the next pass, because the checkpoint after the
                     ' loop still holds the last written time.
@@ -641,7 +638,7 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventSeverity.Info, "Creating NccLim UDI XML document!" & vbNewLine & GetRecordDetail(NccLim), False)
+                    moEventLogger.LogEvent(EventSeverity.Information, "Creating NccLim UDI XML document!" & vbNewLine & GetRecordDetail(NccLim), False)
                 End If
 
                 xmlUDIDocument = CreateUDIXml(NccLim)
@@ -669,7 +666,7 @@ Partial Public Class UDIReader
                 If Not moFileHandler.CreateIDEFDocument(xmlUDIDocument.OuterXml, "NccLim", "UDI", 0) Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving NccLim IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage, False)
                     If Not moStatusEngine Is Nothing Then
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     End If
@@ -698,7 +695,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [NccLim]"
-            moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage & vbNewLine & ex.Message, False)
+            moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage & vbNewLine & ex.Message, False)
             Return False
         End Try
 
@@ -748,7 +745,7 @@ Partial Public Class UDIReader
                 ' Find a PrcsStateDef transaction greater than "now".
                 PrcsStateDef.Buffer = 1
                 PrcsStateDef.Trtm = datStartTime
-                PrcsStateDef.TrtmFlag = iDA60.SQLFlagConstants.iiSQL_EQ Or iDA60.SQLFlagConstants.iiSQL_GE
+                PrcsStateDef.TrtmFlag = iDA60.SQLFlagConstants.WhereEqual Or iDA60.SQLFlagConstants.WhereGreaterEqual
 
                 ' Find a record greater than Now.
                 If PrcsStateDef.Find(moDatabase, 0) Then
@@ -773,7 +770,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from PrcsStateDef.  Will retry."
-                moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage + vbNewLine + ex.Message, False)
+                moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage + vbNewLine + ex.Message, False)
                 If Not moStatusEngine Is Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 End If
@@ -792,21 +789,21 @@ Partial Public Class UDIReader
 
             ' GT Or EQ selects times at or after the checkpoint, so PrcsStateDef records at
             ' the saved time are selected again.
-            PrcsStateDef.TrtmFlag = iDA60.SQLFlagConstants.iiSQL_GT Or iDA60.SQLFlagConstants.iiSQL_EQ
+            PrcsStateDef.TrtmFlag = iDA60.SQLFlagConstants.WhereGreater Or iDA60.SQLFlagConstants.WhereEqual
 
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventSeverity.Info, "Select PrcsStateDef GE '" & PrcsStateDef.Trtm.ToString() & "'", False)
+                moEventLogger.LogEvent(EventSeverity.Information, "Select PrcsStateDef GE '" & PrcsStateDef.Trtm.ToString() & "'", False)
             End If
 
             If Not PrcsStateDef.Find(moDatabase, 0) Then
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventSeverity.Info, "Query PrcsStateDef Transaction time GE '" & datStartTime.ToString() & "' returned no results.", False)
+                    moEventLogger.LogEvent(EventSeverity.Information, "Query PrcsStateDef Transaction time GE '" & datStartTime.ToString() & "' returned no results.", False)
                 End If
                 If Not moDatabase.CheckConnection(False) Then
                     ' Database is down.  We cannot get an accurate start for our next run.  Sleep until the database is back up in hopes that there are no specification changes!
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
                 Return True
@@ -845,13 +842,13 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventSeverity.Info, "PrcsStateDef record retrieved for processing.  " & vbNewLine & datCheck.ToString() & vbNewLine & GetRecordDetail(PrcsStateDef), False)
+                    moEventLogger.LogEvent(EventSeverity.Information, "PrcsStateDef record retrieved for processing.  " & vbNewLine & datCheck.ToString() & vbNewLine & GetRecordDetail(PrcsStateDef), False)
                 End If
 
                 ' Skip any transactions that have occurred since we reset the start time.
                 If datCheck >= mdatQueryTime Then
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventSeverity.Info, "Transacted after query already started - Skipped until next query" & "PrcsStateDef.Trtm(local): " & datCheck.ToString() & "Query Time(local): " & mdatQueryTime.ToString(), False)
+                        moEventLogger.LogEvent(EventSeverity.Information, "Transacted after query already started - Skipped until next query" & "PrcsStateDef.Trtm(local): " & datCheck.ToString() & "Query Time(local): " & mdatQueryTime.ToString(), False)
                     End If
                     ' Later records stay for the next pass, because the checkpoint after the
                     ' loop still holds the last written time.
@@ -859,7 +856,7 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventSeverity.Info, "Creating PrcsStateDef UDI XML document!" & vbNewLine & GetRecordDetail(PrcsStateDef), False)
+                    moEventLogger.LogEvent(EventSeverity.Information, "Creating PrcsStateDef UDI XML document!" & vbNewLine & GetRecordDetail(PrcsStateDef), False)
                 End If
 
                 xmlUDIDocument = CreateUDIXml(PrcsStateDef)
@@ -887,7 +884,7 @@ Partial Public Class UDIReader
                 If Not moFileHandler.CreateIDEFDocument(xmlUDIDocument.OuterXml, "PrcsStateDef", "UDI", 0) Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving PrcsStateDef IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage, False)
                     If Not moStatusEngine Is Nothing Then
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     End If
@@ -916,7 +913,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [PrcsStateDef]"
-            moEventLogger.LogEvent(EventSeverity.Error, mstrErrorMessage & vbNewLine & ex.Message, False)
+            moEventLogger.LogEvent(EventSeverity.Failure, mstrErrorMessage & vbNewLine & ex.Message, False)
             Return False
         End Try
 

@@ -46,7 +46,7 @@ Partial Public Class UDIReader
                 PrcsStateLog.Trtm = datPrevious
                 ' Looks up one record at or before Now. Its Trtm replaces Now, so the start point
                 ' comes from the database clock rather than this machine's clock.
-                PrcsStateLog.TrtmFlag = quameTo.SQLFlagConstants.SQL_SMALLER_THAN Or quameTo.SQLFlagConstants.SQL_EQUAL_TO Or quameTo.SQLFlagConstants.SQL_SORT_ASCENDING
+                PrcsStateLog.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or quameTo.SQLFlagConstants.WhereEqual Or quameTo.SQLFlagConstants.OrderByAscending
 
                 If PrcsStateLog.Find(moDatabase) Then
                     PrcsStateLog.FirstRec()
@@ -64,7 +64,7 @@ Partial Public Class UDIReader
                     ' A False Find counts as an outage only when CheckConnection also fails. An
                     ' empty table with a live connection keeps Now as the start.
                     mstrErrorMessage = "Database Connection Down"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & "Unable to find last transaction time from PrcsStateLog.  Using current time as start!")
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & "Unable to find last transaction time from PrcsStateLog.  Using current time as start!")
                     Return False
                 End If
 
@@ -99,10 +99,10 @@ Partial Public Class UDIReader
             If Me.PFVersion45 Then PrcsStateLog.Trtm = PrcsStateLog.Trtm.ToUniversalTime
             ' The query is inclusive, so records whose time equals the saved last date are
             ' selected again on the next poll.
-            PrcsStateLog.TrtmFlag = quameTo.SQLFlagConstants.SQL_EQUAL_OR_GREATER_THAN
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Detail, "Select PrcsStateLog GE '" & PrcsStateLog.Trtm.ToString() & "'")
+            PrcsStateLog.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select PrcsStateLog GE '" & PrcsStateLog.Trtm.ToString() & "'")
             If Not PrcsStateLog.Find(moDatabase) Then
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Detail, "Query PrcsStateLog Transaction time GE '" & datPrevious.ToString() & "' returned no results.")
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query PrcsStateLog Transaction time GE '" & datPrevious.ToString() & "' returned no results.")
                 ' No rows with a live connection is the normal idle case and returns True.
                 If Not moDatabase.CheckConnection Then
                     '---------------------------------------------------------------------------
@@ -151,7 +151,7 @@ Partial Public Class UDIReader
                     dtTempTime = PrcsStateLog.Trtm
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Detail, "PrcsStateLog record retrieved for processing.  " & vbNewLine & datCurrent.ToString() & vbNewLine & GetRecordDetail(PrcsStateLog))
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "PrcsStateLog record retrieved for processing.  " & vbNewLine & datCurrent.ToString() & vbNewLine & GetRecordDetail(PrcsStateLog))
 
                 '---------------------------------------------------------------------------
                 ' See if record is same or newer than the date we saved prior to doing
@@ -160,7 +160,7 @@ Partial Public Class UDIReader
                 ' of the loop and try again on the next poll.
                 '---------------------------------------------------------------------------
                 If datCurrent >= mdatQueryTime Then
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Detail, "Transacted after query already started - Skipped until next query" & "PrcsStateLog.Trtm(local): " & _
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & "PrcsStateLog.Trtm(local): " & _
                     datCurrent.ToString() & "Query Time(local): " & mdatQueryTime.ToString())
                     ' Exit Do also leaves any later records in this result for the next poll. The
                     ' last date is then saved only up to the record before this one.
@@ -170,7 +170,7 @@ Partial Public Class UDIReader
                 '---------------------------------------------------------------------------
                 ' CREATE UDI XML HERE
                 '---------------------------------------------------------------------------
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Detail, "Creating PrcsStateLog UDI XML document!" & vbNewLine & GetRecordDetail(PrcsStateLog))
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating PrcsStateLog UDI XML document!" & vbNewLine & GetRecordDetail(PrcsStateLog))
 
                 ' CreateUDIXml returns Nothing in two cases: when mblnFailure is set, and when a
                 ' related name could not be resolved. The failure check comes first so the message
@@ -179,7 +179,7 @@ Partial Public Class UDIReader
 
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & GetRecordDetail(PrcsStateLog))
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & GetRecordDetail(PrcsStateLog))
                     ' Returning before the save leaves the last date at the previous group, so
                     ' this record is selected again on the next poll.
                     Return False
@@ -190,7 +190,7 @@ Partial Public Class UDIReader
                 If xnUDINode Is Nothing Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & GetRecordDetail(PrcsStateLog))
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & GetRecordDetail(PrcsStateLog))
                     Return False
                 End If
 
@@ -262,7 +262,7 @@ Partial Public Class UDIReader
                 Me.SetLastDate("DetLim", datPrevious)
                 DetLim.Buffer = 1
                 DetLim.Trtm = datPrevious
-                DetLim.TrtmFlag = quameTo.SQLFlagConstants.SQL_SMALLER_THAN Or quameTo.SQLFlagConstants.SQL_EQUAL_TO Or quameTo.SQLFlagConstants.SQL_SORT_ASCENDING
+                DetLim.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or quameTo.SQLFlagConstants.WhereEqual Or quameTo.SQLFlagConstants.OrderByAscending
 
                 If DetLim.Find(moDatabase) Then
                     DetLim.FirstRec()
@@ -275,7 +275,7 @@ Partial Public Class UDIReader
                     '---------------------------------------------------------------------------
                     mblnFailure = True
                     mstrErrorMessage = "Database Connection Down"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & "Unable to find last transaction time from DetLim.  Using current time as start!")
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & "Unable to find last transaction time from DetLim.  Using current time as start!")
                     Return False
                 End If
 
@@ -303,10 +303,10 @@ Partial Public Class UDIReader
             ' Same stored-time conversion as for PrcsStateLog. Dropping it shifts the query window
             ' by the UTC offset.
             If Me.PFVersion45 Then DetLim.Trtm = DetLim.Trtm.ToUniversalTime
-            DetLim.TrtmFlag = quameTo.SQLFlagConstants.SQL_EQUAL_OR_GREATER_THAN
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Detail, "Select DetLim GE '" & DetLim.Trtm.ToString() & "'")
+            DetLim.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select DetLim GE '" & DetLim.Trtm.ToString() & "'")
             If Not DetLim.Find(moDatabase) Then
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Detail, "Query DetLim Transaction time GE '" & datPrevious.ToString() & "' returned no results.")
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query DetLim Transaction time GE '" & datPrevious.ToString() & "' returned no results.")
                 If Not moDatabase.CheckConnection Then
                     '---------------------------------------------------------------------------
                     'HANDLE A CONNECTION OUTAGE HERE.
@@ -345,7 +345,7 @@ Partial Public Class UDIReader
                     dtTempTime = DetLim.Trtm
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Detail, "DetLim record retrieved for processing.  " & vbNewLine & datCurrent.ToString() & vbNewLine & GetRecordDetail(DetLim))
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "DetLim record retrieved for processing.  " & vbNewLine & datCurrent.ToString() & vbNewLine & GetRecordDetail(DetLim))
 
                 '---------------------------------------------------------------------------
                 ' See if record is same or newer than the date we saved prior to doing
@@ -354,7 +354,7 @@ Partial Public Class UDIReader
                 ' of the loop and try again on the next poll.
                 '---------------------------------------------------------------------------
                 If datCurrent >= mdatQueryTime Then
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Detail, "Transacted after query already started - Skipped until next query" & "DetLim.Trtm(local): " & _
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & "DetLim.Trtm(local): " & _
                     datCurrent.ToString() & "Query Time(local): " & mdatQueryTime.ToString())
                     Exit Do
                 End If
@@ -362,20 +362,20 @@ Partial Public Class UDIReader
                 '---------------------------------------------------------------------------
                 ' CREATE UDI XML HERE
                 '---------------------------------------------------------------------------
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Detail, "Creating DetLim UDI XML document!" & vbNewLine & GetRecordDetail(DetLim))
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating DetLim UDI XML document!" & vbNewLine & GetRecordDetail(DetLim))
 
                 Dim xnUDINode As XmlNode = CreateUDIXml(DetLim)
 
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & GetRecordDetail(DetLim))
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & GetRecordDetail(DetLim))
                     Return False
                 End If
 
                 If xnUDINode Is Nothing Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & GetRecordDetail(DetLim))
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & GetRecordDetail(DetLim))
                     Return False
                 End If
 

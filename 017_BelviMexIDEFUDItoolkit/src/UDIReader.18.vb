@@ -245,7 +245,7 @@ Partial Public Class UDIReader
 
             ' Attempt to locate the record 
             If (mintLoggingLevel >= 4) Then
-                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Informational, _
+                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                     "Finding CoInf record..." & vbNewLine & _
                     "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                     objSB.ToString & vbNewLine & _
@@ -273,7 +273,7 @@ Partial Public Class UDIReader
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
 
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & " - Will keep retrying" & vbNewLine & _
                             "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                             objSB.ToString & vbNewLine & _
@@ -287,7 +287,7 @@ Partial Public Class UDIReader
                         mblnFailure = False
                         mstrErrorMessage = "Corrupted Record - Skipped!"
 
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & vbNewLine & _
                             "Database connection is good and all primary keys present." & vbNewLine & _
                             "KEYS USED TO LOCATE RECORD" & vbNewLine & _
@@ -306,7 +306,7 @@ Partial Public Class UDIReader
             mblnFailure = True
             mstrErrorMessage = "Failure resolving CoInf record!"
 
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                 mstrErrorMessage & vbNewLine & _
                 "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                 objSB.ToString & vbNewLine & _
@@ -371,7 +371,7 @@ Partial Public Class UDIReader
 
             ' Attempt to locate the record 
             If (mintLoggingLevel >= 4) Then
-                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Informational, _
+                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                     "Finding DivInf record..." & vbNewLine & _
                     "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                     objSB.ToString & vbNewLine & _
@@ -394,7 +394,7 @@ Partial Public Class UDIReader
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
 
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & " - Will keep retrying" & vbNewLine & _
                             "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                             objSB.ToString & vbNewLine & _
@@ -408,7 +408,7 @@ Partial Public Class UDIReader
                         mblnFailure = False
                         mstrErrorMessage = "Corrupted Record - Skipped!"
 
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & vbNewLine & _
                             "Database connection is good and all primary keys present." & vbNewLine & _
                             "KEYS USED TO LOCATE RECORD" & vbNewLine & _
@@ -427,7 +427,7 @@ Partial Public Class UDIReader
             mblnFailure = True
             mstrErrorMessage = "Failure resolving DivInf record!"
 
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                 mstrErrorMessage & vbNewLine & _
                 "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                 objSB.ToString & vbNewLine & _
@@ -497,7 +497,7 @@ Partial Public Class UDIReader
 
             ' Attempt to locate the record 
             If (mintLoggingLevel >= 4) Then
-                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Informational, _
+                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                     "Finding SiteInf record..." & vbNewLine & _
                     "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                     objSB.ToString & vbNewLine & _
@@ -520,7 +520,7 @@ Partial Public Class UDIReader
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
 
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & " - Will keep retrying" & vbNewLine & _
                             "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                             objSB.ToString & vbNewLine & _
@@ -534,7 +534,7 @@ Partial Public Class UDIReader
                         mblnFailure = False
                         mstrErrorMessage = "Corrupted Record - Skipped!"
 
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & vbNewLine & _
                             "Database connection is good and all primary keys present." & vbNewLine & _
                             "KEYS USED TO LOCATE RECORD" & vbNewLine & _
@@ -552,7 +552,7 @@ Partial Public Class UDIReader
             mblnFailure = True
             mstrErrorMessage = "Failure resolving SiteInf record!"
 
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                 mstrErrorMessage & vbNewLine & _
                 "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                 objSB.ToString & vbNewLine & _
@@ -621,7 +621,7 @@ Partial Public Class UDIReader
 
             ' Attempt to locate the record 
             If (mintLoggingLevel >= 4) Then
-                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Informational, _
+                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                     "Finding DeptInf record..." & vbNewLine & _
                     "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                     objSB.ToString & vbNewLine & _
@@ -644,7 +644,7 @@ Partial Public Class UDIReader
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
 
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & " - Will keep retrying" & vbNewLine & _
                             "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                             objSB.ToString & vbNewLine & _
@@ -658,7 +658,7 @@ Partial Public Class UDIReader
                         mblnFailure = False
                         mstrErrorMessage = "Corrupted Record - Skipped!"
 
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & vbNewLine & _
                             "Database connection is good and all primary keys present." & vbNewLine & _
                             "KEYS USED TO LOCATE RECORD" & vbNewLine & _
@@ -676,7 +676,7 @@ Partial Public Class UDIReader
             mblnFailure = True
             mstrErrorMessage = "Failure resolving DeptInf record!"
 
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                 mstrErrorMessage & vbNewLine & _
                 "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                 objSB.ToString & vbNewLine & _

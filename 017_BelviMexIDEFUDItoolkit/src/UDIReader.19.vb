@@ -1,7 +1,6 @@
 Option Explicit On
 Option Strict On
 
-Imports BelviMex.ProcessQS.Reporting
 
 Imports BelviMex.Diagnostics
 Imports Microsoft.VisualBasic
@@ -50,7 +49,7 @@ Partial Public Class UDIReader
 						' False.
 						mblnFailure = True
 						mstrErrorMessage = "Database Connection Lost"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					Else
@@ -58,7 +57,7 @@ Partial Public Class UDIReader
 						' (False with no failure) from a lost connection (False with failure set).
 						mblnFailure = False
 						mstrErrorMessage = "Corrupted Record - Skipped!"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					End If
@@ -72,7 +71,7 @@ Partial Public Class UDIReader
 			' Any exception from setting the key, logging or Find lands here. Unlike the two miss
 			' paths, this one also reports to the status engine when one is set.
 			mstrErrorMessage = "Failure resolving EmplInf record!"
-			moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+			moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 			If moStatusEngine IsNot Nothing Then
 				moStatusEngine.SetDocumentError(mstrErrorMessage, False)
 			End If
@@ -117,13 +116,13 @@ Partial Public Class UDIReader
 					If blnContinue = False Then
 						mblnFailure = True
 						mstrErrorMessage = "Database Connection Lost"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					Else
 						mblnFailure = False
 						mstrErrorMessage = "Corrupted Record - Skipped!"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					End If
@@ -135,7 +134,7 @@ Partial Public Class UDIReader
 			'and let it go for now.
 			mblnFailure = True
 			mstrErrorMessage = "Failure resolving AreaInf record!"
-			moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+			moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 			If moStatusEngine IsNot Nothing Then
 				moStatusEngine.SetDocumentError(mstrErrorMessage, False)
 			End If
@@ -185,13 +184,13 @@ Partial Public Class UDIReader
 					If blnContinue = False Then
 						mblnFailure = True
 						mstrErrorMessage = "Database Connection Lost"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					Else
 						mblnFailure = False
 						mstrErrorMessage = "Corrupted Record - Skipped!"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					End If
@@ -203,7 +202,7 @@ Partial Public Class UDIReader
 			'and let it go for now.
 			mblnFailure = True
 			mstrErrorMessage = "Failure resolving PrcsUnt record!"
-			moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+			moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 			If moStatusEngine IsNot Nothing Then
 				moStatusEngine.SetDocumentError(mstrErrorMessage, False)
 			End If
@@ -255,13 +254,13 @@ Partial Public Class UDIReader
 					If blnContinue = False Then
 						mblnFailure = True
 						mstrErrorMessage = "Database Connection Lost"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					Else
 						mblnFailure = False
 						mstrErrorMessage = "Corrupted Record - Skipped!"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					End If
@@ -273,7 +272,7 @@ Partial Public Class UDIReader
 			'and let it go for now.
 			mblnFailure = True
 			mstrErrorMessage = "Failure resolving UnitTyp record!"
-			moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+			moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 			If moStatusEngine IsNot Nothing Then
 				moStatusEngine.SetDocumentError(mstrErrorMessage, False)
 			End If
@@ -318,13 +317,13 @@ Partial Public Class UDIReader
 					If blnContinue = False Then
 						mblnFailure = True
 						mstrErrorMessage = "Database Connection Lost"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					Else
 						mblnFailure = False
 						mstrErrorMessage = "Corrupted Record - Skipped!"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					End If
@@ -336,7 +335,7 @@ Partial Public Class UDIReader
 			'and let it go for now.
 			mblnFailure = True
 			mstrErrorMessage = "Failure resolving TestGrp record!"
-			moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+			moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 			If moStatusEngine IsNot Nothing Then
 				moStatusEngine.SetDocumentError(mstrErrorMessage, False)
 			End If
@@ -381,13 +380,13 @@ Partial Public Class UDIReader
 					If blnContinue = False Then
 						mblnFailure = True
 						mstrErrorMessage = "Database Connection Lost"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					Else
 						mblnFailure = False
 						mstrErrorMessage = "Corrupted Record - Skipped!"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					End If
@@ -399,7 +398,7 @@ Partial Public Class UDIReader
 			'and let it go for now.
 			mblnFailure = True
 			mstrErrorMessage = "Failure resolving ShftGrp record!"
-			moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+			moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 			If moStatusEngine IsNot Nothing Then
 				moStatusEngine.SetDocumentError(mstrErrorMessage, False)
 			End If
@@ -444,13 +443,13 @@ Partial Public Class UDIReader
 					If blnContinue = False Then
 						mblnFailure = True
 						mstrErrorMessage = "Database Connection Lost"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + " - Will keep retrying" + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					Else
 						mblnFailure = False
 						mstrErrorMessage = "Corrupted Record - Skipped!"
-						moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+						moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "Database connection is good and all primary keys present." + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 						AddResolvedNames = False
 						Exit Function
 					End If
@@ -462,7 +461,7 @@ Partial Public Class UDIReader
 			'and let it go for now.
 			mblnFailure = True
 			mstrErrorMessage = "Failure resolving ShftDat record!"
-			moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
+			moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + "KEYS USED TO LOCATE RECORD" + vbNewLine + strPrimaryKeys.ToString + vbNewLine + "DOCUMENT(INPROCESS)" + vbNewLine + FormatXml(NodeToAddTo), False)
 			If moStatusEngine IsNot Nothing Then
 				moStatusEngine.SetDocumentError(mstrErrorMessage, False)
 			End If

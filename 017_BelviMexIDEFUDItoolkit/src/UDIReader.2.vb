@@ -21,7 +21,7 @@ Partial Public Class UDIReader
     mdatQueryTime = CurrentTimeStamp(BatchTime)
 
     'Get Log Level from INI File
-    mintLoggingLevel = INI.IniFile.GetValue(Of Integer)(INI.HiveConstants.Component, moEventLogger.ComponentName, "LoggingLevelFilter", 1)
+    mintLoggingLevel = INI.IniFile.GetValue(Of Integer)(INI.HiveConstants.LocalMachine, moEventLogger.ComponentName, "LoggingLevelFilter", 1)
 
     'First check to make sure there is a connection to the database.
     If Not DatabaseConnected() Then Return False
@@ -58,7 +58,7 @@ Partial Public Class UDIReader
         ' Error entries are written whatever mintLoggingLevel is, while the progress entries
         ' before each call are filtered by it. The table name in brackets is literal text and
         ' has to be kept in step with the type passed to SelectNewRecords.
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [CoInf] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [CoInf] failed!" & vbCrLf & mstrErrorMessage, False)
         ' Returning from inside the Try skips the Catch, so this path logs at Error severity
         ' rather than Critical.
         Return False
@@ -72,7 +72,7 @@ Partial Public Class UDIReader
       ' Every later table follows the same pattern as CoInf: log progress if the level allows,
       ' read the table, and stop the batch on the first False.
       If Not SelectNewRecords(New quameTo.DivInf) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [DivInf] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [DivInf] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -81,7 +81,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process SiteInf table!", False)
 
       If Not SelectNewRecords(New quameTo.SiteInf) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [SiteInf] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [SiteInf] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -90,14 +90,14 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process DeptInf table!", False)
 
       If Not SelectNewRecords(New quameTo.DeptInf) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [DeptInf] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [DeptInf] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
       'get EmplInf record
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process EmplInf table!", False)
       If Not SelectNewRecords(New quameTo.EmplInf) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [EmplInf] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [EmplInf] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -107,7 +107,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process AreaInf table!", False)
 
       If Not SelectNewRecords(New quameTo.AreaInf) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [AreaInf] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [AreaInf] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -117,7 +117,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process PrcsUnt table!", False)
 
       If Not SelectNewRecords(New quameTo.PrcsUnt) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [PrcsUnt] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [PrcsUnt] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -127,7 +127,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process UnitTyp table!", False)
 
       If Not SelectNewRecords(New quameTo.UnitTyp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [UnitTyp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [UnitTyp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -135,7 +135,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process TestGrp table!", False)
 
       If Not SelectNewRecords(New quameTo.TestGrp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [TestGrp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [TestGrp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -143,7 +143,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process ShftGrp table!", False)
 
       If Not SelectNewRecords(New quameTo.ShftGrp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [ShftGrp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [ShftGrp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -151,7 +151,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process ShftDat table!", False)
 
       If Not SelectNewRecords(New quameTo.ShftDat) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [ShftDat] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [ShftDat] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -159,7 +159,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process PrcsGrp table!", False)
 
       If Not SelectNewRecords(New quameTo.PrcsGrp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [PrcsGrp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [PrcsGrp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -167,7 +167,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process PartGrp table!", False)
 
       If Not SelectNewRecords(New quameTo.PartGrp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [PartGrp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [PartGrp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -175,7 +175,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process MeasTyp table!", False)
 
       If Not SelectNewRecords(New quameTo.MeasTyp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [MeasTyp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [MeasTyp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -183,7 +183,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process JobGrp table!", False)
 
       If Not SelectNewRecords(New quameTo.JobGrp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [JobGrp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [JobGrp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -191,7 +191,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process DescGrp table!", False)
 
       If Not SelectNewRecords(New quameTo.DescGrp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [DescGrp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [DescGrp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -199,7 +199,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process DescDat table!", False)
 
       If Not SelectNewRecords(New quameTo.DescDat) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [DescDat] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [DescDat] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -208,7 +208,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process DefGrp table!", False)
 
       If Not SelectNewRecords(New quameTo.DefGrp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [DefGrp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [DefGrp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -217,7 +217,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process TestDat table!", False)
 
       If Not SelectNewRecords(New quameTo.TestDat) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [TestDat] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [TestDat] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -226,7 +226,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process DefDat table!", False)
 
       If Not SelectNewRecords(New quameTo.DefDat) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [DefDat] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [DefDat] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -235,7 +235,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process JobDat table!", False)
 
       If Not SelectNewRecords(New quameTo.JobDat) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [JobDat] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [JobDat] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -243,7 +243,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process JobDsc table!", False)
 
       If Not SelectNewRecords(New quameTo.JobDsc) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [JobDsc] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [JobDsc] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -251,7 +251,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process PartDat table!", False)
 
       If Not SelectNewRecords(New quameTo.PartDat) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [PartDat] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [PartDat] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -260,7 +260,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process JobSum table!", False)
 
       If Not SelectNewRecords(New quameTo.JobSum) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [JobSum] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [JobSum] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -268,7 +268,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process DefOpp table!", False)
 
       If Not SelectNewRecords(New quameTo.DefOpp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [DefOpp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [DefOpp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -276,7 +276,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process PartSn table!", False)
 
       If Not SelectNewRecords(New quameTo.PartSn) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [PartSn] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [PartSn] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -284,7 +284,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process CacGrp table!", False)
 
       If Not SelectNewRecords(New quameTo.CacGrp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [CacGrp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [CacGrp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -293,7 +293,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process CacDat table!", False)
 
       If Not SelectNewRecords(New quameTo.CacDat) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [CacDat] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [CacDat] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -302,7 +302,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process PrcsDat table!", False)
 
       If Not SelectNewRecords(New quameTo.PrcsDat) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [PrcsDat] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [PrcsDat] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -311,7 +311,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process CtrlLim table!", False)
 
       If Not SelectNewRecords(New quameTo.CtrlLim) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [CtrlLim] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [CtrlLim] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -320,7 +320,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process SpcMail table!", False)
 
       If Not SelectNewRecords(New quameTo.SpcMail) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [SpcMail] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [SpcMail] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
       ' get AccGrp 
@@ -328,7 +328,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process AccGrp table!", False)
 
       If Not SelectNewRecords(New quameTo.AccGrp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [AccGrp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [AccGrp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -337,14 +337,14 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process AccLink table!", False)
 
       If Not SelectNewRecords(New quameTo.AccLink) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [AccLink] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [AccLink] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
       ' get acdat
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process AccDat table!", False)
 
       If Not SelectNewRecords(New quameTo.AccDat) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [AccDat] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [AccDat] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -352,7 +352,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process PartLot table!", False)
 
       If Not SelectNewRecords(New quameTo.PartLot) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [PartLot] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [PartLot] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -360,7 +360,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process LotSum table!", False)
 
       If Not SelectNewRecords(New quameTo.LotSum) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [LotSum] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [LotSum] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -369,7 +369,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process JobOp table!", False)
 
       If Not SelectNewRecords(New quameTo.JobOp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [JobOp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [JobOp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -378,7 +378,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process JobOpPrcs table!", False)
 
       If Not SelectNewRecords(New quameTo.JobOpPrcs) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [JobOpPrcs] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [JobOpPrcs] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -387,7 +387,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process JobOpLot table!", False)
 
       If Not SelectNewRecords(New quameTo.JobOpLot) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [JobOpLot] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [JobOpLot] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
       'Get JOBOPDSC 
@@ -395,7 +395,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process JobOpDsc table!", False)
 
       If Not SelectNewRecords(New quameTo.JobOpDsc) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [JobOpDsc] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [JobOpDsc] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -404,7 +404,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process PartRev table!", False)
 
       If Not SelectNewRecords(New quameTo.PartRev) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [PartRev] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [PartRev] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
       'Get limType 
@@ -412,7 +412,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process LimTyp table!", False)
 
       If Not SelectNewRecords(New quameTo.LimTyp) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [LimTyp] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [LimTyp] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -421,7 +421,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process SpecLim table!", False)
 
       If Not SelectNewRecords(New quameTo.SpecLim) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [SpecLim] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [SpecLim] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -429,7 +429,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process NetInf table!", False)
 
       If Not SelectNewRecords(New quameTo.NetInf) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [NetInf] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [NetInf] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -437,7 +437,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process WkstInf table!", False)
 
       If Not SelectNewRecords(New quameTo.WkstInf) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [WkstInf] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [WkstInf] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -446,7 +446,7 @@ Partial Public Class UDIReader
       If mintLoggingLevel >= EventLogger.EventSeverity.Information Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Beginning to process NccLim table!", False)
 
       If Not SelectNewRecords(New quameTo.NccLim) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [NccLim] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [NccLim] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -456,7 +456,7 @@ Partial Public Class UDIReader
       ' A new table goes in as another such block before the completion entry. That way a True
       ' result still means every table was read.
       If Not SelectNewRecords(New quameTo.DetLim) Then
-        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Selecting data from table [DetLim] failed!" & vbCrLf & mstrErrorMessage, False)
+        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Selecting data from table [DetLim] failed!" & vbCrLf & mstrErrorMessage, False)
         Return False
       End If
 
@@ -476,7 +476,7 @@ Partial Public Class UDIReader
       ' to the log only, not into mstrErrorMessage.
       mstrErrorMessage = "Error creating new UDI Documents"
       ' Critical severity. Like the Error entries, this one ignores mintLoggingLevel.
-      moEventLogger.LogEvent(EventLogger.EventSeverity.Critical, "Error creating new UDI documents from changes in table" & vbCrLf & ex.Message, False)
+      moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Error creating new UDI documents from changes in table" & vbCrLf & ex.Message, False)
 
       ' moStatusEngine may be Nothing, in which case the error is only logged.
       If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)

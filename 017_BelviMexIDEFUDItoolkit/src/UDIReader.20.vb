@@ -42,7 +42,7 @@ Partial Public Class UDIReader
             If Prgp = 0 Then blnSkipConFail = True
             ' FormatXml runs only when the logging level is 4 or more. Lower levels do not pay for
             ' rendering the document on every lookup.
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding PrcsGrp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding PrcsGrp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             'Attempt to find primary key record
             If Not PrcsGrp.Find(moDatabase, 0) Then
                 blnSuccess = False
@@ -58,7 +58,7 @@ Partial Public Class UDIReader
                         mstrErrorMessage = "Database Connection Lost"
                         ' The document as it stands so far is logged with the keys, so the failed
                         ' lookup can be traced to its input.
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     Else
                         ' mblnFailure is False only in this branch. The caller gets False but can
@@ -68,7 +68,7 @@ Partial Public Class UDIReader
                         ' and the result is False.
                         mblnFailure = False
                         mstrErrorMessage = ("Corrupted Record - Skipped!")
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     End If
                 End If
@@ -78,7 +78,7 @@ Partial Public Class UDIReader
             ' here. The status engine is told only if one is set, and no name node is added.
             mblnFailure = True
             mstrErrorMessage = "Failure resolving PrcsGrp record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             ' The document error is raised only for an exception, not for a lost connection or a
             ' corrupted record.
             If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -116,7 +116,7 @@ Partial Public Class UDIReader
             strFindKeys.Append("PrimaryKey [PartGrp.Ptgp] '" & Ptgp.ToString & "'" & vbNewLine)
 
             If Ptgp = 0 Then blnSkipConFail = True
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding PartGrp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding PartGrp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             'Attempt to find primary key record
             If Not PartGrp.Find(moDatabase, 0) Then
                 blnSuccess = False
@@ -125,12 +125,12 @@ Partial Public Class UDIReader
                     If Not blnConnected Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     Else
                         mblnFailure = False
                         mstrErrorMessage = ("Corrupted Record - Skipped!")
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     End If
                 End If
@@ -138,7 +138,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving PartGrp record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
             Return False
         End Try
@@ -172,7 +172,7 @@ Partial Public Class UDIReader
             strFindKeys.Append("PrimaryKey [MeasTyp.Mtyp] '" & Mtyp.ToString & "'" & vbNewLine)
 
             If Mtyp = 0 Then blnSkipConFail = True
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding MeasTyp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding MeasTyp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             'Attempt to find primary key record
             If Not MeasTyp.Find(moDatabase, 0) Then
                 blnSuccess = False
@@ -181,12 +181,12 @@ Partial Public Class UDIReader
                     If Not blnConnected Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     Else
                         mblnFailure = False
                         mstrErrorMessage = ("Corrupted Record - Skipped!")
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     End If
                 End If
@@ -194,7 +194,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving MeasTyp record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
             Return False
         End Try
@@ -228,7 +228,7 @@ Partial Public Class UDIReader
             strFindKeys.Append("PrimaryKey [JobGrp.Jbgp] '" & Jbgp.ToString & "'" & vbNewLine)
 
             If Jbgp = 0 Then blnSkipConFail = True
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding JobGrp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding JobGrp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             'Attempt to find primary key record
             If Not JobGrp.Find(moDatabase, 0) Then
                 blnSuccess = False
@@ -237,12 +237,12 @@ Partial Public Class UDIReader
                     If Not blnConnected Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     Else
                         mblnFailure = False
                         mstrErrorMessage = ("Corrupted Record - Skipped!")
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     End If
                 End If
@@ -250,7 +250,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving JobGrp record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
             Return False
         End Try
@@ -285,7 +285,7 @@ Partial Public Class UDIReader
             strFindKeys.Append("PrimaryKey [DescGrp.Dsgp] '" & Dsgp.ToString & "'" & vbNewLine)
 
             If Dsgp = 0 Then blnSkipConFail = True
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding DescGrp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding DescGrp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             'Attempt to find primary key record
             If Not DescGrp.Find(moDatabase, 0) Then
                 blnSuccess = False
@@ -294,12 +294,12 @@ Partial Public Class UDIReader
                     If Not blnConnected Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     Else
                         mblnFailure = False
                         mstrErrorMessage = ("Corrupted Record - Skipped!")
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     End If
                 End If
@@ -307,7 +307,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving DescGrp record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
             Return False
         End Try
@@ -341,7 +341,7 @@ Partial Public Class UDIReader
             strFindKeys.Append("PrimaryKey [DescDat.Desc] '" & Desc.ToString & "'" & vbNewLine)
 
             If Desc = 0 Then blnSkipConFail = True
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding DescDat record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding DescDat record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             'Attempt to find primary key record
             If Not DescDat.Find(moDatabase, 0) Then
                 blnSuccess = False
@@ -350,12 +350,12 @@ Partial Public Class UDIReader
                     If Not blnConnected Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     Else
                         mblnFailure = False
                         mstrErrorMessage = ("Corrupted Record - Skipped!")
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     End If
                 End If
@@ -363,7 +363,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving DescDat record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
             Return False
         End Try
@@ -404,7 +404,7 @@ Partial Public Class UDIReader
             strFindKeys.Append("PrimaryKey [DefGrp.Dfgp] '" & Dfgp.ToString & "'" & vbNewLine)
 
             If Dfgp = 0 Then blnSkipConFail = True
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding DefGrp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding DefGrp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             'Attempt to find primary key record
             If Not DefGrp.Find(moDatabase, 0) Then
                 blnSuccess = False
@@ -413,12 +413,12 @@ Partial Public Class UDIReader
                     If Not blnConnected Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     Else
                         mblnFailure = False
                         mstrErrorMessage = ("Corrupted Record - Skipped!")
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
                         Return False
                     End If
                 End If
@@ -426,7 +426,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving DefGrp record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strFindKeys.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & Me.FormatXml(NodeToAddTo), False)
             If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
             Return False
         End Try

@@ -59,7 +59,7 @@ Partial Public Class UDIReader
                         ' says it will keep retrying, but no retry happens in this method.
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                                mstrErrorMessage & " - Will keep retrying" & vbNewLine & _
                                                "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                                sbKeyLog.ToString & vbNewLine & _
@@ -74,7 +74,7 @@ Partial Public Class UDIReader
                     ' hard failure that a lost connection or exception may have left set earlier.
                     mblnFailure = False
                     mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                            mstrErrorMessage & vbNewLine & _
                                            "Database connection is good and all primary keys present." & vbNewLine & _
                                            "KEYS USED TO LOCATE RECORD" & vbNewLine & _
@@ -93,7 +93,7 @@ Partial Public Class UDIReader
             ' only have to test the return value and mblnFailure.
             mblnFailure = True
             mstrErrorMessage = "Failure resolving TestDat record!"
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbNewLine & _
                                    "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                    sbKeyLog.ToString & vbNewLine & _
@@ -155,7 +155,7 @@ Partial Public Class UDIReader
                     If Not blnDbConnected Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                                mstrErrorMessage & " - Will keep retrying" & vbNewLine & _
                                                "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                                sbKeyLog.ToString & vbNewLine & _
@@ -170,7 +170,7 @@ Partial Public Class UDIReader
                     ' tell it apart from a lost connection.
                     mblnFailure = False
                     mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                            mstrErrorMessage & vbNewLine & _
                                            "Database connection is good and all primary keys present." & vbNewLine & _
                                            "KEYS USED TO LOCATE RECORD" & vbNewLine & _
@@ -185,7 +185,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving DefDat record!"
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbNewLine & _
                                    "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                    sbKeyLog.ToString & vbNewLine & _
@@ -253,7 +253,7 @@ Partial Public Class UDIReader
                     If Not blnDbConnected Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                                mstrErrorMessage & " - Will keep retrying" & vbNewLine & _
                                                "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                                sbKeyLog.ToString & vbNewLine & _
@@ -267,7 +267,7 @@ Partial Public Class UDIReader
                     ' Reset so the caller treats this as a skipped record, not a stop.
                     mblnFailure = False
                     mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                            mstrErrorMessage & vbNewLine & _
                                            "Database connection is good and all primary keys present." & vbNewLine & _
                                            "KEYS USED TO LOCATE RECORD" & vbNewLine & _
@@ -282,7 +282,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving JobDat record!"
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbNewLine & _
                                    "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                    sbKeyLog.ToString & vbNewLine & _
@@ -343,7 +343,7 @@ Partial Public Class UDIReader
                     If Not blnDbConnected Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                                mstrErrorMessage & " - Will keep retrying" & vbNewLine & _
                                                "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                                sbKeyLog.ToString & vbNewLine & _
@@ -357,7 +357,7 @@ Partial Public Class UDIReader
                     ' This marks a skipped record, the same as in the other overloads.
                     mblnFailure = False
                     mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                            mstrErrorMessage & vbNewLine & _
                                            "Database connection is good and all primary keys present." & vbNewLine & _
                                            "KEYS USED TO LOCATE RECORD" & vbNewLine & _
@@ -372,7 +372,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving JobDsc record!"
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbNewLine & _
                                    "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                    sbKeyLog.ToString & vbNewLine & _
@@ -442,7 +442,7 @@ Partial Public Class UDIReader
                     If Not blnDbConnected Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                                mstrErrorMessage & " - Will keep retrying" & vbNewLine & _
                                                "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                                sbKeyLog.ToString & vbNewLine & _
@@ -456,7 +456,7 @@ Partial Public Class UDIReader
                     ' This marks a skipped record, not a hard failure.
                     mblnFailure = False
                     mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                            mstrErrorMessage & vbNewLine & _
                                            "Database connection is good and all primary keys present." & vbNewLine & _
                                            "KEYS USED TO LOCATE RECORD" & vbNewLine & _
@@ -471,7 +471,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving PartDat record!"
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbNewLine & _
                                    "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                    sbKeyLog.ToString & vbNewLine & _
@@ -530,7 +530,7 @@ Partial Public Class UDIReader
                     If Not blnDbConnected Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                                mstrErrorMessage & " - Will keep retrying" & vbNewLine & _
                                                "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                                sbKeyLog.ToString & vbNewLine & _
@@ -544,7 +544,7 @@ Partial Public Class UDIReader
                     ' This marks a skipped record, the same as in the other overloads.
                     mblnFailure = False
                     mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                            mstrErrorMessage & vbNewLine & _
                                            "Database connection is good and all primary keys present." & vbNewLine & _
                                            "KEYS USED TO LOCATE RECORD" & vbNewLine & _
@@ -559,7 +559,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving JobSum record!"
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbNewLine & _
                                    "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                    sbKeyLog.ToString & vbNewLine & _
@@ -634,7 +634,7 @@ Partial Public Class UDIReader
                     If Not blnDbConnected Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                                mstrErrorMessage & " - Will keep retrying" & vbNewLine & _
                                                "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                                sbKeyLog.ToString & vbNewLine & _
@@ -648,7 +648,7 @@ Partial Public Class UDIReader
                     ' This marks a skipped record, the same as in the other overloads.
                     mblnFailure = False
                     mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                            mstrErrorMessage & vbNewLine & _
                                            "Database connection is good and all primary keys present." & vbNewLine & _
                                            "KEYS USED TO LOCATE RECORD" & vbNewLine & _
@@ -663,7 +663,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving DefOpp record!"
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbNewLine & _
                                    "KEYS USED TO LOCATE RECORD" & vbNewLine & _
                                    sbKeyLog.ToString & vbNewLine & _

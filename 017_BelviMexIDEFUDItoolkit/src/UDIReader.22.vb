@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Xml
-Imports BelviMex.Generics
 Imports BelviMex.Diagnostics
 
 Imports BelviMex.Interop.quameTo
@@ -52,7 +51,7 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Info, "Finding PartSn record..." _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding PartSn record..." _
                            & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() _
                            & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
                 End If
@@ -72,7 +71,7 @@ Partial Public Class UDIReader
                             ' mblnFailure alone.
                             mblnFailure = True
                             mstrErrorMessage = "Database Connection Lost"
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & _
                                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() & vbCrLf & _
                                                    "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
                             Return False
@@ -81,7 +80,7 @@ Partial Public Class UDIReader
                             ' itself. The lookup still returns False, but mblnFailure is False.
                             mblnFailure = False
                             mstrErrorMessage = "Corrupted Record - Skipped!"
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & _
                                                    "Database connection is good and all primary keys present." & vbCrLf & _
                                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() & vbCrLf & _
                                                    "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
@@ -95,7 +94,7 @@ Partial Public Class UDIReader
             ' returns False. No name node is added.
             mblnFailure = True
             mstrErrorMessage = "Failure resolving PartSn record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbCrLf & _
                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() _
                                    & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
@@ -149,7 +148,7 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Info, "Finding CacGrp record..." _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding CacGrp record..." _
                            & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() _
                            & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
                 End If
@@ -162,14 +161,14 @@ Partial Public Class UDIReader
                         If blnConnected = False Then
                             mblnFailure = True
                             mstrErrorMessage = "Database Connection Lost"
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & _
                                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() & vbCrLf & _
                                                    "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
                             Return False
                         Else
                             mblnFailure = False
                             mstrErrorMessage = "Corrupted Record - Skipped!"
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & _
                                                    "Database connection is good and all primary keys present." & vbCrLf & _
                                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() & vbCrLf & _
                                                    "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
@@ -181,7 +180,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving CacGrp record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbCrLf & _
                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() _
                                    & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
@@ -221,7 +220,7 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Info, "Finding CacDat record..." _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding CacDat record..." _
                            & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() _
                            & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
                 End If
@@ -233,14 +232,14 @@ Partial Public Class UDIReader
                         If blnConnected = False Then
                             mblnFailure = True
                             mstrErrorMessage = "Database Connection Lost"
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & _
                                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() & vbCrLf & _
                                                    "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
                             Return False
                         Else
                             mblnFailure = False
                             mstrErrorMessage = "Corrupted Record - Skipped!"
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & _
                                                    "Database connection is good and all primary keys present." & vbCrLf & _
                                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() & vbCrLf & _
                                                    "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
@@ -252,7 +251,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving CacDat record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbCrLf & _
                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() _
                                    & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
@@ -298,7 +297,7 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Info, "Finding PrcsDat record..." _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding PrcsDat record..." _
                            & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() _
                            & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
                 End If
@@ -310,14 +309,14 @@ Partial Public Class UDIReader
                         If blnConnected = False Then
                             mblnFailure = True
                             mstrErrorMessage = "Database Connection Lost"
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & _
                                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() & vbCrLf & _
                                                    "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
                             Return False
                         Else
                             mblnFailure = False
                             mstrErrorMessage = "Corrupted Record - Skipped!"
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & _
                                                    "Database connection is good and all primary keys present." & vbCrLf & _
                                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() & vbCrLf & _
                                                    "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
@@ -329,7 +328,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving PrcsDat record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbCrLf & _
                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() _
                                    & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
@@ -369,7 +368,7 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Info, "Finding CtrlLim record..." _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding CtrlLim record..." _
                            & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() _
                            & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
                 End If
@@ -381,14 +380,14 @@ Partial Public Class UDIReader
                         If blnConnected = False Then
                             mblnFailure = True
                             mstrErrorMessage = "Database Connection Lost"
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & _
                                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() & vbCrLf & _
                                                    "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
                             Return False
                         Else
                             mblnFailure = False
                             mstrErrorMessage = "Corrupted Record - Skipped!"
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & _
                                                    "Database connection is good and all primary keys present." & vbCrLf & _
                                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() & vbCrLf & _
                                                    "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
@@ -400,7 +399,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving CtrlLim record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbCrLf & _
                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() _
                                    & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
@@ -460,7 +459,7 @@ Partial Public Class UDIReader
                 End If
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Info, "Finding SpcMail record..." _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding SpcMail record..." _
                            & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() _
                            & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
                 End If
@@ -472,14 +471,14 @@ Partial Public Class UDIReader
                         If blnConnected = False Then
                             mblnFailure = True
                             mstrErrorMessage = "Database Connection Lost"
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & " - Will keep retrying" & vbCrLf & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & " - Will keep retrying" & vbCrLf & _
                                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() & vbCrLf & _
                                                    "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
                             Return False
                         Else
                             mblnFailure = False
                             mstrErrorMessage = "Corrupted Record - Skipped!"
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbCrLf & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbCrLf & _
                                                    "Database connection is good and all primary keys present." & vbCrLf & _
                                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() & vbCrLf & _
                                                    "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
@@ -491,7 +490,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Failure resolving SpcMail record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, _
                                    mstrErrorMessage & vbCrLf & _
                                    "KEYS USED TO LOCATE RECORD" & vbCrLf & strTableKeys.ToString() _
                                    & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)

@@ -43,7 +43,7 @@ Partial Public Class UDIReader
             ' FormatXml serializes the whole node on every call, so the detailed log stays behind
             ' the level check.
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detailed, _
+                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, _
                     "Finding AccGrp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf _
                     & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
             End If
@@ -67,7 +67,7 @@ Partial Public Class UDIReader
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
                         Return False
@@ -79,7 +79,7 @@ Partial Public Class UDIReader
                         mblnFailure = False
                         mstrErrorMessage = "Corrupted Record - Skipped!"
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
                         Return False
@@ -98,7 +98,7 @@ Partial Public Class UDIReader
             mblnFailure = True
             mstrErrorMessage = "Failure resolving AccGrp record!"
 
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                 mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
             If moStatusEngine Is Nothing = False Then
@@ -149,7 +149,7 @@ Partial Public Class UDIReader
             End If
 
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detailed, _
+                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, _
                     "Finding AccLink record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf _
                     & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
             End If
@@ -167,7 +167,7 @@ Partial Public Class UDIReader
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
                         Return False
@@ -177,7 +177,7 @@ Partial Public Class UDIReader
                         mblnFailure = False
                         mstrErrorMessage = "Corrupted Record - Skipped!"
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
                         Return False
@@ -194,7 +194,7 @@ Partial Public Class UDIReader
             mblnFailure = True
             mstrErrorMessage = "Failure resolving AccLink record!"
 
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                 mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
             If moStatusEngine Is Nothing = False Then
@@ -256,7 +256,7 @@ Partial Public Class UDIReader
             End If
 
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detailed, _
+                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, _
                     "Finding AccDat record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf _
                     & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
             End If
@@ -274,7 +274,7 @@ Partial Public Class UDIReader
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
                         Return False
@@ -284,7 +284,7 @@ Partial Public Class UDIReader
                         mblnFailure = False
                         mstrErrorMessage = "Corrupted Record - Skipped!"
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
                         Return False
@@ -301,7 +301,7 @@ Partial Public Class UDIReader
             mblnFailure = True
             mstrErrorMessage = "Failure resolving AccDat record!"
 
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                 mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
             If moStatusEngine Is Nothing = False Then
@@ -356,7 +356,7 @@ Partial Public Class UDIReader
             End If
 
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detailed, _
+                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, _
                     "Finding PartLot record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf _
                     & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
             End If
@@ -374,7 +374,7 @@ Partial Public Class UDIReader
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
                         Return False
@@ -384,7 +384,7 @@ Partial Public Class UDIReader
                         mblnFailure = False
                         mstrErrorMessage = "Corrupted Record - Skipped!"
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
                         Return False
@@ -401,7 +401,7 @@ Partial Public Class UDIReader
             mblnFailure = True
             mstrErrorMessage = "Failure resolving PartLot record!"
 
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                 mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
             If moStatusEngine Is Nothing = False Then
@@ -454,7 +454,7 @@ Partial Public Class UDIReader
             End If
 
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detailed, _
+                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, _
                     "Finding LotSum record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf _
                     & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
             End If
@@ -472,7 +472,7 @@ Partial Public Class UDIReader
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
                         Return False
@@ -482,7 +482,7 @@ Partial Public Class UDIReader
                         mblnFailure = False
                         mstrErrorMessage = "Corrupted Record - Skipped!"
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
                         Return False
@@ -499,7 +499,7 @@ Partial Public Class UDIReader
             mblnFailure = True
             mstrErrorMessage = "Failure resolving LotSum record!"
 
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                 mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
             If moStatusEngine Is Nothing = False Then
@@ -556,7 +556,7 @@ Partial Public Class UDIReader
             End If
 
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detailed, _
+                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, _
                     "Finding JobOp record..." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf _
                     & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
             End If
@@ -574,7 +574,7 @@ Partial Public Class UDIReader
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Lost"
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & " - Will keep retrying" & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
                         Return False
@@ -584,7 +584,7 @@ Partial Public Class UDIReader
                         mblnFailure = False
                         mstrErrorMessage = "Corrupted Record - Skipped!"
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                             mstrErrorMessage & vbCrLf & "Database connection is good and all primary keys present." & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
                         Return False
@@ -601,7 +601,7 @@ Partial Public Class UDIReader
             mblnFailure = True
             mstrErrorMessage = "Failure resolving JobOp record!"
 
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Error, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                 mstrErrorMessage & vbCrLf & "KEYS USED TO LOCATE RECORD" & vbCrLf & oSql.ToString & vbCrLf & "DOCUMENT(INPROCESS)" & vbCrLf & FormatXml(NodeToAddTo), False)
 
             If moStatusEngine Is Nothing = False Then

@@ -32,7 +32,7 @@ Partial Public Class UDIReader
             End If
             ' Guarded because FormatXml serialises the whole in-process node on every lookup.
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding JobOpPrcs record..." + vbNewLine + "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding JobOpPrcs record..." + vbNewLine + "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
             End If
             ' Records are fetched one at a time. A chain such as SpecLim to PartDat makes one
             ' round trip per level.
@@ -49,14 +49,14 @@ Partial Public Class UDIReader
                     If Not lblnConnection Then
                         Me.mblnFailure = True
                         Me.mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage & " - Will keep retrying" & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage & " - Will keep retrying" & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
                         Return False
                     End If
                     ' Cleared on purpose: False returned with mblnFailure False marks a skipped
                     ' record, not a failure.
                     Me.mblnFailure = False
                     Me.mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage + vbNewLine & "Database connection is good and all primary keys present." & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage + vbNewLine & "Database connection is good and all primary keys present." & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
                     Return False
                 End If
             End If
@@ -65,7 +65,7 @@ Partial Public Class UDIReader
             ' document failure, not a skip.
             Me.mblnFailure = True
             Me.mstrErrorMessage = "Failure resolving JobOpPrcs record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage + vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage + vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
             ' The status engine may be Nothing. Only the exception path marks the document in
             ' error; a lost connection and a skipped record do not.
             If Me.moStatusEngine IsNot Nothing Then
@@ -111,7 +111,7 @@ Partial Public Class UDIReader
                 lblnPrimaryKeyWasZero = True
             End If
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding JobOpLot record..." + vbNewLine + "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding JobOpLot record..." + vbNewLine + "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
             End If
             If Not JobOpLot.Find(moDatabase) Then
                 lblnRecordFound = False
@@ -120,19 +120,19 @@ Partial Public Class UDIReader
                     If Not lblnConnection Then
                         Me.mblnFailure = True
                         Me.mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage & " - Will keep retrying" & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage & " - Will keep retrying" & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
                         Return False
                     End If
                     Me.mblnFailure = False
                     Me.mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage + vbNewLine & "Database connection is good and all primary keys present." & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage + vbNewLine & "Database connection is good and all primary keys present." & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
                     Return False
                 End If
             End If
         Catch ex As Exception
             Me.mblnFailure = True
             Me.mstrErrorMessage = "Failure resolving JobOpLot record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage + vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage + vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
             If Me.moStatusEngine IsNot Nothing Then
                 Me.moStatusEngine.SetDocumentError(Me.mstrErrorMessage, False)
             End If
@@ -172,7 +172,7 @@ Partial Public Class UDIReader
                 lblnPrimaryKeyWasZero = True
             End If
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding JobOpDsc record..." + vbNewLine + "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding JobOpDsc record..." + vbNewLine + "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
             End If
             If Not JobOpDsc.Find(moDatabase) Then
                 lblnRecordFound = False
@@ -181,19 +181,19 @@ Partial Public Class UDIReader
                     If Not lblnConnection Then
                         Me.mblnFailure = True
                         Me.mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage & " - Will keep retrying" & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage & " - Will keep retrying" & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
                         Return False
                     End If
                     Me.mblnFailure = False
                     Me.mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage + vbNewLine & "Database connection is good and all primary keys present." & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage + vbNewLine & "Database connection is good and all primary keys present." & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
                     Return False
                 End If
             End If
         Catch ex As Exception
             Me.mblnFailure = True
             Me.mstrErrorMessage = "Failure resolving JobOpDsc record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage + vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage + vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
             If Me.moStatusEngine IsNot Nothing Then
                 Me.moStatusEngine.SetDocumentError(Me.mstrErrorMessage, False)
             End If
@@ -233,7 +233,7 @@ Partial Public Class UDIReader
                 lblnPrimaryKeyWasZero = True
             End If
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding PartRev record..." + vbNewLine + "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding PartRev record..." + vbNewLine + "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
             End If
             If Not PartRev.Find(moDatabase) Then
                 lblnRecordFound = False
@@ -242,19 +242,19 @@ Partial Public Class UDIReader
                     If Not lblnConnection Then
                         Me.mblnFailure = True
                         Me.mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage & " - Will keep retrying" & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage & " - Will keep retrying" & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
                         Return False
                     End If
                     Me.mblnFailure = False
                     Me.mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage + vbNewLine & "Database connection is good and all primary keys present." & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage + vbNewLine & "Database connection is good and all primary keys present." & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
                     Return False
                 End If
             End If
         Catch ex As Exception
             Me.mblnFailure = True
             Me.mstrErrorMessage = "Failure resolving PartRev record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage + vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage + vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
             If Me.moStatusEngine IsNot Nothing Then
                 Me.moStatusEngine.SetDocumentError(Me.mstrErrorMessage, False)
             End If
@@ -294,7 +294,7 @@ Partial Public Class UDIReader
                 lblnPrimaryKeyWasZero = True
             End If
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding LimTyp record..." + vbNewLine + "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding LimTyp record..." + vbNewLine + "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
             End If
             If Not LimTyp.Find(moDatabase) Then
                 lblnRecordFound = False
@@ -303,19 +303,19 @@ Partial Public Class UDIReader
                     If Not lblnConnection Then
                         Me.mblnFailure = True
                         Me.mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage & " - Will keep retrying" & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage & " - Will keep retrying" & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
                         Return False
                     End If
                     Me.mblnFailure = False
                     Me.mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage + vbNewLine & "Database connection is good and all primary keys present." & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage + vbNewLine & "Database connection is good and all primary keys present." & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
                     Return False
                 End If
             End If
         Catch ex As Exception
             Me.mblnFailure = True
             Me.mstrErrorMessage = "Failure resolving LimTyp record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage + vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage + vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
             If Me.moStatusEngine IsNot Nothing Then
                 Me.moStatusEngine.SetDocumentError(Me.mstrErrorMessage, False)
             End If
@@ -347,7 +347,7 @@ Partial Public Class UDIReader
                 lblnPrimaryKeyWasZero = True
             End If
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Debug, "Finding SpecLim record..." + vbNewLine + "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding SpecLim record..." + vbNewLine + "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
             End If
             If Not SpecLim.Find(moDatabase) Then
                 lblnRecordFound = False
@@ -356,19 +356,19 @@ Partial Public Class UDIReader
                     If Not lblnConnection Then
                         Me.mblnFailure = True
                         Me.mstrErrorMessage = "Database Connection Lost"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage & " - Will keep retrying" & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage & " - Will keep retrying" & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
                         Return False
                     End If
                     Me.mblnFailure = False
                     Me.mstrErrorMessage = "Corrupted Record - Skipped!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage + vbNewLine & "Database connection is good and all primary keys present." & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage + vbNewLine & "Database connection is good and all primary keys present." & vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
                     Return False
                 End If
             End If
         Catch ex As Exception
             Me.mblnFailure = True
             Me.mstrErrorMessage = "Failure resolving SpecLim record!"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, Me.mstrErrorMessage + vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, Me.mstrErrorMessage + vbNewLine & "KEYS USED TO LOCATE RECORD" & vbNewLine & lsbKeysUsed.ToString & vbNewLine & "DOCUMENT(INPROCESS)" & vbNewLine & Me.FormatXml(NodeToAddTo))
             If Me.moStatusEngine IsNot Nothing Then
                 Me.moStatusEngine.SetDocumentError(Me.mstrErrorMessage, False)
             End If

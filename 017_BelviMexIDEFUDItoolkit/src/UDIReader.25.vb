@@ -42,8 +42,8 @@ Partial Public Class UDIReader
             End With
             ' FormatXml serializes the whole in-progress node, so this entry is built only at
             ' CycleOperations level or higher.
-            If mintLoggingLevel >= LoggingLevel.CycleOperations Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Finding NetInf record..." & vbNewLine & _
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding NetInf record..." & vbNewLine & _
                                        "KEYS USED TO LOCATE RECORD" & vbNewLine & strKeys.ToString & vbNewLine & _
                                        "DOCUMENT(INPROCESS)" & vbNewLine & FormatXml(NodeToAddTo))
             End If
@@ -145,8 +145,8 @@ FunctionExit:
                 strKeys.Append("PrimaryKey [WkstInf.Wkst] '" & Wkst.ToString & "'" & vbNewLine)
                 If Wkst = 0 Then blnIsEmpty = True
             End With
-            If mintLoggingLevel >= LoggingLevel.CycleOperations Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Finding WkstInf record..." & vbNewLine & _
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding WkstInf record..." & vbNewLine & _
                                        "KEYS USED TO LOCATE RECORD" & vbNewLine & strKeys.ToString & vbNewLine & _
                                        "DOCUMENT(INPROCESS)" & vbNewLine & FormatXml(NodeToAddTo))
             End If
@@ -239,8 +239,8 @@ FunctionExit:
                 strKeys.Append("PrimaryKey [NccLim.Nccl] '" & Nccl.ToString & "'" & vbNewLine)
                 If Nccl = 0 Then blnIsEmpty = True
             End With
-            If mintLoggingLevel >= LoggingLevel.CycleOperations Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Finding NccLim record..." & vbNewLine & _
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding NccLim record..." & vbNewLine & _
                                        "KEYS USED TO LOCATE RECORD" & vbNewLine & strKeys.ToString & vbNewLine & _
                                        "DOCUMENT(INPROCESS)" & vbNewLine & FormatXml(NodeToAddTo))
             End If
@@ -338,8 +338,8 @@ FunctionExit:
                 strKeys.Append("PrimaryKey [PrcsStateDef.State] '" & State.ToString & "'" & vbNewLine)
                 If State = 0 Then blnIsEmpty = True
             End With
-            If mintLoggingLevel >= LoggingLevel.CycleOperations Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Finding PrcsStateDef record..." & vbNewLine & _
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding PrcsStateDef record..." & vbNewLine & _
                                        "KEYS USED TO LOCATE RECORD" & vbNewLine & strKeys.ToString & vbNewLine & _
                                        "DOCUMENT(INPROCESS)" & vbNewLine & FormatXml(NodeToAddTo))
             End If
@@ -427,8 +427,8 @@ FunctionExit:
                 strKeys.Append("PrimaryKey [PrcsStateLog.Id] '" & Id.ToString & "'" & vbNewLine)
                 If Id = 0 Then blnIsEmpty = True
             End With
-            If mintLoggingLevel >= LoggingLevel.CycleOperations Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Finding PrcsStateLog record..." & vbNewLine & _
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding PrcsStateLog record..." & vbNewLine & _
                                        "KEYS USED TO LOCATE RECORD" & vbNewLine & strKeys.ToString & vbNewLine & _
                                        "DOCUMENT(INPROCESS)" & vbNewLine & FormatXml(NodeToAddTo))
             End If
@@ -522,8 +522,8 @@ FunctionExit:
                 strKeys.Append("PrimaryKey [DetLim.Id] '" & Id.ToString & "'" & vbNewLine)
                 If Id = 0 Then blnIsEmpty = True
             End With
-            If mintLoggingLevel >= LoggingLevel.CycleOperations Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Informational, "Finding DetLim record..." & vbNewLine & _
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Finding DetLim record..." & vbNewLine & _
                                        "KEYS USED TO LOCATE RECORD" & vbNewLine & strKeys.ToString & vbNewLine & _
                                        "DOCUMENT(INPROCESS)" & vbNewLine & FormatXml(NodeToAddTo))
             End If

@@ -21,7 +21,7 @@ Partial Public Class UDIReader
         mdatQueryTime = CurrentTimeStamp(BatchTime)
 
         'Retrieve the detail logging option from the ini. Fillter for "1"
-        mintLoggingLevel = IniFile.GetValue(HiveConstants.TypeSpecific, moEventLogger.ComponentName, "LoggingLevelFilter", 1)
+        mintLoggingLevel = IniFile.GetValue(HiveConstants.LocalMachine, moEventLogger.ComponentName, "LoggingLevelFilter", 1)
 
         If DatabaseConnected() = False Then
             Return False
@@ -50,7 +50,7 @@ Partial Public Class UDIReader
             ' The overload is chosen by the record type passed in, with a new record object
             ' for each table.
             If SelectNewRecords(New BelviMex.Interop.quameTo.PrcsStateDef()) = False Then
-                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.ErrorSev, "Selecting data from table [PrcsStateDef] failed!" & ControlChars.NewLine & mstrErrorMessage, False)
+                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Selecting data from table [PrcsStateDef] failed!" & ControlChars.NewLine & mstrErrorMessage, False)
                 Return False
             End If
 
@@ -59,7 +59,7 @@ Partial Public Class UDIReader
             End If
 
             If SelectNewRecords(New BelviMex.Interop.quameTo.PrcsStateLog()) = False Then
-                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.ErrorSev, "Selecting data from table [PrcsStateLog] failed!" & ControlChars.NewLine & mstrErrorMessage, False)
+                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Selecting data from table [PrcsStateLog] failed!" & ControlChars.NewLine & mstrErrorMessage, False)
                 Return False
             End If
 
@@ -74,7 +74,7 @@ Partial Public Class UDIReader
             mstrErrorMessage = "Error creating new UDI Documents"
             ' Only the exception message goes to the log. mstrErrorMessage is replaced with a
             ' general text for the status display.
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, "Error creating new UDI documents from changes in table" & ControlChars.NewLine & anException.Message, False)
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Error creating new UDI documents from changes in table" & ControlChars.NewLine & anException.Message, False)
             If moStatusEngine IsNot Nothing Then
                 moStatusEngine.SetDocumentError(mstrErrorMessage, False)
             End If
@@ -162,7 +162,7 @@ Partial Public Class UDIReader
             Catch anException As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from CoInf.  Will retry."
-                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage & ControlChars.NewLine & anException.Message, False)
+                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage & ControlChars.NewLine & anException.Message, False)
                 If moStatusEngine IsNot Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 End If
@@ -196,7 +196,7 @@ Partial Public Class UDIReader
                 If moDatabase.CheckConnection(False) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
                 Return True
@@ -293,7 +293,7 @@ Partial Public Class UDIReader
                 If moFileHandler.CreateIDEFDocument(node.OuterXml, "CoInf", "UDI", 0) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving CoInf IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If moStatusEngine IsNot Nothing Then
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     End If
@@ -326,7 +326,7 @@ Partial Public Class UDIReader
         Catch anException As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [CoInf]"
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage & ControlChars.NewLine & anException.Message, False)
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage & ControlChars.NewLine & anException.Message, False)
             Return False
         End Try
     End Function
@@ -395,7 +395,7 @@ Partial Public Class UDIReader
             Catch anException As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from DivInf.  Will retry."
-                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage & ControlChars.NewLine & anException.Message, False)
+                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage & ControlChars.NewLine & anException.Message, False)
                 If moStatusEngine IsNot Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 End If
@@ -424,7 +424,7 @@ Partial Public Class UDIReader
                 If moDatabase.CheckConnection(False) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
                 Return True
@@ -504,7 +504,7 @@ Partial Public Class UDIReader
                 If moFileHandler.CreateIDEFDocument(node.OuterXml, "DivInf", "UDI", 0) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving DivInf IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If moStatusEngine IsNot Nothing Then
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     End If
@@ -532,7 +532,7 @@ Partial Public Class UDIReader
         Catch anException As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [DivInf]"
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage & ControlChars.NewLine & anException.Message, False)
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage & ControlChars.NewLine & anException.Message, False)
             Return False
         End Try
     End Function
@@ -601,7 +601,7 @@ Partial Public Class UDIReader
             Catch anException As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from SiteInf.  Will retry."
-                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage & ControlChars.NewLine & anException.Message, False)
+                moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage & ControlChars.NewLine & anException.Message, False)
                 If moStatusEngine IsNot Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 End If
@@ -630,7 +630,7 @@ Partial Public Class UDIReader
                 If moDatabase.CheckConnection(False) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
                 Return True
@@ -710,7 +710,7 @@ Partial Public Class UDIReader
                 If moFileHandler.CreateIDEFDocument(node.OuterXml, "SiteInf", "UDI", 0) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving SiteInf IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If moStatusEngine IsNot Nothing Then
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     End If
@@ -738,7 +738,7 @@ Partial Public Class UDIReader
         Catch anException As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [SiteInf]"
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage & ControlChars.NewLine & anException.Message, False)
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage & ControlChars.NewLine & anException.Message, False)
             Return False
         End Try
     End Function

@@ -94,7 +94,7 @@ Partial Public Class UDIReader
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from DeptInf.  Will retry."
 
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & objException.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & objException.Message, False)
 
                 If moStatusEngine IsNot Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -117,20 +117,20 @@ Partial Public Class UDIReader
                 .TrtmFlag = CType(258, SQLFlagConstants)
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Select DeptInf GE '" & .Trtm.ToString() & "'", False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select DeptInf GE '" & .Trtm.ToString() & "'", False)
                 End If
                 ' No rows can mean either no new records or a lost connection. The connection
                 ' check tells them apart, and only a lost connection counts as a failure.
                 If Not .Find(moDatabase, 0) Then
                     'No New Records
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Query DeptInf Transaction time GE '" & datOriginalLast.ToString & "' returned no results.", False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query DeptInf Transaction time GE '" & datOriginalLast.ToString & "' returned no results.", False)
                     End If
                     If Not moDatabase.CheckConnection(False) = True Then
 
                         mblnFailure = True
                         mstrErrorMessage = "Database connection lost!"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         Return False
 
                     Else
@@ -176,13 +176,13 @@ Partial Public Class UDIReader
                     End If
 
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "DeptInf record retrieved for processing.  " & vbNewLine & datNewRecord.ToString & vbNewLine & GetRecordDetail(DeptInf), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "DeptInf record retrieved for processing.  " & vbNewLine & datNewRecord.ToString & vbNewLine & GetRecordDetail(DeptInf), False)
                     End If
 
                     'Verify that we do not process any records that were transacted after the query already started.
                     If datNewRecord >= mdatQueryTime Then
                         If mintLoggingLevel >= 4 Then
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Transacted after query already started - Skipped until next query" & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & _
                                 "DeptInf.Trtm(local): " & datNewRecord.ToString() & "Query Time(local): " & mdatQueryTime.ToString, False)
                         End If
 
@@ -194,7 +194,7 @@ Partial Public Class UDIReader
                     End If
 
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Creating DeptInf UDI XML document!" & vbNewLine & GetRecordDetail(DeptInf), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating DeptInf UDI XML document!" & vbNewLine & GetRecordDetail(DeptInf), False)
                     End If
                     nodDocument = Me.CreateUDIXml(DeptInf)
 
@@ -223,7 +223,7 @@ Partial Public Class UDIReader
                     If Not moFileHandler.CreateIDEFDocument(nodDocument.OuterXml, "DeptInf", "UDI", 0) Then
                         mblnFailure = True
                         mstrErrorMessage = "Error saving DeptInf IDEF document to disk - Aborting!"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         If moStatusEngine IsNot Nothing Then
                             moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                         End If
@@ -256,7 +256,7 @@ Partial Public Class UDIReader
             ' the next call.
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [DeptInf]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & objException.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & objException.Message, False)
             Return False
         End Try
 
@@ -326,7 +326,7 @@ Partial Public Class UDIReader
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from EmplInf.  Will retry."
 
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & objException.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & objException.Message, False)
 
                 If moStatusEngine IsNot Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -347,18 +347,18 @@ Partial Public Class UDIReader
                 .TrtmFlag = CType(258, SQLFlagConstants)
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Select EmplInf GE '" & .Trtm.ToString() & "'", False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select EmplInf GE '" & .Trtm.ToString() & "'", False)
                 End If
                 If Not .Find(moDatabase, 0) Then
                     'No New Records
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Query EmplInf Transaction time GE '" & datOriginalLast.ToString & "' returned no results.", False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query EmplInf Transaction time GE '" & datOriginalLast.ToString & "' returned no results.", False)
                     End If
                     If Not moDatabase.CheckConnection(False) = True Then
 
                         mblnFailure = True
                         mstrErrorMessage = "Database connection lost!"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         Return False
 
                     Else
@@ -397,13 +397,13 @@ Partial Public Class UDIReader
                     End If
 
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "EmplInf record retrieved for processing.  " & vbNewLine & datNewRecord.ToString & vbNewLine & GetRecordDetail(EmplInf), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "EmplInf record retrieved for processing.  " & vbNewLine & datNewRecord.ToString & vbNewLine & GetRecordDetail(EmplInf), False)
                     End If
 
                     'Verify that we do not process any records that were transacted after the query already started.
                     If datNewRecord >= mdatQueryTime Then
                         If mintLoggingLevel >= 4 Then
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Transacted after query already started - Skipped until next query" & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & _
                                 "EmplInf.Trtm(local): " & datNewRecord.ToString() & "Query Time(local): " & mdatQueryTime.ToString, False)
                         End If
 
@@ -413,7 +413,7 @@ Partial Public Class UDIReader
                     End If
 
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Creating EmplInf UDI XML document!" & vbNewLine & GetRecordDetail(EmplInf), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating EmplInf UDI XML document!" & vbNewLine & GetRecordDetail(EmplInf), False)
                     End If
                     nodDocument = Me.CreateUDIXml(EmplInf)
 
@@ -435,7 +435,7 @@ Partial Public Class UDIReader
                     If Not moFileHandler.CreateIDEFDocument(nodDocument.OuterXml, "EmplInf", "UDI", 0) Then
                         mblnFailure = True
                         mstrErrorMessage = "Error saving EmplInf IDEF document to disk - Aborting!"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         If moStatusEngine IsNot Nothing Then
                             moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                         End If
@@ -462,7 +462,7 @@ Partial Public Class UDIReader
         Catch objException As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [EmplInf]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & objException.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & objException.Message, False)
             Return False
         End Try
 
@@ -532,7 +532,7 @@ Partial Public Class UDIReader
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from AreaInf.  Will retry."
 
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & objException.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & objException.Message, False)
 
                 If moStatusEngine IsNot Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -553,18 +553,18 @@ Partial Public Class UDIReader
                 .TrtmFlag = CType(258, SQLFlagConstants)
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Select AreaInf GE '" & .Trtm.ToString() & "'", False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select AreaInf GE '" & .Trtm.ToString() & "'", False)
                 End If
                 If Not .Find(moDatabase, 0) Then
                     'No New Records
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Query AreaInf Transaction time GE '" & datOriginalLast.ToString & "' returned no results.", False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query AreaInf Transaction time GE '" & datOriginalLast.ToString & "' returned no results.", False)
                     End If
                     If Not moDatabase.CheckConnection(False) = True Then
 
                         mblnFailure = True
                         mstrErrorMessage = "Database connection lost!"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         Return False
 
                     Else
@@ -603,13 +603,13 @@ Partial Public Class UDIReader
                     End If
 
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "AreaInf record retrieved for processing.  " & vbNewLine & datNewRecord.ToString & vbNewLine & GetRecordDetail(AreaInf), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "AreaInf record retrieved for processing.  " & vbNewLine & datNewRecord.ToString & vbNewLine & GetRecordDetail(AreaInf), False)
                     End If
 
                     'Verify that we do not process any records that were transacted after the query already started.
                     If datNewRecord >= mdatQueryTime Then
                         If mintLoggingLevel >= 4 Then
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Transacted after query already started - Skipped until next query" & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & _
                                 "AreaInf.Trtm(local): " & datNewRecord.ToString() & "Query Time(local): " & mdatQueryTime.ToString, False)
                         End If
 
@@ -619,7 +619,7 @@ Partial Public Class UDIReader
                     End If
 
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Creating AreaInf UDI XML document!" & vbNewLine & GetRecordDetail(AreaInf), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating AreaInf UDI XML document!" & vbNewLine & GetRecordDetail(AreaInf), False)
                     End If
                     nodDocument = Me.CreateUDIXml(AreaInf)
 
@@ -641,7 +641,7 @@ Partial Public Class UDIReader
                     If Not moFileHandler.CreateIDEFDocument(nodDocument.OuterXml, "AreaInf", "UDI", 0) Then
                         mblnFailure = True
                         mstrErrorMessage = "Error saving AreaInf IDEF document to disk - Aborting!"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         If moStatusEngine IsNot Nothing Then
                             moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                         End If
@@ -668,7 +668,7 @@ Partial Public Class UDIReader
         Catch objException As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [AreaInf]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & objException.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & objException.Message, False)
             Return False
         End Try
 
@@ -738,7 +738,7 @@ Partial Public Class UDIReader
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from PrcsUnt.  Will retry."
 
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & objException.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & objException.Message, False)
 
                 If moStatusEngine IsNot Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -759,18 +759,18 @@ Partial Public Class UDIReader
                 .TrtmFlag = CType(258, SQLFlagConstants)
 
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Select PrcsUnt GE '" & .Trtm.ToString() & "'", False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select PrcsUnt GE '" & .Trtm.ToString() & "'", False)
                 End If
                 If Not .Find(moDatabase, 0) Then
                     'No New Records
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Query PrcsUnt Transaction time GE '" & datOriginalLast.ToString & "' returned no results.", False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query PrcsUnt Transaction time GE '" & datOriginalLast.ToString & "' returned no results.", False)
                     End If
                     If Not moDatabase.CheckConnection(False) = True Then
 
                         mblnFailure = True
                         mstrErrorMessage = "Database connection lost!"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         Return False
 
                     Else
@@ -809,13 +809,13 @@ Partial Public Class UDIReader
                     End If
 
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "PrcsUnt record retrieved for processing.  " & vbNewLine & datNewRecord.ToString & vbNewLine & GetRecordDetail(PrcsUnt), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "PrcsUnt record retrieved for processing.  " & vbNewLine & datNewRecord.ToString & vbNewLine & GetRecordDetail(PrcsUnt), False)
                     End If
 
                     'Verify that we do not process any records that were transacted after the query already started.
                     If datNewRecord >= mdatQueryTime Then
                         If mintLoggingLevel >= 4 Then
-                            moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Transacted after query already started - Skipped until next query" & _
+                            moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & _
                                 "PrcsUnt.Trtm(local): " & datNewRecord.ToString() & "Query Time(local): " & mdatQueryTime.ToString, False)
                         End If
 
@@ -825,7 +825,7 @@ Partial Public Class UDIReader
                     End If
 
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Verbose, "Creating PrcsUnt UDI XML document!" & vbNewLine & GetRecordDetail(PrcsUnt), False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating PrcsUnt UDI XML document!" & vbNewLine & GetRecordDetail(PrcsUnt), False)
                     End If
                     nodDocument = Me.CreateUDIXml(PrcsUnt)
 
@@ -847,7 +847,7 @@ Partial Public Class UDIReader
                     If Not moFileHandler.CreateIDEFDocument(nodDocument.OuterXml, "PrcsUnt", "UDI", 0) Then
                         mblnFailure = True
                         mstrErrorMessage = "Error saving PrcsUnt IDEF document to disk - Aborting!"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                         If moStatusEngine IsNot Nothing Then
                             moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                         End If
@@ -874,7 +874,7 @@ Partial Public Class UDIReader
         Catch objException As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [PrcsUnt]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorMessage & vbNewLine & objException.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & objException.Message, False)
             Return False
         End Try
 

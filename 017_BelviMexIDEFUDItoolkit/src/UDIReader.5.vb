@@ -80,7 +80,7 @@ Partial Public Class UDIReader
 
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from UnitTyp.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage & vbNewLine & ex.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & ex.Message, False)
 
                 If moStatusEngine IsNot Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -104,14 +104,14 @@ Partial Public Class UDIReader
 
             'Logging information.
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Select UnitTyp GE '" + UnitTyp.Trtm.ToString & "'", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select UnitTyp GE '" + UnitTyp.Trtm.ToString & "'", False)
             End If
 
             If UnitTyp.Find(moDatabase, 0) <> True Then
 
                 'Logging information.
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Query UnitTyp Transaction time GE '" + datLastDate.ToString() + "' returned no results.", False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query UnitTyp Transaction time GE '" + datLastDate.ToString() + "' returned no results.", False)
                 End If
 
                 ' A failed Find can mean either an empty result or a lost connection. Only a
@@ -120,7 +120,7 @@ Partial Public Class UDIReader
                 If moDatabase.CheckConnection(False) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return (False)
                 Else
                     Return (True)
@@ -172,7 +172,7 @@ Partial Public Class UDIReader
 
                 'Logging information.
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "UnitTyp record retrieved for processing.  " + ControlChars.NewLine + datLocalTrtm.ToString & ControlChars.NewLine + GetRecordDetail(UnitTyp), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "UnitTyp record retrieved for processing.  " + ControlChars.NewLine + datLocalTrtm.ToString & ControlChars.NewLine + GetRecordDetail(UnitTyp), False)
                 End If
 
                 ' mdatQueryTime and datLocalTrtm are both local times, so this compares like
@@ -182,14 +182,14 @@ Partial Public Class UDIReader
                 If datLocalTrtm >= mdatQueryTime Then
                     'Logging information.
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Transacted after query already started - Skipped until next query" + "UnitTyp.Trtm(local): " + datLocalTrtm.ToString + "Query Time(local): " + mdatQueryTime.ToString, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" + "UnitTyp.Trtm(local): " + datLocalTrtm.ToString + "Query Time(local): " + mdatQueryTime.ToString, False)
                     End If
                     Exit While
                 End If
 
                 'Logging information.
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Creating UnitTyp UDI XML document!" + ControlChars.NewLine + GetRecordDetail(UnitTyp), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating UnitTyp UDI XML document!" + ControlChars.NewLine + GetRecordDetail(UnitTyp), False)
                 End If
 
                 'Create the IDEF document.
@@ -221,7 +221,7 @@ Partial Public Class UDIReader
 
                     mblnFailure = True
                     mstrErrorMessage = "Error saving UnitTyp IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
 
                     If moStatusEngine IsNot Nothing Then
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
@@ -266,7 +266,7 @@ Partial Public Class UDIReader
             mstrErrorMessage = "Error selecting data from table [UnitTyp]"
 
             'Log the event!
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
 
             Return (False)
 
@@ -338,7 +338,7 @@ Partial Public Class UDIReader
 
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from TestGrp.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage & vbNewLine & ex.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & ex.Message, False)
 
                 If moStatusEngine IsNot Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -360,20 +360,20 @@ Partial Public Class UDIReader
 
             'Logging information.
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Select TestGrp GE '" + TestGrp.Trtm.ToString & "'", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select TestGrp GE '" + TestGrp.Trtm.ToString & "'", False)
             End If
 
             If TestGrp.Find(moDatabase, 0) <> True Then
 
                 'Logging information.
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Query TestGrp Transaction time GE '" + datLastDate.ToString() + "' returned no results.", False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query TestGrp Transaction time GE '" + datLastDate.ToString() + "' returned no results.", False)
                 End If
 
                 If moDatabase.CheckConnection(False) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return (False)
                 Else
                     Return (True)
@@ -420,7 +420,7 @@ Partial Public Class UDIReader
 
                 'Logging information.
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "TestGrp record retrieved for processing.  " + ControlChars.NewLine + datLocalTrtm.ToString & ControlChars.NewLine + GetRecordDetail(TestGrp), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "TestGrp record retrieved for processing.  " + ControlChars.NewLine + datLocalTrtm.ToString & ControlChars.NewLine + GetRecordDetail(TestGrp), False)
                 End If
 
                 ' A record stamped at or after the query time ends the loop and waits for the
@@ -428,14 +428,14 @@ Partial Public Class UDIReader
                 If datLocalTrtm >= mdatQueryTime Then
                     'Logging information.
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Transacted after query already started - Skipped until next query" + "TestGrp.Trtm(local): " + datLocalTrtm.ToString + "Query Time(local): " + mdatQueryTime.ToString, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" + "TestGrp.Trtm(local): " + datLocalTrtm.ToString + "Query Time(local): " + mdatQueryTime.ToString, False)
                     End If
                     Exit While
                 End If
 
                 'Logging information.
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Creating TestGrp UDI XML document!" + ControlChars.NewLine + GetRecordDetail(TestGrp), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating TestGrp UDI XML document!" + ControlChars.NewLine + GetRecordDetail(TestGrp), False)
                 End If
 
                 'Create the IDEF document.
@@ -462,7 +462,7 @@ Partial Public Class UDIReader
 
                     mblnFailure = True
                     mstrErrorMessage = "Error saving TestGrp IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
 
                     If moStatusEngine IsNot Nothing Then
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
@@ -503,7 +503,7 @@ Partial Public Class UDIReader
             mstrErrorMessage = "Error selecting data from table [TestGrp]"
 
             'Log the event!
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
 
             Return (False)
 
@@ -574,7 +574,7 @@ Partial Public Class UDIReader
 
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from ShftGrp.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage & vbNewLine & ex.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & ex.Message, False)
 
                 If moStatusEngine IsNot Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -596,20 +596,20 @@ Partial Public Class UDIReader
 
             'Logging information.
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Select ShftGrp GE '" + ShftGrp.Trtm.ToString & "'", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select ShftGrp GE '" + ShftGrp.Trtm.ToString & "'", False)
             End If
 
             If ShftGrp.Find(moDatabase, 0) <> True Then
 
                 'Logging information.
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Query ShftGrp Transaction time GE '" + datLastDate.ToString() + "' returned no results.", False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query ShftGrp Transaction time GE '" + datLastDate.ToString() + "' returned no results.", False)
                 End If
 
                 If moDatabase.CheckConnection(False) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return (False)
                 Else
                     Return (True)
@@ -655,7 +655,7 @@ Partial Public Class UDIReader
 
                 'Logging information.
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "ShftGrp record retrieved for processing.  " + ControlChars.NewLine + datLocalTrtm.ToString & ControlChars.NewLine + GetRecordDetail(ShftGrp), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "ShftGrp record retrieved for processing.  " + ControlChars.NewLine + datLocalTrtm.ToString & ControlChars.NewLine + GetRecordDetail(ShftGrp), False)
                 End If
 
                 ' A record stamped at or after the query time ends the loop and waits for the
@@ -663,14 +663,14 @@ Partial Public Class UDIReader
                 If datLocalTrtm >= mdatQueryTime Then
                     'Logging information.
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Transacted after query already started - Skipped until next query" + "ShftGrp.Trtm(local): " + datLocalTrtm.ToString + "Query Time(local): " + mdatQueryTime.ToString, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" + "ShftGrp.Trtm(local): " + datLocalTrtm.ToString + "Query Time(local): " + mdatQueryTime.ToString, False)
                     End If
                     Exit While
                 End If
 
                 'Logging information.
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Creating ShftGrp UDI XML document!" + ControlChars.NewLine + GetRecordDetail(ShftGrp), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating ShftGrp UDI XML document!" + ControlChars.NewLine + GetRecordDetail(ShftGrp), False)
                 End If
 
                 'Create the IDEF document.
@@ -697,7 +697,7 @@ Partial Public Class UDIReader
 
                     mblnFailure = True
                     mstrErrorMessage = "Error saving ShftGrp IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
 
                     If moStatusEngine IsNot Nothing Then
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
@@ -737,7 +737,7 @@ Partial Public Class UDIReader
             mstrErrorMessage = "Error selecting data from table [ShftGrp]"
 
             'Log the event!
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
 
             Return (False)
 
@@ -808,7 +808,7 @@ Partial Public Class UDIReader
 
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from ShftDat.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage & vbNewLine & ex.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & ex.Message, False)
 
                 If moStatusEngine IsNot Nothing Then
                     moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -830,20 +830,20 @@ Partial Public Class UDIReader
 
             'Logging information.
             If mintLoggingLevel >= 4 Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Select ShftDat GE '" + ShftDat.Trtm.ToString & "'", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select ShftDat GE '" + ShftDat.Trtm.ToString & "'", False)
             End If
 
             If ShftDat.Find(moDatabase, 0) <> True Then
 
                 'Logging information.
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Query ShftDat Transaction time GE '" + datLastDate.ToString() + "' returned no results.", False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query ShftDat Transaction time GE '" + datLastDate.ToString() + "' returned no results.", False)
                 End If
 
                 If moDatabase.CheckConnection(False) = False Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return (False)
                 Else
                     Return (True)
@@ -889,7 +889,7 @@ Partial Public Class UDIReader
 
                 'Logging information.
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "ShftDat record retrieved for processing.  " + ControlChars.NewLine + datLocalTrtm.ToString & ControlChars.NewLine + GetRecordDetail(ShftDat), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "ShftDat record retrieved for processing.  " + ControlChars.NewLine + datLocalTrtm.ToString & ControlChars.NewLine + GetRecordDetail(ShftDat), False)
                 End If
 
                 ' A record stamped at or after the query time ends the loop and waits for the
@@ -897,14 +897,14 @@ Partial Public Class UDIReader
                 If datLocalTrtm >= mdatQueryTime Then
                     'Logging information.
                     If mintLoggingLevel >= 4 Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Transacted after query already started - Skipped until next query" + "ShftDat.Trtm(local): " + datLocalTrtm.ToString + "Query Time(local): " + mdatQueryTime.ToString, False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" + "ShftDat.Trtm(local): " + datLocalTrtm.ToString + "Query Time(local): " + mdatQueryTime.ToString, False)
                     End If
                     Exit While
                 End If
 
                 'Logging information.
                 If mintLoggingLevel >= 4 Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Debugging, "Creating ShftDat UDI XML document!" + ControlChars.NewLine + GetRecordDetail(ShftDat), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating ShftDat UDI XML document!" + ControlChars.NewLine + GetRecordDetail(ShftDat), False)
                 End If
 
                 'Create the IDEF document.
@@ -931,7 +931,7 @@ Partial Public Class UDIReader
 
                     mblnFailure = True
                     mstrErrorMessage = "Error saving ShftDat IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
 
                     If moStatusEngine IsNot Nothing Then
                         moStatusEngine.SetDocumentError(mstrErrorMessage, True)
@@ -971,7 +971,7 @@ Partial Public Class UDIReader
             mstrErrorMessage = "Error selecting data from table [ShftDat]"
 
             'Log the event!
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Fatal, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
 
             Return (False)
 

@@ -57,7 +57,7 @@ Partial Public Class UDIReader
             ' Only the first row of the result is used; its Trtm becomes the starting checkpoint.
             PrcsGrp.Buffer = 1
             PrcsGrp.Trtm = datLastTransaction
-            PrcsGrp.TrtmFlag = SQLFlagConstants.eSQLGrtrThanEqual
+            PrcsGrp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
             If PrcsGrp.Find(moDatabase, 0) Then
                PrcsGrp.firstRec()
                datLastTransaction = PrcsGrp.Trtm
@@ -74,7 +74,7 @@ Partial Public Class UDIReader
                If Not moDatabase.CheckConnection(False) Then
                   mblnFailure = True
                   mstrErrorMessage = "Database Connection Down"
-                  moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage + "Unable to find last transaction time from PrcsGrp.  Using current time as start!", False)
+                  moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + "Unable to find last transaction time from PrcsGrp.  Using current time as start!", False)
                   Return False
                End If
             End If
@@ -92,7 +92,7 @@ Partial Public Class UDIReader
             ' skips this block and queries from Now.
             mblnFailure = True
             mstrErrorMessage = "Error retrieving starting date from PrcsGrp.  Will retry."
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + ex.Message, False)
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + ex.Message, False)
 
             If moStatusEngine IsNot Nothing Then
                moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -134,7 +134,7 @@ Partial Public Class UDIReader
             ' local, so 16:00 in a UTC+2 zone becomes 14:00.
             PrcsGrp.Trtm = PrcsGrp.Trtm.ToUniversalTime()
          End If
-         PrcsGrp.TrtmFlag = SQLFlagConstants.eSQLGreaterEqual
+         PrcsGrp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
 
          If (mintLoggingLevel >= 4) Then
             moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Select PrcsGrp GE '" + PrcsGrp.Trtm.ToString() + "'", False)
@@ -151,7 +151,7 @@ Partial Public Class UDIReader
             If Not moDatabase.CheckConnection(False) Then
                mblnFailure = True
                mstrErrorMessage = "Database connection lost!"
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                Return False
             End If
 
@@ -256,14 +256,14 @@ Partial Public Class UDIReader
 
             If mblnFailure Then
                mstrErrorMessage = "Cannot create UDI Document. " + mstrErrorMessage
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage + vbNewLine + GetRecordDetail(PrcsGrp), False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + GetRecordDetail(PrcsGrp), False)
                Return False
             End If
 
             If docUDI Is Nothing Then
                mblnFailure = True
                mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage + vbNewLine + GetRecordDetail(PrcsGrp), False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + GetRecordDetail(PrcsGrp), False)
                Return False
             End If
 
@@ -275,7 +275,7 @@ Partial Public Class UDIReader
             If moFileHandler.CreateIDEFDocument(docUDI.OuterXml, "PrcsGrp", "UDI", 0) = False Then
                mblnFailure = True
                mstrErrorMessage = "Error saving PrcsGrp IDEF document to disk - Aborting!"
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
 
                If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                Return False
@@ -308,7 +308,7 @@ Partial Public Class UDIReader
       Catch ex As Exception
          mblnFailure = True
          mstrErrorMessage = "Error selecting data from table [PrcsGrp]"
-         moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + ex.Message, False)
+         moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + ex.Message, False)
          Return False
       End Try
 
@@ -355,7 +355,7 @@ Partial Public Class UDIReader
             SetLastDate("PartGrp", datLastTransaction)
             PartGrp.Buffer = 1
             PartGrp.Trtm = datLastTransaction
-            PartGrp.TrtmFlag = SQLFlagConstants.eSQLGrtrThanEqual
+            PartGrp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
             If PartGrp.Find(moDatabase, 0) Then
                PartGrp.firstRec()
                datLastTransaction = PartGrp.Trtm
@@ -367,7 +367,7 @@ Partial Public Class UDIReader
                If Not moDatabase.CheckConnection(False) Then
                   mblnFailure = True
                   mstrErrorMessage = "Database Connection Down"
-                  moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage + "Unable to find last transaction time from PartGrp.  Using current time as start!", False)
+                  moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + "Unable to find last transaction time from PartGrp.  Using current time as start!", False)
                   Return False
                End If
             End If
@@ -381,7 +381,7 @@ Partial Public Class UDIReader
          Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error retrieving starting date from PartGrp.  Will retry."
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + ex.Message, False)
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + ex.Message, False)
 
             If moStatusEngine IsNot Nothing Then
                moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -419,7 +419,7 @@ Partial Public Class UDIReader
          If PFVersion45() Then
             PartGrp.Trtm = PartGrp.Trtm.ToUniversalTime()
          End If
-         PartGrp.TrtmFlag = SQLFlagConstants.eSQLGreaterEqual
+         PartGrp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
 
          If (mintLoggingLevel >= 4) Then
             moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Select PartGrp GE '" + PartGrp.Trtm.ToString() + "'", False)
@@ -433,7 +433,7 @@ Partial Public Class UDIReader
             If Not moDatabase.CheckConnection(False) Then
                mblnFailure = True
                mstrErrorMessage = "Database connection lost!"
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                Return False
             End If
 
@@ -517,14 +517,14 @@ Partial Public Class UDIReader
 
             If mblnFailure Then
                mstrErrorMessage = "Cannot create UDI Document. " + mstrErrorMessage
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage + vbNewLine + GetRecordDetail(PartGrp), False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + GetRecordDetail(PartGrp), False)
                Return False
             End If
 
             If docUDI Is Nothing Then
                mblnFailure = True
                mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage + vbNewLine + GetRecordDetail(PartGrp), False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + GetRecordDetail(PartGrp), False)
                Return False
             End If
 
@@ -533,7 +533,7 @@ Partial Public Class UDIReader
             If moFileHandler.CreateIDEFDocument(docUDI.OuterXml, "PartGrp", "UDI", 0) = False Then
                mblnFailure = True
                mstrErrorMessage = "Error saving PartGrp IDEF document to disk - Aborting!"
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
 
                If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                Return False
@@ -563,7 +563,7 @@ Partial Public Class UDIReader
       Catch ex As Exception
          mblnFailure = True
          mstrErrorMessage = "Error selecting data from table [PartGrp]"
-         moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + ex.Message, False)
+         moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + ex.Message, False)
          Return False
       End Try
 
@@ -610,7 +610,7 @@ Partial Public Class UDIReader
             SetLastDate("MeasTyp", datLastTransaction)
             MeasTyp.Buffer = 1
             MeasTyp.Trtm = datLastTransaction
-            MeasTyp.TrtmFlag = SQLFlagConstants.eSQLGrtrThanEqual
+            MeasTyp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
             If MeasTyp.Find(moDatabase, 0) Then
                MeasTyp.firstRec()
                datLastTransaction = MeasTyp.Trtm
@@ -622,7 +622,7 @@ Partial Public Class UDIReader
                If Not moDatabase.CheckConnection(False) Then
                   mblnFailure = True
                   mstrErrorMessage = "Database Connection Down"
-                  moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage + "Unable to find last transaction time from MeasTyp.  Using current time as start!", False)
+                  moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + "Unable to find last transaction time from MeasTyp.  Using current time as start!", False)
                   Return False
                End If
             End If
@@ -636,7 +636,7 @@ Partial Public Class UDIReader
          Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error retrieving starting date from MeasTyp.  Will retry."
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + ex.Message, False)
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + ex.Message, False)
 
             If moStatusEngine IsNot Nothing Then
                moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -674,7 +674,7 @@ Partial Public Class UDIReader
          If PFVersion45() Then
             MeasTyp.Trtm = MeasTyp.Trtm.ToUniversalTime()
          End If
-         MeasTyp.TrtmFlag = SQLFlagConstants.eSQLGreaterEqual
+         MeasTyp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
 
          If (mintLoggingLevel >= 4) Then
             moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Select MeasTyp GE '" + MeasTyp.Trtm.ToString() + "'", False)
@@ -688,7 +688,7 @@ Partial Public Class UDIReader
             If Not moDatabase.CheckConnection(False) Then
                mblnFailure = True
                mstrErrorMessage = "Database connection lost!"
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                Return False
             End If
 
@@ -772,14 +772,14 @@ Partial Public Class UDIReader
 
             If mblnFailure Then
                mstrErrorMessage = "Cannot create UDI Document. " + mstrErrorMessage
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage + vbNewLine + GetRecordDetail(MeasTyp), False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + GetRecordDetail(MeasTyp), False)
                Return False
             End If
 
             If docUDI Is Nothing Then
                mblnFailure = True
                mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage + vbNewLine + GetRecordDetail(MeasTyp), False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + GetRecordDetail(MeasTyp), False)
                Return False
             End If
 
@@ -788,7 +788,7 @@ Partial Public Class UDIReader
             If moFileHandler.CreateIDEFDocument(docUDI.OuterXml, "MeasTyp", "UDI", 0) = False Then
                mblnFailure = True
                mstrErrorMessage = "Error saving MeasTyp IDEF document to disk - Aborting!"
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
 
                If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                Return False
@@ -818,7 +818,7 @@ Partial Public Class UDIReader
       Catch ex As Exception
          mblnFailure = True
          mstrErrorMessage = "Error selecting data from table [MeasTyp]"
-         moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + ex.Message, False)
+         moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + ex.Message, False)
          Return False
       End Try
 
@@ -865,7 +865,7 @@ Partial Public Class UDIReader
             SetLastDate("JobGrp", datLastTransaction)
             JobGrp.Buffer = 1
             JobGrp.Trtm = datLastTransaction
-            JobGrp.TrtmFlag = SQLFlagConstants.eSQLGrtrThanEqual
+            JobGrp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
             If JobGrp.Find(moDatabase, 0) Then
                JobGrp.firstRec()
                datLastTransaction = JobGrp.Trtm
@@ -877,7 +877,7 @@ Partial Public Class UDIReader
                If Not moDatabase.CheckConnection(False) Then
                   mblnFailure = True
                   mstrErrorMessage = "Database Connection Down"
-                  moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage + "Unable to find last transaction time from JobGrp.  Using current time as start!", False)
+                  moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + "Unable to find last transaction time from JobGrp.  Using current time as start!", False)
                   Return False
                End If
             End If
@@ -891,7 +891,7 @@ Partial Public Class UDIReader
          Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error retrieving starting date from JobGrp.  Will retry."
-            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + ex.Message, False)
+            moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + ex.Message, False)
 
             If moStatusEngine IsNot Nothing Then
                moStatusEngine.SetDocumentError(mstrErrorMessage, False)
@@ -929,7 +929,7 @@ Partial Public Class UDIReader
          If PFVersion45() Then
             JobGrp.Trtm = JobGrp.Trtm.ToUniversalTime()
          End If
-         JobGrp.TrtmFlag = SQLFlagConstants.eSQLGreaterEqual
+         JobGrp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
 
          If (mintLoggingLevel >= 4) Then
             moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Select JobGrp GE '" + JobGrp.Trtm.ToString() + "'", False)
@@ -943,7 +943,7 @@ Partial Public Class UDIReader
             If Not moDatabase.CheckConnection(False) Then
                mblnFailure = True
                mstrErrorMessage = "Database connection lost!"
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                Return False
             End If
 
@@ -1027,14 +1027,14 @@ Partial Public Class UDIReader
 
             If mblnFailure Then
                mstrErrorMessage = "Cannot create UDI Document. " + mstrErrorMessage
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage + vbNewLine + GetRecordDetail(JobGrp), False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + GetRecordDetail(JobGrp), False)
                Return False
             End If
 
             If docUDI Is Nothing Then
                mblnFailure = True
                mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Critical, mstrErrorMessage + vbNewLine + GetRecordDetail(JobGrp), False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + GetRecordDetail(JobGrp), False)
                Return False
             End If
 
@@ -1043,7 +1043,7 @@ Partial Public Class UDIReader
             If moFileHandler.CreateIDEFDocument(docUDI.OuterXml, "JobGrp", "UDI", 0) = False Then
                mblnFailure = True
                mstrErrorMessage = "Error saving JobGrp IDEF document to disk - Aborting!"
-               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage, False)
+               moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
 
                If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                Return False
@@ -1073,7 +1073,7 @@ Partial Public Class UDIReader
       Catch ex As Exception
          mblnFailure = True
          mstrErrorMessage = "Error selecting data from table [JobGrp]"
-         moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, mstrErrorMessage + vbNewLine + ex.Message, False)
+         moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, mstrErrorMessage + vbNewLine + ex.Message, False)
          Return False
       End Try
 

@@ -72,7 +72,7 @@ Partial Public Class UDIReader
                 ' Its Trtm, if one is found, replaces Now as the starting point.
                 DescGrp.Buffer = 1
                 DescGrp.Trtm = datLastDate
-                DescGrp.TrtmFlag = quameTo.SQLFlagConstants.alvilixFlagTrtmGE
+                DescGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
 
                 If DescGrp.Find(moDatabase, 0) Then
@@ -84,7 +84,7 @@ Partial Public Class UDIReader
                 ElseIf Not moDatabase.CheckConnection(False) Then
                     mblnFailure = True
                     mstrErrorMessage = "Database Connection Down"
-                    moEventLogger.LogEvent(Warning, mstrErrorMessage & _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & _
                      "Unable to find last transaction time from DescGrp.  Using current time as start!", False)
                     ' Now was already saved above, so the next call skips this seeding and queries
                     ' from that saved time.
@@ -103,7 +103,7 @@ Partial Public Class UDIReader
                 ' and starts from that saved time.
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from DescGrp.  Will retry."
-                moEventLogger.LogEvent(Err, mstrErrorMessage & vbNewLine & e.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & e.Message, False)
                 If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
 
@@ -127,24 +127,24 @@ Partial Public Class UDIReader
             If PFVersion45() Then DescGrp.Trtm = DescGrp.Trtm.ToUniversalTime
             ' GT excludes records stamped exactly at the saved time. That is why the saved time
             ' may only advance after every record sharing one Trtm has been written.
-            DescGrp.TrtmFlag = quameTo.SQLFlagConstants.alvilixFlagTrtmGT
+            DescGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
 
-            If mintLoggingLevel >= Trace Then
-                moEventLogger.LogEvent(Trace, "Select DescGrp GE '" & DescGrp.Trtm.ToString & "'", False)
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select DescGrp GE '" & DescGrp.Trtm.ToString & "'", False)
             End If
 
             ' Find returns False both for no rows and for a dropped link, and CheckConnection
             ' separates the two cases.
             If Not DescGrp.Find(moDatabase, 0) Then
 
-                If mintLoggingLevel >= Trace Then
-                    moEventLogger.LogEvent(Trace, "Query DescGrp Transaction time GE '" & datLastDate.ToString & "' returned no results.", False)
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query DescGrp Transaction time GE '" & datLastDate.ToString & "' returned no results.", False)
                 End If
 
                 If Not moDatabase.CheckConnection(False) Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(Err, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
 
@@ -190,8 +190,8 @@ Partial Public Class UDIReader
 
                 End If
 
-                If mintLoggingLevel >= Trace Then
-                    moEventLogger.LogEvent(Trace, "DescGrp record retrieved for processing.  " & vbNewLine & _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescGrp record retrieved for processing.  " & vbNewLine & _
                                            datCurrRecord.ToString & vbNewLine & GetRecordDetail(DescGrp), False)
                 End If
 
@@ -212,8 +212,8 @@ Partial Public Class UDIReader
 
                 If datCurrRecord >= mdatQueryTime Then
 
-                    If mintLoggingLevel >= Trace Then
-                        moEventLogger.LogEvent(Trace, "Transacted after query already started - Skipped until next query" & _
+                    If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & _
                                                "DescGrp.Trtm(local): " & datCurrRecord.ToString & _
                                                "Query Time(local): " & mdatQueryTime.ToString, False)
                     End If
@@ -224,8 +224,8 @@ Partial Public Class UDIReader
 
                 End If
 
-                If mintLoggingLevel >= Trace Then
-                    moEventLogger.LogEvent(Trace, "Creating DescGrp UDI XML document!" & vbNewLine & _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating DescGrp UDI XML document!" & vbNewLine & _
                                             GetRecordDetail(DescGrp), False)
                 End If
 
@@ -235,14 +235,14 @@ Partial Public Class UDIReader
                 ' already written is exported again on the next poll.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(DescGrp), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(DescGrp), False)
                     Return False
                 End If
 
                 If oXmlDoc Is Nothing Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(DescGrp), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(DescGrp), False)
                     Return False
                 End If
 
@@ -257,7 +257,7 @@ Partial Public Class UDIReader
                 If Not moFileHandler.CreateIDEFDocument(oXmlDoc.OuterXml, "DescGrp", "UDI", 0) Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving DescGrp IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(Err, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If Not moStatusEngine Is Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
                 End If
@@ -283,7 +283,7 @@ Partial Public Class UDIReader
             ' exported again on the next poll.
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [DescGrp]"
-            moEventLogger.LogEvent(Err, mstrErrorMessage & vbNewLine & e.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & e.Message, False)
             Return False
 
         End Try
@@ -338,7 +338,7 @@ Partial Public Class UDIReader
                 Me.SetLastDate("DescDat", datLastDate)
                 DescDat.Buffer = 1
                 DescDat.Trtm = datLastDate
-                DescDat.TrtmFlag = quameTo.SQLFlagConstants.alvilixFlagTrtmGE
+                DescDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
 
                 If DescDat.Find(moDatabase, 0) Then
@@ -348,7 +348,7 @@ Partial Public Class UDIReader
                 ElseIf Not moDatabase.CheckConnection(False) Then
                     mblnFailure = True
                     mstrErrorMessage = "Database Connection Down"
-                    moEventLogger.LogEvent(Warning, mstrErrorMessage & _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & _
                      "Unable to find last transaction time from DescDat.  Using current time as start!", False)
                     Return False
                 End If
@@ -361,7 +361,7 @@ Partial Public Class UDIReader
 
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from DescDat.  Will retry."
-                moEventLogger.LogEvent(Err, mstrErrorMessage & vbNewLine & e.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & e.Message, False)
                 If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
 
@@ -382,22 +382,22 @@ Partial Public Class UDIReader
             ' The saved time is local, so it is converted back to UTC for the query when
             ' PFVersion45 is true.
             If PFVersion45() Then DescDat.Trtm = DescDat.Trtm.ToUniversalTime
-            DescDat.TrtmFlag = quameTo.SQLFlagConstants.alvilixFlagTrtmGT
+            DescDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
 
-            If mintLoggingLevel >= Trace Then
-                moEventLogger.LogEvent(Trace, "Select DescDat GE '" & DescDat.Trtm.ToString & "'", False)
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select DescDat GE '" & DescDat.Trtm.ToString & "'", False)
             End If
 
             If Not DescDat.Find(moDatabase, 0) Then
 
-                If mintLoggingLevel >= Trace Then
-                    moEventLogger.LogEvent(Trace, "Query DescDat Transaction time GE '" & datLastDate.ToString & "' returned no results.", False)
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query DescDat Transaction time GE '" & datLastDate.ToString & "' returned no results.", False)
                 End If
 
                 If Not moDatabase.CheckConnection(False) Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(Err, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
 
@@ -434,8 +434,8 @@ Partial Public Class UDIReader
 
                 End If
 
-                If mintLoggingLevel >= Trace Then
-                    moEventLogger.LogEvent(Trace, "DescDat record retrieved for processing.  " & vbNewLine & _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "DescDat record retrieved for processing.  " & vbNewLine & _
                                            datCurrRecord.ToString & vbNewLine & GetRecordDetail(DescDat), False)
                 End If
 
@@ -456,8 +456,8 @@ Partial Public Class UDIReader
 
                 If datCurrRecord >= mdatQueryTime Then
 
-                    If mintLoggingLevel >= Trace Then
-                        moEventLogger.LogEvent(Trace, "Transacted after query already started - Skipped until next query" & _
+                    If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & _
                                                "DescDat.Trtm(local): " & datCurrRecord.ToString & _
                                                "Query Time(local): " & mdatQueryTime.ToString, False)
                     End If
@@ -468,8 +468,8 @@ Partial Public Class UDIReader
 
                 End If
 
-                If mintLoggingLevel >= Trace Then
-                    moEventLogger.LogEvent(Trace, "Creating DescDat UDI XML document!" & vbNewLine & _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating DescDat UDI XML document!" & vbNewLine & _
                                             GetRecordDetail(DescDat), False)
                 End If
 
@@ -479,14 +479,14 @@ Partial Public Class UDIReader
                 ' current group may be written twice.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(DescDat), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(DescDat), False)
                     Return False
                 End If
 
                 If oXmlDoc Is Nothing Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(DescDat), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(DescDat), False)
                     Return False
                 End If
 
@@ -500,7 +500,7 @@ Partial Public Class UDIReader
                 If Not moFileHandler.CreateIDEFDocument(oXmlDoc.OuterXml, "DescDat", "UDI", 0) Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving DescDat IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(Err, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If Not moStatusEngine Is Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
                 End If
@@ -522,7 +522,7 @@ Partial Public Class UDIReader
 
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [DescDat]"
-            moEventLogger.LogEvent(Err, mstrErrorMessage & vbNewLine & e.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & e.Message, False)
             Return False
 
         End Try
@@ -577,7 +577,7 @@ Partial Public Class UDIReader
                 Me.SetLastDate("DefGrp", datLastDate)
                 DefGrp.Buffer = 1
                 DefGrp.Trtm = datLastDate
-                DefGrp.TrtmFlag = quameTo.SQLFlagConstants.alvilixFlagTrtmGE
+                DefGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
 
                 If DefGrp.Find(moDatabase, 0) Then
@@ -587,7 +587,7 @@ Partial Public Class UDIReader
                 ElseIf Not moDatabase.CheckConnection(False) Then
                     mblnFailure = True
                     mstrErrorMessage = "Database Connection Down"
-                    moEventLogger.LogEvent(Warning, mstrErrorMessage & _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & _
                      "Unable to find last transaction time from DefGrp.  Using current time as start!", False)
                     Return False
                 End If
@@ -600,7 +600,7 @@ Partial Public Class UDIReader
 
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from DefGrp.  Will retry."
-                moEventLogger.LogEvent(Err, mstrErrorMessage & vbNewLine & e.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & e.Message, False)
                 If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
 
@@ -621,22 +621,22 @@ Partial Public Class UDIReader
             ' The saved time is local, so it is converted back to UTC for the query when
             ' PFVersion45 is true.
             If PFVersion45() Then DefGrp.Trtm = DefGrp.Trtm.ToUniversalTime
-            DefGrp.TrtmFlag = quameTo.SQLFlagConstants.alvilixFlagTrtmGT
+            DefGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
 
-            If mintLoggingLevel >= Trace Then
-                moEventLogger.LogEvent(Trace, "Select DefGrp GE '" & DefGrp.Trtm.ToString & "'", False)
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select DefGrp GE '" & DefGrp.Trtm.ToString & "'", False)
             End If
 
             If Not DefGrp.Find(moDatabase, 0) Then
 
-                If mintLoggingLevel >= Trace Then
-                    moEventLogger.LogEvent(Trace, "Query DefGrp Transaction time GE '" & datLastDate.ToString & "' returned no results.", False)
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query DefGrp Transaction time GE '" & datLastDate.ToString & "' returned no results.", False)
                 End If
 
                 If Not moDatabase.CheckConnection(False) Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(Err, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
 
@@ -673,8 +673,8 @@ Partial Public Class UDIReader
 
                 End If
 
-                If mintLoggingLevel >= Trace Then
-                    moEventLogger.LogEvent(Trace, "DefGrp record retrieved for processing.  " & vbNewLine & _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "DefGrp record retrieved for processing.  " & vbNewLine & _
                                            datCurrRecord.ToString & vbNewLine & GetRecordDetail(DefGrp), False)
                 End If
 
@@ -695,8 +695,8 @@ Partial Public Class UDIReader
 
                 If datCurrRecord >= mdatQueryTime Then
 
-                    If mintLoggingLevel >= Trace Then
-                        moEventLogger.LogEvent(Trace, "Transacted after query already started - Skipped until next query" & _
+                    If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & _
                                                "DefGrp.Trtm(local): " & datCurrRecord.ToString & _
                                                "Query Time(local): " & mdatQueryTime.ToString, False)
                     End If
@@ -707,8 +707,8 @@ Partial Public Class UDIReader
 
                 End If
 
-                If mintLoggingLevel >= Trace Then
-                    moEventLogger.LogEvent(Trace, "Creating DefGrp UDI XML document!" & vbNewLine & _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating DefGrp UDI XML document!" & vbNewLine & _
                                             GetRecordDetail(DefGrp), False)
                 End If
 
@@ -718,14 +718,14 @@ Partial Public Class UDIReader
                 ' current group may be written twice.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(DefGrp), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(DefGrp), False)
                     Return False
                 End If
 
                 If oXmlDoc Is Nothing Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(DefGrp), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(DefGrp), False)
                     Return False
                 End If
 
@@ -739,7 +739,7 @@ Partial Public Class UDIReader
                 If Not moFileHandler.CreateIDEFDocument(oXmlDoc.OuterXml, "DefGrp", "UDI", 0) Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving DefGrp IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(Err, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If Not moStatusEngine Is Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
                 End If
@@ -761,7 +761,7 @@ Partial Public Class UDIReader
 
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [DefGrp]"
-            moEventLogger.LogEvent(Err, mstrErrorMessage & vbNewLine & e.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & e.Message, False)
             Return False
 
         End Try
@@ -816,7 +816,7 @@ Partial Public Class UDIReader
                 Me.SetLastDate("TestDat", datLastDate)
                 TestDat.Buffer = 1
                 TestDat.Trtm = datLastDate
-                TestDat.TrtmFlag = quameTo.SQLFlagConstants.alvilixFlagTrtmGE
+                TestDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
 
                 If TestDat.Find(moDatabase, 0) Then
@@ -826,7 +826,7 @@ Partial Public Class UDIReader
                 ElseIf Not moDatabase.CheckConnection(False) Then
                     mblnFailure = True
                     mstrErrorMessage = "Database Connection Down"
-                    moEventLogger.LogEvent(Warning, mstrErrorMessage & _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & _
                      "Unable to find last transaction time from TestDat.  Using current time as start!", False)
                     Return False
                 End If
@@ -839,7 +839,7 @@ Partial Public Class UDIReader
 
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from TestDat.  Will retry."
-                moEventLogger.LogEvent(Err, mstrErrorMessage & vbNewLine & e.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & e.Message, False)
                 If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
 
@@ -860,22 +860,22 @@ Partial Public Class UDIReader
             ' The saved time is local, so it is converted back to UTC for the query when
             ' PFVersion45 is true.
             If PFVersion45() Then TestDat.Trtm = TestDat.Trtm.ToUniversalTime
-            TestDat.TrtmFlag = quameTo.SQLFlagConstants.alvilixFlagTrtmGT
+            TestDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
 
-            If mintLoggingLevel >= Trace Then
-                moEventLogger.LogEvent(Trace, "Select TestDat GE '" & TestDat.Trtm.ToString & "'", False)
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select TestDat GE '" & TestDat.Trtm.ToString & "'", False)
             End If
 
             If Not TestDat.Find(moDatabase, 0) Then
 
-                If mintLoggingLevel >= Trace Then
-                    moEventLogger.LogEvent(Trace, "Query TestDat Transaction time GE '" & datLastDate.ToString & "' returned no results.", False)
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query TestDat Transaction time GE '" & datLastDate.ToString & "' returned no results.", False)
                 End If
 
                 If Not moDatabase.CheckConnection(False) Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(Err, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 End If
 
@@ -912,8 +912,8 @@ Partial Public Class UDIReader
 
                 End If
 
-                If mintLoggingLevel >= Trace Then
-                    moEventLogger.LogEvent(Trace, "TestDat record retrieved for processing.  " & vbNewLine & _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "TestDat record retrieved for processing.  " & vbNewLine & _
                                            datCurrRecord.ToString & vbNewLine & GetRecordDetail(TestDat), False)
                 End If
 
@@ -934,8 +934,8 @@ Partial Public Class UDIReader
 
                 If datCurrRecord >= mdatQueryTime Then
 
-                    If mintLoggingLevel >= Trace Then
-                        moEventLogger.LogEvent(Trace, "Transacted after query already started - Skipped until next query" & _
+                    If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next query" & _
                                                "TestDat.Trtm(local): " & datCurrRecord.ToString & _
                                                "Query Time(local): " & mdatQueryTime.ToString, False)
                     End If
@@ -946,8 +946,8 @@ Partial Public Class UDIReader
 
                 End If
 
-                If mintLoggingLevel >= Trace Then
-                    moEventLogger.LogEvent(Trace, "Creating TestDat UDI XML document!" & vbNewLine & _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating TestDat UDI XML document!" & vbNewLine & _
                                             GetRecordDetail(TestDat), False)
                 End If
 
@@ -957,14 +957,14 @@ Partial Public Class UDIReader
                 ' current group may be written twice.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(TestDat), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(TestDat), False)
                     Return False
                 End If
 
                 If oXmlDoc Is Nothing Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(TestDat), False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & vbNewLine & GetRecordDetail(TestDat), False)
                     Return False
                 End If
 
@@ -978,7 +978,7 @@ Partial Public Class UDIReader
                 If Not moFileHandler.CreateIDEFDocument(oXmlDoc.OuterXml, "TestDat", "UDI", 0) Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving TestDat IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(Err, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If Not moStatusEngine Is Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
                 End If
@@ -1000,7 +1000,7 @@ Partial Public Class UDIReader
 
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [TestDat]"
-            moEventLogger.LogEvent(Err, mstrErrorMessage & vbNewLine & e.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & vbNewLine & e.Message, False)
             Return False
 
         End Try

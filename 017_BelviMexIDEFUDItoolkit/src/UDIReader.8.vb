@@ -55,7 +55,7 @@ Partial Public Class UDIReader
                 ' Only one record is needed here, the one the LessThanEqual search returns first.
                 DefDat.Buffer = 1
                 DefDat.Trtm = datLastTrtm
-                DefDat.TrtmFlag = quameTo.SQLFlagConstants.sqlLessThanEqual
+                DefDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual
                 If (DefDat.Find(moDatabase, 0)) Then
                     DefDat.FirstRec()
                     datLastTrtm = DefDat.Trtm
@@ -68,7 +68,7 @@ Partial Public Class UDIReader
                     If Not moDatabase.CheckConnection(False) Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Down"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.sevWarning, mstrErrorMessage + _
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage + _
                             "Unable to find last transaction time from DefDat.  Using current time as start!", False)
                         Return False
                     End If
@@ -81,7 +81,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from DefDat.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
                 If (moStatusEngine IsNot Nothing) Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -103,25 +103,25 @@ Partial Public Class UDIReader
                 DefDat.Trtm = DefDat.Trtm.ToUniversalTime()
             End If
 
-            DefDat.TrtmFlag = quameTo.SQLFlagConstants.sqlGreaterThanEqual
+            DefDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
-            If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                     "Select DefDat GE '" + DefDat.Trtm.ToString() + "'", False)
             End If
 
             ' An empty result is success with no checkpoint change. Only a failed CheckConnection
             ' turns it into a failure.
             If (Not DefDat.Find(moDatabase, 0)) Then
-                If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "Query DefDat Transaction time GE '" + datLastTrtm.ToString() + "' returned no results.", False)
                 End If
 
                 If Not moDatabase.CheckConnection(False) Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, _
                         mstrErrorMessage, False)
                     Return False
                 End If
@@ -164,8 +164,8 @@ Partial Public Class UDIReader
                 End If
 
 
-                If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "DefDat record retrieved for processing.  " + ControlChars.NewLine + _
                         datTrtmLocal.ToString() + ControlChars.NewLine + _
                         GetRecordDetail(DefDat), False)
@@ -176,8 +176,8 @@ Partial Public Class UDIReader
                     ' Records at or after mdatQueryTime stop the pass rather than being skipped
                     ' one by one. Example: with mdatQueryTime at 10:03 and records at 10:00 and
                     ' 10:05, only 10:00 is exported, and the checkpoint stays at 10:00.
-                    If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                    If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                             "Transacted after query already started - Skipped until next query" + _
                             "DefDat.Trtm(local): " + datTrtmLocal.ToString() + _
                             "Query Time(local): " + mdatQueryTime.ToString(), False)
@@ -185,8 +185,8 @@ Partial Public Class UDIReader
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "Creating DefDat UDI XML document!" + ControlChars.NewLine + _
                         GetRecordDetail(DefDat), False)
                 End If
@@ -198,7 +198,7 @@ Partial Public Class UDIReader
                 ' the last boundary, and records saved since then are written again.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " + mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevWarning, _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, _
                         mstrErrorMessage + ControlChars.NewLine + _
                         GetRecordDetail(DefDat), False)
                     Return False
@@ -208,7 +208,7 @@ Partial Public Class UDIReader
                 If (xmlNode Is Nothing) Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevWarning, _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, _
                     mstrErrorMessage + ControlChars.NewLine + _
                     GetRecordDetail(DefDat), False)
                     Return False
@@ -224,7 +224,7 @@ Partial Public Class UDIReader
                 Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving DefDat IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If (moStatusEngine IsNot Nothing) Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
                 End If
@@ -254,7 +254,7 @@ Partial Public Class UDIReader
             ' are selected again next time.
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [DefDat]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
             Return False
         End Try
 
@@ -296,7 +296,7 @@ Partial Public Class UDIReader
 
                 JobDat.Buffer = 1
                 JobDat.Trtm = datLastTrtm
-                JobDat.TrtmFlag = quameTo.SQLFlagConstants.sqlLessThanEqual
+                JobDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual
                 If (JobDat.Find(moDatabase, 0)) Then
                     JobDat.FirstRec()
                     datLastTrtm = JobDat.Trtm
@@ -305,7 +305,7 @@ Partial Public Class UDIReader
                     If Not moDatabase.CheckConnection(False) Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Down"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.sevWarning, mstrErrorMessage + _
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage + _
                             "Unable to find last transaction time from JobDat.  Using current time as start!", False)
                         Return False
                     End If
@@ -316,7 +316,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from JobDat.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
                 If (moStatusEngine IsNot Nothing) Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -334,23 +334,23 @@ Partial Public Class UDIReader
                 JobDat.Trtm = JobDat.Trtm.ToUniversalTime()
             End If
 
-            JobDat.TrtmFlag = quameTo.SQLFlagConstants.sqlGreaterThanEqual
+            JobDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
-            If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                     "Select JobDat GE '" + JobDat.Trtm.ToString() + "'", False)
             End If
 
             If (Not JobDat.Find(moDatabase, 0)) Then
-                If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "Query JobDat Transaction time GE '" + datLastTrtm.ToString() + "' returned no results.", False)
                 End If
 
                 If Not moDatabase.CheckConnection(False) Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, _
                         mstrErrorMessage, False)
                     Return False
                 End If
@@ -383,8 +383,8 @@ Partial Public Class UDIReader
                 End If
 
 
-                If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "JobDat record retrieved for processing.  " + ControlChars.NewLine + _
                         datTrtmLocal.ToString() + ControlChars.NewLine + _
                         GetRecordDetail(JobDat), False)
@@ -394,8 +394,8 @@ Partial Public Class UDIReader
                 If (datTrtmLocal >= mdatQueryTime) Then
                     ' The loop stops at the first record at or after mdatQueryTime, and the rest
                     ' wait for a later pass.
-                    If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                    If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                             "Transacted after query already started - Skipped until next query" + _
                             "JobDat.Trtm(local): " + datTrtmLocal.ToString() + _
                             "Query Time(local): " + mdatQueryTime.ToString(), False)
@@ -403,8 +403,8 @@ Partial Public Class UDIReader
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "Creating JobDat UDI XML document!" + ControlChars.NewLine + _
                         GetRecordDetail(JobDat), False)
                 End If
@@ -415,7 +415,7 @@ Partial Public Class UDIReader
                 ' group for retry.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " + mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevWarning, _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, _
                         mstrErrorMessage + ControlChars.NewLine + _
                         GetRecordDetail(JobDat), False)
                     Return False
@@ -423,7 +423,7 @@ Partial Public Class UDIReader
                 If (xmlNode Is Nothing) Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevWarning, _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, _
                     mstrErrorMessage + ControlChars.NewLine + _
                     GetRecordDetail(JobDat), False)
                     Return False
@@ -435,7 +435,7 @@ Partial Public Class UDIReader
                 Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving JobDat IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If (moStatusEngine IsNot Nothing) Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
                 End If
@@ -460,7 +460,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [JobDat]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
             Return False
         End Try
 
@@ -502,7 +502,7 @@ Partial Public Class UDIReader
 
                 JobDsc.Buffer = 1
                 JobDsc.Trtm = datLastTrtm
-                JobDsc.TrtmFlag = quameTo.SQLFlagConstants.sqlLessThanEqual
+                JobDsc.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual
                 If (JobDsc.Find(moDatabase, 0)) Then
                     JobDsc.FirstRec()
                     datLastTrtm = JobDsc.Trtm
@@ -511,7 +511,7 @@ Partial Public Class UDIReader
                     If Not moDatabase.CheckConnection(False) Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Down"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.sevWarning, mstrErrorMessage + _
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage + _
                             "Unable to find last transaction time from JobDsc.  Using current time as start!", False)
                         Return False
                     End If
@@ -522,7 +522,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from JobDsc.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
                 If (moStatusEngine IsNot Nothing) Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -540,23 +540,23 @@ Partial Public Class UDIReader
                 JobDsc.Trtm = JobDsc.Trtm.ToUniversalTime()
             End If
 
-            JobDsc.TrtmFlag = quameTo.SQLFlagConstants.sqlGreaterThanEqual
+            JobDsc.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
-            If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                     "Select JobDsc GE '" + JobDsc.Trtm.ToString() + "'", False)
             End If
 
             If (Not JobDsc.Find(moDatabase, 0)) Then
-                If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "Query JobDsc Transaction time GE '" + datLastTrtm.ToString() + "' returned no results.", False)
                 End If
 
                 If Not moDatabase.CheckConnection(False) Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, _
                         mstrErrorMessage, False)
                     Return False
                 End If
@@ -589,8 +589,8 @@ Partial Public Class UDIReader
                 End If
 
 
-                If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "JobDsc record retrieved for processing.  " + ControlChars.NewLine + _
                         datTrtmLocal.ToString() + ControlChars.NewLine + _
                         GetRecordDetail(JobDsc), False)
@@ -600,8 +600,8 @@ Partial Public Class UDIReader
                 If (datTrtmLocal >= mdatQueryTime) Then
                     ' The loop stops at the first record at or after mdatQueryTime, and the rest
                     ' wait for a later pass.
-                    If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                    If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                             "Transacted after query already started - Skipped until next query" + _
                             "JobDsc.Trtm(local): " + datTrtmLocal.ToString() + _
                             "Query Time(local): " + mdatQueryTime.ToString(), False)
@@ -609,8 +609,8 @@ Partial Public Class UDIReader
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "Creating JobDsc UDI XML document!" + ControlChars.NewLine + _
                         GetRecordDetail(JobDsc), False)
                 End If
@@ -621,7 +621,7 @@ Partial Public Class UDIReader
                 ' group for retry.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " + mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevWarning, _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, _
                         mstrErrorMessage + ControlChars.NewLine + _
                         GetRecordDetail(JobDsc), False)
                     Return False
@@ -629,7 +629,7 @@ Partial Public Class UDIReader
                 If (xmlNode Is Nothing) Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevWarning, _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, _
                     mstrErrorMessage + ControlChars.NewLine + _
                     GetRecordDetail(JobDsc), False)
                     Return False
@@ -641,7 +641,7 @@ Partial Public Class UDIReader
                 Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving JobDsc IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If (moStatusEngine IsNot Nothing) Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
                 End If
@@ -666,7 +666,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [JobDsc]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
             Return False
         End Try
 
@@ -708,7 +708,7 @@ Partial Public Class UDIReader
 
                 PartDat.Buffer = 1
                 PartDat.Trtm = datLastTrtm
-                PartDat.TrtmFlag = quameTo.SQLFlagConstants.sqlLessThanEqual
+                PartDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual
                 If (PartDat.Find(moDatabase, 0)) Then
                     PartDat.FirstRec()
                     datLastTrtm = PartDat.Trtm
@@ -717,7 +717,7 @@ Partial Public Class UDIReader
                     If Not moDatabase.CheckConnection(False) Then
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Down"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.sevWarning, mstrErrorMessage + _
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage + _
                             "Unable to find last transaction time from PartDat.  Using current time as start!", False)
                         Return False
                     End If
@@ -728,7 +728,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from PartDat.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
                 If (moStatusEngine IsNot Nothing) Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -746,23 +746,23 @@ Partial Public Class UDIReader
                 PartDat.Trtm = PartDat.Trtm.ToUniversalTime()
             End If
 
-            PartDat.TrtmFlag = quameTo.SQLFlagConstants.sqlGreaterThanEqual
+            PartDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
-            If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+            If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                     "Select PartDat GE '" + PartDat.Trtm.ToString() + "'", False)
             End If
 
             If (Not PartDat.Find(moDatabase, 0)) Then
-                If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "Query PartDat Transaction time GE '" + datLastTrtm.ToString() + "' returned no results.", False)
                 End If
 
                 If Not moDatabase.CheckConnection(False) Then
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, _
                         mstrErrorMessage, False)
                     Return False
                 End If
@@ -797,8 +797,8 @@ Partial Public Class UDIReader
                 End If
 
 
-                If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "PartDat record retrieved for processing.  " + ControlChars.NewLine + _
                         datTrtmLocal.ToString() + ControlChars.NewLine + _
                         GetRecordDetail(PartDat), False)
@@ -808,8 +808,8 @@ Partial Public Class UDIReader
                 If (datTrtmLocal >= mdatQueryTime) Then
                     ' The loop stops at the first record at or after mdatQueryTime, and the rest
                     ' wait for a later pass.
-                    If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                    If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                             "Transacted after query already started - Skipped until next query" + _
                             "PartDat.Trtm(local): " + datTrtmLocal.ToString() + _
                             "Query Time(local): " + mdatQueryTime.ToString(), False)
@@ -817,8 +817,8 @@ Partial Public Class UDIReader
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= EventLogger.EventSeverity.sevVerbose Then
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevVerbose, _
+                If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                         "Creating PartDat UDI XML document!" + ControlChars.NewLine + _
                         GetRecordDetail(PartDat), False)
                 End If
@@ -829,7 +829,7 @@ Partial Public Class UDIReader
                 ' group for retry.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " + mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevWarning, _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, _
                         mstrErrorMessage + ControlChars.NewLine + _
                         GetRecordDetail(PartDat), False)
                     Return False
@@ -837,7 +837,7 @@ Partial Public Class UDIReader
                 If (xmlNode Is Nothing) Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevWarning, _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, _
                     mstrErrorMessage + ControlChars.NewLine + _
                     GetRecordDetail(PartDat), False)
                     Return False
@@ -849,7 +849,7 @@ Partial Public Class UDIReader
                 Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving PartDat IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If (moStatusEngine IsNot Nothing) Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
                 End If
@@ -874,7 +874,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [PartDat]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.sevError, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
             Return False
         End Try
 

@@ -58,9 +58,9 @@ Partial Public Class UDIReader
                 ' pass then begins with the most recent existing record.
                 moTable.Buffer = 1
                 moTable.Trtm = datSTART
-                moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagLessEqual Or _
-                                   BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagBackwardDescending Or _
-                                   BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagSortField
+                moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereLessEqual Or _
+                                   BelviMex.Interop.quameTo.SQLFlagConstants.OrderByDescending Or _
+                                   BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
                 If CType(moTable, BelviMex.Interop.quameTo._JobSum).Find(moDatabase, 0) Then
                     moTable.FirstRec()
                     datSTART = moTable.Trtm
@@ -75,7 +75,7 @@ Partial Public Class UDIReader
                     If Not moDatabase.CheckConnection(False) Then  'Time can jump with failover
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Down"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.esWarning, mstrErrorMessage + "Unable to find last transaction time from JobSum.  Using current time as start!", False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage + "Unable to find last transaction time from JobSum.  Using current time as start!", False)
                         Return False
                     End If
                 End If
@@ -92,7 +92,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from JobSum.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
                 If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -103,20 +103,20 @@ Partial Public Class UDIReader
             moTable.Buffer = 30000
             moTable.Trtm = datSTART
             If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
-            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagGreaterEqual Or _
-                               BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagSortField
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Select JobSum GE '" & CType(moTable.Trtm, Object).ToString() & "'", False)
+            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereGreaterEqual Or _
+                               BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select JobSum GE '" & CType(moTable.Trtm, Object).ToString() & "'", False)
             If Not CType(moTable, BelviMex.Interop.quameTo._JobSum).Find(moDatabase, 0) Then
 
                 'Exit if there is no data.
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Query JobSum Transaction time GE '" & datSTART.ToString & "' returned no results.", False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query JobSum Transaction time GE '" & datSTART.ToString & "' returned no results.", False)
                 ' Same distinction as the lookup above. An empty result with a live connection
                 ' is success and leaves the stored start unchanged.
                 If Not moDatabase.CheckConnection(False) Then
                     'Database connection down - more than likely fail-over.  Return false. 
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 Else 'nothing to process
                     Return True
@@ -156,13 +156,13 @@ Partial Public Class UDIReader
                 End If
 
                 'Log record after setting the most recent datTRTMLast date.
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "JobSum record retrieved for processing.  " & ControlChars.NewLine & _
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "JobSum record retrieved for processing.  " & ControlChars.NewLine & _
                                                                                            datTRTM.ToString & ControlChars.NewLine & _
                                                                                            GetRecordDetail(moTable), False)
 
                 'Skip transacted events that occur after query was started.
                 If datTRTM >= mdatQueryTime Then
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Transacted after query already started - Skipped until next queryJobSum.Trtm(local): " & CType(datTRTM, Object).ToString() & "Query Time(local): " & CType(mdatQueryTime, Object).ToString(), False)
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next queryJobSum.Trtm(local): " & CType(datTRTM, Object).ToString() & "Query Time(local): " & CType(mdatQueryTime, Object).ToString(), False)
                     ' The loop relies on ascending Trtm order from the sort flag, so every
                     ' later record is also past the query time. Leaving here, or at the two
                     ' exits above, still reaches the checkpoint after the loop. That
@@ -171,14 +171,14 @@ Partial Public Class UDIReader
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Creating JobSum UDI XML document!" & ControlChars.NewLine & _
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating JobSum UDI XML document!" & ControlChars.NewLine & _
                                                                                                    GetRecordDetail(moTable), False)
                 XMLDoc = CreateUDIXml(moTable)
                 ' Returning here skips the final checkpoint. The next pass starts again from
                 ' the last stored time and retries this record.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esWarning, mstrErrorMessage & ControlChars.NewLine & _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & ControlChars.NewLine & _
                                                                             GetRecordDetail(moTable), False)
                     Return False
                 End If
@@ -188,7 +188,7 @@ Partial Public Class UDIReader
                 If XMLDoc Is Nothing Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esWarning, mstrErrorMessage & ControlChars.NewLine & _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & ControlChars.NewLine & _
                                                                              GetRecordDetail(moTable), False)
                     Return False
                 End If
@@ -203,7 +203,7 @@ Partial Public Class UDIReader
                     ' exported again on the next pass.
                     mblnFailure = True
                     mstrErrorMessage = "Error saving JobSum IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
                 Else
@@ -231,7 +231,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [JobSum]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage & ControlChars.NewLine & _
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & ControlChars.NewLine & _
                                   ex.Message, False)
             Return False
         End Try
@@ -277,9 +277,9 @@ Partial Public Class UDIReader
                 SetLastDate("DefOpp", datSTART)
                 moTable.Buffer = 1
                 moTable.Trtm = datSTART
-                moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagLessEqual Or _
-                                   BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagBackwardDescending Or _
-                                   BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagSortField
+                moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereLessEqual Or _
+                                   BelviMex.Interop.quameTo.SQLFlagConstants.OrderByDescending Or _
+                                   BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
                 If CType(moTable, BelviMex.Interop.quameTo._DefOpp).Find(moDatabase, 0) Then
                     moTable.FirstRec()
                     datSTART = moTable.Trtm
@@ -290,7 +290,7 @@ Partial Public Class UDIReader
                     If Not moDatabase.CheckConnection(False) Then  'Time can jump with failover
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Down"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.esWarning, mstrErrorMessage + "Unable to find last transaction time from DefOpp.  Using current time as start!", False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage + "Unable to find last transaction time from DefOpp.  Using current time as start!", False)
                         Return False
                     End If
                 End If
@@ -306,7 +306,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from DefOpp.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
                 If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -317,18 +317,18 @@ Partial Public Class UDIReader
             moTable.Buffer = 30000
             moTable.Trtm = datSTART
             If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
-            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagGreaterEqual Or _
-                               BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagSortField
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Select DefOpp GE '" & CType(moTable.Trtm, Object).ToString() & "'", False)
+            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereGreaterEqual Or _
+                               BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select DefOpp GE '" & CType(moTable.Trtm, Object).ToString() & "'", False)
             If Not CType(moTable, BelviMex.Interop.quameTo._DefOpp).Find(moDatabase, 0) Then
 
                 'Exit if there is no data.
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Query DefOpp Transaction time GE '" & datSTART.ToString & "' returned no results.", False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query DefOpp Transaction time GE '" & datSTART.ToString & "' returned no results.", False)
                 If Not moDatabase.CheckConnection(False) Then
                     'Database connection down - more than likely fail-over.  Return false. 
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 Else 'nothing to process
                     Return True
@@ -361,26 +361,26 @@ Partial Public Class UDIReader
                 End If
 
                 'Log record after setting the most recent datTRTMLast date.
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "DefOpp record retrieved for processing.  " & ControlChars.NewLine & _
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "DefOpp record retrieved for processing.  " & ControlChars.NewLine & _
                                                                                            datTRTM.ToString & ControlChars.NewLine & _
                                                                                            GetRecordDetail(moTable), False)
 
                 'Skip transacted events that occur after query was started.
                 If datTRTM >= mdatQueryTime Then
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Transacted after query already started - Skipped until next queryDefOpp.Trtm(local): " & CType(datTRTM, Object).ToString() & "Query Time(local): " & CType(mdatQueryTime, Object).ToString(), False)
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next queryDefOpp.Trtm(local): " & CType(datTRTM, Object).ToString() & "Query Time(local): " & CType(mdatQueryTime, Object).ToString(), False)
                     ' Ascending Trtm order means every later record is also past the cutoff.
                     ' The checkpoint after the loop still runs.
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Creating DefOpp UDI XML document!" & ControlChars.NewLine & _
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating DefOpp UDI XML document!" & ControlChars.NewLine & _
                                                                                                    GetRecordDetail(moTable), False)
                 XMLDoc = CreateUDIXml(moTable)
                 ' Returning skips the final checkpoint, so the record is retried from the last
                 ' stored time.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esWarning, mstrErrorMessage & ControlChars.NewLine & _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & ControlChars.NewLine & _
                                                                             GetRecordDetail(moTable), False)
                     Return False
                 End If
@@ -388,7 +388,7 @@ Partial Public Class UDIReader
                 If XMLDoc Is Nothing Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esWarning, mstrErrorMessage & ControlChars.NewLine & _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & ControlChars.NewLine & _
                                                                              GetRecordDetail(moTable), False)
                     Return False
                 End If
@@ -401,7 +401,7 @@ Partial Public Class UDIReader
                 If Not moFileHandler.CreateIDEFDocument(XMLDoc.OuterXml, "DefOpp", "UDI", 0) Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving DefOpp IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
                 Else
@@ -424,7 +424,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [DefOpp]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage & ControlChars.NewLine & _
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & ControlChars.NewLine & _
                                   ex.Message, False)
             Return False
         End Try
@@ -470,9 +470,9 @@ Partial Public Class UDIReader
                 SetLastDate("PartSn", datSTART)
                 moTable.Buffer = 1
                 moTable.Trtm = datSTART
-                moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagLessEqual Or _
-                                   BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagBackwardDescending Or _
-                                   BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagSortField
+                moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereLessEqual Or _
+                                   BelviMex.Interop.quameTo.SQLFlagConstants.OrderByDescending Or _
+                                   BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
                 If CType(moTable, BelviMex.Interop.quameTo._PartSn).Find(moDatabase, 0) Then
                     moTable.FirstRec()
                     datSTART = moTable.Trtm
@@ -483,7 +483,7 @@ Partial Public Class UDIReader
                     If Not moDatabase.CheckConnection(False) Then  'Time can jump with failover
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Down"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.esWarning, mstrErrorMessage + "Unable to find last transaction time from PartSn.  Using current time as start!", False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage + "Unable to find last transaction time from PartSn.  Using current time as start!", False)
                         Return False
                     End If
                 End If
@@ -499,7 +499,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from PartSn.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
                 If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -510,18 +510,18 @@ Partial Public Class UDIReader
             moTable.Buffer = 30000
             moTable.Trtm = datSTART
             If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
-            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagGreaterEqual Or _
-                               BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagSortField
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Select PartSn GE '" & CType(moTable.Trtm, Object).ToString() & "'", False)
+            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereGreaterEqual Or _
+                               BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select PartSn GE '" & CType(moTable.Trtm, Object).ToString() & "'", False)
             If Not CType(moTable, BelviMex.Interop.quameTo._PartSn).Find(moDatabase, 0) Then
 
                 'Exit if there is no data.
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Query PartSn Transaction time GE '" & datSTART.ToString & "' returned no results.", False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query PartSn Transaction time GE '" & datSTART.ToString & "' returned no results.", False)
                 If Not moDatabase.CheckConnection(False) Then
                     'Database connection down - more than likely fail-over.  Return false. 
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 Else 'nothing to process
                     Return True
@@ -554,26 +554,26 @@ Partial Public Class UDIReader
                 End If
 
                 'Log record after setting the most recent datTRTMLast date.
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "PartSn record retrieved for processing.  " & ControlChars.NewLine & _
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "PartSn record retrieved for processing.  " & ControlChars.NewLine & _
                                                                                            datTRTM.ToString & ControlChars.NewLine & _
                                                                                            GetRecordDetail(moTable), False)
 
                 'Skip transacted events that occur after query was started.
                 If datTRTM >= mdatQueryTime Then
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Transacted after query already started - Skipped until next queryPartSn.Trtm(local): " & CType(datTRTM, Object).ToString() & "Query Time(local): " & CType(mdatQueryTime, Object).ToString(), False)
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next queryPartSn.Trtm(local): " & CType(datTRTM, Object).ToString() & "Query Time(local): " & CType(mdatQueryTime, Object).ToString(), False)
                     ' Ascending Trtm order means every later record is also past the cutoff.
                     ' The checkpoint after the loop still runs.
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Creating PartSn UDI XML document!" & ControlChars.NewLine & _
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating PartSn UDI XML document!" & ControlChars.NewLine & _
                                                                                                    GetRecordDetail(moTable), False)
                 XMLDoc = CreateUDIXml(moTable)
                 ' Returning skips the final checkpoint, so the record is retried from the last
                 ' stored time.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esWarning, mstrErrorMessage & ControlChars.NewLine & _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & ControlChars.NewLine & _
                                                                             GetRecordDetail(moTable), False)
                     Return False
                 End If
@@ -581,7 +581,7 @@ Partial Public Class UDIReader
                 If XMLDoc Is Nothing Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esWarning, mstrErrorMessage & ControlChars.NewLine & _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & ControlChars.NewLine & _
                                                                              GetRecordDetail(moTable), False)
                     Return False
                 End If
@@ -594,7 +594,7 @@ Partial Public Class UDIReader
                 If Not moFileHandler.CreateIDEFDocument(XMLDoc.OuterXml, "PartSn", "UDI", 0) Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving PartSn IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
                 Else
@@ -617,7 +617,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [PartSn]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage & ControlChars.NewLine & _
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & ControlChars.NewLine & _
                                   ex.Message, False)
             Return False
         End Try
@@ -663,9 +663,9 @@ Partial Public Class UDIReader
                 SetLastDate("CacGrp", datSTART)
                 moTable.Buffer = 1
                 moTable.Trtm = datSTART
-                moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagLessEqual Or _
-                                   BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagBackwardDescending Or _
-                                   BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagSortField
+                moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereLessEqual Or _
+                                   BelviMex.Interop.quameTo.SQLFlagConstants.OrderByDescending Or _
+                                   BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
                 If CType(moTable, BelviMex.Interop.quameTo._CacGrp).Find(moDatabase, 0) Then
                     moTable.FirstRec()
                     datSTART = moTable.Trtm
@@ -676,7 +676,7 @@ Partial Public Class UDIReader
                     If Not moDatabase.CheckConnection(False) Then  'Time can jump with failover
                         mblnFailure = True
                         mstrErrorMessage = "Database Connection Down"
-                        moEventLogger.LogEvent(EventLogger.EventSeverity.esWarning, mstrErrorMessage + "Unable to find last transaction time from CacGrp.  Using current time as start!", False)
+                        moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage + "Unable to find last transaction time from CacGrp.  Using current time as start!", False)
                         Return False
                     End If
                 End If
@@ -692,7 +692,7 @@ Partial Public Class UDIReader
             Catch ex As Exception
                 mblnFailure = True
                 mstrErrorMessage = "Error retrieving starting date from CacGrp.  Will retry."
-                moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage + ControlChars.NewLine + ex.Message, False)
                 If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, False)
                 Return False
             End Try
@@ -703,18 +703,18 @@ Partial Public Class UDIReader
             moTable.Buffer = 30000
             moTable.Trtm = datSTART
             If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
-            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagGreaterEqual Or _
-                               BelviMex.Interop.quameTo.SQLFlagConstants.BelviMex_Interop_quameTo_SQLFlagConstants_iiSQLFlagSortField
-            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Select CacGrp GE '" & CType(moTable.Trtm, Object).ToString() & "'", False)
+            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereGreaterEqual Or _
+                               BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
+            If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select CacGrp GE '" & CType(moTable.Trtm, Object).ToString() & "'", False)
             If Not CType(moTable, BelviMex.Interop.quameTo._CacGrp).Find(moDatabase, 0) Then
 
                 'Exit if there is no data.
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Query CacGrp Transaction time GE '" & datSTART.ToString & "' returned no results.", False)
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query CacGrp Transaction time GE '" & datSTART.ToString & "' returned no results.", False)
                 If Not moDatabase.CheckConnection(False) Then
                     'Database connection down - more than likely fail-over.  Return false. 
                     mblnFailure = True
                     mstrErrorMessage = "Database connection lost!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     Return False
                 Else 'nothing to process
                     Return True
@@ -747,26 +747,26 @@ Partial Public Class UDIReader
                 End If
 
                 'Log record after setting the most recent datTRTMLast date.
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "CacGrp record retrieved for processing.  " & ControlChars.NewLine & _
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "CacGrp record retrieved for processing.  " & ControlChars.NewLine & _
                                                                                            datTRTM.ToString & ControlChars.NewLine & _
                                                                                            GetRecordDetail(moTable), False)
 
                 'Skip transacted events that occur after query was started.
                 If datTRTM >= mdatQueryTime Then
-                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Transacted after query already started - Skipped until next queryCacGrp.Trtm(local): " & CType(datTRTM, Object).ToString() & "Query Time(local): " & CType(mdatQueryTime, Object).ToString(), False)
+                    If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Transacted after query already started - Skipped until next queryCacGrp.Trtm(local): " & CType(datTRTM, Object).ToString() & "Query Time(local): " & CType(mdatQueryTime, Object).ToString(), False)
                     ' Ascending Trtm order means every later record is also past the cutoff.
                     ' The checkpoint after the loop still runs.
                     Exit Do
                 End If
 
-                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.esDetailDebug, "Creating CacGrp UDI XML document!" & ControlChars.NewLine & _
+                If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Creating CacGrp UDI XML document!" & ControlChars.NewLine & _
                                                                                                    GetRecordDetail(moTable), False)
                 XMLDoc = CreateUDIXml(moTable)
                 ' Returning skips the final checkpoint, so the record is retried from the last
                 ' stored time.
                 If mblnFailure Then
                     mstrErrorMessage = "Cannot create UDI Document. " & mstrErrorMessage
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esWarning, mstrErrorMessage & ControlChars.NewLine & _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & ControlChars.NewLine & _
                                                                             GetRecordDetail(moTable), False)
                     Return False
                 End If
@@ -774,7 +774,7 @@ Partial Public Class UDIReader
                 If XMLDoc Is Nothing Then
                     mblnFailure = True
                     mstrErrorMessage = "Potentially Corrputed Record.  Will Retry!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esWarning, mstrErrorMessage & ControlChars.NewLine & _
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Warning, mstrErrorMessage & ControlChars.NewLine & _
                                                                              GetRecordDetail(moTable), False)
                     Return False
                 End If
@@ -787,7 +787,7 @@ Partial Public Class UDIReader
                 If Not moFileHandler.CreateIDEFDocument(XMLDoc.OuterXml, "CacGrp", "UDI", 0) Then
                     mblnFailure = True
                     mstrErrorMessage = "Error saving CacGrp IDEF document to disk - Aborting!"
-                    moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage, False)
+                    moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage, False)
                     If moStatusEngine IsNot Nothing Then moStatusEngine.SetDocumentError(mstrErrorMessage, True)
                     Return False
                 Else
@@ -810,7 +810,7 @@ Partial Public Class UDIReader
         Catch ex As Exception
             mblnFailure = True
             mstrErrorMessage = "Error selecting data from table [CacGrp]"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.esError, mstrErrorMessage & ControlChars.NewLine & _
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorMessage & ControlChars.NewLine & _
                                   ex.Message, False)
             Return False
         End Try

@@ -66,7 +66,7 @@ Partial Public Class UDIReader
         moEventLogger.ConfigurationType = Configuration.IDEFConfigurationType
         moEventLogger.ConfigurationDescription = Configuration.Description
         mintLoggingLevel = IniFile.GetValue(Of Integer)( _
-                BelviMex.Utility.INI.HiveConstants.Local_Machine, _
+                BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                 moEventLogger.ComponentName, _
                 "LoggingLevelFilter", _
                     1)
@@ -82,10 +82,11 @@ Partial Public Class UDIReader
         fc.StorePath = StorePath
 
         mstrDSN = Configuration.DSN
+        mstrConfigurationName = Configuration.ConfigurationName
         moxmlDoc = New XmlDocument
 
         mintSelectTimeOffset = IniFile.GetValue(Of Integer)( _
-               BelviMex.Utility.INI.HiveConstants.Local_Machine, _
+               BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                "EIS\UDIToolkit", _
                "SelectTimeOffset", _
                     2)
@@ -93,13 +94,13 @@ Partial Public Class UDIReader
         ' Read as Integer and widened to Single. It is compared against BatteryLifePercent
         ' times 100, so 10 means 10 percent.
         msngBatterySuspendLevel = IniFile.GetValue(Of Integer)( _
-              BelviMex.Utility.INI.HiveConstants.Local_Machine, _
+              BelviMex.Utility.INI.HiveConstants.LocalMachine, _
               "EIS\UDIToolkit", _
               "BatterySuspendLevel", _
                    10)
         ' Read as a string and converted by Bool. The default "1" turns the override on.
         mblnBatterySuspendChargeOverride = Globalization.Conversion.Booleans.Bool(IniFile.GetValue(Of String)( _
-             BelviMex.Utility.INI.HiveConstants.Local_Machine, _
+             BelviMex.Utility.INI.HiveConstants.LocalMachine, _
              "EIS\UDIToolkit", _
              "BatterySuspendChargeOverride", _
              "1"))
@@ -314,6 +315,14 @@ Partial Public Class UDIReader
 
 #End Region
 
+    ''' <summary>
+    ''' The cut-off time of a batch: the caller's batch time, or now when none is given.
+    ''' </summary>
+    Private Function CurrentTimeStamp(ByVal BatchTime As Date) As Date
+        If BatchTime = Date.MinValue Then Return Now
+        Return BatchTime
+    End Function
+
 #Region "Settings Accessor Methods"
 
     'Return the Last Edit Time that was stored for the specified item
@@ -335,21 +344,21 @@ Partial Public Class UDIReader
             Dim mstrRegistryPath As String = mstrConfigurationName & "\Reader"
 
             mdtm = IniFile.GetValue(Of DateTime)( _
-                           BelviMex.Utility.INI.HiveConstants.Local_Machine, _
+                           BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                            "EIS\" & mstrRegistryPath, _
                            Name & "LastEditTime", _
                                IniFile.GetValue(Of DateTime)( _
-                                   BelviMex.Utility.INI.HiveConstants.Local_Machine, _
+                                   BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                                    "IDEF\" & mstrRegistryPath, _
                                    Name & "LastEditTime", _
                                        DefaultDate()))
             'Clear existing setting values
             IniFile.DeleteValue( _
-                BelviMex.Utility.INI.HiveConstants.Local_Machine, _
+                BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                 "EIS\" & mstrRegistryPath, _
                 Name & "LastEditTime")
             IniFile.DeleteValue( _
-               BelviMex.Utility.INI.HiveConstants.Local_Machine, _
+               BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                "IDEF\" & mstrRegistryPath, _
                Name & "LastEditTime")
         End If
@@ -400,21 +409,21 @@ Partial Public Class UDIReader
                 Dim mstrRegistryPath As String = mstrConfigurationName & "\Reader"
 
                 mstrState = IniFile.GetValue(Of String)( _
-                           BelviMex.Utility.INI.HiveConstants.Local_Machine, _
+                           BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                            "EIS\" & mstrRegistryPath, _
                            Name, _
                                IniFile.GetValue(Of String)( _
-                                   BelviMex.Utility.INI.HiveConstants.Local_Machine, _
+                                   BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                                    "IDEF\" & mstrRegistryPath, _
                                    Name, _
                                       "Enabled"))
                 'Clear existing setting values
                 IniFile.DeleteValue( _
-                    BelviMex.Utility.INI.HiveConstants.Local_Machine, _
+                    BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                     "EIS\" & mstrRegistryPath, _
                     Name)
                 IniFile.DeleteValue( _
-                  BelviMex.Utility.INI.HiveConstants.Local_Machine, _
+                  BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                   "IDEF\" & mstrRegistryPath, _
                   Name)
             End If
@@ -455,7 +464,7 @@ Partial Public Class UDIReader
             mrk = Registry.LocalMachine
             mrkKey = mrk.OpenSubKey("Software\BelviMex International\BelviMex ProFicient", _
                                     RegistryKeyPermissionCheck.ReadSubTree, _
-                                    Security.AccessControl.RegistryRights.QueryValues)
+                                    System.Security.AccessControl.RegistryRights.QueryValues)
             If mrkKey Is Nothing Then
                 'Assume Plant Floor 4.5 or higher
                 mblnPF45OrHigher = True
@@ -541,7 +550,12 @@ Partial Public Class UDIReader
     ''' </summary> 
     ''' <remarks>This wait allows the reader to pause while (temp) results are routed</remarks>
     Private Function WaitForQueue(ByVal TableName As String) As Boolean
-        Dim msngCurrentLevel As Single = SystemInformation.PowerStatus.BatteryLifePercent * 100
+        ' A system that reports no power status (Mono has none) counts as one on mains power.
+        Dim msngCurrentLevel As Single = 100
+        Try
+            msngCurrentLevel = SystemInformation.PowerStatus.BatteryLifePercent * 100
+        Catch ex As NotImplementedException
+        End Try
         ' Processing is suspended when the level is at or below the threshold and either the
         ' override is off or the battery is not charging. For example, with a threshold of 10,
         ' a level of 8, the override on and the battery charging, processing continues.

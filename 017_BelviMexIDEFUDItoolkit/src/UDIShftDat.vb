@@ -201,7 +201,7 @@ Friend Class UDIShftDat
                 ' Should never get here
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(EventLogger.EventSeverity.Major, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 blnResult = False
 

@@ -168,7 +168,7 @@ Friend Class UDIShftGrp
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 Process = False
 
@@ -268,7 +268,7 @@ Friend Class UDIShftGrp
             If IDEFShftGrp.Shgp <> 0 Then
                 ' A nonzero Shgp takes the path that also passes SQLInsertOverride. Shgp 0
                 ' passes only NoAutomaticDate.
-                If Not CType(IDEFShftGrp, BelviMex.Interop.quameTo._ShftGrp).Add(Database, BelviMex.Interop.quameTo.DatabaseAddConstants.SQLInsertOverride Or BelviMex.Interop.quameTo.DatabaseAddConstants.NoAutomaticDate) Then
+                If Not CType(IDEFShftGrp, BelviMex.Interop.quameTo._ShftGrp).Add(Database, BelviMex.Interop.quameTo.DatabaseAddConstants.NoAutomaticID Or BelviMex.Interop.quameTo.DatabaseAddConstants.NoAutomaticDate) Then
                     mblnError = True
                     mblnRetryDocument = True
                     ' Appending the prior mstrLastMessage keeps the find message in the

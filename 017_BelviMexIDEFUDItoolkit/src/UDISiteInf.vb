@@ -149,7 +149,7 @@ Friend Class UDISiteInf
 				'an unexpected condition was encountered.
 				mblnError = True
 				mblnRetryDocument = False
-				EventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unrecognized FindResult Processed!", False)
+				EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
 				meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
 				Process = False
 		End Select

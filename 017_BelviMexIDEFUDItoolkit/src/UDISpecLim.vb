@@ -53,11 +53,11 @@ Friend Class UDISpecLim
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "Processing SpecLim record!")
+        EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing SpecLim record!")
 
         ' A document without a SpecLim record is not an error, and nothing is looked up.
         If IDEFSpecLim Is Nothing = True Then
-            EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim record not available")
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim record not available")
             Return True
         End If
 
@@ -91,14 +91,14 @@ Friend Class UDISpecLim
 
         Select Case FindRecord(EventLogger, Database, IDEFSpecLim, DBSpecLim, DBPartDat, DBTestDat, DBPartRev, DBPrcsDat, DBJobDat, DBPartLot, DBLimTyp, SubType, DBUser)
             ' Missing keys are treated as a document error and are not retried.
-            Case UDIToolkit.FindResults.MissingRequiredKey : mblnError = True : mstrLastMessage = "Missing Required Keys for SpecLim record" : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, mstrLastMessage) : Process = False
+            Case UDIToolkit.FindResults.MissingRequiredKey : mblnError = True : mstrLastMessage = "Missing Required Keys for SpecLim record" : EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage) : Process = False
             Case UDIToolkit.FindResults.RecordNotFound
                 ' A lookup row that came from another table is never inserted here. The document
                 ' is marked for retry with scReferenceNotFound, but Error stays False. An empty
                 ' SubType takes the insert path. SubType must not be Nothing, because And does not
                 ' short-circuit and .Length is always read.
                 If SubType.Length > 0 And (StrComp(SubType, "SpecLim", CompareMethod.Text) <> 0) Then
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "Add Record Skipped for SpecLim because it was sourced from " & SubType & " table")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Add Record Skipped for SpecLim because it was sourced from " & SubType & " table")
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
                     mblnRetryDocument = True
                     Process = False
@@ -110,7 +110,7 @@ Friend Class UDISpecLim
                 ' An existing record reached through another table is left as stored, and the call
                 ' reports success.
                 If SubType.Length > 0 And (StrComp(SubType, "SpecLim", CompareMethod.Text) <> 0) Then
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "Update Record Skipped for SpecLim because it was sourced from " & SubType & " table")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Update Record Skipped for SpecLim because it was sourced from " & SubType & " table")
                     IDEFSpecLim.AddRec(DBSpecLim)
                     Process = True
                 Else
@@ -123,7 +123,7 @@ Friend Class UDISpecLim
             ' the message and status code.
             Case UDIToolkit.FindResults.FindException : mblnRetryDocument = True : Return (False)
             ' Any other find result is an error and is not retried.
-            Case Else : mblnError = True : mblnRetryDocument = False : EventLogger.LogEvent(EventLogger.EventSeverity.ErrorExact, "Unrecognized FindResult Processed!") : meStatusCode = UDIToolkit.StatusCodes.scFindRecordException : Process = False
+            Case Else : mblnError = True : mblnRetryDocument = False : EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!") : meStatusCode = UDIToolkit.StatusCodes.scFindRecordException : Process = False
         End Select
 
         ' This releases the COM object created above, so DBSpecLim must not be used after this
@@ -152,7 +152,7 @@ Friend Class UDISpecLim
                 ' OrElse keeps .Part from being read when DBPartDat is Nothing.
                 If DBPartDat Is Nothing = True OrElse DBPartDat.Part = 0 Then
                     mstrLastMessage = "Missing Required key SpecLim.Part"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Detail, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("SpecLim.FindRecord", "Parsed from XML", IDEFSpecLim) & vbNewLine & "Search " & GetRecordDetail("SpecLim.FindRecord", "Parsed from XML", DBSpecLim))
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("SpecLim.FindRecord", "Parsed from XML", IDEFSpecLim) & vbNewLine & "Search " & GetRecordDetail("SpecLim.FindRecord", "Parsed from XML", DBSpecLim))
                     meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey : Return (UDIToolkit.FindResults.MissingRequiredKey)
                 End If
 
@@ -165,7 +165,7 @@ Friend Class UDISpecLim
                 ' already on the search record, so the log shows it.
                 If DBTestDat Is Nothing = True OrElse DBTestDat.Test = 0 Then
                     mstrLastMessage = "Missing Required key SpecLim.Test"
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Detail, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("SpecLim.FindRecord", "Parsed from XML", IDEFSpecLim) & vbNewLine & "Search " & GetRecordDetail("SpecLim.FindRecord", "Parsed from XML", DBSpecLim))
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("SpecLim.FindRecord", "Parsed from XML", IDEFSpecLim) & vbNewLine & "Search " & GetRecordDetail("SpecLim.FindRecord", "Parsed from XML", DBSpecLim))
                     meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey : Return (UDIToolkit.FindResults.MissingRequiredKey)
                 End If
 
@@ -206,11 +206,11 @@ Friend Class UDISpecLim
             ' MergeRecords and UpdateRecord both take their stored values from it.
             If CType(DBSpecLim, quameTo._SpecLim).Find(Database) = False Then
                 mstrLastMessage = "Record not found in SpecLim table"
-                EventLogger.LogEvent(EventLogger.EventSeverity.Detail, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("SpecLim.FindRecord", "Parsed from XML", IDEFSpecLim) & vbNewLine & "Search " & GetRecordDetail("SpecLim.FindRecord", "Parsed from XML", DBSpecLim))
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("SpecLim.FindRecord", "Parsed from XML", IDEFSpecLim) & vbNewLine & "Search " & GetRecordDetail("SpecLim.FindRecord", "Parsed from XML", DBSpecLim))
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound : Return (UDIToolkit.FindResults.RecordNotFound)
             Else
                 mstrLastMessage = "Record found in SpecLim table"
-                EventLogger.LogEvent(EventLogger.EventSeverity.Detail, mstrLastMessage)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage)
                 Return (UDIToolkit.FindResults.Success)
             End If
         Catch Ex As Exception
@@ -253,10 +253,10 @@ Friend Class UDISpecLim
             ' With a document-supplied Spec, all three NoAutomatic options are passed. With Spec
             ' zero, only NoAutomaticDate is passed.
             If IDEFSpecLim.Spec <> 0 Then
-                If CType(IDEFSpecLim, quameTo._SpecLim).Add(Database, CType(quameTo.DatabaseAddConstants.NoAutomaticDate Or quameTo.DatabaseAddConstants.NoAutomaticIDDate Or quameTo.DatabaseAddConstants.NoAutomaticIDTime, quameTo.DatabaseAddConstants)) = False Then
+                If CType(IDEFSpecLim, quameTo._SpecLim).Add(Database, CType(quameTo.DatabaseAddConstants.NoAutomaticDate Or quameTo.DatabaseAddConstants.NoAutomaticID Or quameTo.DatabaseAddConstants.NoAutomaticID, quameTo.DatabaseAddConstants)) = False Then
                     mblnError = True : mblnRetryDocument = True : mstrLastMessage = "Failure adding SpecLim record.  Will Retry." & vbNewLine & GetRecordDetail("SpecLim.AddRecord", "Parsed from XML", IDEFSpecLim) & vbNewLine & mstrLastMessage : meStatusCode = UDIToolkit.StatusCodes.scInsertFailure : Return (False)
                 Else
-                    EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim record successfully added to database")
+                    EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim record successfully added to database")
                 End If
             Else
                 If CType(IDEFSpecLim, quameTo._SpecLim).Add(Database, quameTo.DatabaseAddConstants.NoAutomaticDate) = False Then
@@ -264,7 +264,7 @@ Friend Class UDISpecLim
                 End If
             End If
 
-            EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "Record successfully saved to SpecLim table.")
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to SpecLim table.")
             Return (True)
         Catch Ex As Exception
             ' Unlike a False return from Add, an exception sets RetryDocument but leaves Error
@@ -285,7 +285,7 @@ Friend Class UDISpecLim
         ' nothing is written.
         If (IDEFSpecLim.EdtmFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField AndAlso IDEFSpecLim.Edtm <= DBSpecLim.Edtm Then
             mstrLastMessage = "Stale SpecLim data detected - Update Aborted"
-            EventLogger.LogEvent(EventLogger.EventSeverity.Detail, mstrLastMessage & vbNewLine & "Edit Times: IDEF[" & IDEFSpecLim.Edtm.ToString() & "] <= DB[" & DBSpecLim.Edtm.ToString() & "]")
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Edit Times: IDEF[" & IDEFSpecLim.Edtm.ToString() & "] <= DB[" & DBSpecLim.Edtm.ToString() & "]")
             Return (True)
         End If
 
@@ -293,7 +293,7 @@ Friend Class UDISpecLim
         ' reported as success without being written.
         If UpdateFields = False Then
             mstrLastMessage = "SpecLim record found - Updates Disabled!"
-            EventLogger.LogEvent(EventLogger.EventSeverity.Detail, mstrLastMessage)
+            EventLogger.LogEvent(EventLogger.EventSeverity.Information, mstrLastMessage)
             Return (True)
         End If
 
@@ -314,79 +314,79 @@ Friend Class UDISpecLim
             ' Each field is compared only when the document flagged it. A flagged value that
             ' equals the stored one marks no change.
             If (IDEFSpecLim.CrtmFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Crtm <> IDEFSpecLim.Crtm Then blnUpdateFlag = True : DBSpecLim.Crtm = IDEFSpecLim.Crtm : DBSpecLim.CrtmFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Crtm field updated!")
+                If DBSpecLim.Crtm <> IDEFSpecLim.Crtm Then blnUpdateFlag = True : DBSpecLim.Crtm = IDEFSpecLim.Crtm : DBSpecLim.CrtmFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Crtm field updated!")
             End If
             If (IDEFSpecLim.EdtmFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Edtm <> IDEFSpecLim.Edtm Then blnUpdateFlag = True : DBSpecLim.Edtm = IDEFSpecLim.Edtm : DBSpecLim.EdtmFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Edtm field updated!")
+                If DBSpecLim.Edtm <> IDEFSpecLim.Edtm Then blnUpdateFlag = True : DBSpecLim.Edtm = IDEFSpecLim.Edtm : DBSpecLim.EdtmFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Edtm field updated!")
             End If
             If (IDEFSpecLim.TextFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Text <> IDEFSpecLim.Text Then blnUpdateFlag = True : DBSpecLim.Text = IDEFSpecLim.Text : DBSpecLim.TextFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Text field updated!")
+                If DBSpecLim.Text <> IDEFSpecLim.Text Then blnUpdateFlag = True : DBSpecLim.Text = IDEFSpecLim.Text : DBSpecLim.TextFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Text field updated!")
             End If
             If (IDEFSpecLim.FitFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Fit <> IDEFSpecLim.Fit Then blnUpdateFlag = True : DBSpecLim.Fit = IDEFSpecLim.Fit : DBSpecLim.FitFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Fit field updated!")
+                If DBSpecLim.Fit <> IDEFSpecLim.Fit Then blnUpdateFlag = True : DBSpecLim.Fit = IDEFSpecLim.Fit : DBSpecLim.FitFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Fit field updated!")
             End If
             If (IDEFSpecLim.ScalFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Scal <> IDEFSpecLim.Scal Then blnUpdateFlag = True : DBSpecLim.Scal = IDEFSpecLim.Scal : DBSpecLim.ScalFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Scal field updated!")
+                If DBSpecLim.Scal <> IDEFSpecLim.Scal Then blnUpdateFlag = True : DBSpecLim.Scal = IDEFSpecLim.Scal : DBSpecLim.ScalFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Scal field updated!")
             End If
             If (IDEFSpecLim.UslFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Usl <> IDEFSpecLim.Usl Then blnUpdateFlag = True : DBSpecLim.Usl = IDEFSpecLim.Usl : DBSpecLim.UslFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Usl field updated!")
+                If DBSpecLim.Usl <> IDEFSpecLim.Usl Then blnUpdateFlag = True : DBSpecLim.Usl = IDEFSpecLim.Usl : DBSpecLim.UslFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Usl field updated!")
             End If
             If (IDEFSpecLim.TarFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Tar <> IDEFSpecLim.Tar Then blnUpdateFlag = True : DBSpecLim.Tar = IDEFSpecLim.Tar : DBSpecLim.TarFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Tar field updated!")
+                If DBSpecLim.Tar <> IDEFSpecLim.Tar Then blnUpdateFlag = True : DBSpecLim.Tar = IDEFSpecLim.Tar : DBSpecLim.TarFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Tar field updated!")
             End If
             If (IDEFSpecLim.LslFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Lsl <> IDEFSpecLim.Lsl Then blnUpdateFlag = True : DBSpecLim.Lsl = IDEFSpecLim.Lsl : DBSpecLim.LslFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Lsl field updated!")
+                If DBSpecLim.Lsl <> IDEFSpecLim.Lsl Then blnUpdateFlag = True : DBSpecLim.Lsl = IDEFSpecLim.Lsl : DBSpecLim.LslFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Lsl field updated!")
             End If
             If (IDEFSpecLim.UgbFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Ugb <> IDEFSpecLim.Ugb Then blnUpdateFlag = True : DBSpecLim.Ugb = IDEFSpecLim.Ugb : DBSpecLim.UgbFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Ugb field updated!")
+                If DBSpecLim.Ugb <> IDEFSpecLim.Ugb Then blnUpdateFlag = True : DBSpecLim.Ugb = IDEFSpecLim.Ugb : DBSpecLim.UgbFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Ugb field updated!")
             End If
             If (IDEFSpecLim.LgbFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Lgb <> IDEFSpecLim.Lgb Then blnUpdateFlag = True : DBSpecLim.Lgb = IDEFSpecLim.Lgb : DBSpecLim.LgbFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Lgb field updated!")
+                If DBSpecLim.Lgb <> IDEFSpecLim.Lgb Then blnUpdateFlag = True : DBSpecLim.Lgb = IDEFSpecLim.Lgb : DBSpecLim.LgbFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Lgb field updated!")
             End If
             If (IDEFSpecLim.UrlFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Url <> IDEFSpecLim.Url Then blnUpdateFlag = True : DBSpecLim.Url = IDEFSpecLim.Url : DBSpecLim.UrlFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Url field updated!")
+                If DBSpecLim.Url <> IDEFSpecLim.Url Then blnUpdateFlag = True : DBSpecLim.Url = IDEFSpecLim.Url : DBSpecLim.UrlFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Url field updated!")
             End If
             If (IDEFSpecLim.LrlFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Lrl <> IDEFSpecLim.Lrl Then blnUpdateFlag = True : DBSpecLim.Lrl = IDEFSpecLim.Lrl : DBSpecLim.LrlFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Lrl field updated!")
+                If DBSpecLim.Lrl <> IDEFSpecLim.Lrl Then blnUpdateFlag = True : DBSpecLim.Lrl = IDEFSpecLim.Lrl : DBSpecLim.LrlFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Lrl field updated!")
             End If
             If (IDEFSpecLim.UwpFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Uwp <> IDEFSpecLim.Uwp Then blnUpdateFlag = True : DBSpecLim.Uwp = IDEFSpecLim.Uwp : DBSpecLim.UwpFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Uwp field updated!")
+                If DBSpecLim.Uwp <> IDEFSpecLim.Uwp Then blnUpdateFlag = True : DBSpecLim.Uwp = IDEFSpecLim.Uwp : DBSpecLim.UwpFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Uwp field updated!")
             End If
             If (IDEFSpecLim.LwpFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Lwp <> IDEFSpecLim.Lwp Then blnUpdateFlag = True : DBSpecLim.Lwp = IDEFSpecLim.Lwp : DBSpecLim.LwpFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Lwp field updated!")
+                If DBSpecLim.Lwp <> IDEFSpecLim.Lwp Then blnUpdateFlag = True : DBSpecLim.Lwp = IDEFSpecLim.Lwp : DBSpecLim.LwpFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Lwp field updated!")
             End If
             If (IDEFSpecLim.UsgFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Usg <> IDEFSpecLim.Usg Then blnUpdateFlag = True : DBSpecLim.Usg = IDEFSpecLim.Usg : DBSpecLim.UsgFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Usg field updated!")
+                If DBSpecLim.Usg <> IDEFSpecLim.Usg Then blnUpdateFlag = True : DBSpecLim.Usg = IDEFSpecLim.Usg : DBSpecLim.UsgFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Usg field updated!")
             End If
             If (IDEFSpecLim.LsgFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Lsg <> IDEFSpecLim.Lsg Then blnUpdateFlag = True : DBSpecLim.Lsg = IDEFSpecLim.Lsg : DBSpecLim.LsgFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Lsg field updated!")
+                If DBSpecLim.Lsg <> IDEFSpecLim.Lsg Then blnUpdateFlag = True : DBSpecLim.Lsg = IDEFSpecLim.Lsg : DBSpecLim.LsgFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Lsg field updated!")
             End If
             If (IDEFSpecLim.UdsFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Uds <> IDEFSpecLim.Uds Then blnUpdateFlag = True : DBSpecLim.Uds = IDEFSpecLim.Uds : DBSpecLim.UdsFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Uds field updated!")
+                If DBSpecLim.Uds <> IDEFSpecLim.Uds Then blnUpdateFlag = True : DBSpecLim.Uds = IDEFSpecLim.Uds : DBSpecLim.UdsFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Uds field updated!")
             End If
             If (IDEFSpecLim.LdsFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Lds <> IDEFSpecLim.Lds Then blnUpdateFlag = True : DBSpecLim.Lds = IDEFSpecLim.Lds : DBSpecLim.LdsFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Lds field updated!")
+                If DBSpecLim.Lds <> IDEFSpecLim.Lds Then blnUpdateFlag = True : DBSpecLim.Lds = IDEFSpecLim.Lds : DBSpecLim.LdsFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Lds field updated!")
             End If
             If (IDEFSpecLim.CpFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Cp <> IDEFSpecLim.Cp Then blnUpdateFlag = True : DBSpecLim.Cp = IDEFSpecLim.Cp : DBSpecLim.CpFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Cp field updated!")
+                If DBSpecLim.Cp <> IDEFSpecLim.Cp Then blnUpdateFlag = True : DBSpecLim.Cp = IDEFSpecLim.Cp : DBSpecLim.CpFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Cp field updated!")
             End If
             If (IDEFSpecLim.CpkFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Cpk <> IDEFSpecLim.Cpk Then blnUpdateFlag = True : DBSpecLim.Cpk = IDEFSpecLim.Cpk : DBSpecLim.CpkFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Cpk field updated!")
+                If DBSpecLim.Cpk <> IDEFSpecLim.Cpk Then blnUpdateFlag = True : DBSpecLim.Cpk = IDEFSpecLim.Cpk : DBSpecLim.CpkFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Cpk field updated!")
             End If
             If (IDEFSpecLim.PpFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Pp <> IDEFSpecLim.Pp Then blnUpdateFlag = True : DBSpecLim.Pp = IDEFSpecLim.Pp : DBSpecLim.PpFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Pp field updated!")
+                If DBSpecLim.Pp <> IDEFSpecLim.Pp Then blnUpdateFlag = True : DBSpecLim.Pp = IDEFSpecLim.Pp : DBSpecLim.PpFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Pp field updated!")
             End If
             If (IDEFSpecLim.PpkFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Ppk <> IDEFSpecLim.Ppk Then blnUpdateFlag = True : DBSpecLim.Ppk = IDEFSpecLim.Ppk : DBSpecLim.PpkFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Ppk field updated!")
+                If DBSpecLim.Ppk <> IDEFSpecLim.Ppk Then blnUpdateFlag = True : DBSpecLim.Ppk = IDEFSpecLim.Ppk : DBSpecLim.PpkFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Ppk field updated!")
             End If
             If (IDEFSpecLim.RrmarFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Rrmar <> IDEFSpecLim.Rrmar Then blnUpdateFlag = True : DBSpecLim.Rrmar = IDEFSpecLim.Rrmar : DBSpecLim.RrmarFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Rrmar field updated!")
+                If DBSpecLim.Rrmar <> IDEFSpecLim.Rrmar Then blnUpdateFlag = True : DBSpecLim.Rrmar = IDEFSpecLim.Rrmar : DBSpecLim.RrmarFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Rrmar field updated!")
             End If
             If (IDEFSpecLim.RrmaxFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Rrmax <> IDEFSpecLim.Rrmax Then blnUpdateFlag = True : DBSpecLim.Rrmax = IDEFSpecLim.Rrmax : DBSpecLim.RrmaxFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Rrmax field updated!")
+                If DBSpecLim.Rrmax <> IDEFSpecLim.Rrmax Then blnUpdateFlag = True : DBSpecLim.Rrmax = IDEFSpecLim.Rrmax : DBSpecLim.RrmaxFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Rrmax field updated!")
             End If
             If (IDEFSpecLim.FctrFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Fctr <> IDEFSpecLim.Fctr Then blnUpdateFlag = True : DBSpecLim.Fctr = IDEFSpecLim.Fctr : DBSpecLim.FctrFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Fctr field updated!")
+                If DBSpecLim.Fctr <> IDEFSpecLim.Fctr Then blnUpdateFlag = True : DBSpecLim.Fctr = IDEFSpecLim.Fctr : DBSpecLim.FctrFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Fctr field updated!")
             End If
             ' The flag word is merged only when the document flagged it. Otherwise the stored
             ' flags stay as they are.
@@ -396,39 +396,39 @@ Friend Class UDISpecLim
                 ' And Not 3) Or 1 = 12 Or 1 = 13. Any bit set in EFlagBits is set in the result
                 ' even when it lies outside the mask.
                 intEflag = (DBSpecLim.Eflag And Not EFlagMask) Or EFlagBits
-                If DBSpecLim.Eflag <> intEflag Then blnUpdateFlag = True : DBSpecLim.Eflag = intEflag : DBSpecLim.EflagFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Eflag field updated!")
+                If DBSpecLim.Eflag <> intEflag Then blnUpdateFlag = True : DBSpecLim.Eflag = intEflag : DBSpecLim.EflagFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Eflag field updated!")
             End If
             If (IDEFSpecLim.AflagFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
                 ' Same rule as Eflag. For example, stored 6 (binary 110), mask 4 and bits 0 give
                 ' (6 And Not 4) Or 0 = 2, which clears only the masked bit.
                 intAflag = (DBSpecLim.Aflag And Not AFlagMask) Or AFlagBits
-                If DBSpecLim.Aflag <> intAflag Then blnUpdateFlag = True : DBSpecLim.Aflag = intAflag : DBSpecLim.AflagFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Aflag field updated!")
+                If DBSpecLim.Aflag <> intAflag Then blnUpdateFlag = True : DBSpecLim.Aflag = intAflag : DBSpecLim.AflagFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Aflag field updated!")
             End If
 
             If (IDEFSpecLim.UserFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.User <> IDEFSpecLim.User Then blnUpdateFlag = True : DBSpecLim.User = IDEFSpecLim.User : DBSpecLim.UserFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.User field updated!")
+                If DBSpecLim.User <> IDEFSpecLim.User Then blnUpdateFlag = True : DBSpecLim.User = IDEFSpecLim.User : DBSpecLim.UserFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.User field updated!")
             End If
 
             If (IDEFSpecLim.DsblFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Dsbl <> IDEFSpecLim.Dsbl Then blnUpdateFlag = True : DBSpecLim.Dsbl = IDEFSpecLim.Dsbl : DBSpecLim.DsblFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Dsbl field updated!")
+                If DBSpecLim.Dsbl <> IDEFSpecLim.Dsbl Then blnUpdateFlag = True : DBSpecLim.Dsbl = IDEFSpecLim.Dsbl : DBSpecLim.DsblFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Dsbl field updated!")
             End If
 
             If (IDEFSpecLim.RfcFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.Rfc <> IDEFSpecLim.Rfc Then blnUpdateFlag = True : DBSpecLim.Rfc = IDEFSpecLim.Rfc : DBSpecLim.RfcFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.Rfc field updated!")
+                If DBSpecLim.Rfc <> IDEFSpecLim.Rfc Then blnUpdateFlag = True : DBSpecLim.Rfc = IDEFSpecLim.Rfc : DBSpecLim.RfcFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.Rfc field updated!")
             End If
 
             If (IDEFSpecLim.UserFlag And quameTo.SQLFlagConstants.UpdateField) = quameTo.SQLFlagConstants.UpdateField Then
-                If DBSpecLim.User <> IDEFSpecLim.User Then blnUpdateFlag = True : DBSpecLim.User = IDEFSpecLim.User : DBSpecLim.UserFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim.User field updated!")
+                If DBSpecLim.User <> IDEFSpecLim.User Then blnUpdateFlag = True : DBSpecLim.User = IDEFSpecLim.User : DBSpecLim.UserFlag = quameTo.SQLFlagConstants.UpdateField : EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim.User field updated!")
             End If
 
             ' When no flagged field differs, no edit is issued and the call reports success.
             If blnUpdateFlag = False Then
-                EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "The SpecLim record matches the record in the database - no update performed")
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The SpecLim record matches the record in the database - no update performed")
                 Return (True)
             End If
 
             If UpdateFields = False Then
-                EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "The SpecLim table not updated - UpdateFields Flag is False")
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "The SpecLim table not updated - UpdateFields Flag is False")
                 Return (True)
             End If
 
@@ -437,7 +437,7 @@ Friend Class UDISpecLim
             If DBSpecLim.Edit(Database) = False Then
                 mblnError = True : mblnRetryDocument = True : mstrLastMessage = "Unable to edit SpecLim record.  Edit Failed!  Will Retry in 5 seconds." & vbNewLine & GetRecordDetail("SpecLim.UpdateRecord", "Database", DBSpecLim) & vbNewLine & mstrLastMessage : meStatusCode = UDIToolkit.StatusCodes.scUpdateFailure : Return (False)
             Else
-                EventLogger.LogEvent(EventLogger.EventSeverity.Detail, "SpecLim record successfully updated")
+                EventLogger.LogEvent(EventLogger.EventSeverity.Information, "SpecLim record successfully updated")
             End If
 
             Return (True)

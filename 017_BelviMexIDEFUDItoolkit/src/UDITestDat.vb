@@ -87,11 +87,11 @@ Friend Class UDITestDat
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
-        EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "Processing TestDat record!", False)
+        EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "Processing TestDat record!", False)
         ' A document with no TestDat element is not a failure. The call returns True with Error
         ' False so the caller can carry on with the rest of the document.
         If IDEFTestDat Is Nothing Then
-            EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat record not available", False)
+            EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat record not available", False)
             Return True
         End If
 
@@ -128,14 +128,14 @@ Friend Class UDITestDat
             Case UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for TestDat record"
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, mstrLastMessage, False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Process = False
             Case UDIToolkit.FindResults.RecordNotFound
                 ' A TestDat that is referenced only from a child table is never inserted here. The
                 ' document is marked for retry with ReferenceNotFound so the parent TestDat can be
                 ' processed first. An empty SubType is treated the same as TestDat.
                 If (SubType.Length > 0) And (StrComp(SubType, "TestDat", CompareMethod.Text) <> 0) Then
-                    EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "Add Record Skipped for TestDat because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "Add Record Skipped for TestDat because it was sourced from " & SubType & " table", False)
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
                     mblnRetryDocument = True
                     Process = False
@@ -148,7 +148,7 @@ Friend Class UDITestDat
                 ' Child-sourced data does not edit the existing TestDat row. Instead the found
                 ' database record is passed to IDEFTestDat.AddRec.
                 If (SubType.Length > 0) And (StrComp(SubType, "TestDat", CompareMethod.Text) <> 0) Then
-                    EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "Update Record Skipped for TestDat because it was sourced from " & SubType & " table", False)
+                    EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "Update Record Skipped for TestDat because it was sourced from " & SubType & " table", False)
                     IDEFTestDat.AddRec(DBTestDat)
                     Process = True
                 Else
@@ -168,7 +168,7 @@ Friend Class UDITestDat
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esCritical, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 Process = False
         End Select
@@ -198,7 +198,7 @@ Friend Class UDITestDat
                 'Test Number not set, use Name
                 DBTestDat.Name = IDEFTestDat.Name
                 DBTestDat.NameFlag = iidb.SQLFlagConstants.WhereEqual
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "Setting TestDat.Name = '" & IDEFTestDat.Name.ToString & "'", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "Setting TestDat.Name = '" & IDEFTestDat.Name.ToString & "'", False)
             Else
                 'Name not set, data error - Unique Key not supplied
                 DBTestDat.Name = ""
@@ -211,7 +211,7 @@ Friend Class UDITestDat
                     Return UDIToolkit.FindResults.Success
                 End If
                 mstrLastMessage = "Missing unique key TestDat.Name"
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("TestDat.FindRecord", "Parsed from XML", IDEFTestDat) & vbNewLine & _
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("TestDat.FindRecord", "Parsed from XML", IDEFTestDat) & vbNewLine & _
                                      "Search " & GetRecordDetail("TestDat.FindRecord", "Parsed from XML", DBTestDat), False)
                 meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
                 Return UDIToolkit.FindResults.MissingRequiredKey
@@ -221,13 +221,13 @@ Friend Class UDITestDat
             ' deferring it, based on SubType.
             If Not DBTestDat.Find(Database, 0) Then
                 mstrLastMessage = "Record not found in TestDat table"
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("TestDat.FindRecord", "Parsed from XML", IDEFTestDat) & _
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Parsed " & GetRecordDetail("TestDat.FindRecord", "Parsed from XML", IDEFTestDat) & _
                                      vbNewLine & "Search " & GetRecordDetail("TestDat.FindRecord", "Parsed from XML", DBTestDat), False)
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 Return UDIToolkit.FindResults.RecordNotFound
             End If
             mstrLastMessage = "Record found in TestDat table"
-            EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, mstrLastMessage, False)
+            EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return UDIToolkit.FindResults.Success
 
         Catch ex As Exception
@@ -305,7 +305,7 @@ Friend Class UDITestDat
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 End If
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat record successfully added to database", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat record successfully added to database", False)
             Else
                 If Not (IDEFTestDat.Add(Database, iidb.DatabaseAddConstants.NoAutomaticDate)) Then
                     mblnError = True
@@ -315,7 +315,7 @@ Friend Class UDITestDat
                     Return False
                 End If
             End If
-            EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "Record successfully saved to TestDat table.", False)
+            EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "Record successfully saved to TestDat table.", False)
 
             Return True
         Catch ex As Exception
@@ -343,14 +343,14 @@ Friend Class UDITestDat
         'Determine if a stale document is being processed
         If ((IDEFTestDat.EdtmFlag And iidb.SQLFlagConstants.UpdateField) = iidb.SQLFlagConstants.UpdateField) AndAlso (IDEFTestDat.Edtm <= DBTestDat.Edtm) Then
             mstrLastMessage = "Stale TestDat data detected - Update Aborted"
-            EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, mstrLastMessage & vbNewLine & "Edit Times: IDEF[" & IDEFTestDat.Edtm.ToString & "] <= DB[" & DBTestDat.Edtm.ToString & "]", False)
+            EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, mstrLastMessage & vbNewLine & "Edit Times: IDEF[" & IDEFTestDat.Edtm.ToString & "] <= DB[" & DBTestDat.Edtm.ToString & "]", False)
             Return True 'Skip the update and return without error
         End If
 
         'If UpdateFields was disabled, just exit the procedure
         If UpdateFields = False Then
             mstrLastMessage = "TestDat record found - Updates Disabled!"
-            EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, mstrLastMessage, False)
+            EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
         Try
@@ -383,19 +383,19 @@ Friend Class UDITestDat
                 blnRecordsChanged = True
                 DBTestDat.Crtm = IDEFTestDat.Crtm
                 DBTestDat.CrtmFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.Crtm field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.Crtm field updated!", False)
             End If
             If ((IDEFTestDat.EdtmFlag And iidb.SQLFlagConstants.UpdateField) = iidb.SQLFlagConstants.UpdateField) AndAlso (DBTestDat.Edtm <> IDEFTestDat.Edtm) Then
                 blnRecordsChanged = True
                 DBTestDat.Edtm = IDEFTestDat.Edtm
                 DBTestDat.EdtmFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.Edtm field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.Edtm field updated!", False)
             End If
             If ((IDEFTestDat.TsgpFlag And iidb.SQLFlagConstants.UpdateField) = iidb.SQLFlagConstants.UpdateField) AndAlso (DBTestDat.Tsgp <> IDEFTestDat.Tsgp) Then
                 blnRecordsChanged = True
                 DBTestDat.Tsgp = IDEFTestDat.Tsgp
                 DBTestDat.TsgpFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.Tsgp field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.Tsgp field updated!", False)
             End If
             ' A type change is applied only when DBSupport.AllowTestTypeChange permits it. A
             ' refused change is dropped without an error and does not count as a change.
@@ -406,7 +406,7 @@ Friend Class UDITestDat
                     blnRecordsChanged = True
                     DBTestDat.Typ = IDEFTestDat.Typ
                     DBTestDat.TypFlag = iidb.SQLFlagConstants.UpdateField
-                    EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.Typ field updated!", False)
+                    EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.Typ field updated!", False)
                 End If
                 objDBSupport = Nothing
             End If
@@ -414,72 +414,72 @@ Friend Class UDITestDat
                 blnRecordsChanged = True
                 DBTestDat.Text = IDEFTestDat.Text
                 DBTestDat.TextFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.Text field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.Text field updated!", False)
             End If
             If ((IDEFTestDat.AbbrFlag And iidb.SQLFlagConstants.UpdateField) = iidb.SQLFlagConstants.UpdateField) AndAlso (DBTestDat.Abbr <> IDEFTestDat.Abbr) Then
                 blnRecordsChanged = True
                 DBTestDat.Abbr = IDEFTestDat.Abbr
                 DBTestDat.AbbrFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.Abbr field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.Abbr field updated!", False)
             End If
             If ((IDEFTestDat.MtypFlag And iidb.SQLFlagConstants.UpdateField) = iidb.SQLFlagConstants.UpdateField) AndAlso (DBTestDat.Mtyp <> IDEFTestDat.Mtyp) Then
                 blnRecordsChanged = True
                 DBTestDat.Mtyp = IDEFTestDat.Mtyp
                 DBTestDat.MtypFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.Mtyp field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.Mtyp field updated!", False)
             End If
             If ((IDEFTestDat.UtypFlag And iidb.SQLFlagConstants.UpdateField) = iidb.SQLFlagConstants.UpdateField) AndAlso (DBTestDat.Utyp <> IDEFTestDat.Utyp) Then
                 blnRecordsChanged = True
                 DBTestDat.Utyp = IDEFTestDat.Utyp
                 DBTestDat.UtypFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.Utyp field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.Utyp field updated!", False)
             End If
             If ((IDEFTestDat.DfgpFlag And iidb.SQLFlagConstants.UpdateField) = iidb.SQLFlagConstants.UpdateField) AndAlso (DBTestDat.Dfgp <> IDEFTestDat.Dfgp) Then
                 blnRecordsChanged = True
                 DBTestDat.Dfgp = IDEFTestDat.Dfgp
                 DBTestDat.DfgpFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.Dfgp field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.Dfgp field updated!", False)
             End If
             If ((IDEFTestDat.FctrFlag And iidb.SQLFlagConstants.UpdateField) = iidb.SQLFlagConstants.UpdateField) AndAlso (DBTestDat.Fctr <> IDEFTestDat.Fctr) Then
                 blnRecordsChanged = True
                 DBTestDat.Fctr = IDEFTestDat.Fctr
                 DBTestDat.FctrFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.Fctr field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.Fctr field updated!", False)
             End If
             'The Name field is NOT undated as it is the unique ID for the TestDat record
             If ((IDEFTestDat.UserFlag And iidb.SQLFlagConstants.UpdateField) = iidb.SQLFlagConstants.UpdateField) AndAlso (DBTestDat.User <> IDEFTestDat.User) Then
                 blnRecordsChanged = True
                 DBTestDat.User = IDEFTestDat.User
                 DBTestDat.UserFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.User field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.User field updated!", False)
             End If
             If ((IDEFTestDat.DsblFlag And iidb.SQLFlagConstants.UpdateField) = iidb.SQLFlagConstants.UpdateField) AndAlso (DBTestDat.Dsbl <> IDEFTestDat.Dsbl) Then
                 blnRecordsChanged = True
                 DBTestDat.Dsbl = IDEFTestDat.Dsbl
                 DBTestDat.DsblFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.Dsbl field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.Dsbl field updated!", False)
             End If
             If ((IDEFTestDat.RfcFlag And iidb.SQLFlagConstants.UpdateField) = iidb.SQLFlagConstants.UpdateField) AndAlso (DBTestDat.Rfc <> IDEFTestDat.Rfc) Then
                 blnRecordsChanged = True
                 DBTestDat.Rfc = IDEFTestDat.Rfc
                 DBTestDat.RfcFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.Rfc field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.Rfc field updated!", False)
             End If
             If ((IDEFTestDat.UserFlag And iidb.SQLFlagConstants.UpdateField) = iidb.SQLFlagConstants.UpdateField) AndAlso (DBTestDat.User <> IDEFTestDat.User) Then
                 blnRecordsChanged = True
                 DBTestDat.User = IDEFTestDat.User
                 DBTestDat.UserFlag = iidb.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat.User field updated!", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat.User field updated!", False)
             End If
 
             'If the Customer Record fields exactly, no buts or ifs, then just return
             If Not blnRecordsChanged Then
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "The TestDat record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "The TestDat record matches the record in the database - no update performed", False)
                 Return True
             End If
 
             If UpdateFields = False Then
-                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "The TestDat table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "The TestDat table not updated - UpdateFields Flag is False", False)
                 Return True
             End If
 
@@ -493,7 +493,7 @@ Friend Class UDITestDat
                 meStatusCode = UDIToolkit.StatusCodes.scUpdateFailure
                 Return False
             End If
-            EventLogger.LogEvent(Diag.EventLogger.EventSeverity.esDebug, "TestDat record successfully updated", False)
+            EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "TestDat record successfully updated", False)
             Return True
         Catch ex As Exception
             ' Unlike FindRecord and AddRecord, an exception here sets Error to True as well as

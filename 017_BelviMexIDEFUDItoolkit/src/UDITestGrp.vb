@@ -150,7 +150,7 @@ Friend Class UDITestGrp
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
-                EventLogger.LogEvent(EventLogger.EventSeverity.Critical, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 success = False
 

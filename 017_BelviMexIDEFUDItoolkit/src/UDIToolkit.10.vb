@@ -12,19 +12,6 @@ Imports alvilixDb6 = BelviMex.Interop.quameTo
 Partial Public Class UDIToolkit
     Implements IDisposable
 
-    Private mblnVersionCalculated As Boolean
-    Private mblnPF45OrHigher As Boolean
-    Private moiiaWkstInf As alvilixDb6.WkstInf
-    Private moiiaNccLim As alvilixDb6.NccLim
-    Private moiiaPrcsStateDef As alvilixDb6.PrcsStateDef
-    Private moiiaPrcsStateLog As alvilixDb6.PrcsStateLog
-    Private moiiaDetLim As alvilixDb6.DetLim
-    Private moiiaUser As alvilixDb6.EmplInf
-    Private moDatabase As alvilixDb6.Database
-    Private mblnError As Boolean
-    Private mblnRetryDocument As Boolean
-    Private mstrErrorReason As String
-    Private meStatusCode As StatusCodes
 
     ''' <summary>
     ''' Fills one field of the pending workstation record per call. The record is created on the
@@ -76,7 +63,7 @@ Partial Public Class UDIToolkit
             ' Unknown fields are only logged. mblnError is not set, so the rest of the
             ' document is still processed.
             Case Else
-                Me.moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
+                Me.moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
 
         End Select
     End Sub
@@ -211,7 +198,7 @@ Partial Public Class UDIToolkit
 
             ' Unknown fields are logged and skipped without marking the document as failed.
             Case Else
-                Me.moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
+                Me.moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
         End Select
     End Sub
 
@@ -264,7 +251,7 @@ Partial Public Class UDIToolkit
 
             ' Unknown fields are logged and skipped without marking the document as failed.
             Case Else
-                Me.moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
+                Me.moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
 
         End Select
     End Sub
@@ -327,7 +314,7 @@ Partial Public Class UDIToolkit
 
             ' Unknown fields are logged and skipped without marking the document as failed.
             Case Else
-                Me.moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
+                Me.moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
 
         End Select
     End Sub
@@ -385,7 +372,7 @@ Partial Public Class UDIToolkit
 
             ' Unknown fields are logged and skipped without marking the document as failed.
             Case Else
-                Me.moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
+                Me.moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
 
         End Select
     End Sub

@@ -10,11 +10,9 @@ Partial Public Class UDIToolkit
     Implements IDisposable
 
 #Region " Variable Declarations "
-    Private moSyncLock As Object
 
     'Holds a description of the last error found
 
-    Private disposedValue As Boolean ' To detect redundant calls
 #End Region
 
 #Region " CONSTANTS "

@@ -113,7 +113,7 @@ Partial Public Class UDIToolkit
       Try
 
         'Log reading
-        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Trace, "Reading XML Document", False)
+        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Reading XML Document", False)
 
         'Read the document without resolving external entities
         xmlDoc.XmlResolver = Nothing
@@ -145,7 +145,7 @@ Partial Public Class UDIToolkit
         Return False
       End If
 
-      moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Trace, "Validating IDEF Document Type", False)
+      moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Validating IDEF Document Type", False)
 
       'Check Type Attribute
       If xmlRootNode.Attributes("Type") Is Nothing Then
@@ -166,7 +166,7 @@ Partial Public Class UDIToolkit
       If Not xmlRootNode.Attributes("SubType") Is Nothing Then
         strSubType = xmlRootNode.Attributes("SubType").Value
       End If
-      moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Trace, "IDEF Document Type: '" & xmlRootNode.Attributes("Type").Value & "'  SubType:'" & strSubType & "'" & vbCrLf & FormatXml(xmlRootNode), False)
+      moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "IDEF Document Type: '" & xmlRootNode.Attributes("Type").Value & "'  SubType:'" & strSubType & "'" & vbCrLf & FormatXml(xmlRootNode), False)
 
       'Check the subtype
       Select Case strSubType.ToUpper
@@ -357,7 +357,7 @@ Partial Public Class UDIToolkit
       End If
 
       'Walk through each child node
-      moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Trace, "Stepping through child nodes", False)
+      moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Stepping through child nodes", False)
 
       ' Child nodes are handed out in document order, but the order of the Process steps below
       ' is fixed and does not depend on it. Attributes of the root are not child nodes and are
@@ -394,7 +394,7 @@ Partial Public Class UDIToolkit
             strFieldName = astrTableFieldName(1)
 
             'Log child node
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Trace, "Node Retrieved: " & FormatXml(xmlNode), False)
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Node Retrieved: " & FormatXml(xmlNode), False)
 
             'Process each node by table
             Select Case strTableName.ToUpper

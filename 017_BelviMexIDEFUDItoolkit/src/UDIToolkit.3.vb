@@ -5,21 +5,11 @@ Imports System.Xml
 Imports VB = Microsoft.VisualBasic
 
 Imports BelviMex
-Imports BelviMex.Data
-Imports BelviMex.Data.SQL
-Imports BelviMex.ProcessAnalyst
-Imports BelviMex.ProcessAnalyst.Prompt
-Imports BelviMex.Json
 Imports BelviMex.Diagnostics
-Imports BelviMex.DataAccess
-Imports BelviMex.Plugins
-Imports BelviMex.IDEF.UDIToolkit.Import
 
-Imports Ctls = BelviMex.Controls
 Imports Frms = BelviMex.Forms
 
 Imports alvilixDB = BelviMex.Interop.quameTo
-Imports alvilixOption = BelviMex.Interop.alvilixOption6
 Imports EventLogger = BelviMex.Diagnostics.EventLogger
 
 
@@ -424,7 +414,7 @@ Partial Public Class UDIToolkit
             ' partway.
             mblnError = True
             mstrErrorReason = "Error encountered while disposing of unused database objects"
-            moEventLogger.LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason & vbCrLf & ex.Message, False)
+            moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason & vbCrLf & ex.Message, False)
         End Try
 
         ' This runs after the Try so the Catch above can still log through moEventLogger before it
@@ -495,7 +485,7 @@ Partial Public Class UDIToolkit
             Case Else
                 ' Unknown fields are logged with the node's full XML and then skipped. No
                 ' exception is raised, so the rest of the document keeps being parsed.
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
 
         End Select
 
@@ -544,7 +534,7 @@ Partial Public Class UDIToolkit
                 moiiaDivInf.Dsbl = GetNumericLong(Node) : moiiaDivInf.DsblFlag = alvilixDB.SQLFlagConstants.UpdateField
 
             Case Else
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
 
         End Select
 
@@ -589,7 +579,7 @@ Partial Public Class UDIToolkit
                 moiiaSiteInf.Dsbl = GetNumericLong(Node) : moiiaSiteInf.DsblFlag = alvilixDB.SQLFlagConstants.UpdateField
 
             Case Else
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
 
         End Select
 
@@ -633,7 +623,7 @@ Partial Public Class UDIToolkit
                 moiiaDeptInf.Dsbl = GetNumericLong(Node) : moiiaDeptInf.DsblFlag = alvilixDB.SQLFlagConstants.UpdateField
 
             Case Else
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
 
         End Select
 
@@ -685,7 +675,7 @@ Partial Public Class UDIToolkit
                 moiiaEmplInf.Dsbl = GetNumericLong(Node) : moiiaEmplInf.DsblFlag = alvilixDB.SQLFlagConstants.UpdateField
 
             Case Else
-                moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
+                moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
 
         End Select
 

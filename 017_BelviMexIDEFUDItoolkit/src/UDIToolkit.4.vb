@@ -7,25 +7,6 @@ Imports BelviMex.Diagnostics
 Partial Public Class UDIToolkit
 	Implements IDisposable
 
-    ''' <summary>
-    ''' Logger for unsupported nodes. It must be set before any Parse method meets an unknown field
-    ''' name, because every Case Else branch calls it directly.
-    ''' </summary>
-    Private moEventLogger As EventLogger
-    ''' <summary>
-    ''' There is one record per table. Each is built up field by field across calls and stays in its
-    ''' field between calls, so values from several nodes add to the same record.
-    ''' </summary>
-    Private moiiaAreaInf As AreaInf
-    Private moiiaPrcsUnt As PrcsUnt
-    Private moiiaUnitTyp As UnitTyp
-    Private moiiaTestGrp As TestGrp
-    Private moiiaShftGrp As ShftGrp
-    Private moiiaShftDat As ShftDat
-    Private moiiaPrcsGrp As PrcsGrp
-    Private moiiaPartGrp As PartGrp
-    Private moiiaMeasTyp As MeasTyp
-    Private moiiaJobGrp As JobGrp
 
     ''' <summary>
     ''' Copies one XML field into the area record. FieldName picks the column and Node supplies the

@@ -15,18 +15,6 @@ Imports BelviMex.IDEF
 Partial Public Class UDIToolkit : Implements IDisposable
 
 #Region "VB6 Object Declarations"
-    ''' <summary>
-    ''' There is one record object per record type for the whole toolkit instance, so every field
-    ''' parsed for a type lands on the same object until the field is replaced.
-    ''' </summary>
-    Private moiiaDescGrp As quameTo.DescGrp
-    Private moiiaDescDat As quameTo.DescDat
-    Private moiiaDefGrp As quameTo.DefGrp
-    Private moiiaTestDat As quameTo.TestDat
-    Private moiiaDefDat As quameTo.DefDat
-    Private moiiaJobDat As quameTo.JobDat
-    Private moiiaJobDsc As quameTo.JobDsc
-    Private moiiaPartDat As quameTo.PartDat
 #End Region
 
     ''' <summary>

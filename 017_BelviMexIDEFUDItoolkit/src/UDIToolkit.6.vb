@@ -8,28 +8,12 @@ Imports System.Xml
 Imports System.Text.RegularExpressions
 
 Imports BelviMex
-Imports BelviMex.Lists
 Imports BelviMex.Interop
-Imports BelviMex.Data
-Imports BelviMex.Xml
 Imports BelviMex.Diagnostics
-Imports BelviMex.ProductTrak.PTDb
-Imports PTDBEncap = BelviMex.ProductTrak.DbEncapsulation
 
 Partial Public Class UDIToolkit
     Implements IDisposable
 
-    ''' <summary>
-    ''' There is one pending record per table. Each Parse method fills only its own member, and
-    ''' nothing here ties the keys of one record to those of another.
-    ''' </summary>
-    Private moiiaJobSum As Interop.quameTo.JobSum
-    Private moiiaDefOpp As Interop.quameTo.DefOpp
-    Private moiiaPartSn As Interop.quameTo.PartSn
-    Private moiiaCacGrp As Interop.quameTo.CacGrp
-    Private moiiaCacDat As Interop.quameTo.CacDat
-    Private moiiaPrcsDat As Interop.quameTo.PrcsDat
-    Private moiiaCtrlLim As Interop.quameTo.CtrlLim
 
     ''' <summary>
     ''' Applies one XML field to the job-summary record. JBSM, JOB, PART and TEST are keys kept from

@@ -7,12 +7,6 @@ Partial Public Class UDIToolkit
 
 #Region "Members"
 
-    Private moiiaSpcMail As quameTo.SpcMail
-    Private moiiaAccGrp As quameTo.AccGrp
-    Private moiiaAccLink As quameTo.AccLink
-    Private moiiaAccDat As quameTo.AccDat
-    Private moiiaPartLot As quameTo.PartLot
-    Private moiiaLotSum As quameTo.LotSum
 #End Region
 
 #Region "Methods"

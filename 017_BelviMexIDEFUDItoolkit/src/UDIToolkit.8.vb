@@ -1,7 +1,6 @@
 Imports BelviMex.Diagnostics
 Imports BelviMex.Interop
 Imports BelviMex.Interop.quameTo
-Imports alvilixXtraNet = BelviMex.Interop.alvilixXtraNet6
 Imports System.Runtime.InteropServices
 Imports System.Xml
 
@@ -9,12 +8,6 @@ Partial Public Class UDIToolkit
     Implements IDisposable
 
 #Region "Module Variables"
-    Private moiiaJobOp As BelviMex.Interop.quameTo.JobOp
-    Private moiiaJobOpPrcs As BelviMex.Interop.quameTo.JobOpPrcs
-    Private moiiaJobOpLot As BelviMex.Interop.quameTo.JobOpLot
-    Private moiiaJobOpDsc As BelviMex.Interop.quameTo.JobOpDsc
-    Private moiiaPartRev As BelviMex.Interop.quameTo.PartRev
-    Private moiiaLimTyp As BelviMex.Interop.quameTo.LimTyp
 #End Region
 
 #Region "Node Parsing"

@@ -6,27 +6,6 @@ Partial Public Class UDIToolkit
 
 #Region "Member Variables"
 
-	Private moiiaSpecLim As Interop.quameTo.SpecLim
-
-	Private moiiaNetInf As Interop.quameTo.NetInf
-
-	''' <summary>
-	''' Each limit owns one bit: URL 1, USL 2, UGB 4, TAR 8, LGB 16, LSL 32, LRL 64, UWP 256, LWP
-	''' 512, USG 4096, LSG 8192, UDS 65536, LDS 131072. A set mask bit means the file gave that
-	''' limit's alarm value. The alarm bits themselves are held in mintAFlagBits.
-	''' </summary>
-	Private mintAFlagMask As Integer
-
-	Private mintAFlagBits As Integer
-
-	''' <summary>
-	''' The mask marks which limits had their enable state given, and mintEFlagBits holds those
-	''' states. Both keep accumulating across calls until something clears them.
-	''' </summary>
-	Private mintEFlagMask As Integer
-
-	Private mintEFlagBits As Integer
-
 #End Region 'Member Variables
 
 #Region "Private Methods"
@@ -484,7 +463,7 @@ Partial Public Class UDIToolkit
 			Case Else
 				' Unknown fields are logged with the full node text and skipped. The rest of the
 				' record is kept.
-				moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
+				moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
 
 		End Select
 
@@ -533,7 +512,7 @@ Partial Public Class UDIToolkit
 
 			Case Else
 				' Unknown fields are logged and skipped, and the partly filled record is kept.
-				moEventLogger.LogEvent(EventLogger.EventSeverity.Error, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
+				moEventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unsupported field in XML document " & Node.OuterXml & " - Node Ignored!", False)
 
 		End Select
 

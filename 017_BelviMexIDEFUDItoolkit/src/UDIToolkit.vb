@@ -2,7 +2,6 @@ Imports System.Xml
 Imports System.Xml.Linq
 Imports System.Xml.XPath
 Imports BelviMex.IDEF
-Imports BelviMex.IDEF.SDKBase
 Imports BelviMex.Interop
 
 Partial Public Class UDIToolkit: Implements IDisposable
@@ -12,10 +11,20 @@ Partial Public Class UDIToolkit: Implements IDisposable
     ''' <summary>
     ''' Only the constructor that takes an EventLogger sets this. After the parameterless
     ''' constructor it stays Nothing.
+    ''' Logger for unsupported nodes. It must be set before any Parse method meets an unknown field
+    ''' name, because every Case Else branch calls it directly.
     ''' </summary>
     Private moEventLogger As BelviMex.Diagnostics.EventLogger
     Private mblnVersionCalculated As Boolean
     Private mblnPF45OrHigher As Boolean
+    ''' <summary>
+    ''' There is one record per table. Each is built up field by field across calls and stays in its
+    ''' field between calls, so values from several nodes add to the same record.
+    ''' There is one record object per record type for the whole toolkit instance, so every field
+    ''' parsed for a type lands on the same object until the field is replaced.
+    ''' There is one pending record per table. Each Parse method fills only its own member, and
+    ''' nothing here ties the keys of one record to those of another.
+    ''' </summary>
     Private moiiaCoInf As quameTo.CoInf
     Private moiiaDivInf As quameTo.DivInf
     Private moiiaSiteInf As quameTo.SiteInf
@@ -128,9 +137,16 @@ Partial Public Class UDIToolkit: Implements IDisposable
 
     ''' <summary>
     ''' These mask and bit pairs start at zero. No code here assigns them.
+    ''' Each limit owns one bit: URL 1, USL 2, UGB 4, TAR 8, LGB 16, LSL 32, LRL 64, UWP 256, LWP
+    ''' 512, USG 4096, LSG 8192, UDS 65536, LDS 131072. A set mask bit means the file gave that
+    ''' limit's alarm value. The alarm bits themselves are held in mintAFlagBits.
     ''' </summary>
     Private mintAFlagMask As Integer
     Private mintAFlagBits As Integer
+    ''' <summary>
+    ''' The mask marks which limits had their enable state given, and mintEFlagBits holds those
+    ''' states. Both keep accumulating across calls until something clears them.
+    ''' </summary>
     Private mintEFlagMask As Integer
     Private mintEFlagBits As Integer
     ''' <summary>

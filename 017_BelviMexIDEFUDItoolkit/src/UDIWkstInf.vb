@@ -73,10 +73,10 @@ Friend Class UDIWkstInf
         mstrLastMessage = ""
         mblnRetryDocument = False
 
-        EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "Processing WkstInf record!", False)
+        EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Processing WkstInf record!", False)
 
         If (IDEFWkstInf Is Nothing) Then
-            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "WkstInf record not available", False)
+            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "WkstInf record not available", False)
             ' A missing WkstInf element is not an error. The caller gets True and nothing is
             ' searched or written.
             Return True
@@ -125,7 +125,7 @@ Friend Class UDIWkstInf
             Case UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for WkstInf record"
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, mstrLastMessage, False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 blnResult = False
 
             Case UDIToolkit.FindResults.RecordNotFound
@@ -133,7 +133,7 @@ Friend Class UDIWkstInf
                 ' is found matching the XML Node
                 '
                 If (SubType.Length > 0) And (StrComp(SubType, "WkstInf", CompareMethod.Text) <> 0) Then
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, _
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, _
                                          "Add Record Skipped for WkstInf because it was sourced from " & SubType & " table", False)
                     meStatusCode = UDIToolkit.StatusCodes.scReferenceNotFound
                     mblnRetryDocument = True
@@ -151,7 +151,7 @@ Friend Class UDIWkstInf
                 'less than the IDEFWkstInf.Edtm
                 '
                 If (SubType.Length > 0) And (StrComp(SubType, "WkstInf", CompareMethod.Text) <> 0) Then
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, _
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, _
                                          "Update Record Skipped for WkstInf because it was sourced from " & SubType & " table", False)
 
                     IDEFWkstInf.AddRec(DBWkstInf)
@@ -177,7 +177,7 @@ Friend Class UDIWkstInf
                 mblnError = True
                 ' An unknown find result is an error, but the document is not retried.
                 mblnRetryDocument = False
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Significant, "Unrecognized FindResult Processed!", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Caution, "Unrecognized FindResult Processed!", False)
                 meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
                 blnResult = False
         End Select
@@ -217,7 +217,7 @@ Friend Class UDIWkstInf
                 '
                 If DBNetInf Is Nothing OrElse (DBNetInf.Net = 0) Then
                     mstrLastMessage = "Missing Required key WkstInf.Net"
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, mstrLastMessage & _
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & _
                                          vbNewLine & "Parsed " & GetRecordDetail("WkstInf.FindRecord", "Parsed from XML", IDEFWkstInf) & _
                                          vbNewLine & "Search " & GetRecordDetail("WkstInf.FindRecord", "Parsed from XML", DBWkstInf), False)
                     meStatusCode = UDIToolkit.StatusCodes.scMissingForeignKey
@@ -230,7 +230,7 @@ Friend Class UDIWkstInf
                     If IDEFWkstInf.Name.Length > 0 Then
                         DBWkstInf.Name = IDEFWkstInf.Name
                         DBWkstInf.NameFlag = Interop.quameTo.SQLFlagConstants.WhereEqual
-                        EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "Setting WkstInf.Name = '" & IDEFWkstInf.Name.ToString & "'", False)
+                        EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Setting WkstInf.Name = '" & IDEFWkstInf.Name.ToString & "'", False)
 
                     Else
                         'Empty Name set up to find the major key
@@ -251,7 +251,7 @@ Friend Class UDIWkstInf
                             ' A WkstInf-owned record with neither serial nor name cannot be looked
                             ' up. It fails with scMissingUniqueKey and is not retried.
                             mstrLastMessage = "Missing unique key WkstInf.Name"
-                            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, mstrLastMessage & _
+                            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & _
                                                  vbNewLine & "Parsed " & GetRecordDetail("WkstInf.FindRecord", "Parsed from XML", IDEFWkstInf) & _
                                                  vbNewLine & "Search " & GetRecordDetail("WkstInf.FindRecord", "Parsed from XML", DBWkstInf), False)
                             meStatusCode = UDIToolkit.StatusCodes.scMissingUniqueKey
@@ -265,14 +265,14 @@ Friend Class UDIWkstInf
             ' then treats DBWkstInf as the stored row.
             If Not DBWkstInf.Find(Database, 0) Then
                 mstrLastMessage = "Record not found in WkstInf table"
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, mstrLastMessage & _
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & _
                                      vbNewLine & "Parsed " & GetRecordDetail("WkstInf.FindRecord", "Parsed from XML", IDEFWkstInf) & _
                                      vbNewLine & "Search " & GetRecordDetail("WkstInf.FindRecord", "Parsed from XML", DBWkstInf), False)
                 meStatusCode = UDIToolkit.StatusCodes.scRecordNotFound
                 Return UDIToolkit.FindResults.RecordNotFound
             Else
                 mstrLastMessage = "Record found in WkstInf table"
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, mstrLastMessage, False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
                 Return UDIToolkit.FindResults.Success
             End If
 
@@ -328,7 +328,7 @@ Friend Class UDIWkstInf
             ' 'original or first record and might contain data description data
             ' name or text. Make sure they arent pasword then, use a regular add.
             If (IDEFWkstInf.Wkst <> 0) Then
-                If Not (IDEFWkstInf.Add(Database, Interop.quameTo.DatabaseAddConstants.NoDefaultDateTime +
+                If Not (IDEFWkstInf.Add(Database, Interop.quameTo.DatabaseAddConstants.NoAutomaticDate Or
                                         Interop.quameTo.DatabaseAddConstants.NoAutomaticDate)) Then
                     mblnError = True
                     mblnRetryDocument = True
@@ -337,7 +337,7 @@ Friend Class UDIWkstInf
                     meStatusCode = UDIToolkit.StatusCodes.scInsertFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "WkstInf record successfully added to database", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "WkstInf record successfully added to database", False)
                 End If
             Else
                 ' Add the record
@@ -351,7 +351,7 @@ Friend Class UDIWkstInf
                 End If
             End If
 
-            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "Record successfully saved to WkstInf table.", False)
+            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to WkstInf table.", False)
 
             Return True
 
@@ -381,7 +381,7 @@ Friend Class UDIWkstInf
         If ((IDEFWkstInf.EdtmFlag And Interop.quameTo.SQLFlagConstants.UpdateField) = Interop.quameTo.SQLFlagConstants.UpdateField) _
                     AndAlso (IDEFWkstInf.Edtm <= DBWkstInf.Edtm) Then
             mstrLastMessage = "Stale WkstInf data detected - Update Aborted"
-            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, mstrLastMessage & _
+            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage & _
                                  vbNewLine & "Edit Times: IDEF[" & IDEFWkstInf.Edtm.ToString & "] <= DB[" & DBWkstInf.Edtm.ToString & "]", False)
             ' Jump out of this attempt stale or no changes have been made since the last time the node was edited.
             Return True
@@ -391,7 +391,7 @@ Friend Class UDIWkstInf
         If UpdateFields = False Then
             ' but scrap the changes and go to next node
             mstrLastMessage = "WkstInf record found - Updates Disabled!"
-            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, mstrLastMessage, False)
+            EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, mstrLastMessage, False)
             Return True
         End If
 
@@ -415,7 +415,7 @@ Friend Class UDIWkstInf
                 blnChanges = True
                 DBWkstInf.Crtm = IDEFWkstInf.Crtm
                 DBWkstInf.CrtmFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "WkstInf.Crtm field updated!", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "WkstInf.Crtm field updated!", False)
             End If
 
             ' COMPARE EDTM
@@ -426,7 +426,7 @@ Friend Class UDIWkstInf
                 blnChanges = True
                 DBWkstInf.Edtm = IDEFWkstInf.Edtm
                 DBWkstInf.EdtmFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "WkstInf.Edtm field updated!", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "WkstInf.Edtm field updated!", False)
             End If
 
             ' COMPARE TEXT, ABBR
@@ -437,14 +437,14 @@ Friend Class UDIWkstInf
                 blnChanges = True
                 DBWkstInf.Text = IDEFWkstInf.Text
                 DBWkstInf.TextFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "WkstInf.Text field updated!", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "WkstInf.Text field updated!", False)
             End If
             If (IDEFWkstInf.AbbrFlag And Interop.quameTo.SQLFlagConstants.UpdateField) = Interop.quameTo.SQLFlagConstants.UpdateField _
                AndAlso DBWkstInf.Abbr <> IDEFWkstInf.Abbr Then
                 blnChanges = True
                 DBWkstInf.Abbr = IDEFWkstInf.Abbr
                 DBWkstInf.AbbrFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "WkstInf.Abbr field updated!", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "WkstInf.Abbr field updated!", False)
             End If
 
             ' COMPARE FCTR, USER....added dsbl, rfc
@@ -456,45 +456,45 @@ Friend Class UDIWkstInf
                 blnChanges = True
                 DBWkstInf.Fctr = IDEFWkstInf.Fctr
                 DBWkstInf.FctrFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "WkstInf.Fctr field updated!", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "WkstInf.Fctr field updated!", False)
             End If
             If (IDEFWkstInf.UserFlag And Interop.quameTo.SQLFlagConstants.UpdateField) = Interop.quameTo.SQLFlagConstants.UpdateField _
                AndAlso DBWkstInf.User <> IDEFWkstInf.User Then
                 blnChanges = True
                 DBWkstInf.User = IDEFWkstInf.User
                 DBWkstInf.UserFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "WkstInf.User field updated!", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "WkstInf.User field updated!", False)
             End If
             If (IDEFWkstInf.DsblFlag And Interop.quameTo.SQLFlagConstants.UpdateField) = Interop.quameTo.SQLFlagConstants.UpdateField _
                AndAlso DBWkstInf.Dsbl <> IDEFWkstInf.Dsbl Then
                 blnChanges = True
                 DBWkstInf.Dsbl = IDEFWkstInf.Dsbl
                 DBWkstInf.DsblFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "WkstInf.Dsbl field updated!", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "WkstInf.Dsbl field updated!", False)
             End If
             If (IDEFWkstInf.RfcFlag And Interop.quameTo.SQLFlagConstants.UpdateField) = Interop.quameTo.SQLFlagConstants.UpdateField _
                AndAlso DBWkstInf.Rfc <> IDEFWkstInf.Rfc Then
                 blnChanges = True
                 DBWkstInf.Rfc = IDEFWkstInf.Rfc
                 DBWkstInf.RfcFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "WkstInf.Rfc field updated!", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "WkstInf.Rfc field updated!", False)
             End If
             If (IDEFWkstInf.UserFlag And Interop.quameTo.SQLFlagConstants.UpdateField) = Interop.quameTo.SQLFlagConstants.UpdateField _
                AndAlso DBWkstInf.User <> IDEFWkstInf.User Then
                 blnChanges = True
                 DBWkstInf.User = IDEFWkstInf.User
                 DBWkstInf.UserFlag = Interop.quameTo.SQLFlagConstants.UpdateField
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "WkstInf.User field updated!", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "WkstInf.User field updated!", False)
             End If
 
             ' No differing field means True with no call to Edit, so an identical document can be
             ' re-imported without a write.
             If blnChanges = False Then
                 ' Now Exits Stop past History!
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "The WkstInf record matches the record in the database - no update performed", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "The WkstInf record matches the record in the database - no update performed", False)
                 Return True
             ElseIf UpdateFields = False Then
-                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "The WkstInf table not updated - UpdateFields Flag is False", False)
+                EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "The WkstInf table not updated - UpdateFields Flag is False", False)
                 Return True
             Else
                 ' Edit is reached only after at least one field was flagged. A False result flags
@@ -507,7 +507,7 @@ Friend Class UDIWkstInf
                     meStatusCode = UDIToolkit.StatusCodes.scUpdateFailure
                     Return False
                 Else
-                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Detail, "WkstInf record successfully updated", False)
+                    EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "WkstInf record successfully updated", False)
                     Return True
                 End If
             End If

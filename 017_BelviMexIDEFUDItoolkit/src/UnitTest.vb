@@ -16,7 +16,7 @@ Public Class UnitTest
         DB = New DORVERIODatabase
         'open database connection to process UDI's
         With DB
-            .DSN = "BelviMex Food Target"
+            .DSN = Utility.INI.IniFile.GetValue(Of String)(Utility.INI.HiveConstants.LocalMachine, "EIS\UDIToolkit", "UnitTestDSN", "BelviMex Food Target")
             .PostErrors(Interop.quameTo.DatabaseAccessErrorConstants.LogErrorsOnly)
             .UserName = "IDEF"
             ' Minutes since 1 Jan 1980 at load time, e.g. 1440 a day later, so the value changes
@@ -34,7 +34,7 @@ Public Class UnitTest
 
         ' With no resolver, external DTDs or entities named in the file are not fetched.
         Xdoc.XmlResolver = Nothing
-        Xdoc.Load("c:\20140116T161418635254856589212736001.SpecLim.IDEF.UDI.xml")
+        Xdoc.Load(Utility.INI.IniFile.GetValue(Of String)(Utility.INI.HiveConstants.LocalMachine, "EIS\UDIToolkit", "UnitTestDocument", "c:\20140116T161418635254856589212736001.SpecLim.IDEF.UDI.xml"))
         ' Matches only a root element named IDEF; otherwise xnode is Nothing and the next line
         ' throws.
         xnode = Xdoc.SelectSingleNode("IDEF")

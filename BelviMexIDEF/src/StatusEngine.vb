@@ -79,7 +79,7 @@ Public Class StatusEngine
     End Sub
 
     ''' <summary>DocumentFailed: a document was lost to the error (counted); else only the message.</summary>
-    Public Sub SetDocumentError(ByVal Message As String, ByVal DocumentFailed As Boolean)
+    Public Sub SetDocumentError(ByVal Message As String, Optional ByVal DocumentFailed As Boolean = False)
         SyncLock moLock
             mstrLastError = Message
             If DocumentFailed Then mintErrors += 1

@@ -45,7 +45,9 @@ namespace BelviMex.Interop.quameTo
         };
 
         private const int ComparisonMask = 15;
-        private static readonly string[] AutomaticDates = { "Crtm", "Edtm" };
+        private static readonly string[] AutomaticDates = { "Crtm", "Edtm", TransactionTime };
+        // The time of a row's last write, which the database keeps and the readers select changes by.
+        private const string TransactionTime = "Trtm";
 
         private readonly string table;
         private readonly FieldSpec[] fields;
@@ -118,8 +120,12 @@ namespace BelviMex.Interop.quameTo
             string[] updated = fields.Where(f => (flags[f.Name] & SQLFlagConstants.UpdateField) != 0).Select(f => f.Name).ToArray();
             store.Run(data =>
             {
+                bool stamped = fields.Any(f => f.Name == TransactionTime) && !updated.Contains(TransactionTime);
                 foreach (DataRow row in Select(Table(data)))
+                {
                     foreach (string name in updated) row[name] = values[name] ?? DBNull.Value;
+                    if (stamped) row[TransactionTime] = DateTime.UtcNow;
+                }
                 return true;
             }, updated.Length > 0);
             return true;
@@ -320,7 +326,7 @@ namespace BelviMex.Interop.quameTo
         }
 
         // Inserts one row: the key gets the next ID unless NoAutomaticID is given with a key of its
-        // own, and Crtm/Edtm the current UTC time unless NoAutomaticDate is given or the caller set them.
+        // own, and Crtm/Edtm/Trtm the current UTC time unless NoAutomaticDate is given or the caller set them.
         private bool Insert(DataTable rows, Dictionary<string, object> record, DatabaseAddConstants options)
         {
             if (key != null)
