@@ -66,7 +66,7 @@ Public Class PF4MDIReaderEngine
 
     Event StateChanged(ByVal e As StateRecord) Implements IIDEFRouterInput.StateChanged
     Event IDEFDocumentAvailable(ByVal Count As Integer) Implements IIDEFRouterInput.IDEFDocumentAvailable
-    Event ProcessIDEFDocument() Implements IIDEFRouterInput.ProcessIDEFDocument
+    Event ProcessIDEFDocument(ByVal IDEFDocument As IDEFDocument, ByRef e As StateRecord) Implements IIDEFRouterInput.ProcessIDEFDocument
 
 #End Region
 
@@ -205,8 +205,11 @@ Public Class PF4MDIReaderEngine
             moEventLogger.ConfigurationType = moConfiguration.IDEFConfigurationType
             moEventLogger.ConfigurationDescription = moConfiguration.Description
 
-            ' moFileHandler is created in the constructor, so this cast works before any writer is
-            ' attached.
+            ' The store is reopened under the configured ClientID, which its documents carry to the
+            ' writer's signature check.
+            moFileHandler.Enable = False
+            moFileHandler = New FileHandler(moConfiguration.ClientID)
+            moFileHandler.Enable = mblnEnabled
             Dim loFileConfig As FileConfiguration = CType(moFileHandler.Configuration, FileConfiguration)
 
             With loFileConfig
@@ -240,6 +243,10 @@ Public Class PF4MDIReaderEngine
             Return mblnEnabled
         End Get
         Set(ByVal Value As Boolean)
+
+            ' The writer sets the handled types after Configuration (RouterInputEngine), so they
+            ' are passed on to the store here.
+            If moFileHandler IsNot Nothing Then moFileHandler.Configuration.HandledDocumentTypes = moConfiguration.HandledDocumentTypes
 
             ' Setting the current value again does nothing, so the schedule is not recomputed.
             If Value = mblnEnabled Then Return
@@ -323,7 +330,7 @@ Public Class PF4MDIReaderEngine
             Return True
 
         Catch ex As Exception
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, "Failure saving IDEF document to file store" & vbNewLine & "PrefixName: '" & _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, "Failure saving IDEF document to file store" & vbNewLine & "PrefixName: '" & _
                                    PrefixName & _
                                    "'" & vbNewLine & "IDEFType: '" & IDEFType & "'" & vbNewLine & "ExpireHours: '" + _
                                    ExpireHours.ToString() & "'" & vbNewLine & IDEFDocument + vbNewLine + ex.Message, False)
@@ -404,17 +411,17 @@ Public Class PF4MDIReaderEngine
 
                     moStatusEngine.SetSuppressionState(StatusEngine.SuppressionStates.Declined)
 
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warn, "Suppressed State = Declined", False)
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warning, "Suppressed State = Declined", False)
                     loState.State = StateRecord.States.Declined
 
                 Case IDEFStateManager.States.Suppressed
 
                     moStatusEngine.SetSuppressionState(StatusEngine.SuppressionStates.Suppressed)
 
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warn, "Suppressed State = Suppressed", False)
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warning, "Suppressed State = Suppressed", False)
                     loState.State = StateRecord.States.Suppressed
 
-                Case IDEFStateManager.States.Enabled
+                Case IDEFStateManager.States.Unsuppressed
 
                     moStatusEngine.SetSuppressionState(StatusEngine.SuppressionStates.Enabled)
 
@@ -427,7 +434,7 @@ Public Class PF4MDIReaderEngine
             UpdatePartnerState(loState)
 
         Catch ex As Exception
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, String.Concat("Exception in " & _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, String.Concat("Exception in " & _
                         " moIDEFStateManager_OwnerStateChanged: ", ex.Message), False)
         End Try
     End Sub
@@ -439,7 +446,7 @@ Public Class PF4MDIReaderEngine
     ''' </summary>
     Private Sub UpdatePartnerState(ByVal e As StateRecord)
         If Not Utilities.ConnectToDSN(moEventLogger, moDatabase, moConfiguration.DSN) Then
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                     String.Concat("Connection to database FAILED: ", moConfiguration.DSN), False)
             moStatusEngine.SetDocumentError("Cannot connect to database", False)
         End If
@@ -456,23 +463,23 @@ Public Class PF4MDIReaderEngine
         Try
             Select Case e.State
                 Case StateRecord.States.Declined
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warn, _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warning, _
                                            "Partner Suppressed State = Declined", False)
                     UpdateStatus(EngineStates.StatePartnerDeclined, 100)
                     moIDEFStateManager.PartnerState = IDEFStateManager.States.Declined
 
                 Case StateRecord.States.Suppressed
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warn, _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warning, _
                                            "Partner Suppressed State = Suppressed", False)
                     UpdateStatus(EngineStates.StatePartnerSuppressed, 100)
                     moIDEFStateManager.PartnerState = IDEFStateManager.States.Suppressed
 
                 ' Enabled only updates the state manager; the engine status is left as it is.
                 Case StateRecord.States.Enabled
-                    moIDEFStateManager.PartnerState = IDEFStateManager.States.Enabled
+                    moIDEFStateManager.PartnerState = IDEFStateManager.States.Unsuppressed
             End Select
         Catch ex As Exception
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                     String.Concat("Exception in " & _
                                         " UpdatePartnerState: ", ex.Message), False)
         End Try
@@ -488,12 +495,17 @@ Public Class PF4MDIReaderEngine
     ''' still running. It is cleared in Finally even when the handler throws.
     ''' </summary>
     Private Sub moFileHandler_IDEFDocumentAvailable(ByVal Count As Integer) Handles moFileHandler.IDEFDocumentAvailable
+        ' Raised on the parent form's thread when there is one, so that the writer can prompt.
+        If moParentForm IsNot Nothing AndAlso moParentForm.IsHandleCreated AndAlso moParentForm.InvokeRequired Then
+            moParentForm.Invoke(New Action(Of Integer)(AddressOf moFileHandler_IDEFDocumentAvailable), Count)
+            Exit Sub
+        End If
         If mblnInIDEFDocumentAvailable Then Exit Sub
         Try
             mblnInIDEFDocumentAvailable = True
             RaiseEvent IDEFDocumentAvailable(Count)
         Catch ex As Exception
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                        "Error processing available IDEF documents" & vbNewLine & ex.Message, False)
         Finally
             mblnInIDEFDocumentAvailable = False
@@ -552,7 +564,7 @@ Public Class PF4MDIReaderEngine
                 moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Time to check for new data", False)
 
                 If Not Utilities.ConnectToDSN(moEventLogger, moDatabase, moConfiguration.DSN) Then
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                            String.Concat("Connection to database FAILED: ", moConfiguration.DSN), False)
                     moStatusEngine.SetSuspend("Cannot connect to database")
                     Exit Sub
@@ -573,7 +585,7 @@ Public Class PF4MDIReaderEngine
                         moStatusEngine.SetSuppressionState(StatusEngine.SuppressionStates.Suppressed)
 
                         Exit Sub
-                    Case IDEFStateManager.States.Enabled
+                    Case IDEFStateManager.States.Unsuppressed
                         moStatusEngine.SetSuppressionState(StatusEngine.SuppressionStates.Enabled)
                     Case Else
                         'do nothing...
@@ -615,7 +627,7 @@ Public Class PF4MDIReaderEngine
                                        "Processing Completed", False)
 
             Catch ex As Exception
-                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                        "Failure Processing Data" + vbNewLine + ex.Message, False)
                 moStatusEngine.SetDocumentError("Failure Processing New Data...", False)
             Finally
@@ -683,7 +695,7 @@ Public Class PF4MDIReaderEngine
                 ' charging.
                 moStatusEngine.SetStatusMessage("Waiting for battery...")
 
-                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warn, _
+                moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warning, _
                     "Battery at " & snglLevel.ToString("0.00") & "% - Activity suspended until battery improves", False)
 
                 Dim swt As New Stopwatch
@@ -702,7 +714,7 @@ Public Class PF4MDIReaderEngine
                     If swt.ElapsedMilliseconds >= 30000 Then
                         moStatusEngine.SetStatusMessage("Suspended until Battery Improves")
 
-                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+                        moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                "Battery level below " & msngBatterySuspendLevel.ToString("0.00") & _
                                "% for more than 30 seconds..." & vbNewLine & _
                                "UDI Processing suspended until battery life improves." & _
@@ -760,7 +772,7 @@ Public Class PF4MDIReaderEngine
                              "ResetUDIDates", "0")
 
                 Dim UDIReset As New ResetUDIDates(moConfiguration.ConfigurationName)
-                UDIReset.Commit(ResetUDIDates.ResetTypes.All, True, False)
+                UDIReset.Commit(ResetUDIDates.ResetTypes.ReadEntireDatabase, True, False)
                 UDIReset = Nothing
 
                 moUDIReader.Settings.Reload()
@@ -867,22 +879,22 @@ Public Class PF4MDIReaderEngine
 
         'Based on the passed frequency, set the base date
         Select Case moConfiguration.FrequencyUnit
-            Case Utility.MDI.IDEF.Import.Configuration.TimeUnits.Seconds
+            Case PFReader.Configuration.TimeUnits.Seconds
                 idtUnit = DateInterval.Second
-            Case Utility.MDI.IDEF.Import.Configuration.TimeUnits.Minutes
+            Case PFReader.Configuration.TimeUnits.Minutes
                 idtUnit = DateInterval.Minute
-            Case Utility.MDI.IDEF.Import.Configuration.TimeUnits.Hours
+            Case PFReader.Configuration.TimeUnits.Hours
                 idtUnit = DateInterval.Hour
-            Case Utility.MDI.IDEF.Import.Configuration.TimeUnits.Days
+            Case PFReader.Configuration.TimeUnits.Days
                 idtUnit = DateInterval.Day
-            Case Utility.MDI.IDEF.Import.Configuration.TimeUnits.Weeks
+            Case PFReader.Configuration.TimeUnits.Weeks
                 idtUnit = DateInterval.Day
                 ilngDayMultiplier = 7
-            Case Utility.MDI.IDEF.Import.Configuration.TimeUnits.Months
+            Case PFReader.Configuration.TimeUnits.Months
                 idtUnit = DateInterval.Month
-            Case Utility.MDI.IDEF.Import.Configuration.TimeUnits.Quarter
+            Case PFReader.Configuration.TimeUnits.Quarter
                 idtUnit = DateInterval.Quarter
-            Case Utility.MDI.IDEF.Import.Configuration.TimeUnits.Years
+            Case PFReader.Configuration.TimeUnits.Years
                 idtUnit = DateInterval.Year
         End Select
 
@@ -973,10 +985,10 @@ Public Class PF4MDIReaderEngine
             If moUDIReader.CreateUDIXml_ForDatabase(mdatBatchTime) = False Then
 
                 If moUDIReader.Failure Then
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                        "Failure while processing UDI data..." + vbNewLine + moUDIReader.ErrorMessage, False)
                 Else
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warn, _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warning, _
                                        "Error while processing UDI data..." + vbNewLine + moUDIReader.ErrorMessage, False)
                 End If
 
@@ -1002,10 +1014,10 @@ Public Class PF4MDIReaderEngine
             If moUDIReader.CreateUDIXml_ForProcessState(mdatBatchTime) = False Then
 
                 If moUDIReader.Failure Then
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                        "Failure while processing PrcsState data..." + vbNewLine + moUDIReader.ErrorMessage, False)
                 Else
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warn, _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warning, _
                                        "Error while processing PrcsState data..." + vbNewLine + moUDIReader.ErrorMessage, False)
                 End If
 
@@ -1018,7 +1030,7 @@ Public Class PF4MDIReaderEngine
             Return True
 
         Catch ex As Exception
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                                        "Unexpected Error while processing UDI and Process State data..." + vbNewLine + ex.Message, False)
             moStatusEngine.SetDocumentError("Unexpected error processing UDI data", True)
             Return False
@@ -1091,8 +1103,8 @@ Public Class PF4MDIReaderEngine
             SgrpInf_.Trtm = idatSourceTime
             ' GT plus EQ selects Trtm at or after the watermark, so records at exactly the saved
             ' time are selected again on the next pass.
-            SgrpInf_.TrtmFlag = CType(quameTo.SQLFlagConstants.GT + quameTo.SQLFlagConstants.EQ + _
-                                   quameTo.SQLFlagConstants.Primary, quameTo.SQLFlagConstants)
+            SgrpInf_.TrtmFlag = CType(quameTo.SQLFlagConstants.WhereGreater + quameTo.SQLFlagConstants.WhereEqual + _
+                                   quameTo.SQLFlagConstants.OrderByAscending, quameTo.SQLFlagConstants)
             SgrpInf_.SgrpFlag = quameTo.SQLFlagConstants.ReturnField
 
             ' With no rows selected, the watermark stays as it was.
@@ -1158,7 +1170,7 @@ Public Class PF4MDIReaderEngine
 
                 If loSubgroupReader.Read(SgrpInf_.Sgrp) = False Then
 
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, "Error retrieving SgrpInf record from database.  Will retry..." & vbNewLine & _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, "Error retrieving SgrpInf record from database.  Will retry..." & vbNewLine & _
                                            "F_SGRP=" & SgrpInf_.Sgrp().ToString() & vbNewLine & _
                                            loSubgroupReader.StatusDescription, False)
 
@@ -1179,7 +1191,7 @@ Public Class PF4MDIReaderEngine
                 'Store the idef document using the file handler
                 If moFileHandler.CreateIDEFDocument(loSubgroupReader.MDISubgroup.GetXMLString(), "SgrpInf", "MDI", 0) = False Then
 
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warn, "Unable to process MDI data at this time - Will Retry..." & vbNewLine & _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warning, "Unable to process MDI data at this time - Will Retry..." & vbNewLine & _
                                            "Could not create IDEF document.", False)
 
                     moStatusEngine.SetDocumentError("Error writing MDI Document - aborted.", True)
@@ -1207,7 +1219,7 @@ Public Class PF4MDIReaderEngine
 
         Catch ex As Exception
 
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                            "Unexpected error while processing MDI data..." & vbNewLine & ex.Message, False)
 
             moStatusEngine.SetDocumentError("Unexpected error processing MDI data", True)
@@ -1289,8 +1301,8 @@ Public Class PF4MDIReaderEngine
                                    "Selecting EvntInf records with time GE '" & idatSourceTime.ToString() & "'", False)
 
             EvntInf_.Trtm = idatSourceTime
-            EvntInf_.TrtmFlag = CType(quameTo.SQLFlagConstants.GT + quameTo.SQLFlagConstants.EQ + _
-                                   quameTo.SQLFlagConstants.Primary, quameTo.SQLFlagConstants)
+            EvntInf_.TrtmFlag = CType(quameTo.SQLFlagConstants.WhereGreater + quameTo.SQLFlagConstants.WhereEqual + _
+                                   quameTo.SQLFlagConstants.OrderByAscending, quameTo.SQLFlagConstants)
             EvntInf_.EvntFlag = quameTo.SQLFlagConstants.ReturnField
 
             If EvntInf_.Find(moDatabase, 0) = False Then
@@ -1345,7 +1357,7 @@ Public Class PF4MDIReaderEngine
                 EvntInfReader.Database = moDatabase
                 If EvntInfReader.Read(EvntInf_.Evnt) = False Then
 
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, "Error retrieving EvntInf record from database.  Will retry..." & vbNewLine & _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, "Error retrieving EvntInf record from database.  Will retry..." & vbNewLine & _
                                            "F_EVNT=" & EvntInf_.Evnt().ToString() & vbNewLine & _
                                            EvntInfReader.StatusDescription, False)
 
@@ -1363,7 +1375,7 @@ Public Class PF4MDIReaderEngine
                 'Store the idef document using the file handler
                 If moFileHandler.CreateIDEFDocument(EvntInfReader.EventInformation.GetXMLString(), "EvntInf", "ProcessEvent", 0) = False Then
 
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warn, "Unable to process ProcessEvent data at this time - Will Retry..." & vbNewLine & _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warning, "Unable to process ProcessEvent data at this time - Will Retry..." & vbNewLine & _
                                            "Could not create IDEF document.", False)
 
                     moStatusEngine.SetDocumentError("Error writing ProcessEvent Document - aborted.", True)
@@ -1388,7 +1400,7 @@ Public Class PF4MDIReaderEngine
                            "ProcessEvent data processing complete", False)
 
         Catch ex As Exception
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                            "Unexpected error while processing ProcessEvent data..." & vbNewLine & ex.Message, False)
 
             moStatusEngine.SetDocumentError("Unexpected error processing ProcessEvent data", True)
@@ -1467,8 +1479,8 @@ Public Class PF4MDIReaderEngine
                                    "Selecting SmplReq records with time GE '" & idatSourceTime.ToString() & "'", False)
 
             SmplReq_.Trtm = idatSourceTime
-            SmplReq_.TrtmFlag = CType(quameTo.SQLFlagConstants.GT + quameTo.SQLFlagConstants.EQ + _
-                                   quameTo.SQLFlagConstants.Primary, quameTo.SQLFlagConstants)
+            SmplReq_.TrtmFlag = CType(quameTo.SQLFlagConstants.WhereGreater + quameTo.SQLFlagConstants.WhereEqual + _
+                                   quameTo.SQLFlagConstants.OrderByAscending, quameTo.SQLFlagConstants)
             SmplReq_.SreqFlag = quameTo.SQLFlagConstants.ReturnField
 
             If SmplReq_.Find(moDatabase, 0) = False Then
@@ -1525,7 +1537,7 @@ Public Class PF4MDIReaderEngine
 
                 If loSmplReqReader.Read(SmplReq_.Sreq) = False Then
 
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, "Error retrieving SmplReq record from database.  Will retry..." & vbNewLine & _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, "Error retrieving SmplReq record from database.  Will retry..." & vbNewLine & _
                                            "F_SREQ=" & SmplReq_.Sreq().ToString() & vbNewLine & _
                                            loSmplReqReader.StatusDescription, False)
 
@@ -1543,7 +1555,7 @@ Public Class PF4MDIReaderEngine
 
                 'Store the idef document using the file handler
                 If moFileHandler.CreateIDEFDocument(loSmplReqReader.Requirement.GetXMLString(), "SmplReq", "SamplingRequirement", 0) = False Then
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warn, "Unable to process SmplReq data at this time - Will Retry..." & vbNewLine & _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warning, "Unable to process SmplReq data at this time - Will Retry..." & vbNewLine & _
                                            "Could not create IDEF document.", False)
 
                     moStatusEngine.SetDocumentError("Error writing SmplReq Document - aborted.", True)
@@ -1569,7 +1581,7 @@ Public Class PF4MDIReaderEngine
 
         Catch ex As Exception
 
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                            "Unexpected error while processing SmplReq data..." & vbNewLine & ex.Message, False)
 
             moStatusEngine.SetDocumentError("Unexpected error processing SmplReq data", True)
@@ -1647,8 +1659,8 @@ Public Class PF4MDIReaderEngine
                                    "Selecting EmplSec records with time GE '" & idatSourceTime.ToString() & "'", False)
 
             EmplSec_.Trtm = idatSourceTime
-            EmplSec_.TrtmFlag = CType(quameTo.SQLFlagConstants.GT + quameTo.SQLFlagConstants.EQ + _
-                                   quameTo.SQLFlagConstants.Primary, quameTo.SQLFlagConstants)
+            EmplSec_.TrtmFlag = CType(quameTo.SQLFlagConstants.WhereGreater + quameTo.SQLFlagConstants.WhereEqual + _
+                                   quameTo.SQLFlagConstants.OrderByAscending, quameTo.SQLFlagConstants)
 
             EmplSec_.Empl = 16 ' Limiting to just administrators. 16
 
@@ -1706,7 +1718,7 @@ Public Class PF4MDIReaderEngine
 
                 If loEmplSecReader.Read(EmplSec_.Empl) = False Then
 
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, "Error retrieving EmplSec record from database.  Will retry..." & vbNewLine & _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, "Error retrieving EmplSec record from database.  Will retry..." & vbNewLine & _
                                            "F_EMPL=" & EmplSec_.Empl().ToString() & vbNewLine & _
                                            loEmplSecReader.StatusDescription, False)
 
@@ -1724,7 +1736,7 @@ Public Class PF4MDIReaderEngine
 
                 'Store the idef document using the file handler
                 If moFileHandler.CreateIDEFDocument(loEmplSecReader.SecurityInformation.GetXMLString(), "EmplSec", "EmployeeSecurity", 0) = False Then
-                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warn, "Unable to process EmplSec data at this time - Will Retry..." & vbNewLine & _
+                    moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warning, "Unable to process EmplSec data at this time - Will Retry..." & vbNewLine & _
                                            "Could not create IDEF document.", False)
 
                     moStatusEngine.SetDocumentError("Error writing EmplSec Document - aborted.", True)
@@ -1751,7 +1763,7 @@ Public Class PF4MDIReaderEngine
 
         Catch ex As Exception
 
-            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Err, _
+            moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, _
                            "Unexpected error while processing EmplSec data..." & vbNewLine & ex.Message, False)
 
             moStatusEngine.SetDocumentError("Unexpected error processing EmplSec data", True)

@@ -2,6 +2,7 @@ Imports BelviMex
 Imports BelviMex.Diagnostics
 Imports BelviMex.Forms.Tools
 Imports BelviMex.Globalization
+Imports BelviMex.IDEF.Inputs.PFReader
 
 Imports BelviMex.Interop.quameTo
 
@@ -21,7 +22,7 @@ Public Class PFReaderDialog
         FormHandler.FormSettingsSave(Me, False)
     End Sub
 
-    Public Overloads Sub ShowDialog(ByVal ParentForm As System.Windows.Forms.Form, ByVal LanguageObject As BelviMex.Globalization.Language)
+    Public Overloads Sub ShowDialog(ByVal ParentForm As System.Windows.Forms.Form, ByVal LanguageObject As BelviMex.Globalization.Language) Implements BelviMex.IDEF.IIDEFRouterDialog.ShowDialog
         ' The language must be stored before the base ShowDialog, because Load reads it.
         moLanguage = LanguageObject
         MyBase.ShowDialog(ParentForm)
@@ -102,7 +103,7 @@ Public Class PFReaderDialog
 
             End With
         Catch ex As Exception
-            LogEvent(EventLogger.EventSeverity.Error_, "Exception in connecting to DSN" & moConfiguration.DSN + ": " & ex.ToString)
+            LogEvent(EventLogger.EventSeverity.Failure, "Exception in connecting to DSN" & moConfiguration.DSN + ": " & ex.ToString)
         Finally
             oDB = Nothing
         End Try
@@ -232,7 +233,7 @@ Public Class PFReaderDialog
         Try
             Call BelviMex.Forms.Dialogs.Help.ShowHelp(BelviMex.Forms.Dialogs.Help.Product.IDEF, Me.moConfiguration.Title)
         Catch ex As Exception
-            LogEvent(EventLogger.EventSeverity.Error_, "Accessing Help System FAILED!!!")
+            LogEvent(EventLogger.EventSeverity.Failure, "Accessing Help System FAILED!!!")
         End Try
     End Sub
     Private Sub txtConfigurationName_TextChanged(sender As Object, e As System.EventArgs) Handles txtConfigurationName.TextChanged
@@ -353,7 +354,7 @@ Public Class PFReaderDialog
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         If moConfiguration.MDIEnabled = False And moConfiguration.UDIEnabled = False And moConfiguration.ProcessEventEnabled = False And moConfiguration.SamplingRequirementEnabled = False And moConfiguration.EmployeeSecurityEnabled = False Then
             Dim lamb As New LanguageAwareMessageBox(moLanguage)
-            lamb.ShowMessageBox("4462|Select the options to include in processing", "1501|Processing Options", LanguageAwareMessageBox.LanguageAwareMessageBoxIconStyle.Warning, LanguageAwareMessageBox.LanguageAwareMessageBoxButtons.OKOnly)
+            lamb.ShowMessageBox("4462|Select the options to include in processing", "1501|Processing Options", LanguageAwareMessageBox.LanguageAwareMessageBoxIconStyle.Exclamation, LanguageAwareMessageBox.LanguageAwareMessageBoxButtons.OKOnlyButton)
             Exit Sub
         End If
 
@@ -361,7 +362,7 @@ Public Class PFReaderDialog
         ' asked to confirm first.
         If moConfiguration.ResetUDIDates Then
             Dim lamb As New LanguageAwareMessageBox(moLanguage)
-            If lamb.ShowMessageBox("1354|WARNING: A COMPLETE synchornization of ALL DATA will be required and could take an extended amount of time.  Continue?", "908|Warning", LanguageAwareMessageBox.LanguageAwareMessageBoxIconStyle.Warning, LanguageAwareMessageBox.LanguageAwareMessageBoxButtons.YesNo) = DialogResult.Cancel Then
+            If lamb.ShowMessageBox("1354|WARNING: A COMPLETE synchornization of ALL DATA will be required and could take an extended amount of time.  Continue?", "908|Warning", LanguageAwareMessageBox.LanguageAwareMessageBoxIconStyle.Exclamation, LanguageAwareMessageBox.LanguageAwareMessageBoxButtons.YesNoButtons) <> DialogResult.Yes Then
                 Exit Sub
             End If
         End If

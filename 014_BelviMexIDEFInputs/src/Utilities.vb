@@ -18,7 +18,7 @@ Friend Module Utilities
             As Boolean
 
         If (Database Is Nothing) Then
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                 "Database object does not exist - Cannot authenticate!", False)
             Return False
         End If
@@ -42,7 +42,7 @@ Friend Module Utilities
             Return True
         Catch ex As Exception
             'Failure
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                 "Unable to authenticate database!" & vbNewLine & _
                 "1. Verify the EIS service has log-in credentials" & vbNewLine & _
                 "2. Edit the configuration to ensure Username and Password are correct" & vbNewLine & _
@@ -65,7 +65,7 @@ Friend Module Utilities
             As Boolean
         'Verify Database is open and authenticated
         If (Database Is Nothing) Then
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                 "Database object is not available - Connection aborted!", False)
             Return False
         End If
@@ -84,7 +84,7 @@ Friend Module Utilities
 
             ' A Nothing DSN throws here and reaches the outer Catch, which also returns False.
             If (DSN.Trim.Length = 0) Then
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                     "No database specified", False)
                 Return False
             End If
@@ -102,7 +102,7 @@ Friend Module Utilities
             ' Authentication must succeed first. Connect then gets the raw option 4096 and owner
             ' handle 0.
             If (False = Database.Connect(4096, 0)) Then
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                     "Unable to connect to DSN '" & DSN & "'", False)
                 Return False
             End If
@@ -111,7 +111,7 @@ Friend Module Utilities
             Return Database.IsConnected
         Catch ex As Exception
             'Failure
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                 "Unable to open Database connection!" & vbNewLine & ex.Message, False)
             Return False
         End Try
@@ -128,7 +128,7 @@ Friend Module Utilities
             As Boolean
 
         If (DataBase Is Nothing) Then
-            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+            EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                 "Database object does not exist - Cannot add service credentials", False)
             Return False
         End If
@@ -138,7 +138,7 @@ Friend Module Utilities
             ' Reconnecting reuses the DSN already stored on the object; without one there is
             ' nothing to connect to.
             If (DataBase.DSN.Length = 0) Then
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                     "Database object not initialized with a DSN - Cannot add service credentials", False)
                 Return False
             End If
@@ -161,7 +161,7 @@ Friend Module Utilities
             Empl.Name = "IDEF"
             ' Options default to 0, so neither NoAutomaticID nor NoAutomaticDate is set.
             If (False = Empl.Add(DataBase)) Then
-                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Error, _
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
                     "Unable to add 'IDEF' to Empl_Inf table!", False)
                 Return False
             End If

@@ -32,6 +32,7 @@ Public Class PFIDEFWriterEngine
 
     Private moSyncLock As Object = New Object
     Private moSyncProcessDocs As Object = New Object
+    Private ReadOnly moConnectLock As New Object
     Private mstrErrorReason As String = ""
 
     Private mblnShuttingDown As Boolean = False
@@ -52,10 +53,10 @@ Public Class PFIDEFWriterEngine
         ' Settings come from the Sites hive under this logger's component name. Missing keys fall
         ' back to the defaults shown, which match the field initialisers. The three periods are
         ' milliseconds.
-        mintMaximumRetries = BelviMex.Utility.INI.IniFile.GetValue(Of Integer)(Utility.INI.HiveConstants.Sites, moEventLogger.ComponentName, "MaxRetries", 5)
-        mintRetryPausePeriod = BelviMex.Utility.INI.IniFile.GetValue(Of Integer)(Utility.INI.HiveConstants.Sites, moEventLogger.ComponentName, "RetryInterval", 5000)
-        mintRetryDBPeriod = BelviMex.Utility.INI.IniFile.GetValue(Of Integer)(Utility.INI.HiveConstants.Sites, moEventLogger.ComponentName, "DatabaseInterval", 30000)
-        mintRetryFailPeriod = BelviMex.Utility.INI.IniFile.GetValue(Of Integer)(Utility.INI.HiveConstants.Sites, moEventLogger.ComponentName, "FailPeriod", 100)
+        mintMaximumRetries = BelviMex.Utility.INI.IniFile.GetValue(Of Integer)(Utility.INI.HiveConstants.LocalMachine, moEventLogger.ComponentName, "MaxRetries", 5)
+        mintRetryPausePeriod = BelviMex.Utility.INI.IniFile.GetValue(Of Integer)(Utility.INI.HiveConstants.LocalMachine, moEventLogger.ComponentName, "RetryInterval", 5000)
+        mintRetryDBPeriod = BelviMex.Utility.INI.IniFile.GetValue(Of Integer)(Utility.INI.HiveConstants.LocalMachine, moEventLogger.ComponentName, "DatabaseInterval", 30000)
+        mintRetryFailPeriod = BelviMex.Utility.INI.IniFile.GetValue(Of Integer)(Utility.INI.HiveConstants.LocalMachine, moEventLogger.ComponentName, "FailPeriod", 100)
     End Sub
 
     Public Property Configuration() As IIDEFRouterConfig Implements IIDEFRouterOutput.Configuration
@@ -66,6 +67,7 @@ Public Class PFIDEFWriterEngine
             ' Only the concrete Configuration type is accepted; any other IIDEFRouterConfig throws
             ' InvalidCastException here.
             moConfiguration = CType(value, Configuration)
+            mblnSignatureRequired = moConfiguration.RequireSignatures
 
             'set object logging/diagnosis properties
             If moEventLogger Is Nothing Then moEventLogger = New EventLogger("EIS\Engines\PFWriter")
@@ -98,7 +100,7 @@ Public Class PFIDEFWriterEngine
 
             If Not moStatusEngine Is Nothing Then moStatusEngine.SetEnabled(mbEnabled)
 
-            LogEvent(EventLogger.EventSeverity.Info, "ProFicient IDEF Writer Enabled ", True)
+            LogEvent(EventLogger.EventSeverity.Information, "ProFicient IDEF Writer Enabled ", True)
         End Set
     End Property
 
@@ -187,7 +189,7 @@ Public Class PFIDEFWriterEngine
 
         Catch ex As Exception
             'log exception
-            LogEvent(EventLogger.EventSeverity.Error, "Error processing available documents!" & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, "Error processing available documents!" & vbNewLine & ex.Message)
             Return
         End Try
 
@@ -195,6 +197,9 @@ Public Class PFIDEFWriterEngine
 
 #Region " Database Connection Functions "
     Private Function ConnectDatabase() As Boolean
+        ' IsAvailable connects from the reader's thread while documents are processed on another,
+        ' so a connection and its state manager are made by one caller at a time.
+        SyncLock moConnectLock
 
         If moDatabase Is Nothing Then
             moDatabase = New Interop.quameTo.Database
@@ -205,10 +210,10 @@ Public Class PFIDEFWriterEngine
         If True = moDatabase.IsConnected Then Return True
 
         Try
-            LogEvent(EventLogger.EventSeverity.Info, "Attempting connection to DSN '" & moConfiguration.DSN & "'")
+            LogEvent(EventLogger.EventSeverity.Information, "Attempting connection to DSN '" & moConfiguration.DSN & "'")
 
             If moConfiguration.DSN.Trim.Length = 0 Then
-                LogEvent(EventLogger.EventSeverity.Error, "No database specified")
+                LogEvent(EventLogger.EventSeverity.Failure, "No database specified")
                 Return False
             End If
 
@@ -222,26 +227,28 @@ Public Class PFIDEFWriterEngine
             moDatabase.PostErrors(Interop.quameTo.DatabaseAccessErrorConstants.LogErrorsOnly)
 
             If Not moDatabase.Connect(4096, 0) Then
-                LogEvent(EventLogger.EventSeverity.Error, "Unable to connect to DSN '" & moConfiguration.DSN & "'")
+                LogEvent(EventLogger.EventSeverity.Failure, "Unable to connect to DSN '" & moConfiguration.DSN & "'")
                 Return False
             End If
 
-            LogEvent(EventLogger.EventSeverity.Info, "Database connection to DSN '" & moConfiguration.DSN & "' successful!")
+            LogEvent(EventLogger.EventSeverity.Information, "Database connection to DSN '" & moConfiguration.DSN & "' successful!")
 
-            LogEvent(EventLogger.EventSeverity.Info, "Creating Suppression State Management Object")
+            LogEvent(EventLogger.EventSeverity.Information, "Creating Suppression State Management Object")
             ' Replaced on every fresh connect, including the reconnects made by TestConnection and
             ' after each pass's disconnect.
             moIDEFStateManager = New IDEFStateManager(moDatabase)
             moIDEFStateManager.GUID = moConfiguration.GUID
-            LogEvent(EventLogger.EventSeverity.Info, "Suppression State Management Object Created!")
+            moIDEFStateManager.SignaturesRequired = mblnSignatureRequired
+            LogEvent(EventLogger.EventSeverity.Information, "Suppression State Management Object Created!")
 
             Return True
         Catch ex As Exception
             'log exception
-            LogEvent(EventLogger.EventSeverity.Error, "Error connecting to DSN '" & moConfiguration.DSN & "'" & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, "Error connecting to DSN '" & moConfiguration.DSN & "'" & vbNewLine & ex.Message)
             Return False
         End Try
 
+        End SyncLock
     End Function
 
     Private Sub KillMemberObjects()
@@ -296,7 +303,7 @@ Public Class PFIDEFWriterEngine
 
             If ConnectDatabase() = False Then
                 ' unable to connect to database, do not attempt to process documents
-                LogEvent(EventLogger.EventSeverity.Error, "Unable to establish database connection to DNS '" _
+                LogEvent(EventLogger.EventSeverity.Failure, "Unable to establish database connection to DNS '" _
                         & moDatabase.DSN & "'. Not performing Import. Retry in 30 seconds")
                 ' Marks the pool as on hold and suspends it for DatabaseInterval ms (default
                 ' 30000).
@@ -316,14 +323,14 @@ Public Class PFIDEFWriterEngine
             blnCancelClicked = False
             Dim mblnContinue As Boolean = True
 
-            LogEvent(EventLogger.EventSeverity.Info, "Processing all available documents [" _
+            LogEvent(EventLogger.EventSeverity.Information, "Processing all available documents [" _
             & moRouterInput.Count.ToString & "]")
             ' The Integer count converts to Boolean, so the loop runs while any document is pooled
             ' and re-reads the count each time round. Only a Good result goes on to the next
             ' document. Every other outcome, and any exception, returns and ends the pass, leaving
             ' the rest of the pool for the next availability event.
             While moRouterInput.Count
-                LogEvent(EventLogger.EventSeverity.Info, "Document Pool Count = " _
+                LogEvent(EventLogger.EventSeverity.Information, "Document Pool Count = " _
                 & moRouterInput.Count.ToString)
                 Try
                     ' Disabling mid-pass stops after the current document, and the remaining
@@ -337,7 +344,7 @@ Public Class PFIDEFWriterEngine
                     oInputIDEF = moRouterInput.GetIDEFDocument()
                     ' A Nothing document is skipped and the count is checked again.
                     If IsNothing(oInputIDEF) Then
-                        LogEvent(EventLogger.EventSeverity.Info, "Document retrieved as Nothing.  Continue to next document.")
+                        LogEvent(EventLogger.EventSeverity.Information, "Document retrieved as Nothing.  Continue to next document.")
                         Continue While
                     End If
 
@@ -351,13 +358,13 @@ Public Class PFIDEFWriterEngine
                     ' values unless the handler overwrites them.
                     SuppressionStateRecord.ClientID = oInputIDEF.ClientID
 
-                    LogEvent(EventLogger.EventSeverity.Info, "Document Retrieved - Processing" & " - ClientID=" & oInputIDEF.ClientID & _
+                    LogEvent(EventLogger.EventSeverity.Information, "Document Retrieved - Processing" & " - ClientID=" & oInputIDEF.ClientID & _
                         vbNewLine & "DOCUMENT:" & _
                         vbNewLine & oInputIDEF.Document)
 
                     moRouterInput_ProcessIDEFDocument(oInputIDEF, SuppressionStateRecord)
 
-                    LogEvent(EventLogger.EventSeverity.Info, "Post-Processing Suppression: State=" & _
+                    LogEvent(EventLogger.EventSeverity.Information, "Post-Processing Suppression: State=" & _
                              SuppressionStateRecord.State.ToString & _
                              ", Result=" & _
                              SuppressionStateRecord.IDEFResult.ToString)
@@ -396,16 +403,16 @@ Public Class PFIDEFWriterEngine
                             ' Any state other than Suppressed or PartnerDeclined marks the partner
                             ' as Good before the result is acted on. The manager is created here
                             ' if absent.
-                            moIDEFStateManager.PartnerState = IDEFStateManager.States.Good
+                            moIDEFStateManager.PartnerState = IDEFStateManager.States.Unsuppressed
 
                             Select Case SuppressionStateRecord.IDEFResult
                                 Case StateRecord.IDEFResults.IDEFGood
-                                    LogEvent(EventLogger.EventSeverity.Info, "Document Passed Processing - Forwarded to next Route." & vbNewLine & "DOCUMENT: " & vbNewLine & oInputIDEF.Document)
+                                    LogEvent(EventLogger.EventSeverity.Information, "Document Passed Processing - Forwarded to next Route." & vbNewLine & "DOCUMENT: " & vbNewLine & oInputIDEF.Document)
                                     moRouterInput.MoveIDEFForward(oInputIDEF, True)
                                     moStatusEngine.SetDocumentSaved()
 
                                 Case StateRecord.IDEFResults.IDEFErrors
-                                    LogEvent(EventLogger.EventSeverity.Error, "Document Failed Processing - Moved to Errors for Disposal." & vbNewLine & SuppressionStateRecord.ErrorMessage & vbNewLine & "DOCUMENT:" & vbNewLine & oInputIDEF.Document)
+                                    LogEvent(EventLogger.EventSeverity.Failure, "Document Failed Processing - Moved to Errors for Disposal." & vbNewLine & SuppressionStateRecord.ErrorMessage & vbNewLine & "DOCUMENT:" & vbNewLine & oInputIDEF.Document)
                                     ' TestConnection drops and reopens the connection, and only if
                                     ' that succeeds is the failure treated as final. A failed
                                     ' reconnect turns the error into a retry with the longer
@@ -418,7 +425,7 @@ Public Class PFIDEFWriterEngine
                                         moRouterInput.Suspend(mintRetryFailPeriod)
                                     Else
                                         'If there's a network problem do a retry 
-                                        LogEvent(EventLogger.EventSeverity.Error, "OVERRIDE: Database not connected - Changed from failure to retry!" & _
+                                        LogEvent(EventLogger.EventSeverity.Failure, "OVERRIDE: Database not connected - Changed from failure to retry!" & _
                                                  ResolveTime(mintRetryDBPeriod))
                                         moRouterInput.MoveIDEFRetry(oInputIDEF, SuppressionStateRecord.ErrorMessage)
                                         moRouterInput.Suspend(mintRetryDBPeriod)
@@ -428,7 +435,7 @@ Public Class PFIDEFWriterEngine
                                     Return
 
                                 Case StateRecord.IDEFResults.IDEFonHold
-                                    LogEvent(EventLogger.EventSeverity.Info, "Document Failed Processing - Returned to Pool - " _
+                                    LogEvent(EventLogger.EventSeverity.Information, "Document Failed Processing - Returned to Pool - " _
                                             & ResolveTime(mintRetryPausePeriod) & vbNewLine & SuppressionStateRecord.ErrorMessage & vbNewLine & "DOCUMENT:" _
                                             & vbNewLine & oInputIDEF.Document)
                                     moRouterInput.MoveIDEFRetry(oInputIDEF, SuppressionStateRecord.ErrorMessage)
@@ -444,7 +451,7 @@ Public Class PFIDEFWriterEngine
                 Catch ex As Exception
                     ' An unexpected error on a single document sends it straight to errors with no
                     ' retry check, then pauses for FailPeriod.
-                    LogEvent(EventLogger.EventSeverity.Error, "Unexpected Error: (" & ResolveTime(mintRetryFailPeriod) & ")" & vbNewLine & ex.Message & "DOCUMENT: " & vbNewLine & oInputIDEF.Document)
+                    LogEvent(EventLogger.EventSeverity.Failure, "Unexpected Error: (" & ResolveTime(mintRetryFailPeriod) & ")" & vbNewLine & ex.Message & "DOCUMENT: " & vbNewLine & oInputIDEF.Document)
                     moRouterInput.MoveIDEFError(oInputIDEF, "Unexpected Processing Error: [1] " & ex.Message)
                     moStatusEngine.SetDocumentError(ex.Message & ResolveTime(mintRetryFailPeriod), True)
                     moRouterInput.Suspend(mintRetryFailPeriod)
@@ -457,7 +464,7 @@ Public Class PFIDEFWriterEngine
             ' Reached only for failures outside the per-document Try, such as connecting or
             ' reading the count. Nothing is moved and the router is only suspended for
             ' RetryInterval.
-            LogEvent(EventLogger.EventSeverity.Error, "Unexpected Processing Error: [2] " & ex.Message & vbNewLine & "DOCUMENT: " & vbNewLine & oInputIDEF.Document)
+            LogEvent(EventLogger.EventSeverity.Failure, "Unexpected Processing Error: [2] " & ex.Message & vbNewLine & "DOCUMENT: " & vbNewLine & oInputIDEF.Document)
             moStatusEngine.SetDocumentError("Unexpected Error: " & ex.Message & ResolveTime(mintRetryPausePeriod), True)
             moRouterInput.Suspend(mintRetryPausePeriod)
             Exit Sub
@@ -532,7 +539,7 @@ Public Class PFIDEFWriterEngine
             'Check Database connection BEFORE prompt
 
             If Not ConnectDatabase() Then
-                LogEvent(EventLogger.EventSeverity.Error, "Unable to establish database connection to DNS '" _
+                LogEvent(EventLogger.EventSeverity.Failure, "Unable to establish database connection to DNS '" _
                          & moDatabase.DSN & "'. Not performing Import. Retry in 30 seconds" & vbNewLine & "DOCUMENT:" & oIdefDocument.Document)
                 moRouterInput.Suspend(mintRetryDBPeriod)
                 e.IDEFResult = StateRecord.IDEFResults.IDEFonHold
@@ -565,7 +572,7 @@ Public Class PFIDEFWriterEngine
                 If mblnSignatureRequired Then
 
                     'Check for Signature
-                    If Signature.ReceptionFlags.Denied = moIDEFStateManager.CheckClientID(e.ClientID) Then ' State = Good Check ClientID
+                    If Signature.ReceptionFlags.Decline = moIDEFStateManager.CheckClientID(e.ClientID) Then ' State = Good Check ClientID
                         e.State = StateRecord.States.PartnerDeclined
                         ' return acviyt to a retry status
                         e.IDEFResult = StateRecord.IDEFResults.IDEFonHold
@@ -690,9 +697,12 @@ Public Class PFIDEFWriterEngine
                         End If
 
                     Case Else
-                        LogEvent(EventLogger.EventSeverity.Error, "Received unsupported IDEF document type: " _
+                        LogEvent(EventLogger.EventSeverity.Failure, "Received unsupported IDEF document type: " _
                                 & oIdefDocument.IDEFType.ToString _
                                 & ".Sending IDEF to Errors folder" & vbNewLine & "DOCUMENT:" & vbNewLine & oIdefDocument.Document)
+                        e.IDEFResult = StateRecord.IDEFResults.IDEFErrors
+                        e.ErrorMessage = "Unsupported IDEF document type: " & oIdefDocument.IDEFType
+                        Exit Sub
                 End Select
 
                 If Not oIdefDocument Is Nothing Then
@@ -714,7 +724,7 @@ Public Class PFIDEFWriterEngine
         Catch ex As Exception
             ' Any exception here leaves the document on hold for retry rather than sending it to
             ' errors.
-            LogEvent(EventLogger.EventSeverity.Error, "Unexpected Error: " & ex.Message & vbNewLine & "DOCUMENT:" & oIdefDocument.Document)
+            LogEvent(EventLogger.EventSeverity.Failure, "Unexpected Error: " & ex.Message & vbNewLine & "DOCUMENT:" & oIdefDocument.Document)
             e.IDEFResult = StateRecord.IDEFResults.IDEFonHold
             e.ErrorMessage = "Unexpected failure in Writer"
         End Try
@@ -832,24 +842,24 @@ Public Class PFIDEFWriterEngine
         ' Reset so a previous document's retry decision cannot carry over.
         Me.mblnRetryMDIDoc = False
         Try
-            LogEvent(EventLogger.EventSeverity.Info, "Loading XML data into Subgroup Object...")
+            LogEvent(EventLogger.EventSeverity.Information, "Loading XML data into Subgroup Object...")
             oMDISubGroup.LoadXMLString(oIDefDoc.Document)
         Catch ex As Exception
             mstrErrorReason = "Error loading XML data"
-            LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason & vbNewLine & ex.Message)
             oMDISubGroup = Nothing
             Return False
         End Try
 
         Try
-            LogEvent(EventLogger.EventSeverity.Info, "Processing XML for Prompting Data...")
+            LogEvent(EventLogger.EventSeverity.Information, "Processing XML for Prompting Data...")
             oPromptProcessor = New MDIPromptProcessor(moConfiguration.ConfigurationName, moParentForm)
             ' Resolve returns the subgroup that is saved, replacing the loaded object.
             oMDISubGroup = oPromptProcessor.Resolve(oMDISubGroup, moDatabase)
             oPromptProcessor = Nothing
         Catch ex As Exception
             mstrErrorReason = "Error processing Prompt Data"
-            LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason & vbNewLine & ex.Message)
             oPromptProcessor = Nothing
             oMDISubGroup = Nothing
             Me.mblnRetryMDIDoc = ValidateRetryCount(oIDefDoc)
@@ -861,20 +871,20 @@ Public Class PFIDEFWriterEngine
             If moDatabase.IsConnected = False Then
                 ' A dropped connection is always retried, without consulting the history.
                 mstrErrorReason = "Database not connected!"
-                LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason)
+                LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason)
                 oMDISubGroup = Nothing
                 mblnRetryMDIDoc = True
                 Return False
             End If
 
-            LogEvent(EventLogger.EventSeverity.Info, "Preparing Subgroup Writer...")
+            LogEvent(EventLogger.EventSeverity.Information, "Preparing Subgroup Writer...")
             oSubGroupWriter = New SubgroupWriter
             oSubGroupWriter.Database = moDatabase
 
-            LogEvent(EventLogger.EventSeverity.Info, "Saving MDI via the Subgroup Writer...")
+            LogEvent(EventLogger.EventSeverity.Information, "Saving MDI via the Subgroup Writer...")
             If oSubGroupWriter.Save(oMDISubGroup) = False Then
                 mstrErrorReason = "Save Error: " & oSubGroupWriter.ErrorDescription
-                LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason)
+                LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason)
                 oSubGroupWriter = Nothing
                 oMDISubGroup = Nothing
                 mblnRetryMDIDoc = ValidateRetryCount(oIDefDoc)
@@ -882,7 +892,7 @@ Public Class PFIDEFWriterEngine
             End If
         Catch ex As Exception
             mstrErrorReason = "Error writing subgroup!"
-            LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason & vbNewLine & ex.Message)
             mblnRetryMDIDoc = ValidateRetryCount(oIDefDoc)
             Return False
         End Try
@@ -903,11 +913,11 @@ Public Class PFIDEFWriterEngine
         Dim oProcessEvent As New IDEF.Toolkit.ProcessEvent.EventInformation
 
         Try
-            LogEvent(EventLogger.EventSeverity.Info, "Loading XML data into ProcessEvent Object...")
+            LogEvent(EventLogger.EventSeverity.Information, "Loading XML data into ProcessEvent Object...")
             oProcessEvent.LoadXMLString(oIdefDoc.Document)
         Catch ex As Exception
             mstrErrorReason = "Error loading XML data"
-            LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason & vbNewLine & ex.Message)
             Return False
         End Try
 
@@ -915,20 +925,20 @@ Public Class PFIDEFWriterEngine
             ' Ensure Database Connection was not lost
             If moDatabase.IsConnected = False Then
                 mstrErrorReason = "Database not connected!"
-                LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason)
+                LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason)
                 Return False
             End If
 
-            LogEvent(EventLogger.EventSeverity.Info, "Preparing ProcessEvent Writer...")
+            LogEvent(EventLogger.EventSeverity.Information, "Preparing ProcessEvent Writer...")
             oProcessEventWriter = New ProFicient.PF4Support.ProcessEvent.Writer
             oProcessEventWriter.Database = moDatabase
 
-            LogEvent(EventLogger.EventSeverity.Info, "Saving ProcessEvent via the ProcessEvent Writer...")
+            LogEvent(EventLogger.EventSeverity.Information, "Saving ProcessEvent via the ProcessEvent Writer...")
             ' This writer's Save returns a number. 0 means the save failed, and StatusDescription
             ' holds the reason.
             If oProcessEventWriter.Save(oProcessEvent) = 0 Then
                 mstrErrorReason = "Save Error: " & oProcessEventWriter.StatusDescription
-                LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason)
+                LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason)
                 oProcessEventWriter = Nothing
                 oProcessEvent = Nothing
                 Return False
@@ -936,7 +946,7 @@ Public Class PFIDEFWriterEngine
 
         Catch ex As Exception
             mstrErrorReason = "Error writing ProcessEvent!"
-            LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason & vbNewLine & ex.Message)
             Return False
         End Try
 
@@ -953,11 +963,11 @@ Public Class PFIDEFWriterEngine
         Dim oSampleWriter As ProFicient.PF4Support.SamplingRequirement.Writer
 
         Try
-            LogEvent(EventLogger.EventSeverity.Info, "Loading XML data into SamplingRequirement Object...")
+            LogEvent(EventLogger.EventSeverity.Information, "Loading XML data into SamplingRequirement Object...")
             oSample.LoadXMLString(oIdefDoc.Document)
         Catch ex As Exception
             mstrErrorReason = "Error loading XML data"
-            LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason & vbNewLine & ex.Message)
             Return False
         End Try
 
@@ -965,19 +975,19 @@ Public Class PFIDEFWriterEngine
             ' Ensure Database Connection was not lost
             If moDatabase.IsConnected = False Then
                 mstrErrorReason = "Database not connected!"
-                LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason)
+                LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason)
                 Return False
             End If
 
-            LogEvent(EventLogger.EventSeverity.Info, "Preparing Subgroup Writer...")
+            LogEvent(EventLogger.EventSeverity.Information, "Preparing Subgroup Writer...")
             oSampleWriter = New ProFicient.PF4Support.SamplingRequirement.Writer
             oSampleWriter.Database = moDatabase
 
-            LogEvent(EventLogger.EventSeverity.Info, "Saving SamplingRequirement via the SamplingRequirement Writer...")
+            LogEvent(EventLogger.EventSeverity.Information, "Saving SamplingRequirement via the SamplingRequirement Writer...")
             ' As with the ProcessEvent writer, 0 from Save means failure.
             If oSampleWriter.Save(oSample) = 0 Then
                 mstrErrorReason = "Save Error: " & oSampleWriter.StatusDescription
-                LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason)
+                LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason)
                 oSampleWriter = Nothing
                 oSample = Nothing
                 Return False
@@ -985,7 +995,7 @@ Public Class PFIDEFWriterEngine
         Catch ex As Exception
             mstrErrorReason = "Error writing SamplingRequirement!"
 
-            LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason & vbNewLine & ex.Message)
 
             'Check to see if the document had retried 5 times. If so Fail the doc
             mblnRetryMDIDoc = ValidateRetryCount(oIdefDoc)
@@ -1005,11 +1015,11 @@ Public Class PFIDEFWriterEngine
         Dim oSpecLimit As New IDEF.Toolkit.SpecificationLimits.Limit
 
         Try
-            LogEvent(EventLogger.EventSeverity.Info, "Loading XML data into SpecLimit Object...")
+            LogEvent(EventLogger.EventSeverity.Information, "Loading XML data into SpecLimit Object...")
             oSpecLimit.LoadXMLString(oIdefDoc.Document)
         Catch ex As Exception
             mstrErrorReason = "Error loading XML data"
-            LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason & vbNewLine & ex.Message)
             Return False
         End Try
 
@@ -1017,20 +1027,20 @@ Public Class PFIDEFWriterEngine
             ' Ensure Database Connection was not lost
             If moDatabase.IsConnected = False Then
                 mstrErrorReason = "Database not connected!"
-                LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason)
+                LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason)
                 Return False
             End If
 
-            LogEvent(EventLogger.EventSeverity.Info, "Preparing ProcessEvent Writer...")
+            LogEvent(EventLogger.EventSeverity.Information, "Preparing ProcessEvent Writer...")
             oSpecLimitWriter = New ProFicient.PF4Support.SpecificationLimit.Writer
             oSpecLimitWriter.Database = moDatabase
 
-            LogEvent(EventLogger.EventSeverity.Info, "Saving SpecLimit via the SpecLimit Writer...")
+            LogEvent(EventLogger.EventSeverity.Information, "Saving SpecLimit via the SpecLimit Writer...")
             ' 0 from Save means failure. The writer is disposed both here and after a successful
             ' save.
             If oSpecLimitWriter.Save(oSpecLimit) = 0 Then
                 mstrErrorReason = "Save Error: " & oSpecLimitWriter.StatusDescription
-                LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason)
+                LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason)
                 oSpecLimitWriter.Dispose()
                 oSpecLimitWriter = Nothing
                 Return False
@@ -1038,7 +1048,7 @@ Public Class PFIDEFWriterEngine
 
         Catch ex As Exception
             mstrErrorReason = "Error writing Specification Limit!"
-            LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason & vbNewLine & ex.Message)
             Return False
         End Try
 
@@ -1078,7 +1088,7 @@ Public Class PFIDEFWriterEngine
             strTemp = oIdefDoc.Document
             oSampleRequest.LoadXMLString(strTemp)
         Catch ex As Exception
-            LogEvent(EventLogger.EventSeverity.Error, "Exception in oSampleRequest.LoadXMLString: " & oIdefDoc.ToString & " Exception: " & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, "Exception in oSampleRequest.LoadXMLString: " & oIdefDoc.ToString & " Exception: " & ex.Message)
             mstrErrorReason = ex.Message
             Return False
         End Try
@@ -1087,12 +1097,12 @@ Public Class PFIDEFWriterEngine
             ' This Save returns a Boolean, and no connection check is made first. The failure text
             ' is the writer's ErrorDescription or the raw exception message.
             If Not oSampleReqWriter.Save(oSampleRequest) Then
-                LogEvent(EventLogger.EventSeverity.Error, "Error Saving Sample Request. ErrorCode =  - " & oSampleReqWriter.ErrorDescription)
+                LogEvent(EventLogger.EventSeverity.Failure, "Error Saving Sample Request. ErrorCode =  - " & oSampleReqWriter.ErrorDescription)
                 mstrErrorReason = oSampleReqWriter.ErrorDescription
                 Return False
             End If
         Catch ex As Exception
-            LogEvent(EventLogger.EventSeverity.Error, "Exception in oSampleRequestWriter.save. " & oIdefDoc.ToString & " Exception: " & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, "Exception in oSampleRequestWriter.save. " & oIdefDoc.ToString & " Exception: " & ex.Message)
             mstrErrorReason = ex.Message
             Return False
         End Try
@@ -1106,11 +1116,11 @@ Public Class PFIDEFWriterEngine
         Dim oEmployeeWriter As ProFicient.PF4Support.EmployeeSecurity.Writer
 
         Try
-            LogEvent(EventLogger.EventSeverity.Info, "Loading XML data into EmployeeSecurity Object...")
+            LogEvent(EventLogger.EventSeverity.Information, "Loading XML data into EmployeeSecurity Object...")
             oEmployeeSecurity.LoadXMLString(oIdefDoc.Document)
         Catch ex As Exception
             mstrErrorReason = "Error loading XML data"
-            LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason & vbNewLine & ex.Message)
             Return False
         End Try
 
@@ -1118,25 +1128,25 @@ Public Class PFIDEFWriterEngine
             ' Ensure Database Connection was not lost
             If moDatabase.IsConnected = False Then
                 mstrErrorReason = "Database not connected!"
-                LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason)
+                LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason)
                 Return False
             End If
 
-            LogEvent(EventLogger.EventSeverity.Info, "Preparing Subgroup Writer...")
+            LogEvent(EventLogger.EventSeverity.Information, "Preparing Subgroup Writer...")
             oEmployeeWriter = New ProFicient.PF4Support.EmployeeSecurity.Writer
             oEmployeeWriter.Database = moDatabase
 
-            LogEvent(EventLogger.EventSeverity.Info, "Saving EmployeeSecurity via the SamplingRequirement Writer...")
+            LogEvent(EventLogger.EventSeverity.Information, "Saving EmployeeSecurity via the SamplingRequirement Writer...")
             If oEmployeeWriter.Save(oEmployeeSecurity) = 0 Then
                 mstrErrorReason = "Save Error: " & oEmployeeWriter.StatusDescription
-                LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason)
+                LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason)
                 oEmployeeWriter = Nothing
                 oEmployeeSecurity = Nothing
                 Return False
             End If
         Catch ex As Exception
             mstrErrorReason = "Error writing EmployeeSecurity!"
-            LogEvent(EventLogger.EventSeverity.Error, mstrErrorReason & vbNewLine & ex.Message)
+            LogEvent(EventLogger.EventSeverity.Failure, mstrErrorReason & vbNewLine & ex.Message)
             mblnRetryMDIDoc = ValidateRetryCount(oIdefDoc)
             Return False
         End Try
@@ -1156,7 +1166,7 @@ Public Class PFIDEFWriterEngine
         ' First records the reader's reported state as the partner state. It then overwrites
         ' e.State with this writer's own owner state, downgraded to PartnerDeclined when a
         ' required signature is denied for e.ClientID.
-        LogEvent(EventLogger.EventSeverity.Info, "WriterEngine: Reader reported a State Change to [" & e.State.ToString & "]")
+        LogEvent(EventLogger.EventSeverity.Information, "WriterEngine: Reader reported a State Change to [" & e.State.ToString & "]")
 
         'Check for the States
         If moIDEFStateManager Is Nothing Then moIDEFStateManager = New IDEFStateManager(moDatabase)
@@ -1167,9 +1177,9 @@ Public Class PFIDEFWriterEngine
                 moStatusEngine.SetSuppressionState(StatusEngine.SuppressionStates.Suppressed)
                 LogEvent(EventLogger.EventSeverity.Warning, "Partner State = Suppressed")
             Case StateRecord.States.PartnerReady
-                moIDEFStateManager.PartnerState = IDEFStateManager.States.Good
+                moIDEFStateManager.PartnerState = IDEFStateManager.States.Unsuppressed
                 moStatusEngine.SetSuppressionState(StatusEngine.SuppressionStates.Ready)
-                LogEvent(EventLogger.EventSeverity.Info, "Partner state = unsuppressed")
+                LogEvent(EventLogger.EventSeverity.Information, "Partner state = unsuppressed")
         End Select
 
         Select Case moIDEFStateManager.OwnerState
@@ -1177,15 +1187,15 @@ Public Class PFIDEFWriterEngine
                 e.State = StateRecord.States.Suppressed
                 moStatusEngine.SetSuppressionState(StatusEngine.SuppressionStates.Suppressed)
                 LogEvent(EventLogger.EventSeverity.Warning, "Owner State = Suppressed")
-            Case IDEFStateManager.States.Good
+            Case IDEFStateManager.States.Unsuppressed
                 moStatusEngine.SetSuppressionState(StatusEngine.SuppressionStates.Ready)
                 e.State = StateRecord.States.PartnerReady
-                LogEvent(EventLogger.EventSeverity.Info, "Owner State = Unsuppressed")
+                LogEvent(EventLogger.EventSeverity.Information, "Owner State = Unsuppressed")
                 If mblnSignatureRequired = False Then Exit Sub
-                If moIDEFStateManager.CheckClientID(e.ClientID) = Signature.ReceptionFlags.Denied Then
+                If moIDEFStateManager.CheckClientID(e.ClientID) = Signature.ReceptionFlags.Decline Then
                     e.State = StateRecord.States.PartnerDeclined
                     moStatusEngine.SetSuppressionState(StatusEngine.SuppressionStates.ReaderDeclined)
-                    LogEvent(EventLogger.EventSeverity.Info, "Owner State = declined")
+                    LogEvent(EventLogger.EventSeverity.Information, "Owner State = declined")
                 End If
         End Select
     End Sub

@@ -239,7 +239,7 @@ Public Class frmEngineConfiguration
 
       Catch ex As Exception
 
-         LogEvent(Diagnostics.EventLogger.EventSeverity.High, "Exception in connecting to DSN" & moConfiguration.DSN & _
+         LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, "Exception in connecting to DSN" & moConfiguration.DSN & _
             ": " & ex.ToString)
 
       Finally

@@ -98,7 +98,7 @@ Public Class DescriptorDialog
 
         'Create dialog title
         If DialogTitle = "" Then DialogTitle = moLanguage.Text("95|Descriptor: ") & _
-                moLanguage.Text("339|Edit") & " (" & DescDat.Name & ")"
+                moLanguage.Text("339|Edit") & " (" & CType(DescDat, quameTo.DescDat).Name & ")"
 
         'Show properties dialog
         Return ShowPropertiesDialog(Form)
@@ -401,7 +401,7 @@ Public Class DescriptorDialog
     ''' <summary>
     ''' Location filtering is never offered for descriptors.
     ''' </summary>
-    Friend ReadOnly Property AllowFilterByLocation() As Boolean
+    Friend ReadOnly Property AllowFilterByLocation() As Boolean Implements dlgListSelect1_Callback.AllowFilterByLocation
         Get
             Return False
         End Get

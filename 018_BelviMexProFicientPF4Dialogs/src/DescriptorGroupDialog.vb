@@ -62,7 +62,7 @@ Public Class DescriptorGroupDialog
 			Throw New PF4DialogExceptions.InvalidItemException
 		End If
 		If DialogTitle = "" Then
-			DialogTitle = moLanguage.Text("94|Descriptor Group: ") & moLanguage.Text("339|Edit") & " (" & DescGrp.Name & ")"
+			DialogTitle = moLanguage.Text("94|Descriptor Group: ") & moLanguage.Text("339|Edit") & " (" & CType(DescGrp, BelviMex.Interop.quameTo.DescGrp).Name & ")"
 		End If
 		Return ShowPropertiesDialog(Form)
 	End Function

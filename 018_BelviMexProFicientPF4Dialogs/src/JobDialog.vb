@@ -404,7 +404,7 @@ Public Class JobDialog
     moSelectionDialog.mnuRefresh.PerformClick()
   End Sub
 
-  Friend ReadOnly Property AllowFilterByLocation() As Boolean
+  Friend ReadOnly Property AllowFilterByLocation() As Boolean Implements dlgListSelect1_Callback.AllowFilterByLocation
     Get
       Return True
     End Get

@@ -96,7 +96,7 @@ Public Class JobGroupDialog
     ' lookup gives back Jbgp 0.
     If CType(JobGrp, quameTo.JobGrp).Jbgp = 0 Then Throw New PF4DialogExceptions.InvalidItemException()
 
-    If DialogTitle = "" Then DialogTitle = moLanguage.Text("89|Job Group: ") & moLanguage.Text("339|Edit") & " (" & JobGrp.Name & ")"
+    If DialogTitle = "" Then DialogTitle = moLanguage.Text("89|Job Group: ") & moLanguage.Text("339|Edit") & " (" & CType(JobGrp, quameTo.JobGrp).Name & ")"
 
     Return ShowPropertiesDialog(Form)
 

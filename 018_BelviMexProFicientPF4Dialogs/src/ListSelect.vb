@@ -32,5 +32,6 @@ Friend Interface dlgListSelect1_Callback
     Sub FilterByGroup(ByVal SelecterdID As Integer)
     Sub FilterByLocation(ByVal SelectedID As Integer)
     Sub FilterByNone()
+    ReadOnly Property AllowFilterByLocation() As Boolean
 
 End Interface

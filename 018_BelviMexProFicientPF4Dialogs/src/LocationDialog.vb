@@ -802,7 +802,7 @@ Public Class LocationDialog
 					' The new key is read back from the child dialog's Location after the add,
 					' and the tree is then rebuilt so the new entry can be selected.
 					moSelectionDialog.SelectedID = CType(NewLocationDialog.Location, CoInf).Co
-					moSelectionDialog.SelectionType = dlgLocationSelect.LocationTypes.Co
+					moSelectionDialog.SelectedType = dlgLocationSelect.LocationTypes.Co
 					moSelectionDialog.mnuRefresh.PerformClick()
 				End If
 
@@ -1151,7 +1151,7 @@ Public Class LocationDialog
 		' If the user is editing the current object, and they want to
 		' change its name, make sure that the new name is not a duplicate
            If ((menumAction = ActionType.AddItem) OrElse _
-             (StrComp(CType(moLocation, Interop.quameTo.PrcsUnt).Name, moProperties1.txtName.Text, CompareMethod.Text) <> 0)) AndAlso DatabaseSupport.ResolvePrcsUnt(moDatabase, CInt(moProperties1.txtName.Text)).Prut <> 0 Then
+             (StrComp(CType(moLocation, Interop.quameTo.PrcsUnt).Name, moProperties1.txtName.Text, CompareMethod.Text) <> 0)) AndAlso DatabaseSupport.ResolvePrcsUnt(moDatabase, moProperties1.txtName.Text, oParent.Area).Prut <> 0 Then
                ' Put up a dialog box and stay on the page.
                MsgBox(moLanguage.Text("6580|Name already exists: ") & moProperties1.txtName.Text, MsgBoxStyle.Critical, DialogTitle)
                Return False

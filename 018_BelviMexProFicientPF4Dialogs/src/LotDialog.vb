@@ -110,7 +110,7 @@ Public Class LotDialog
 		End If
 
 		If DialogTitle = "" Then
-			DialogTitle = moLanguage.Text("91|Lot: ") & moLanguage.Text("339|Edit") & " (" & PartLot.Name & ")"
+			DialogTitle = moLanguage.Text("91|Lot: ") & moLanguage.Text("339|Edit") & " (" & CType(PartLot, BelviMex.Interop.quameTo.PartLot).Name & ")"
 		End If
 
 		EditItem = ShowPropertiesDialog(Form)
@@ -555,7 +555,7 @@ EditRecord:
 		FilterByNone()
 	End Sub
 
-	Friend ReadOnly Property AllowFilterByLocation() As Boolean
+	Friend ReadOnly Property AllowFilterByLocation() As Boolean Implements dlgListSelect1_Callback.AllowFilterByLocation
 		Get
 			Return True
 		End Get

@@ -104,7 +104,7 @@ Public Class PartDialog
         If CType(PartDat, quameTo.PartDat).Part = 0 Then Throw New PF4DialogExceptions.InvalidItemException
 
         If DialogTitle = "" Then
-            DialogTitle = moLanguage.Text("84|Part: ") & moLanguage.Text("339|Edit") & " (" & PartDat.Name & ")"
+            DialogTitle = moLanguage.Text("84|Part: ") & moLanguage.Text("339|Edit") & " (" & CType(PartDat, quameTo.PartDat).Name & ")"
         End If
 
         Return ShowPropertiesDialog(Form)
@@ -440,7 +440,7 @@ Skip:
 
 #End Region
 
-    Friend ReadOnly Property AllowFilterByLocation As Boolean
+    Friend ReadOnly Property AllowFilterByLocation As Boolean Implements dlgListSelect1_Callback.AllowFilterByLocation
         Get
             Return True
         End Get

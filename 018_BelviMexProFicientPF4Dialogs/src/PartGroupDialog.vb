@@ -78,7 +78,7 @@ Public Class PartGroupDialog
         ' Tasks: 1) set the title; this is done here rather than completed
         '   in the language database so that if the dialog is used in
         '   another language, this can be easily changed
-        If DialogTitle = "" Then DialogTitle = moLanguage.Text("83|Part Group: ") & moLanguage.Text("339|Edit") & " (" & PartGrp.Name & ")"
+        If DialogTitle = "" Then DialogTitle = moLanguage.Text("83|Part Group: ") & moLanguage.Text("339|Edit") & " (" & CType(PartGrp, PartGrp).Name & ")"
 
         ' Tasks: 1) show the properties dialog
         Return ShowPropertiesDialog(Form)

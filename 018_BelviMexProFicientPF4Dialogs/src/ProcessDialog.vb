@@ -67,7 +67,7 @@ Public Class ProcessDialog
             End If
 
             If DialogTitle = "" Then
-                DialogTitle = moLanguage.Text("86|Process: ") & moLanguage.Text("339|Edit") & " (" & PrcsDat.Name & ")"
+                DialogTitle = moLanguage.Text("86|Process: ") & moLanguage.Text("339|Edit") & " (" & CType(PrcsDat, quameTo.PrcsDat).Name & ")"
             End If
         End With
 
@@ -423,7 +423,7 @@ Public Class ProcessDialog
         moSelectionDialog.mnuRefresh.PerformClick()
     End Sub
 
-    Friend ReadOnly Property AllowFilterByLocation() As Boolean
+    Friend ReadOnly Property AllowFilterByLocation() As Boolean Implements dlgListSelect1_Callback.AllowFilterByLocation
         Get
             Return True
         End Get

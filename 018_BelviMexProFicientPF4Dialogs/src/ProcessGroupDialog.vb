@@ -60,7 +60,7 @@ Public Class ProcessGroupDialog
         End If
 
         If DialogTitle = "" Then
-            DialogTitle = moLanguage.Text("85|Process Group: ") & moLanguage.Text("339|Edit") & " (" & PrcsGrp.Name & ")"
+            DialogTitle = moLanguage.Text("85|Process Group: ") & moLanguage.Text("339|Edit") & " (" & CType(PrcsGrp, PrcsGrp).Name & ")"
         End If
         Return ShowPropertiesDialog(Form)
     End Function

@@ -500,7 +500,11 @@ Partial Public Class Prompter
             ' When entry is required, closing is refused until OK was clicked with every item
             ' filled. The window flashes, beeps, and focus jumps to the first empty item. This
             ' also blocks the caption X and Alt+F4.
-            FlashWindow(Me.Handle, 1)
+            ' Without user32 (not Windows) the caption does not flash; the close is refused all the same.
+            Try
+                FlashWindow(Me.Handle, 1)
+            Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+            End Try
             e.Cancel = True
             Beep()
             Return
@@ -1016,6 +1020,46 @@ Partial Public Class Prompter
         Return Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\BelviMex International\Settings\" & "DORVERIO_" & mstrApplicationId & "_PromptHistory.xml"
 
     End Function
+
+    ''' <summary>
+    ''' Places the form on its screen's working area (the primary screen's with KeepOnPrimary).
+    ''' On the first layout the last position is restored when RestoreLastPosition is set and the
+    ''' anchors are not locked; otherwise Center, or the Left/Right/Top/Bottom edges, place it.
+    ''' With locked anchors and no alignment the form returns to where it was first laid out.
+    ''' </summary>
+    Private Sub AnchorDialog()
+        Dim oArea As Rectangle
+        Dim eAlignment As Alignments = Me.moPrompterConfiguration.Alignment
+        Dim oLocation As Point = Me.Location
+
+        If (eAlignment And Alignments.KeepOnPrimary) = Alignments.KeepOnPrimary Then
+            oArea = Screen.PrimaryScreen.WorkingArea
+        Else
+            oArea = Screen.GetWorkingArea(Me)
+        End If
+
+        If Me.mblnInitialized = False And Me.moPrompterConfiguration.RestoreLastPosition And Not Me.moPrompterConfiguration.LockDialogAnchors Then
+            oLocation = New Point(Me.moPrompterConfiguration.LastUsedLeft, Me.moPrompterConfiguration.LastUsedTop)
+        ElseIf (eAlignment And Alignments.Center) = Alignments.Center Then
+            oLocation = New Point(oArea.Left + (oArea.Width - Me.Width) \ 2, oArea.Top + (oArea.Height - Me.Height) \ 2)
+        ElseIf (eAlignment And (Alignments.Left Or Alignments.Right Or Alignments.Top Or Alignments.Bottom)) <> Alignments.None Then
+            If (eAlignment And Alignments.Left) = Alignments.Left Then oLocation.X = oArea.Left
+            If (eAlignment And Alignments.Right) = Alignments.Right Then oLocation.X = oArea.Right - Me.Width
+            If (eAlignment And Alignments.Top) = Alignments.Top Then oLocation.Y = oArea.Top
+            If (eAlignment And Alignments.Bottom) = Alignments.Bottom Then oLocation.Y = oArea.Bottom - Me.Height
+        ElseIf Me.mblnInitialized And Me.moPrompterConfiguration.LockDialogAnchors Then
+            oLocation = moStartingBounds.Location
+        End If
+
+        If (eAlignment And Alignments.KeepOnPrimary) = Alignments.KeepOnPrimary Then
+            oLocation.X = Math.Max(oArea.Left, Math.Min(oLocation.X, oArea.Right - Me.Width))
+            oLocation.Y = Math.Max(oArea.Top, Math.Min(oLocation.Y, oArea.Bottom - Me.Height))
+        End If
+        If Me.Location <> oLocation Then Me.Location = oLocation
+
+        ' The bounds of the first layout are what LockDialogSize and LockDialogAnchors hold to.
+        If Me.mblnInitialized = False Then moStartingBounds = Me.Bounds
+    End Sub
 
     ''' <summary>
     ''' Saved only on OK.

@@ -150,7 +150,7 @@ Partial Class PromptingPropertiesControl
         '
         'ctlPositioner
         '
-        Me.ctlPositioner.Alignment = BelviMex.ProFicient.Prompter.Alignments.None
+        Me.ctlPositioner.Alignment = BelviMex.ProFicient.PF4Dialogs.Prompter.Alignments.None
         Me.ctlPositioner.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.ctlPositioner.Location = New System.Drawing.Point(144, 75)
         Me.ctlPositioner.Name = "ctlPositioner"

@@ -76,7 +76,7 @@ Public Class ShiftDialog
         End If
 
         If DialogTitle = "" Then
-            DialogTitle = moLanguage.Text("93|Shift: ") & moLanguage.Text("339|Edit") & " (" & ShftDat.Name & ")"
+            DialogTitle = moLanguage.Text("93|Shift: ") & moLanguage.Text("339|Edit") & " (" & CType(ShftDat, Interop.quameTo.ShftDat).Name & ")"
         End If
 
         Return ShowPropertiesDialog(Form)
@@ -321,7 +321,7 @@ Public Class ShiftDialog
         moSelectionDialog.mnuRefresh.PerformClick()
     End Sub
 
-    Friend ReadOnly Property AllowFilterByLocation() As Boolean
+    Friend ReadOnly Property AllowFilterByLocation() As Boolean Implements dlgListSelect1_Callback.AllowFilterByLocation
         Get
             Return False
         End Get

@@ -47,7 +47,7 @@ Public Class ShiftGroupDialog
         If Shgp <> 0 Then ShftGrp = DatabaseSupport.ResolveShftGrp(moDatabase, Shgp)
         ' With Shgp 0, the group already held by this dialog is edited, and it must have a key.
         If CType(ShftGrp, ShftGrp).Shgp = 0 Then Throw New PF4DialogExceptions.InvalidItemException
-        If DialogTitle = "" Then DialogTitle = moLanguage.Text("92|Shift Group: ") & moLanguage.Text("339|Edit") & " (" & ShftGrp.Name & ")"
+        If DialogTitle = "" Then DialogTitle = moLanguage.Text("92|Shift Group: ") & moLanguage.Text("339|Edit") & " (" & CType(ShftGrp, ShftGrp).Name & ")"
         Return ShowPropertiesDialog(Form)
     End Function
 

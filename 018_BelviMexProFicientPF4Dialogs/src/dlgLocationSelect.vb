@@ -287,10 +287,13 @@ Friend Class dlgLocationSelect
     Private Sub mnuRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRefresh.Click
 
         ' SelectedType/SelectedID survive the reload, so the previous selection is restored if it
-        ' still exists.
+        ' still exists. They are kept aside, as rebuilding the tree may select another node
+        ' (Mono's TreeView selects the last node added after the selected one was cleared).
+        Dim eSelectedType As LocationTypes = Me.SelectedType
+        Dim intSelectedID As Integer = Me.SelectedID
         Me.tvwList.Nodes.Clear()
         moCallback.Refresh()
-        SelectCategory(Me.SelectedType, Me.SelectedID)
+        SelectCategory(eSelectedType, intSelectedID)
 
     End Sub
 
