@@ -129,12 +129,7 @@ Module DialogSupport
                     colnum = 0
             End Select
             '/* Get the handle to the Listview Header */
-            ' Without user32 (not Windows) the header keeps no arrow; the sort itself still runs.
-            Try
-                headerHandle = SendMessage(lvwSites.Handle, LVM_GETHEADER, 0, 0)
-            Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
-                Return
-            End Try
+            headerHandle = SendMessage(lvwSites.Handle, LVM_GETHEADER, 0, 0)
             '/* Populate the LVColumn struct */
             col.mask = LVCF_FMT Or LVCF_IMAGE
             ' The bitmap-on-right flag is always added, so Ascending gives &H400 + &H1000 = &H1400

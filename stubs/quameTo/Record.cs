@@ -101,7 +101,11 @@ namespace BelviMex.Interop.quameTo
         {
             DataSourceStore store = StoreOrNull(DB);
             if (store == null) return false;
-            return store.Run(data => Insert(Table(data), values, Options), true);
+            bool added = store.Run(data => Insert(Table(data), values, Options), true);
+            // The new key and dates show in the current row as well.
+            if (added && current >= 0 && current < records.Count)
+                foreach (KeyValuePair<string, object> value in values) records[current][value.Key] = value.Value;
+            return added;
         }
 
         public bool AddBuffer(Database DB, DatabaseAddConstants Options)
@@ -118,6 +122,9 @@ namespace BelviMex.Interop.quameTo
             DataSourceStore store = StoreOrNull(DB);
             if (store == null) return false;
             string[] updated = fields.Where(f => (flags[f.Name] & SQLFlagConstants.UpdateField) != 0).Select(f => f.Name).ToArray();
+            // With no field flagged UpdateField, every field that selects nothing is written.
+            if (updated.Length == 0)
+                updated = fields.Where(f => ((int)flags[f.Name] & ComparisonMask) == 0 && f.Name != TransactionTime).Select(f => f.Name).ToArray();
             store.Run(data =>
             {
                 bool stamped = fields.Any(f => f.Name == TransactionTime) && !updated.Contains(TransactionTime);
@@ -261,9 +268,11 @@ namespace BelviMex.Interop.quameTo
             return value is T typed ? typed : (T)Convert.ChangeType(value, typeof(T), System.Globalization.CultureInfo.InvariantCulture);
         }
 
+        // The fields are the current row of the record set: a change shows there too.
         protected void SetField(string name, object value)
         {
             values[name] = value;
+            if (current >= 0 && current < records.Count) records[current][name] = value;
         }
 
         protected SQLFlagConstants GetFlag(string name)
