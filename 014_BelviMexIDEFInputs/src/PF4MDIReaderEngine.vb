@@ -35,6 +35,7 @@ Public Class PF4MDIReaderEngine
     Private mdatNextImportTime As DateTime
     Private mdatBatchTime As DateTime
     Private moThreadLock As Object
+    Private ReadOnly moStateLock As New Object
     Private mblnInIDEFDocumentAvailable As Boolean
     Private mblnInProcessTimer As Boolean
     Private WithEvents mtmrStatusRefresh As System.Timers.Timer
@@ -453,12 +454,15 @@ Public Class PF4MDIReaderEngine
 
         ' Created lazily here or in the process timer, whichever runs first. Assigning the
         ' WithEvents field hooks OwnerStateChanged.
+        ' The process timer may be making the state manager at the same time.
+        SyncLock moStateLock
         If moIDEFStateManager Is Nothing Then
             moIDEFStateManager = New IDEFStateManager(moDatabase)
 
             moIDEFStateManager.GUID = moConfiguration.GUID
             moIDEFStateManager.EnableEvents = mblnEnabled
         End If
+        End SyncLock
 
         Try
             Select Case e.State
@@ -570,11 +574,13 @@ Public Class PF4MDIReaderEngine
                     Exit Sub
                 End If
 
+                SyncLock moStateLock
                 If moIDEFStateManager Is Nothing Then
                     moIDEFStateManager = New IDEFStateManager(moDatabase)
                     moIDEFStateManager.GUID = moConfiguration.GUID
                     moIDEFStateManager.EnableEvents = mblnEnabled
                 End If
+                End SyncLock
 
                 ' Only Suppressed skips the pass. Declined falls through to Case Else and the pass
                 ' continues.
