@@ -226,8 +226,9 @@ Public Class PF4MDIReaderEngine
             ' A new UDI reader replaces the old one on every set. SetParentWriter is repeated
             ' because SetParent may have run earlier, when there was no reader to pass the writer
             ' to.
-            moUDIReader = New UDIReader(moConfiguration, moConfiguration.StorePath)
+            moUDIReader = New UDIReader(moConfiguration, moConfiguration.StorePath, moConfiguration.ClientID)
             moUDIReader.TableSuppressions = moConfiguration.TableSuppressions
+            moUDIReader.RouteByID = moConfiguration.RouteByID
             moUDIReader.EventLogger = moEventLogger
             moUDIReader.StatusEngine = moStatusEngine
             moUDIReader.SetParentWriter(moParentWriter)
@@ -1104,12 +1105,12 @@ Public Class PF4MDIReaderEngine
             End If
 
             moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, _
-                                   "Selecting SgrpInf records with time GE '" & idatSourceTime.ToString() & "'", False)
+                                   "Selecting SgrpInf records with time GT '" & idatSourceTime.ToString() & "'", False)
 
             SgrpInf_.Trtm = idatSourceTime
-            ' GT plus EQ selects Trtm at or after the watermark, so records at exactly the saved
-            ' time are selected again on the next pass.
-            SgrpInf_.TrtmFlag = CType(quameTo.SQLFlagConstants.WhereGreater + quameTo.SQLFlagConstants.WhereEqual + _
+            ' Only records written after the watermark, the time of the last record sent, are
+            ' selected, so a pass sends only what changed since the previous one.
+            SgrpInf_.TrtmFlag = CType(quameTo.SQLFlagConstants.WhereGreater + _
                                    quameTo.SQLFlagConstants.OrderByAscending, quameTo.SQLFlagConstants)
             SgrpInf_.SgrpFlag = quameTo.SQLFlagConstants.ReturnField
 
@@ -1304,10 +1305,10 @@ Public Class PF4MDIReaderEngine
             End If
 
             moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, _
-                                   "Selecting EvntInf records with time GE '" & idatSourceTime.ToString() & "'", False)
+                                   "Selecting EvntInf records with time GT '" & idatSourceTime.ToString() & "'", False)
 
             EvntInf_.Trtm = idatSourceTime
-            EvntInf_.TrtmFlag = CType(quameTo.SQLFlagConstants.WhereGreater + quameTo.SQLFlagConstants.WhereEqual + _
+            EvntInf_.TrtmFlag = CType(quameTo.SQLFlagConstants.WhereGreater + _
                                    quameTo.SQLFlagConstants.OrderByAscending, quameTo.SQLFlagConstants)
             EvntInf_.EvntFlag = quameTo.SQLFlagConstants.ReturnField
 
@@ -1482,10 +1483,10 @@ Public Class PF4MDIReaderEngine
             End If
 
             moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, _
-                                   "Selecting SmplReq records with time GE '" & idatSourceTime.ToString() & "'", False)
+                                   "Selecting SmplReq records with time GT '" & idatSourceTime.ToString() & "'", False)
 
             SmplReq_.Trtm = idatSourceTime
-            SmplReq_.TrtmFlag = CType(quameTo.SQLFlagConstants.WhereGreater + quameTo.SQLFlagConstants.WhereEqual + _
+            SmplReq_.TrtmFlag = CType(quameTo.SQLFlagConstants.WhereGreater + _
                                    quameTo.SQLFlagConstants.OrderByAscending, quameTo.SQLFlagConstants)
             SmplReq_.SreqFlag = quameTo.SQLFlagConstants.ReturnField
 
@@ -1662,10 +1663,10 @@ Public Class PF4MDIReaderEngine
             End If
 
             moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, _
-                                   "Selecting EmplSec records with time GE '" & idatSourceTime.ToString() & "'", False)
+                                   "Selecting EmplSec records with time GT '" & idatSourceTime.ToString() & "'", False)
 
             EmplSec_.Trtm = idatSourceTime
-            EmplSec_.TrtmFlag = CType(quameTo.SQLFlagConstants.WhereGreater + quameTo.SQLFlagConstants.WhereEqual + _
+            EmplSec_.TrtmFlag = CType(quameTo.SQLFlagConstants.WhereGreater + _
                                    quameTo.SQLFlagConstants.OrderByAscending, quameTo.SQLFlagConstants)
 
             EmplSec_.Empl = 16 ' Limiting to just administrators. 16

@@ -54,9 +54,10 @@ Partial Public Class UDIReader
     ''' <summary>
     ''' Logging level, select offset and battery settings are read from the local machine INI
     ''' only here. Changing them takes effect only for a new instance. The defaults are 1, 2, 10
-    ''' percent and override on.
+    ''' percent and override on. ClientID is the reader's, which its documents carry (By) to the
+    ''' writer's signature check.
     ''' </summary>
-    Public Sub New(ByVal Configuration As IIDEFRouterConfig, ByVal StorePath As String)
+    Public Sub New(ByVal Configuration As IIDEFRouterConfig, ByVal StorePath As String, Optional ByVal ClientID As String = "")
 
         moEventLogger = New BelviMex.Diagnostics.EventLogger()
         ' The component name is also the INI section for LoggingLevelFilter, so changing this
@@ -76,7 +77,7 @@ Partial Public Class UDIReader
         moSettings = New Settings(Configuration.ConfigurationName)
         moTableSuppressions = New TableSuppressions()
 
-        moFileHandler = New FileHandler("")
+        moFileHandler = New FileHandler(ClientID)
         ' CType throws InvalidCastException unless Configuration is a FileConfiguration.
         Dim fc As FileConfiguration = CType(moFileHandler.Configuration, FileConfiguration)
         fc.StorePath = StorePath

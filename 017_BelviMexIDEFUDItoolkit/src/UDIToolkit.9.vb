@@ -23,11 +23,11 @@ Partial Public Class UDIToolkit
 			moiiaSpecLim.Scal = 4
 		End If
 
-		If Node.Attributes.Item("Alarm") IsNot Nothing Then
+		If Node.Attributes("Alarm") IsNot Nothing Then
 			blnAFlagSet = True
 			' Only the exact text "True" counts as an alarm, so "true" or "1" records false. When
 			' the attribute is absent, the alarm bits and mask are left as they were.
-			blnAFlagValue = (Node.Attributes.Item("Alarm").Value = "True")
+			blnAFlagValue = (Node.Attributes("Alarm").Value = "True")
 		End If
 
 		' Field names match regardless of case. Fields other than the keys overwrite, so the last

@@ -131,7 +131,7 @@ namespace BelviMex.Interop.quameTo
                 foreach (DataRow row in Select(Table(data)))
                 {
                     foreach (string name in updated) row[name] = values[name] ?? DBNull.Value;
-                    if (stamped) row[TransactionTime] = DateTime.UtcNow;
+                    if (stamped) row[TransactionTime] = WriteTime();
                 }
                 return true;
             }, updated.Length > 0);
@@ -335,7 +335,8 @@ namespace BelviMex.Interop.quameTo
         }
 
         // Inserts one row: the key gets the next ID unless NoAutomaticID is given with a key of its
-        // own, and Crtm/Edtm/Trtm the current UTC time unless NoAutomaticDate is given or the caller set them.
+        // own, Crtm/Edtm the current UTC time unless NoAutomaticDate is given or the caller set them,
+        // and Trtm, the time of the last write, unless the caller set it.
         private bool Insert(DataTable rows, Dictionary<string, object> record, DatabaseAddConstants options)
         {
             if (key != null)
@@ -347,13 +348,11 @@ namespace BelviMex.Interop.quameTo
                     return false;
                 record[key] = id;
             }
-            if ((options & DatabaseAddConstants.NoAutomaticDate) == 0)
-            {
-                DateTime now = DateTime.UtcNow;
-                foreach (string date in AutomaticDates)
-                    if (record.TryGetValue(date, out object value) && value is DateTime set && set == default(DateTime))
-                        record[date] = now;
-            }
+            DateTime now = WriteTime();
+            foreach (string date in AutomaticDates)
+                if (((options & DatabaseAddConstants.NoAutomaticDate) == 0 || date == TransactionTime)
+                    && record.TryGetValue(date, out object value) && value is DateTime set && set == default(DateTime))
+                    record[date] = now;
             DataRow row = rows.NewRow();
             foreach (FieldSpec field in fields) row[field.Name] = record[field.Name] ?? DBNull.Value;
             rows.Rows.Add(row);
@@ -371,6 +370,14 @@ namespace BelviMex.Interop.quameTo
                 if (field.Type == typeof(DateTime)) column.DateTimeMode = DataSetDateTime.Unspecified;
             }
             return rows;
+        }
+
+        // The time of a write as a date field hands it back (whole milliseconds), so that a row is
+        // selected by the Trtm read from it.
+        private static DateTime WriteTime()
+        {
+            DateTime now = DateTime.UtcNow;
+            return now.AddTicks(-(now.Ticks % TimeSpan.TicksPerMillisecond));
         }
 
         private static DataSourceStore StoreOrNull(Database DB)

@@ -1,3 +1,4 @@
+Imports BelviMex.IDEF.Toolkit
 Imports BelviMex.Interop
 Imports BelviMex.Utility.INI
 Imports Xunit
@@ -27,6 +28,52 @@ Public Class WriterEngineTests
             Assert.Equal(2, lastrErrors.Length)
             Assert.Contains(lastrErrors, Function(lstrFile) RouterHost.ErrorReasons(lstrFile).SequenceEqual({"Error loading XML data"}))
             Assert.Contains(lastrErrors, Function(lstrFile) RouterHost.ErrorReasons(lstrFile).SequenceEqual({"Unsupported IDEF document type: Unknown"}))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The other types, each built from its document model: the MDI document brings the part,
+    ''' process, test, job, lot and employee that the later documents name.
+    ''' </summary>
+    <Fact>
+    Public Sub EachOtherDocumentTypeEndsAsRowsInTheDataSource()
+        Using loHost As New RouterHost
+            Dim loDatabase As quameTo.Database = RouterHost.Connect("Central")
+            Assert.True(New quameTo.SecuInf With {.Name = "Operator"}.Add(loDatabase))
+            Dim loNetwork As New quameTo.NetInf With {.Name = "PLANT"}
+            Assert.True(loNetwork.Add(loDatabase))
+            Assert.True(New quameTo.WkstInf With {.Name = "ST-1", .Net = loNetwork.Net}.Add(loDatabase))
+            loHost.Wire()
+            Dim loSubgroup As New MDI.MDISubgroup With {.PartGroup = "Housings", .Part = "H-100", .ProcessGroup = "Machining", .Process = "Lathe 3",
+                                                        .JobGroup = "Orders", .Job = "J-77", .Lot = "L-5", .Employee = "E12", .DateTimeLocal = New Date(2026, 3, 4, 10, 30, 0)}
+            loSubgroup.Rows.Add().Measurements.Add(loSubgroup.Characteristics.Add("Dimensions", "Diameter", MDI.MDIMeasurementTypes.Variable), 10.1)
+            Dim loEvent As New ProcessEvent.EventInformation With {.Type = ProcessEvent.EventType.General, .Name = "Tool change", .Process = "Lathe 3",
+                                                                   .Part = "H-100", .Test = "Diameter", .Epid = "E12", .TimeUTC = New Date(2026, 3, 4, 11, 0, 0)}
+            Dim loRequirement As New SamplingRequirement.Requirement With {.Name = "Hourly check", .SampleSize = 5, .TargetTime = 3600, .Owner = "E12"}
+            loRequirement.Parts.Add("H-100")
+            loRequirement.Processes.Add("Lathe 3")
+            loRequirement.Tests.Add("Diameter", 1)
+            loRequirement.Descriptors.Add(SamplingRequirement.Requirement.DescriptorTypes.Lot, "H-100", "L-5", 1, 0, 0)
+            For Each loDocument As String In {loSubgroup.GetXMLString(), loEvent.GetXMLString(), loRequirement.GetXMLString(),
+                                              New SampleRequest.Request("H-100", "Lathe 3", "Hourly check", "PLANT", "ST-1").GetXMLString(),
+                                              New SpecificationLimits.Limit With {.PartGroup = "Housings", .Part = "H-100", .TestGroup = "Dimensions", .Test = "Diameter",
+                                                                                  .TestType = SpecificationLimits.TestTypes.Variable, .Lsl = 9.5, .Usl = 10.5}.GetXMLString(),
+                                              New EmployeeSecurity.SecurityInformation With {.Epid = "E12", .Role = "Operator", .Code = "jdoe", .Pwd = "hashed"}.GetXMLString()}
+                Assert.True(loHost.Reader.CreateIDEFDocument(loDocument))
+            Next
+            loHost.Run(2)
+
+            Assert.Empty(loHost.Documents("Error"))
+            Dim loSubgroups As New quameTo.SgrpInf
+            ' The measured subgroup and the one the sample request leaves pending.
+            Assert.True(loSubgroups.Find(loDatabase, 0) AndAlso loSubgroups.NextRec() AndAlso Not loSubgroups.NextRec())
+            Dim loEvents As New quameTo.EvntInf
+            Dim loRequirements As New quameTo.SmplReq With {.Name = "Hourly check", .NameFlag = quameTo.SQLFlagConstants.WhereEqual}
+            Dim loQueued As New quameTo.WkstXtr
+            Dim loLimits As New quameTo.SpecLim With {.Usl = 10.5, .UslFlag = quameTo.SQLFlagConstants.WhereEqual}
+            Dim loSecurity As New quameTo.EmplSec With {.Code = "jdoe", .CodeFlag = quameTo.SQLFlagConstants.WhereEqual}
+            Assert.Equal({True, True, True, True, True}, {loEvents.Find(loDatabase, 0), loRequirements.Find(loDatabase, 0), loQueued.Find(loDatabase, 0),
+                                                          loLimits.Find(loDatabase, 0), loSecurity.Find(loDatabase, 0)})
         End Using
     End Sub
 
