@@ -127,7 +127,9 @@ namespace BelviMex.Interop.quameTo
                 updated = fields.Where(f => ((int)flags[f.Name] & ComparisonMask) == 0 && f.Name != TransactionTime).Select(f => f.Name).ToArray();
             store.Run(data =>
             {
-                bool stamped = fields.Any(f => f.Name == TransactionTime) && !updated.Contains(TransactionTime);
+                // Trtm is stamped unless the caller writes a time of its own into it.
+                bool stamped = fields.Any(f => f.Name == TransactionTime)
+                    && !(updated.Contains(TransactionTime) && values[TransactionTime] is DateTime given && given != default(DateTime));
                 foreach (DataRow row in Select(Table(data)))
                 {
                     foreach (string name in updated) row[name] = values[name] ?? DBNull.Value;
