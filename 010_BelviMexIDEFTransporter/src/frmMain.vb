@@ -805,6 +805,9 @@ NextSection:
             Dim responseStream As Stream = response.GetResponseStream()
             Dim responseReader As New StreamReader(responseStream)
             Dim responseData As String = responseReader.ReadToEnd
+            ' Closing frees the connection; unclosed responses use up the address's connections
+            ' and later sends wait until they time out.
+            response.Close()
 
             Return True
         Catch ex As Exception

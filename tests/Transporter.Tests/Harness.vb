@@ -38,6 +38,9 @@ Friend Class Transporter
 
     ''' <summary>Stops the background timer, so that the test runs the passes itself.</summary>
     Public Sub Started()
+        ' A pass already under way restarts the timer as it ends; with this interval the timer
+        ' does not come back, so the test's own calls are the only passes.
+        CType(Value("moSystemTimer"), Timers.Timer).Interval = Integer.MaxValue
         CType(Value("moSystemTimer"), Timers.Timer).Stop()
         Tick()
     End Sub
@@ -138,15 +141,16 @@ End Class
 Friend Class Listener
     Implements IDisposable
 
+    ' A plain HTTP receiver on 127.0.0.1: it keeps each request body and answers 200.
     Public ReadOnly Address As String
     Public ReadOnly Bodies As New List(Of String)
-    Private ReadOnly moListener As New HttpListener
+    Private ReadOnly moListener As New Sockets.TcpListener(IPAddress.Loopback, 0)
 
     Public Sub New()
-        Address = "http://127.0.0.1:" & FreePort() & "/eis/"
-        moListener.Prefixes.Add(Address)
         moListener.Start()
-        moListener.BeginGetContext(AddressOf Received, Nothing)
+        Address = "http://127.0.0.1:" & CType(moListener.LocalEndpoint, IPEndPoint).Port & "/eis/"
+        Dim oThread As New Threading.Thread(AddressOf Receive) With {.IsBackground = True}
+        oThread.Start()
     End Sub
 
     Public Shared Function FreePort() As Integer
@@ -156,24 +160,35 @@ Friend Class Listener
         oPort.Stop()
     End Function
 
-    Private Sub Received(ByVal Result As IAsyncResult)
-        Dim oContext As HttpListenerContext
-        Try
-            oContext = moListener.EndGetContext(Result)
-            moListener.BeginGetContext(AddressOf Received, Nothing)
-        Catch ex As Exception
-            Return
-        End Try
-        Using oReader As New StreamReader(oContext.Request.InputStream, Text.Encoding.UTF8)
-            SyncLock Bodies
-                Bodies.Add(oReader.ReadToEnd)
-            End SyncLock
-        End Using
-        oContext.Response.StatusCode = 200
-        oContext.Response.Close()
+    Private Sub Receive()
+        Do
+            Try
+                Using oClient As Sockets.TcpClient = moListener.AcceptTcpClient(), oStream As Sockets.NetworkStream = oClient.GetStream()
+                    Dim oHeader As New List(Of Byte)
+                    Do Until oHeader.Count >= 4 AndAlso oHeader(oHeader.Count - 4) = 13 AndAlso oHeader(oHeader.Count - 3) = 10 _
+                        AndAlso oHeader(oHeader.Count - 2) = 13 AndAlso oHeader(oHeader.Count - 1) = 10
+                        oHeader.Add(CByte(oStream.ReadByte()))
+                    Loop
+                    Dim strHeader As String = Text.Encoding.ASCII.GetString(oHeader.ToArray)
+                    Dim oLength As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(strHeader, "Content-Length:\s*(\d+)", Text.RegularExpressions.RegexOptions.IgnoreCase)
+                    Dim bytBody(If(oLength.Success, CInt(oLength.Groups(1).Value), 0) - 1) As Byte
+                    Dim intRead As Integer = 0
+                    Do While intRead < bytBody.Length
+                        intRead += oStream.Read(bytBody, intRead, bytBody.Length - intRead)
+                    Loop
+                    SyncLock Bodies
+                        Bodies.Add(Text.Encoding.UTF8.GetString(bytBody))
+                    End SyncLock
+                    Dim bytAnswer() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+                    oStream.Write(bytAnswer, 0, bytAnswer.Length)
+                End Using
+            Catch ex As Exception
+                Return
+            End Try
+        Loop
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        moListener.Close()
+        moListener.Stop()
     End Sub
 End Class
