@@ -2,7 +2,6 @@ Imports BelviMex
 Imports BelviMex.Diagnostics
 Imports BelviMex.Forms.Tools
 Imports BelviMex.Globalization
-Imports BelviMex.IDEF.Inputs.PFReader
 
 Imports BelviMex.Interop.quameTo
 

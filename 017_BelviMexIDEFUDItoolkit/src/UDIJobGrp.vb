@@ -1,7 +1,6 @@
 Option Explicit On
 
 Imports BelviMex.Interop
-Imports BelviMex.IDEF.UDItoolkit.UDIToolkit
 
 ''' <summary>
 ''' Applies one JobGrp record from an imported document to the database. It finds by serial number

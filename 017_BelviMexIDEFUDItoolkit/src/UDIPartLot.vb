@@ -2,7 +2,6 @@ Imports BelviMex
 Imports BelviMex.IDEF
 Imports BelviMex.Interop.quameTo
 Imports BelviMex.Diagnostics.EventLogger.EventSeverity
-Imports BelviMex.IDEF.UDItoolkit.UDIToolkit
 
 
 ''' <summary>

@@ -1,5 +1,3 @@
-Imports BelviMex.IDEF.UDItoolkit.UDIToolkit
-
 ''' <summary>
 ''' Turns one imported PrcsDat record into an insert, an update or a skip. Error, ErrorMessage,
 ''' StatusCode and RetryDocument describe the most recent Process call, so read them before the next

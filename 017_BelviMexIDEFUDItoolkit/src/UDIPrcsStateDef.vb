@@ -1,4 +1,6 @@
 Imports System.ComponentModel
+Imports BelviMex.ProcessAnalyst
+Imports BelviMex.ProcessAnalyst.Ipc.Implementation
 Imports BelviMex.Interop
 Imports BelviMex.Interop.quameTo
 Imports BelviMex.Diagnostics

@@ -1,8 +1,11 @@
 Imports System
 Imports BelviMex.Diagnostics
 Imports BelviMex.IDEF
+Imports BelviMex.Timers
+Imports BelviMex.Utilities
 
 Imports iDA60 = BelviMex.Interop.quameTo
+Imports Idea60 = BelviMex.ProcessAnalyzer.Document60
 Imports EventSeverity = BelviMex.Diagnostics.EventLogger.EventSeverity
 
 Partial Public Class UDIReader

@@ -1,6 +1,7 @@
 Option Explicit On
 Option Strict On
 
+Imports BelviMex.ProcessQS.Reporting
 
 Imports BelviMex.Diagnostics
 Imports Microsoft.VisualBasic

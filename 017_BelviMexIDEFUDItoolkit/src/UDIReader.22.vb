@@ -2,6 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Xml
+Imports BelviMex.Generics
 Imports BelviMex.Diagnostics
 
 Imports BelviMex.Interop.quameTo

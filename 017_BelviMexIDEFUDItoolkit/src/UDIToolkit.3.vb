@@ -5,11 +5,21 @@ Imports System.Xml
 Imports VB = Microsoft.VisualBasic
 
 Imports BelviMex
+Imports BelviMex.Data
+Imports BelviMex.Data.SQL
+Imports BelviMex.ProcessAnalyst
+Imports BelviMex.ProcessAnalyst.Prompt
+Imports BelviMex.Json
 Imports BelviMex.Diagnostics
+Imports BelviMex.DataAccess
+Imports BelviMex.Plugins
+Imports BelviMex.IDEF.UDIToolkit.Import
 
+Imports Ctls = BelviMex.Controls
 Imports Frms = BelviMex.Forms
 
 Imports alvilixDB = BelviMex.Interop.quameTo
+Imports alvilixOption = BelviMex.Interop.alvilixOption6
 Imports EventLogger = BelviMex.Diagnostics.EventLogger
 
 

@@ -8,8 +8,13 @@ Imports System.Xml
 Imports System.Text.RegularExpressions
 
 Imports BelviMex
+Imports BelviMex.Lists
 Imports BelviMex.Interop
+Imports BelviMex.Data
+Imports BelviMex.Xml
 Imports BelviMex.Diagnostics
+Imports BelviMex.ProductTrak.PTDb
+Imports PTDBEncap = BelviMex.ProductTrak.DbEncapsulation
 
 Partial Public Class UDIToolkit
     Implements IDisposable

@@ -1,6 +1,7 @@
 Imports BelviMex.Diagnostics
 Imports BelviMex.Interop
 Imports BelviMex.Interop.quameTo
+Imports alvilixXtraNet = BelviMex.Interop.alvilixXtraNet6
 Imports System.Runtime.InteropServices
 Imports System.Xml
 

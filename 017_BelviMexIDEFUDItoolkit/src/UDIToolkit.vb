@@ -2,6 +2,7 @@ Imports System.Xml
 Imports System.Xml.Linq
 Imports System.Xml.XPath
 Imports BelviMex.IDEF
+Imports BelviMex.IDEF.SDKBase
 Imports BelviMex.Interop
 
 Partial Public Class UDIToolkit: Implements IDisposable

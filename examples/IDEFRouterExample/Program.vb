@@ -7,9 +7,10 @@ Imports BelviMex.IDEF.Outputs
 ''' <summary>
 ''' Does the IDEF router's part for the ProFicient engines: creates the writer (015) and the reader
 ''' (014) with their configurations, wires them as the router does, hands the IDEF document files
-''' named on the command line to the reader, lets both run until the reader's store is empty, shuts
-''' them down and prints what was done. With --configure=reader or --configure=writer it opens
-''' that engine's configuration dialog instead and saves what is accepted.
+''' named on the command line to the reader, lets both run until the reader's store holds no document
+''' of a type they handle, shuts them down and prints what was done and every document left. With
+''' --configure=reader or --configure=writer it opens that engine's configuration dialog instead and
+''' saves what is accepted.
 '''
 ''' IDEFRouterExample [--reader-dsn=DSN] [--writer-dsn=DSN] [--store=FOLDER] [--read=TYPES]
 '''                   [--seconds=N] [--timeout=N] [--configure=reader|writer] [FILE ...]
@@ -94,12 +95,22 @@ Module Program
             Thread.Sleep(100)
         Loop While loWatch.Elapsed.TotalSeconds < lintTimeout AndAlso _
                    (loWatch.Elapsed.TotalSeconds < lintSeconds OrElse loReader.Count > 0)
-        Dim lintLeft As Integer = loReader.Count
 
         loReader.Enable = False
         loWriter.ShutDown()
 
-        Console.WriteLine("Ran {0:0} s; documents left in the store: {1}", loWatch.Elapsed.TotalSeconds, lintLeft)
+        ' Every document left, also those of a type that no engine handles (bad XML is stored as "XML").
+        Dim loLeft As New List(Of String)
+        If Directory.Exists(loReaderConfiguration.StorePath) Then
+            For Each lstrFile As String In Directory.GetFiles(loReaderConfiguration.StorePath, "*.IDEF.*")
+                If Not lstrFile.EndsWith(".tmp", StringComparison.OrdinalIgnoreCase) Then loLeft.Add(Path.GetFileName(lstrFile))
+            Next
+        End If
+        loLeft.Sort(StringComparer.Ordinal)
+        Console.WriteLine("Ran {0:0} s; documents left in the store: {1}", loWatch.Elapsed.TotalSeconds, loLeft.Count)
+        For Each lstrFile As String In loLeft
+            Console.WriteLine("Left in the store: {0}", lstrFile)
+        Next
         Dim lstrErrors As String = Path.Combine(loReaderConfiguration.StorePath, "Error")
         If Directory.Exists(lstrErrors) Then
             For Each lstrFile As String In Directory.GetFiles(lstrErrors, "*.IDEF.*")
@@ -110,7 +121,7 @@ Module Program
                                   loErrors(loErrors.Count - 1).Attributes("Reason").Value)
             Next
         End If
-        Return If(lintLeft = 0, 0, 1)
+        Return If(loLeft.Count = 0, 0, 1)
     End Function
 
     ''' <summary>Shows an engine's configuration dialog as the router does; OK saves it.</summary>

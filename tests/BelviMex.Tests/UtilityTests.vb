@@ -70,6 +70,10 @@ Public Class UtilityTests
         Using oSettings As New AppSettings(strFile)
             Assert.Equal("belvimex.ini", oSettings.ShortFilename)
             Assert.Contains(oSettings.SettingFolders, Function(f) f.Internal.TrimEnd("\"c, "/"c) = strFolder)
+            Dim strValue As String = Nothing, strReadFrom As String = Nothing
+            Assert.True(oSettings.Read("Core", "Server", strValue, strReadFrom))
+            Assert.Equal("127.0.0.1", strValue)
+            Assert.Equal(strFolder, strReadFrom.TrimEnd("\"c, "/"c))
         End Using
     End Sub
 End Class

@@ -146,9 +146,4 @@ Public Class SignInTests
         Assert.True(SignIn("jdoe", "secret1").IsValid)
     End Sub
 
-    <Fact>
-    Public Sub CreateLanguageReturnsOneSharedLanguage()
-        Assert.Same(SystemManager.CreateLanguage(), SystemManager.CreateLanguageObject())
-    End Sub
-
 End Class

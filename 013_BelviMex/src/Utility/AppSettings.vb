@@ -536,8 +536,6 @@ Public Class AppSettings
             'resolve any tokens in the value read from the settings file
             value = Tokens.Resolve(value)
 
-            readFromFolder = value.Trim
-
             Return True
         End If
         Return False
