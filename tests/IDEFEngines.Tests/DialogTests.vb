@@ -47,6 +47,42 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub TheReaderDialogKeepsIncludeEntireDatabaseWhenTheWarningIsAnsweredYes()
+        Using loHost As New RouterHost
+            Dim loDialog As New PFReaderDialog
+            Dim lstrWarning As String = ""
+            loDialog.Configuration = loHost.ReaderConfiguration
+            ' Each tick answers the topmost dialog as the user does: Include Entire Database, then Yes.
+            Dim loTimer As New Timer With {.Interval = 200}
+            AddHandler loTimer.Tick, Sub()
+                                         Dim loTop As Form = Application.OpenForms.Cast(Of Form).Last()
+                                         If loTop.GetType.Name = "dlgStructureData" Then
+                                             Control(Of CheckBox)(loTop, "chkReadEntireDatabase").Checked = True
+                                             Control(Of Button)(loTop, "btnOK").PerformClick()
+                                         ElseIf loTop.GetType.Name = "frmLanguageAwareMessageBox" Then
+                                             lstrWarning = loTop.Text
+                                             loTop.Controls.OfType(Of Button).Single(Function(b) b.DialogResult = DialogResult.Yes).PerformClick()
+                                         End If
+                                     End Sub
+            loTimer.Start()
+            Try
+                Show(loDialog, Sub(loForm)
+                                   Control(Of CheckBox)(loForm, "chkUDI").Checked = True
+                                   Control(Of Button)(loForm, "btnStructureData").PerformClick()
+                                   Control(Of Button)(loForm, "btnOK").PerformClick()
+                               End Sub)
+            Finally
+                loTimer.Dispose()
+            End Try
+
+            Assert.Equal("Warning", lstrWarning)
+            Assert.Equal(DialogResult.OK, loDialog.Result)
+            CType(loDialog.Configuration, Inputs.PFReader.Configuration).Save()
+            Assert.True(New Inputs.PFReader.Configuration(loHost.ReaderConfiguration.ConfigurationName).ResetUDIDates)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheWriterDialogConnectsAndKeepsTheAcceptedSettings()
         Using loHost As New RouterHost
             Dim loDialog As New frmEngineConfiguration
