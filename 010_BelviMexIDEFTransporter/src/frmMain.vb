@@ -144,6 +144,8 @@ Public Class frmMain
     Private Sub frmProperties_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Current As Process = Process.GetCurrentProcess
 
+        ' Mono raises Load again when ShowWindow sets ShowInTaskbar; start-up runs only once.
+        If Not moLanguage Is Nothing Then Exit Sub
         ' This process ends itself when another process with the same name runs in the same
         ' session. Instances in other sessions are allowed to run side by side.
         If ThisSessionHasInstance(Current) Then Current.Kill()
@@ -172,6 +174,8 @@ Public Class frmMain
             menumNextAction = ActionCodes.Action_Stop
         End If
         mdatNextProcessingTime = Now()
+        ' Mono shows the window at once, before any Open..., so the list is filled here too.
+        LoadConfigurations("")
     End Sub
 
     Private Function ThisSessionHasInstance(ByVal CurrentProcess As Process) As Boolean
@@ -632,7 +636,7 @@ NextSection:
             End If
             oConfiguration = GetConfiguration(strConfiguration)
             If oConfiguration.Address = "" Then
-                LogError(ErrorCodes.Error_GetDestAddr, moLanguage.Text("1072|Configuration") & ": " & oConfiguration.Name, _
+                LogError(ErrorCodes.Error_GetDestAddr, oConfiguration.Name, _
                     "", New System.Exception(moLanguage.Text("6956|Invalid Address!")))
                 DoAction(ActionCodes.Action_UpdateIcon)
                 Return True

@@ -14,11 +14,11 @@ Friend Class Transporter
     Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     Public ReadOnly Form As frmMain
 
-    ''' <summary>Loads the window (the program's start) in an application-data folder of its own.</summary>
+    ''' <summary>Shows the window, as the program's start does under Mono, in an application-data folder of its own.</summary>
     Public Sub New(ByVal AppData As String)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", AppData)
         Form = New frmMain
-        Invoke("frmProperties_Load", Nothing, EventArgs.Empty)
+        Form.Show()
     End Sub
 
     Public Function Invoke(ByVal Name As String, ByVal ParamArray Args() As Object) As Object
@@ -73,6 +73,7 @@ Friend Class Transporter
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
+            CType(Value("moSystemTimer"), Timers.Timer).Interval = Integer.MaxValue
             CType(Value("moSystemTimer"), Timers.Timer).Stop()
             CType(Value("moFileWatcher"), FileSystemWatcher).EnableRaisingEvents = False
         Catch ex As Exception

@@ -60,22 +60,26 @@ Public Class TransporterTests
 
     <Fact>
     Public Sub T1_StartPreparesTheFolderAndItsTimerRunsThePasses()
-        Using oListener As New Listener, oApp As New Transporter(mstrTemp)
+        Using oListener As New Listener
             Dim strGood As String = Store(ConfigurationType.IDEFFile, oListener.Address).Name
-            Assert.True(Directory.Exists(IDEFFolder))
-            Assert.True(CType(oApp.Value("moFileWatcher"), FileSystemWatcher).EnableRaisingEvents)
-            Assert.Equal("Exit", CType(oApp.Value("mnuFileExit"), ToolStripMenuItem).Text)
-            File.WriteAllText(Path.Combine(IDEFFolder, "1." & strGood & ".IDEF.xml"), Document)
+            Using oApp As New Transporter(mstrTemp)
+                ' The window, shown at once, lists the stored configurations.
+                Assert.Contains(strGood, oApp.Control(Of ComboBox)("cboConfigurations").Items.Cast(Of String)())
+                Assert.True(Directory.Exists(IDEFFolder))
+                Assert.True(CType(oApp.Value("moFileWatcher"), FileSystemWatcher).EnableRaisingEvents)
+                Assert.Equal("Exit", CType(oApp.Value("mnuFileExit"), ToolStripMenuItem).Text)
+                File.WriteAllText(Path.Combine(IDEFFolder, "1." & strGood & ".IDEF.xml"), Document)
 
-            ' The action timer applies the queued start; the background timer then runs a pass.
-            oApp.Tick()
-            Assert.Equal("Stop", CType(oApp.Value("mnuStartStop"), ToolStripMenuItem).Text)
-            Dim datUntil As Date = Now.AddSeconds(15)
-            Do Until Directory.GetFiles(IDEFFolder).Length = 0 OrElse Now > datUntil
-                Threading.Thread.Sleep(100)
-            Loop
-            Assert.Equal(New String() {Document}, oListener.Bodies.ToArray)
-            Assert.Empty(Directory.GetFiles(IDEFFolder))
+                ' The action timer applies the queued start; the background timer then runs a pass.
+                oApp.Tick()
+                Assert.Equal("Stop", CType(oApp.Value("mnuStartStop"), ToolStripMenuItem).Text)
+                Dim datUntil As Date = Now.AddSeconds(15)
+                Do Until Directory.GetFiles(IDEFFolder).Length = 0 OrElse Now > datUntil
+                    Threading.Thread.Sleep(100)
+                Loop
+                Assert.Equal(New String() {Document}, oListener.Bodies.ToArray)
+                Assert.Empty(Directory.GetFiles(IDEFFolder))
+            End Using
         End Using
     End Sub
 
@@ -99,7 +103,7 @@ Public Class TransporterTests
                 Directory.GetFiles(IDEFFolder).Select(Function(s) Path.GetFileName(s).Substring(0, 1)).OrderBy(Function(s) s).ToArray)
             Dim strErrors As String = String.Join(vbLf, oApp.Errors())
             Assert.Contains("Error_NoConfiguration|", strErrors)
-            Assert.Contains("Error_GetDestAddr|Configuration: " & strNoAddress, strErrors)
+            Assert.Contains("Error_GetDestAddr|" & strNoAddress & "|", strErrors)
             Assert.Contains("Error_GetIDEFDocument|" & strGood & "|4.", strErrors)
             Assert.Contains("Error_SendData|" & strUnreachable, strErrors)
         End Using
@@ -162,12 +166,17 @@ Public Class TransporterTests
                 oRestarted.Invoke("LoadConfigurations", strName)
                 Assert.Equal(strName, CStr(oRestarted.Control(Of ComboBox)("cboConfigurations").SelectedItem))
             End Using
-            Assert.Equal("http://127.0.0.1:8080/b", New Configuration(strName, ConfigurationType.IDEFFile).Address)
+            ' The stored type wins over the one asked for.
+            Dim oRead As New Configuration(strName, ConfigurationType.TextFile)
+            Assert.Equal(ConfigurationType.IDEFFile, oRead.Type)
+            Assert.Equal("http://127.0.0.1:8080/b", oRead.Address)
 
             Transporter.WithDialog(Sub(oBox) Transporter.Press(oBox, DialogResult.Yes), _
                 Sub() oApp.Invoke("mnuConfigurationDelete_Click", Nothing, EventArgs.Empty))
             Assert.DoesNotContain(strName, cboConfigurations.Items.Cast(Of String)())
-            Assert.Equal("", New Configuration(strName, ConfigurationType.IDEFFile).Address)
+            oRead = New Configuration(strName, ConfigurationType.TextFile)
+            Assert.Equal(ConfigurationType.TextFile, oRead.Type)
+            Assert.Equal("", oRead.Address)
         End Using
     End Sub
 
@@ -175,15 +184,30 @@ Public Class TransporterTests
     Public Sub T5_WindowShowsCountsStartStopAndExitAsks()
         Using oListener As New Listener, oApp As New Transporter(mstrTemp)
             Dim strGood As String = Store(ConfigurationType.IDEFFile, oListener.Address).Name
+            Dim strNoAddress As String = Store(ConfigurationType.IDEFFile, "").Name
             oApp.Started()
             File.WriteAllText(Path.Combine(IDEFFolder, "1." & strGood & ".IDEF.xml"), Document)
+            File.WriteAllText(Path.Combine(IDEFFolder, "2." & strNoAddress & ".IDEF.xml"), Document)
             oApp.Invoke("ProcessIDEFFiles")
 
+            ' Open... runs no second start-up: the same folder watcher, timer and logged errors.
+            Dim oWatcher As Object = oApp.Value("moFileWatcher"), oTimer As Object = oApp.Value("moSystemTimer")
+            Dim strErrors() As String = oApp.Errors().ToArray
             oApp.Invoke("mnuShow_Click", Nothing, EventArgs.Empty)
             Assert.True(oApp.Form.Visible)
+            Assert.Same(oWatcher, oApp.Value("moFileWatcher"))
+            Assert.Same(oTimer, oApp.Value("moSystemTimer"))
+            Assert.Equal(strErrors, oApp.Errors().ToArray)
             oApp.Control(Of ComboBox)("cboConfigurations").SelectedItem = strGood
             Assert.Equal("1", oApp.Control(Of TextBox)("txtDocumentsProcessed").Text)
             Assert.Equal("0", oApp.Control(Of TextBox)("txtTotalErrors").Text)
+
+            ' The address-less configuration counts its error; its error icon's balloon names it once.
+            oApp.Control(Of ComboBox)("cboConfigurations").SelectedItem = strNoAddress
+            Assert.Equal("1", oApp.Control(Of TextBox)("txtTotalErrors").Text)
+            oApp.Invoke("PictureBox1_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("Error: 4 - Getting Address" & vbNewLine & "Configuration: " & strNoAddress & vbNewLine & _
+                "Details: Invalid Address!", Application.OpenForms.Cast(Of Form).Last(Function(f) f.GetType.Name = "BalloonWindow").Text)
 
             Dim mnuStartStop As ToolStripMenuItem = CType(oApp.Value("mnuStartStop"), ToolStripMenuItem)
             oApp.Invoke("mnuStartStop_Click", Nothing, EventArgs.Empty)
@@ -278,26 +302,6 @@ Public Class TransporterTests
             Assert.Equal(2, oApp.Errors().Count)
             Assert.Equal(2, CType(oApp.Invoke("GetConfiguration", strName), Configuration).TotalErrors)
         End Using
-    End Sub
-
-    <Fact>
-    Public Sub ConfigurationIsStoredAndReadBack()
-        Dim strFolder As String = Path.Combine(mstrTemp, "in")
-        Dim oStored As Configuration = Store(ConfigurationType.TextFile, "http://127.0.0.1:8080/eis", strFolder)
-        oStored.SupportedExtensions = "txt,log"
-        oStored.SetProperties()
-
-        ' The stored type wins over the one asked for.
-        Dim oRead As New Configuration(oStored.Name, ConfigurationType.IDEFFile)
-        Assert.Equal(ConfigurationType.TextFile, oRead.Type)
-        Assert.Equal("http://127.0.0.1:8080/eis", oRead.Address)
-        Assert.Equal(strFolder, oRead.Folder)
-        Assert.Equal("txt,log", oRead.SupportedExtensions)
-
-        oRead.DeleteProperties()
-        oRead = New Configuration(oStored.Name, ConfigurationType.IDEFFile)
-        Assert.Equal(ConfigurationType.IDEFFile, oRead.Type)
-        Assert.Equal("", oRead.Address)
     End Sub
 
     <Fact>
