@@ -15,6 +15,15 @@ Imports System.Timers
 
 Public Class frmMain
 
+    ''' <summary>
+    ''' Passes run on pool threads and show balloons there. Mono leaves a WinForms context on such a
+    ''' thread that nothing pumps, and its HttpWebRequest, continuing there, then waits for its
+    ''' timeout. So no control installs a context.
+    ''' </summary>
+    Shared Sub New()
+        WindowsFormsSynchronizationContext.AutoInstall = False
+    End Sub
+
     Private moLanguage As Language
     Private mstrFolder As String
     Private WithEvents moSystemTimer As Timers.Timer
