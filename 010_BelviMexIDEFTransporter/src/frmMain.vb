@@ -16,8 +16,8 @@ Imports System.Timers
 Public Class frmMain
 
     ''' <summary>
-    ''' Passes run on pool threads and show balloons there. Mono leaves a WinForms context on such a
-    ''' thread that nothing pumps, and its HttpWebRequest, continuing there, then waits for its
+    ''' Passes run on pool threads. Mono leaves a WinForms context on a pool thread where a control
+    ''' was made, which nothing pumps, and its HttpWebRequest, continuing there, then waits for its
     ''' timeout. So no control installs a context.
     ''' </summary>
     Shared Sub New()
@@ -301,7 +301,7 @@ Public Class frmMain
         ' with a pattern anywhere inside this loop would restart the enumeration.
         strFile = Dir(mstrFolder & "\" & My.Resources.FileFilter)
         If Len(strFile) Then
-            TrayIcon.ShowBalloonTip(1000, Me.Text, moLanguage.Text("249|Processing..."), ToolTipIcon.Info)
+            ShowBalloonTip(1000, Me.Text, moLanguage.Text("249|Processing..."), ToolTipIcon.Info)
             Dim intCount As Integer = 0
 
             Do
@@ -321,7 +321,7 @@ Public Class frmMain
             Loop Until Len(strFile) = 0
 
             Dim strMsg As String = moLanguage.Text("6844|Processed: ") & intCount & " " & moLanguage.Text("5896|Documents")
-            TrayIcon.ShowBalloonTip(1000, Me.Text, strMsg, ToolTipIcon.Info)
+            ShowBalloonTip(1000, Me.Text, strMsg, ToolTipIcon.Info)
         End If
     End Sub
 
@@ -398,7 +398,7 @@ NextSection:
 
             If intCount > 0 Then
                 strMsg = moLanguage.Text("6844|Processed: ") & intCount & " " & moLanguage.Text("1260|Text Files")
-                TrayIcon.ShowBalloonTip(1000, Me.Text, strMsg, ToolTipIcon.Info)
+                ShowBalloonTip(1000, Me.Text, strMsg, ToolTipIcon.Info)
             End If
         Catch ex As Exception
 
@@ -860,7 +860,7 @@ NextSection:
             oLogger = Nothing
         Catch ex As System.Exception
             oExc = ex
-            TrayIcon.ShowBalloonTip(1000, Me.Text, moLanguage.Text("22|Error: ") & _
+            ShowBalloonTip(1000, Me.Text, moLanguage.Text("22|Error: ") & _
                 GetErrorTitle(ErrorCodes.Error_LogEvent) & vbNewLine & _
                 moLanguage.Text("3837|Details: ") & oExc.Message, ToolTipIcon.Error)
         End Try
@@ -903,7 +903,7 @@ NextSection:
                     strBubble &= moLanguage.Text("5782|Configuration: ") & oError.ConfigurationName & vbNewLine
                 End If
                 strBubble &= moLanguage.Text("3837|Details: ") & oError.Message
-                TrayIcon.ShowBalloonTip(1000, Me.Text, strBubble, GetErrorSeverity(oError.ErrorCode))
+                ShowBalloonTip(1000, Me.Text, strBubble, GetErrorSeverity(oError.ErrorCode))
                 oError.ShowBubble = False
                 Exit Sub
             End If
@@ -935,7 +935,19 @@ NextSection:
                 moLanguage.Text("4808|No Errors") & vbNewLine
         End If
 
-        TrayIcon.ShowBalloonTip(1000, Me.Text, strBubble, icoIcon)
+        ShowBalloonTip(1000, Me.Text, strBubble, icoIcon)
+    End Sub
+
+    ''' <summary>
+    ''' Passes run on pool threads, and on Mono a balloon shown there never closes, so the balloon is
+    ''' handed to the window's thread.
+    ''' </summary>
+    Private Sub ShowBalloonTip(ByVal Timeout As Integer, ByVal TipTitle As String, ByVal TipText As String, ByVal TipIcon As ToolTipIcon)
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of Integer, String, String, ToolTipIcon)(AddressOf ShowBalloonTip), Timeout, TipTitle, TipText, TipIcon)
+        Else
+            TrayIcon.ShowBalloonTip(Timeout, TipTitle, TipText, TipIcon)
+        End If
     End Sub
 
     ''' <summary>

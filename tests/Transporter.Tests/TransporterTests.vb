@@ -188,7 +188,20 @@ Public Class TransporterTests
             oApp.Started()
             File.WriteAllText(Path.Combine(IDEFFolder, "1." & strGood & ".IDEF.xml"), Document)
             File.WriteAllText(Path.Combine(IDEFFolder, "2." & strNoAddress & ".IDEF.xml"), Document)
-            oApp.Invoke("ProcessIDEFFiles")
+
+            ' The pass runs on a pool thread, as the background timer runs it. Its last balloon shows on
+            ' the window's thread and closes after its time, which Mono makes ten seconds at least.
+            Dim oBefore As New List(Of Form)(Application.OpenForms.Cast(Of Form))
+            Dim oBalloons As Func(Of List(Of Form)) = Function() Application.OpenForms.Cast(Of Form) _
+                .Where(Function(f) f.GetType.Name = "BalloonWindow" AndAlso Not oBefore.Contains(f)).ToList
+            Task.Run(Sub() oApp.Invoke("ProcessIDEFFiles")).Wait()
+            Application.DoEvents()
+            Assert.Equal("Processed: 2 Documents", oBalloons().Single.Text)
+            Dim datUntil As Date = Now.AddSeconds(15)
+            Do While oBalloons().Count > 0 AndAlso Now < datUntil
+                Application.DoEvents()
+            Loop
+            Assert.Empty(oBalloons())
 
             ' Open... runs no second start-up: the same folder watcher, timer and logged errors.
             Dim oWatcher As Object = oApp.Value("moFileWatcher"), oTimer As Object = oApp.Value("moSystemTimer")
