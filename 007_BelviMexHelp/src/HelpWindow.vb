@@ -39,7 +39,11 @@ Public Class HelpWindow
             ' This is written before the instance check so that a running window in this session
             ' sees the new request through its watcher. The watcher is created further down, after
             ' this write, so the first window never reacts to its own request.
-            SaveCommand(Command)
+            Try
+                SaveCommand(Command)
+            Catch ex As Exception
+                'the request could not be handed over through the file, carry on with this window
+            End Try
             If ThisSessionHasInstance(currentProcess) Then
                 ' A second process in the same session only hands its request over through the
                 ' file and then ends right away, without showing its form.
@@ -144,7 +148,7 @@ Public Class HelpWindow
             End If
             ' Web roots keep forward slashes, file roots get backslashes. For example
             ' "C:\Help/EN/index.htm" becomes "C:\Help\EN\index.htm".
-            If page.StartsWith("http:", StringComparison.OrdinalIgnoreCase) Then
+            If page.StartsWith("http:", StringComparison.OrdinalIgnoreCase) OrElse page.StartsWith("https:", StringComparison.OrdinalIgnoreCase) Then
                 page = page.Replace("\", "/")
             Else
                 page = page.Replace("/", "\")
@@ -232,12 +236,13 @@ Public Class HelpWindow
 
         Dim ROOTPATH As String = "RootPath"
         Try
-            Dim path As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(REGISTRYKEY)
-            If path IsNot Nothing Then
-                ' A key without a RootPath value yields Nothing here, so ToString throws and the
-                ' default root is returned.
-                Return path.GetValue(ROOTPATH).ToString
-            End If
+            Using path As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(REGISTRYKEY)
+                If path IsNot Nothing Then
+                    ' A key without a RootPath value yields Nothing here, so ToString throws and the
+                    ' default root is returned.
+                    Return path.GetValue(ROOTPATH).ToString
+                End If
+            End Using
         Catch nullex As NullReferenceException
             'ignore... it means no root path key is present
         Catch ex As Exception
