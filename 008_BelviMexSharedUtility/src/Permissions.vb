@@ -72,7 +72,7 @@ Public Class Permissions
             account = TryCast(newid.Translate(GetType(NTAccount)), NTAccount)
 
             structInheritance = InheritanceFlags.ContainerInherit Or InheritanceFlags.ObjectInherit
-            astrPropogation = PropagationFlags.InheritOnly
+            astrPropogation = PropagationFlags.None
 
 
             acessRule = New FileSystemAccessRule(account.ToString(), FileSystemRights.FullControl, structInheritance, astrPropogation, AccessControlType.Allow)
