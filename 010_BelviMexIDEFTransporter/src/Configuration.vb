@@ -143,7 +143,7 @@ Public Class Configuration
 				IniFile.SetValue(Of String)(HiveConstants.HKEY_LOCAL_MACHINE, Key(), "SupportedExtensions", mstrSupportedExtensions)
 			End If
 		Catch ex As System.Exception
-
+			Throw
 		End Try
 	End Sub
 
