@@ -48,7 +48,8 @@ Public Class dlgIDEFFileProperties
         Else
             'add the configuration
             oConfiguration = AddConfiguration()
-            ' Nothing means the name was rejected, so the dialog stays open for another try.
+            ' Nothing means the name was rejected or not saved, so the dialog stays open for
+            ' another try.
             If oConfiguration IsNot Nothing Then
                 moConfiguration = oConfiguration
                 Me.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -68,6 +69,7 @@ Public Class dlgIDEFFileProperties
     Private Sub dlgConfigurationProperties_HelpButtonClicked(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
 
         Dialogs.Help.ShowHelp(Dialogs.Help.Product.GPS, "XPORT_Configuration")
+        e.Cancel = True
 
     End Sub
 
@@ -111,7 +113,7 @@ Public Class dlgIDEFFileProperties
 
     Private Sub LogError(ByVal Description As String, ByVal Exception As Exception)
 
-        Dim oEventLogger As Diagnostics.EventLogger
+        Dim oEventLogger As Diagnostics.EventLogger = Nothing
 
         Try
             'log the event
@@ -125,6 +127,8 @@ Public Class dlgIDEFFileProperties
             WriteError(Description & vbCrLf & vbCrLf & Exception.Message)
         Catch Up As Exception
             WriteError("Access Denied: Logging Errors" & vbCrLf & vbCrLf & Up.Message)
+        Finally
+            If oEventLogger IsNot Nothing Then oEventLogger.Dispose()
         End Try
 
     End Sub
@@ -170,7 +174,12 @@ Public Class dlgIDEFFileProperties
         End If
         oConfiguration.Address = txtConfigurationAddress.Text
         oConfiguration.Folder = ""
-        oConfiguration.SetProperties()
+        Try
+            oConfiguration.SetProperties()
+        Catch ex As Exception
+            LogError("Saving Configuration", ex)
+            Return Nothing
+        End Try
         'return the configuration
         Return oConfiguration
 
