@@ -35,7 +35,12 @@ Public Class dlgTextFileProperties
         'Verify the configuration was successfully created
         If oConfiguration IsNot Nothing Then
             'Set the configuration properties
-            oConfiguration.SetProperties()
+            Try
+                oConfiguration.SetProperties()
+            Catch ex As Exception
+                LogError("Saving Configuration", ex)
+                Exit Sub
+            End Try
 
             'Set configuration
             moConfiguration = oConfiguration
@@ -58,6 +63,7 @@ Public Class dlgTextFileProperties
 
     Private Sub dlgConfigurationProperties_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
         BelviMex.Forms.Dialogs.Help.ShowHelp(BelviMex.Forms.Dialogs.Help.Product.IDEF, "XPORT_Configuration")
+        e.Cancel = True
     End Sub
 
     ''' <summary>
@@ -147,9 +153,10 @@ Public Class dlgTextFileProperties
     End Function
 
     Private Sub LogError(ByVal Description As String, ByVal Exception As System.Exception)
+        Dim oEventLogger As BelviMex.Diagnostics.EventLogger = Nothing
         Try
             'Log the error
-            Dim oEventLogger As New BelviMex.Diagnostics.EventLogger
+            oEventLogger = New BelviMex.Diagnostics.EventLogger
             oEventLogger.ComponentName = "EIS\XPORT"
             oEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Warning, Description & vbNewLine & Exception.ToString, False)
             oEventLogger.Dispose()
@@ -162,6 +169,8 @@ Public Class dlgTextFileProperties
             ' If logging throws, only the logging failure is shown, not the original error.
             WriteError("Access Denied: Logging Errors" & vbNewLine & vbNewLine & ex.Message)
 
+        Finally
+            If oEventLogger IsNot Nothing Then oEventLogger.Dispose()
         End Try
     End Sub
 
@@ -268,14 +277,15 @@ Public Class dlgTextFileProperties
         oFolderDialog.RootFolder = Environment.SpecialFolder.MyComputer
 
         'Set selected path
+        oFolderDialog.Description = moLanguage.Text("3970|Select Location")
         If FileIO.FileSystem.DirectoryExists(txtFolder.Text) Then
             oFolderDialog.SelectedPath = txtFolder.Text
-            oFolderDialog.Description = moLanguage.Text("3970|Select Location")
         End If
 
         'Show dialog
         If oFolderDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             txtFolder.Text = oFolderDialog.SelectedPath
         End If
+        oFolderDialog.Dispose()
     End Sub
 End Class
