@@ -77,7 +77,7 @@ Namespace Diagnostics.Dialogs
             meType = ItemType
             mstrSource = ItemSource
             mstrCategory = ItemCategory
-            mstrEventData = ItemDescription
+            mstrDescription = ItemDescription
             miIndex = Index
         End Sub
 #End Region
