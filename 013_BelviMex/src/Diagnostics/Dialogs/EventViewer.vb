@@ -695,8 +695,10 @@ Public Class EventViewer
         End Select
         ' FillScrollInfo resets the bar to 0, so the bar value is set again afterward.
         ' mblnInitialized stops those value changes from starting a timed load.
+        Me.mblnInitialized = False
         FillScrollInfo()
         If Me.trkTrackBar1.Visible Then Me.trkTrackBar1.Value = Me.mintCurrentNavigateIndex
+        Me.mblnInitialized = True
 
         oInfo = New FileInfo(sFilePath)
         sFileOnly = oInfo.Name
@@ -1030,7 +1032,7 @@ Public Class EventViewer
                     Else
                         LoadLogFile(Navigate.Previous)
                     End If
-                    iNewSelectedIndex = iLastEntryIndex
+                    iNewSelectedIndex = Me.lvwEventLog.Items.Count - 1
                 End If
                 If iNewSelectedIndex > Me.lvwEventLog.Items.Count - 1 Then iNewSelectedIndex = Me.lvwEventLog.Items.Count - 1
                 ' Set selected
@@ -1172,7 +1174,7 @@ Public Class EventViewer
                 sFilePath = sFileNameBase & "(" & iIndex.ToString & ").log"
             End If
             If IO.File.Exists(sFilePath) Then
-                fsStream = New FileStream(sFilePath, FileMode.Open, FileAccess.Read)
+                fsStream = New FileStream(sFilePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                 srReader = New StreamReader(CType(fsStream, Stream), System.Text.Encoding.UTF8)
                 saEntries = Split(srReader.ReadToEnd(), vbCrLf)
                 srReader.Close()
