@@ -145,8 +145,12 @@ Public Class ErrorDialog
             Dialog.DialogSizeCollapse(False)
         End If
 
-        Me.CenterDialog(Dialog, Owner)
-        Dialog.ShowDialog(Owner)
+        Try
+            Me.CenterDialog(Dialog, Owner)
+            Dialog.ShowDialog(Owner)
+        Finally
+            Dialog.Dispose()
+        End Try
     End Sub
 
     Private Sub CenterDialog(ByVal Dialog As frmError, ByVal Owner As IWin32Window)
