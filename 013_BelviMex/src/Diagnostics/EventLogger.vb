@@ -354,9 +354,9 @@ Public Class EventLogger
         If Me.msbCacheData.Length = 0 Then Return
         Dim strCacheData As String = ""
         strCacheData = Me.msbCacheData.ToString
-        ' The builder is swapped out before the file write, so the write works on a captured
+        ' The builder is cleared in place before the file write, so the write works on a captured
         ' string.
-        Me.msbCacheData = New StringBuilder
+        Me.msbCacheData.Remove(0, Me.msbCacheData.Length)
         Me.WriteCache(strCacheData)
 
     End Sub
@@ -473,8 +473,8 @@ Public Class EventLogger
                 strBaseMethodName = "COM Assembly"
             End Try
             strBaseName = Split(strBaseMethodName, ".")
-            If UBound(strBaseName) > 1 Then
-                strBaseMethodName = strBaseName(UBound(strBaseName))
+            If UBound(strBaseName) >= 1 Then
+                strBaseMethodName = strBaseName(UBound(strBaseName) - 1)
             Else
                 strBaseMethodName = "."
             End If
@@ -656,8 +656,14 @@ Public Class EventLogger
 
         Finally
             objInfo = Nothing
+            Try
+                If objWriter IsNot Nothing Then objWriter.Close()
+                If objFile IsNot Nothing Then objFile.Close()
+            Catch ex As Exception
+            End Try
             If mtxLogLock Is Nothing = False Then
                 mtxLogLock.ReleaseMutex()
+                mtxLogLock.Close()
             End If
             mtxLogLock = Nothing
         End Try
