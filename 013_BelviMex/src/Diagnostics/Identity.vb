@@ -327,8 +327,8 @@ Namespace Diagnostics
         Public Property ID() As String
             Get
                 ' Seven parts joined with "-": processors, disks, adapters, name, IP, squashed ID
-                ' and a two-digit checksum. A "-" inside any part shifts the split, and the setter
-                ' then ignores the value.
+                ' and a two-digit checksum. The setter keeps a "-" inside the machine name; a "-"
+                ' inside any other part shifts the split.
                 ID = moProcessorRecords.ID & "-" & moDiskRecords.ID & "-" & moNICRecords.ID & "-" & mstrClientMachineName.Trim.ToUpper & "-" & mstrClientIP.Trim.ToUpper & "-" & SquashedID & "-" & CheckSum(SquashedID).ToString("00")
             End Get
             Set(ByVal Value As String)
@@ -337,13 +337,13 @@ Namespace Diagnostics
                 Dim arrParts() As String
                 arrParts = Split(Value, "-")
                 ' Malformed input leaves the current state untouched.
-                If UBound(arrParts) <> 6 Then Exit Property
-                If arrParts(5).Length <> 4 Then Exit Property
-                If arrParts(6).Length <> 2 Then Exit Property
-                mstrClientMachineName = arrParts(3)
-                mstrClientIP = arrParts(4)
-                strSquashedID = arrParts(5)
-                lngChecksum = Val(arrParts(6))
+                If UBound(arrParts) < 6 Then Exit Property
+                If arrParts(UBound(arrParts) - 1).Length <> 4 Then Exit Property
+                If arrParts(UBound(arrParts)).Length <> 2 Then Exit Property
+                mstrClientMachineName = String.Join("-", arrParts, 3, UBound(arrParts) - 5)
+                mstrClientIP = arrParts(UBound(arrParts) - 2)
+                strSquashedID = arrParts(UBound(arrParts) - 1)
+                lngChecksum = Val(arrParts(UBound(arrParts)))
                 moProcessorRecords.ID = arrParts(0)
                 moDiskRecords.ID = arrParts(1)
                 moNICRecords.ID = arrParts(2)
