@@ -325,8 +325,8 @@ Namespace Diagnostics
                 Try
 
                     ' If LoadXml fails, every field keeps its previous value. If a later step
-                    ' throws, fields assigned before it keep their new values, and the empty Catch
-                    ' hides the failure from the caller.
+                    ' throws, fields assigned before it keep their new values, and the Catch
+                    ' passes the failure on to the caller.
                     objXML.LoadXml(Value)
 
                     'Get "Property Values".
@@ -366,6 +366,7 @@ Namespace Diagnostics
                     moProductInfo.Version = GetNodeValueString(objXML, ".//ISSUE_DAT/PRODUCT_INF/F_VERSION")
 
                 Catch ex As Exception
+                    Throw
                 End Try
 
             End Set
@@ -453,6 +454,10 @@ Namespace Diagnostics
 
             If GetSpecialDirectory(SpecialDirectoryConstant.sdc_BelviMex, strDirectory) = True Then
                 Dim strFile As String = "iwn_BugTrackerIssue_" & lngNow & ".dat"
+                Do While IO.File.Exists(System.IO.Path.Combine(strDirectory, strFile))
+                    lngNow += 1
+                    strFile = "iwn_BugTrackerIssue_" & lngNow & ".dat"
+                Loop
                 strDirectory = System.IO.Path.Combine(strDirectory, strFile)
                 Filename = strDirectory
                 Return True
@@ -483,14 +488,18 @@ Namespace Diagnostics
         End Function
 
         Private Function GetErrorLogFile(ByRef LogFilePath As String) As Boolean
-            ' Seconds since 1970, so two saves within the same second get the same file name. Save
-            ' opens the file with append False, so the second save overwrites the first.
+            ' Seconds since 1970. If a file with that number already exists, the next free number
+            ' is used, so a later save does not overwrite an earlier report.
             Dim lngNow As Long = DateToLong(Now)
             Dim strFile As String = ""
 
             ' The Long is narrowed to the Integer parameter. A value above Integer.MaxValue throws
             ' OverflowException here, and the caller does not catch it.
             If GetLogFile(lngNow, strFile) Then
+                Do While IO.File.Exists(strFile)
+                    lngNow += 1
+                    If Not GetLogFile(lngNow, strFile) Then Return False
+                Loop
                 LogFilePath = strFile
                 Return True
             End If
