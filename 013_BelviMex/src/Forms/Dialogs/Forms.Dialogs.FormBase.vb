@@ -162,13 +162,13 @@ Public Class FormBase
     End Sub
 
     ''' <summary>
-    ''' Before OnLoad finishes, both the base handler and the save are skipped. After that, every
+    ''' Before OnLoad finishes, only the save is skipped. After that, every
     ''' size change writes the current settings values to storage. It does not collect the new size
     ''' itself; FormSettingsSave does that on resize end and on close.
     ''' </summary>
     Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
-        If Not _initialized Then Exit Sub
         MyBase.OnSizeChanged(e)
+        If Not _initialized Then Exit Sub
         SaveSettings()
     End Sub
 
@@ -804,8 +804,19 @@ Public Class FormBase
             Dim y As Int32 = Location.Y
             Dim nWidth As Int32 = Size.Width
             Dim nHeight As Int32 = Size.Height
-            Dim r As Int32 = x + Size.Width
-            Dim b As Int32 = y + Size.Height
+
+            If nHeight > .WorkingArea.Height Then
+                nHeight = .WorkingArea.Height
+                dirty = True
+            End If
+
+            If nWidth > .WorkingArea.Width Then
+                nWidth = .WorkingArea.Width
+                dirty = True
+            End If
+
+            Dim r As Int32 = x + nWidth
+            Dim b As Int32 = y + nHeight
 
             ' Adjust coordinates
             If x < .WorkingArea.Left Then
@@ -821,16 +832,6 @@ Public Class FormBase
                 dirty = True
             ElseIf b > .WorkingArea.Bottom Then
                 y = .WorkingArea.Bottom - nHeight
-                dirty = True
-            End If
-
-            If nHeight > .WorkingArea.Height Then
-                nHeight = .WorkingArea.Height
-                dirty = True
-            End If
-
-            If nWidth > .WorkingArea.Width Then
-                nWidth = .WorkingArea.Width
                 dirty = True
             End If
 
