@@ -23,10 +23,12 @@ Public Class Help
 
             ' USER CANCEL
             If mfrm.DialogResult = Windows.Forms.DialogResult.Cancel Then
+                mfrm.Dispose()
                 mfrm = Nothing
                 Exit Sub
             End If
 
+            mfrm.Dispose()
             mfrm = Nothing
         End If
 
