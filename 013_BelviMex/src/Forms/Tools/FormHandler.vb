@@ -149,7 +149,7 @@ Public Class FormHandler
                 ' their Text (user input or a date) is not translated.
                 Case "System.Windows.Forms.TreeView"
                 Case "System.Windows.Forms.TextBox"
-                Case "BelviMex.Shared.ctlHeader"
+                Case "BelviMex.Shared.ctlHeader", GetType(BelviMex.Forms.Controls.Header).ToString
                     Dim newObject As BelviMex.Forms.Controls.Header = CType(ControlObject, BelviMex.Forms.Controls.Header)
                     sValue = newObject.Header
                     newObject.Header = FormLanguage.Text(sValue)
@@ -520,8 +520,8 @@ Public Class FormHandler
 
         Try
             ' With no settings requested, or no form, nothing on the form is touched.
-            If SettingsToLoad = FormLoadSettings.None Then Exit Sub
-            If ThisForm Is Nothing Then Exit Sub
+            If SettingsToLoad = FormLoadSettings.None Then oEventLogger.Dispose() : Exit Sub
+            If ThisForm Is Nothing Then oEventLogger.Dispose() : Exit Sub
 
             Dim RegistryKey As String
             ' The key lives under the current user's hive. Forms sharing ProductName and Name
@@ -583,13 +583,15 @@ Public Class FormHandler
             Dim iCenterLeft As Integer
             Dim iCenterTop As Integer
 
-            ' Centering runs for CenterParent, WindowsDefaultLocation and Manual start positions.
-            ' It replaces the location chosen above, including a stored one. The first present of
+            ' Centering runs for CenterParent, and for WindowsDefaultLocation and Manual start
+            ' positions when no stored location was requested. For CenterParent it replaces the
+            ' location chosen above, including a stored one. The first present of
             ' Owner, ParentForm and Parent is used. Example: an owner at (100,50) sized 800x600
             ' has its centre at (500,350), so a 400x300 form goes to (300,200).
             If ThisForm.StartPosition = FormStartPosition.CenterParent _
-            Or ThisForm.StartPosition = FormStartPosition.WindowsDefaultLocation _
-            Or ThisForm.StartPosition = FormStartPosition.Manual Then
+            Or ((ThisForm.StartPosition = FormStartPosition.WindowsDefaultLocation _
+            Or ThisForm.StartPosition = FormStartPosition.Manual) _
+            AndAlso (SettingsToLoad And FormLoadSettings.FormLocation) <> FormLoadSettings.FormLocation) Then
 
                 oEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Centering to parent", False)
 
@@ -649,9 +651,9 @@ Public Class FormHandler
             End If
 
 
-            ' The screen is picked from iLeft/iTop. That is the centred point when centering ran,
-            ' and otherwise the stored Left and Top, even when FormLocation is not set.
-            Dim oFormLoc As New Point(iLeft, iTop)
+            ' The screen is picked from the location chosen above. That is the centred point when
+            ' centering ran.
+            Dim oFormLoc As New Point(oFormLocation.X, oFormLocation.Y)
             Dim oScreen As Screen = Screen.FromPoint(oFormLoc)
             If ShouldFormBeRelocated(oFormSize, oFormLocation, oScreen) Then
                 AdjustCoordinates(oFormSize, oFormLocation, oScreen)
@@ -721,20 +723,22 @@ Public Class FormHandler
         RegistryKey = "FormSettings\" & ThisForm.ProductName & "." & ThisForm.Name
 
         Try
+            Dim oBounds As Rectangle = ThisForm.Bounds
+            If ThisForm.WindowState <> FormWindowState.Normal Then oBounds = ThisForm.RestoreBounds
             Registry.SetValue(Of Integer)(Registry.HiveConstants.CurrentUser, RegistryKey, _
-                        "Width", ThisForm.Width)
+                        "Width", oBounds.Width)
             Registry.SetValue(Of Integer)(Registry.HiveConstants.CurrentUser, RegistryKey, _
-                        "Height", ThisForm.Height)
+                        "Height", oBounds.Height)
             Registry.SetValue(Of Integer)(Registry.HiveConstants.CurrentUser, RegistryKey, _
-                        "Top", ThisForm.Top)
+                        "Top", oBounds.Top)
             Registry.SetValue(Of Integer)(Registry.HiveConstants.CurrentUser, RegistryKey, _
-                        "Left", ThisForm.Left)
+                        "Left", oBounds.Left)
 
             Dim oWindowState As FormWindowState = ThisForm.WindowState
 
             ' Minimized is stored as Normal unless allowed, so the form does not reopen minimized.
-            ' Left, Top, Width and Height above are stored as they are at this moment, whatever
-            ' the state.
+            ' Left, Top, Width and Height above are the normal-state bounds, whatever the
+            ' state.
             If Not AllowSaveMinimizedWindowState AndAlso oWindowState = FormWindowState.Minimized Then
                 oWindowState = FormWindowState.Normal
             End If
@@ -900,11 +904,21 @@ Public Class FormHandler
         Dim iTop As Integer = Location.Y
         Dim iWidth As Integer = Size.Width
         Dim iHeight As Integer = Size.Height
-        Dim iRight As Integer = Location.X + Size.Width
-        Dim iBottom As Integer = Location.Y + Size.Height
 
-        ' Position is fixed first using the original size, and the left edge wins when both edges
-        ' overhang. Height and width are capped at the working area afterwards. Example: in a
+        If iHeight > oScreen.WorkingArea.Height Then
+            iHeight = oScreen.WorkingArea.Height
+            bChanged = True
+        End If
+        If iWidth > oScreen.WorkingArea.Width Then
+            iWidth = oScreen.WorkingArea.Width
+            bChanged = True
+        End If
+
+        Dim iRight As Integer = Location.X + iWidth
+        Dim iBottom As Integer = Location.Y + iHeight
+
+        ' Height and width are capped at the working area first, then the position is fixed using
+        ' the capped size, and the left edge wins when both edges overhang. Example: in a
         ' working area 1920 wide, a form at X 1800 with width 400 ends at 2200, so X becomes 1520.
         If iLeft < oScreen.WorkingArea.Left Then
             iLeft = oScreen.WorkingArea.Left
@@ -919,15 +933,6 @@ Public Class FormHandler
             bChanged = True
         ElseIf iBottom > oScreen.WorkingArea.Bottom Then
             iTop = oScreen.WorkingArea.Bottom - iHeight
-            bChanged = True
-        End If
-
-        If iHeight > oScreen.WorkingArea.Height Then
-            iHeight = oScreen.WorkingArea.Height
-            bChanged = True
-        End If
-        If iWidth > oScreen.WorkingArea.Width Then
-            iWidth = oScreen.WorkingArea.Width
             bChanged = True
         End If
 
