@@ -479,7 +479,7 @@ Public Class Language
                 'There is no definitive text, look for alone resource id wrapped in pipe characters
                 If Integer.TryParse(strEntry, lngResource) Then
                     If GetResourceText(lngResource, strResourceText) Then
-                        strReturnResult &= strEntry
+                        strReturnResult &= FormatLanguageTextWithID(strResourceText, lngResource)
                         'Resource text does not exist
                     Else
                         strReturnResult &= strEntry
@@ -683,11 +683,8 @@ Public Class Language
                 ' Blank text counts as missing. The first entry with the ID decides, even if a
                 ' later duplicate has text.
                 If strResourceText.Trim.Length > 0 Then
-                    If mboolPreserveResourceID Then
-                        ResourceText = "(" & CStr(ResourceID) & ")" & strResourceText
-                    Else
-                        ResourceText = strResourceText
-                    End If
+                    ' The ID prefix for PreserveResourceID is added by the caller.
+                    ResourceText = strResourceText
                     Return True
                 Else
                     Return False
