@@ -247,7 +247,7 @@ Public Class LanguageFileInfo
     'look for file that matches partially
     astrLanguageFiles = IO.Directory.GetFiles(DirectoryPath, strFilename & " *.LNG")
     If astrLanguageFiles.Length > 0 Then
-      If Name.ToUpper.Contains("REVERSE") AndAlso _
+      If Not Name.ToUpper.Contains("REVERSE") AndAlso _
          astrLanguageFiles(0).ToUpper.Contains("REVERSE") AndAlso _
          astrLanguageFiles.Length > 1 Then
         Return astrLanguageFiles(1)
