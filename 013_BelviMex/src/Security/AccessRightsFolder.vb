@@ -11,7 +11,7 @@ Namespace Security
     Public Class AccessRightsFolder
 
         Private Shared mstrPath As String
-        Private Shared moRights As FileSystemAccessRights
+        <System.ThreadStatic()> Private Shared moRights As FileSystemAccessRights
 
         ''' <summary>
         ''' Collects allowed and denied rights from rules naming the current user or one of their
@@ -179,6 +179,8 @@ Namespace Security
 
                 Next
             Next
+
+            oCurrent.Dispose()
 
         End Sub
 
