@@ -19,10 +19,10 @@ Namespace Security
 #Region " Objects"
 
 		''' <summary>
-		''' Holds the result of the most recent CanRead, CanWrite or CanDelete call only. Each call
-		''' replaces it.
+		''' Holds the result of the most recent CanRead, CanWrite or CanDelete call on this thread only.
+		''' Each call replaces it.
 		''' </summary>
-		Private Shared moRights As RegistryAccessRights
+		<System.ThreadStatic()> Private Shared moRights As RegistryAccessRights
 
 #End Region
 
@@ -46,6 +46,7 @@ Namespace Security
 
 			oKey = GetRegistryKeyFromPath(Path)
 			If Not oKey Is Nothing Then
+				oKey.Close()
 				Return True
 			End If
 			Return False
@@ -98,9 +99,9 @@ Namespace Security
 			strSubKeyPath = String.Join("\", arrParts, 1, arrParts.Length - 1)
 			oRegKey = Nothing
 			Try
-				' The one-argument OpenSubKey opens the key read-only and returns Nothing when it
-				' does not exist.
-				oRegKey = oRegRoot.OpenSubKey(strSubKeyPath)
+				' OpenSubKey with only ReadPermissions requested opens the key for reading its ACL
+				' and returns Nothing when it does not exist.
+				oRegKey = oRegRoot.OpenSubKey(strSubKeyPath, RegistryKeyPermissionCheck.Default, RegistryRights.ReadPermissions)
 			Catch ex As Exception
 				Throw ex
 			End Try
@@ -141,10 +142,12 @@ Namespace Security
 			Try
 				Dim ACLs As Object
 
-				Dim oKey As RegistryKey = GetRegistryKeyFromPath(Path)
-				' Reading the ACL needs ReadPermissions on the key. If that fails, the Catch below
-				' returns False.
-				Dim security As RegistrySecurity = oKey.GetAccessControl()
+				Dim security As RegistrySecurity
+				Using oKey As RegistryKey = GetRegistryKeyFromPath(Path)
+					' Reading the ACL needs ReadPermissions on the key. If that fails, the Catch below
+					' returns False.
+					security = oKey.GetAccessControl()
+				End Using
 
 				ACLs = GetACLs(security)
 				LoadRightsForRegistry(ACLs)
@@ -164,8 +167,10 @@ Namespace Security
 			Try
 				Dim ACLs As Object
 
-				Dim oKey As RegistryKey = GetRegistryKeyFromPath(Path)
-				Dim security As RegistrySecurity = oKey.GetAccessControl()
+				Dim security As RegistrySecurity
+				Using oKey As RegistryKey = GetRegistryKeyFromPath(Path)
+					security = oKey.GetAccessControl()
+				End Using
 
 				ACLs = GetACLs(security)
 				LoadRightsForRegistry(ACLs)
@@ -185,8 +190,10 @@ Namespace Security
 			Try
 				Dim ACLs As Object
 
-				Dim oKey As RegistryKey = GetRegistryKeyFromPath(Path)
-				Dim security As RegistrySecurity = oKey.GetAccessControl()
+				Dim security As RegistrySecurity
+				Using oKey As RegistryKey = GetRegistryKeyFromPath(Path)
+					security = oKey.GetAccessControl()
+				End Using
 
 				ACLs = GetACLs(security)
 				LoadRightsForRegistry(ACLs)
@@ -370,6 +377,7 @@ Namespace Security
 					End If
 				Next
 			Next oUserGrpRef
+			oUser.Dispose()
 		End Sub
 
 		''' <summary>
