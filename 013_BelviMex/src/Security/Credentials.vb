@@ -75,10 +75,10 @@ Namespace Security
         ''' </summary>
         Private Structure CREDUI_INFO
             Public cbSize As Integer
-            Public hwndParent As Integer
+            Public hwndParent As IntPtr
             Public pszMessageText As IntPtr
             Public pszCaptionText As IntPtr
-            Public hbmBanner As Integer
+            Public hbmBanner As IntPtr
         End Structure
 
 
@@ -104,12 +104,16 @@ Namespace Security
 
 #Region "Non-suffixed declares not for VB6"
 
-        Private Declare Auto Function GetUserNameEx Lib "Secur32" Alias "GetUserNameExW" (ByVal NameFormat As Integer, ByVal PointerToNameBuffer As Integer, ByRef SizeOfNameBuffer As Integer) As Integer
+        Private Declare Auto Function GetUserNameEx Lib "Secur32" Alias "GetUserNameExW" (ByVal NameFormat As Integer, ByVal PointerToNameBuffer As IntPtr, ByRef SizeOfNameBuffer As Integer) As Integer
         Private Declare Auto Function CloseHandle Lib "kernel32.dll" (ByVal handle As IntPtr) As Boolean
         Private Declare Auto Function FormatMessage3 Lib "kernel32.dll" (ByVal dwFlags As Integer, ByRef lpSource As IntPtr, ByVal dwMessageId As Integer, ByVal dwLanguageId As Integer, ByRef lpBuffer As String, ByVal nSize As Integer, ByRef Arguments As IntPtr) As Integer
 
         <DllImport("kernel32.dll", EntryPoint:="FormatMessage")> _
         Public Shared Function FormatMessage(ByVal dwFlags As Integer, ByRef lpSource As IntPtr, ByVal dwMessageId As Integer, ByVal dwLanguageId As Integer, ByRef lpBuffer As String, ByVal nSize As Integer, ByRef Arguments As IntPtr) As Integer
+        End Function
+
+        <DllImport("kernel32.dll", EntryPoint:="FormatMessageW", CharSet:=CharSet.Unicode, ExactSpelling:=True)> _
+        Private Shared Function FormatMessageAlloc(ByVal dwFlags As Integer, ByVal lpSource As IntPtr, ByVal dwMessageId As Integer, ByVal dwLanguageId As Integer, ByRef lpBuffer As IntPtr, ByVal nSize As Integer, ByVal Arguments As IntPtr) As Integer
         End Function
 
 #End Region
@@ -195,7 +199,12 @@ Namespace Security
             Flags = FormatFlags
 
             'Call the method
-            Result = FormatMessage(Flags, Source, ErrNumber, LanguageID, ErrMsg, BufferSize, ArgumentPtr)
+            Dim ptrBuffer As IntPtr = IntPtr.Zero
+            Result = FormatMessageAlloc(Flags, Source, ErrNumber, LanguageID, ptrBuffer, BufferSize, ArgumentPtr)
+            If ptrBuffer <> IntPtr.Zero Then
+                ErrMsg = Marshal.PtrToStringUni(ptrBuffer)
+                Marshal.FreeHGlobal(ptrBuffer)
+            End If
 
             ' FormatMessage returns 0 when it produced no text, which is treated as a failure to
             ' describe the error.
@@ -478,6 +487,11 @@ Namespace Security
             End Get
             Set(ByVal Value As System.Security.SecureString)
                 mssPassword = Value
+                If Value Is Nothing Then
+                    mstrPlainTextPassword = Nothing
+                Else
+                    mstrPlainTextPassword = Globalization.Conversion.Strings.ConvertFromSecureString(Value)
+                End If
             End Set
         End Property
 
@@ -505,8 +519,7 @@ Namespace Security
         ''' <remarks></remarks>
         Public ReadOnly Property Canceled() As Boolean
             Get
-                ' Only ever set to True in this class, so once a dialog is cancelled it stays True
-                ' for this instance.
+                ' Set to True when a dialog is cancelled and back to False when one is confirmed.
                 Return mboolCanceled
             End Get
         End Property
@@ -632,8 +645,8 @@ Namespace Security
 
                     Dim ReturnVal As DialogResult = DialogResult.OK
 
-                    'the username was not present
-                    If ReturnVal = DialogResult.Cancel Then mboolCanceled = True
+                    ' A confirmed dialog clears an earlier cancel.
+                    mboolCanceled = False
 
                     Return ReturnVal
 
@@ -712,25 +725,32 @@ Namespace Security
                     ' When logon failed the token is still zero, and the WindowsIdentity
                     ' constructor rejects a zero token. The inner Catch absorbs that, so the
                     ' method returns False.
-                    Dim identity As New WindowsIdentity(hToken)
-                    Dim context As WindowsImpersonationContext = identity.Impersonate()
+                    Using identity As New WindowsIdentity(hToken)
+                        Dim context As WindowsImpersonationContext = identity.Impersonate()
+                        Try
 
-                    Dim lpUsername As [String] = WindowsIdentity.GetCurrent().Name
-                    'split the identity name into its username and domain parts
-                    Dim strParsedUsername As String = "", strParsedDomain As String = ""
-                    strParsedDomain = ""
-                    ' True only when the impersonated identity's name parses and matches Username
-                    ' and Domain, ignoring case. The domain must therefore match the name Windows
-                    ' reports for the account; "." never matches.
-                    If (ParseUserName(lpUsername, strParsedUsername, strParsedDomain) = CredUIReturnCodes.NO_ERROR) _
-                    AndAlso (String.Compare(strParsedUsername, Me.Username, True) = 0) _
-                    AndAlso (String.Compare(strParsedDomain, Me.Domain, True) = 0) Then
+                            Dim lpUsername As [String]
+                            Using oCurrent As WindowsIdentity = WindowsIdentity.GetCurrent()
+                                lpUsername = oCurrent.Name
+                            End Using
+                            'split the identity name into its username and domain parts
+                            Dim strParsedUsername As String = "", strParsedDomain As String = ""
+                            strParsedDomain = ""
+                            ' True only when the impersonated identity's name parses and matches Username
+                            ' and Domain, ignoring case. The domain must therefore match the name Windows
+                            ' reports for the account; "." never matches.
+                            If (ParseUserName(lpUsername, strParsedUsername, strParsedDomain) = CredUIReturnCodes.NO_ERROR) _
+                            AndAlso (String.Compare(strParsedUsername, Me.Username, True) = 0) _
+                            AndAlso (String.Compare(strParsedDomain, Me.Domain, True) = 0) Then
 
-                        bIsAdmin = True
+                                bIsAdmin = True
 
-                    End If
+                            End If
 
-                    context.Undo()
+                        Finally
+                            context.Undo()
+                        End Try
+                    End Using
 
                 Catch ex As Exception
 
@@ -914,7 +934,9 @@ Namespace Security
             Dim iSavePassword As Integer
             Dim FlagsOriginal As Credentials.CredentialsUIFlags = Flags
 
-            udtCUI.hwndParent = ParentHwnd
+            udtCUI.hwndParent = New IntPtr(ParentHwnd)
+
+            Try
 
 
             'assign caption to memory object
@@ -1007,6 +1029,14 @@ Namespace Security
 
             Return Ret
 
+            Finally
+                If ptrCaption <> IntPtr.Zero Then Marshal.FreeHGlobal(ptrCaption)
+                If ptrMessage <> IntPtr.Zero Then Marshal.FreeHGlobal(ptrMessage)
+                If ptrDomain <> IntPtr.Zero Then Marshal.FreeHGlobal(ptrDomain)
+                If ptrUsername <> IntPtr.Zero Then Marshal.FreeHGlobal(ptrUsername)
+                If ptrPassword <> IntPtr.Zero Then Marshal.ZeroFreeGlobalAllocUnicode(ptrPassword)
+            End Try
+
         End Function
 
 
@@ -1040,21 +1070,28 @@ Namespace Security
             strEx = Globalization.Conversion.Strings.ConvertASCIIToUnicode(strEx)
             ptrFullyQualifiedUserName = Marshal.StringToHGlobalUni(strEx)
 
-            Ret = CredUIParseUserName(ptrFullyQualifiedUserName, ptrUsername, MAX_USER_NAME, ptrClearDomain, MAX_DOMAIN)
+            Try
+                Ret = CredUIParseUserName(ptrFullyQualifiedUserName, ptrUsername, MAX_USER_NAME, ptrClearDomain, MAX_DOMAIN)
 
-            Dim RetRaw As CredUIReturnCodes = Ret
+                Dim RetRaw As CredUIReturnCodes = Ret
 
-            If Ret = CredUIReturnCodes.NO_ERROR Then
+                If Ret = CredUIReturnCodes.NO_ERROR Then
 
-                strClearUsername = Marshal.PtrToStringUni(ptrUsername)
-                Username = Globalization.Conversion.Strings.ConvertUnicodeToASCII(strClearUsername)
+                    strClearUsername = Marshal.PtrToStringUni(ptrUsername)
+                    Username = Globalization.Conversion.Strings.ConvertUnicodeToASCII(strClearUsername)
 
-                strClearDomain = Marshal.PtrToStringUni(ptrClearDomain)
-                Domain = Globalization.Conversion.Strings.ConvertUnicodeToASCII(strClearDomain)
+                    strClearDomain = Marshal.PtrToStringUni(ptrClearDomain)
+                    Domain = Globalization.Conversion.Strings.ConvertUnicodeToASCII(strClearDomain)
 
-            Else
-                Username = FullyQualifiedUserName
-            End If
+                Else
+                    Username = FullyQualifiedUserName
+                End If
+
+            Finally
+                Marshal.FreeHGlobal(ptrUsername)
+                Marshal.FreeHGlobal(ptrClearDomain)
+                Marshal.FreeHGlobal(ptrFullyQualifiedUserName)
+            End Try
 
             Return Ret
 
@@ -1089,8 +1126,8 @@ Namespace Security
             PasswordNode = xmlInstallerCredentialsDoc.CreateElement("P")
             RootNode.AppendChild(PasswordNode)
             ' The plain-text password is preferred. The SecureString is converted only when the
-            ' plain text is empty.
-            If mstrPlainTextPassword.Length > 0 Then
+            ' plain text is empty or missing.
+            If Not String.IsNullOrEmpty(mstrPlainTextPassword) Then
                 PasswordNode.InnerText = mstrPlainTextPassword
             Else
                 PasswordNode.InnerText = Globalization.Conversion.Strings.ConvertFromSecureString(mssPassword)
@@ -1294,8 +1331,8 @@ Namespace Security
         End Function
 
         Public Shared Function CurrentUserIsInRole(ByVal Role As WindowsBuiltInRole, ByVal InitializeWithWindowsUser As Boolean) As Boolean
-            ' The thread principal is reset to the current Windows user on every call.
-            My.User.InitializeWithWindowsUser()
+            ' The thread principal is reset to the current Windows user when InitializeWithWindowsUser is True.
+            If InitializeWithWindowsUser Then My.User.InitializeWithWindowsUser()
             Dim oLocalThread As Thread = Thread.CurrentThread
             Dim oPrincipal As WindowsPrincipal = oLocalThread.CurrentPrincipal
             Dim boolValue As Boolean = oPrincipal.IsInRole(Role)
