@@ -560,8 +560,8 @@ Public Class CryptoUtility
 
     ''' <summary>
     ''' Verifies the digital signature of (i.e. checks via SHA1 hash) a 
-    ''' <see cref="CipherBlockSigned" /> object using the signer's 
-    ''' <see cref="CipherBlockSigned.SigningPublicKey" />.
+    ''' <see cref="CipherBlockSigned" /> object using the public key of the
+    ''' Shared Key Container.
     ''' </summary>
     ''' <param name="SignedCipherBlock">
     ''' A <see cref="CipherBlockSigned" /> instance containing the hash
@@ -582,7 +582,7 @@ Public Class CryptoUtility
         marrHash = GetCipherBlockHash(SignedCipherBlock.InnerCipherBlock)
 
         ' Declare the RSACryptoServiceProvider built from the public key.
-        mcspSender = GetCSPFromPublicKey(SignedCipherBlock.SigningPublicKey)
+        mcspSender = GetCSPFromPublicKey(GetPublicKey(KEY_SHARED, True))
 
         ' Get the OID of the SHA1 hash algorithm.
         mstrOID = CryptoConfig.MapNameToOID("SHA1")
@@ -638,6 +638,7 @@ Public Class CryptoUtility
 
         ' Sign the hash based on the hash.
         marrSigned = mcspLocal.SignHash(marrHash, mstrOID)
+        mcspLocal.Clear()
 
         ' Return the signature.
         Return (marrSigned)
