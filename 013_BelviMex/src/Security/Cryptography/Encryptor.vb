@@ -44,6 +44,7 @@ Namespace Security.Cryptography
 
                 ' Set Key 
                 mbytPrivateKey = UTF.GetBytes(strKey)
+                ReDim Preserve mbytPrivateKey(23)
 
                 UTF = Nothing
                 mblnInitialized = True
@@ -129,6 +130,8 @@ Namespace Security.Cryptography
                 If Value.Substring(0, 1) = "A" Then
                     ExtendKeyA()
                     Value = Value.Substring(1)
+                Else
+                    PrivateKey = mstrPrivateKey
                 End If
 
                 'Converts the value into bytes
@@ -232,6 +235,7 @@ Namespace Security.Cryptography
 
             ' Set Key
             mbytPrivateKey = UTF.GetBytes(strKey)
+            ReDim Preserve mbytPrivateKey(23)
             UTF = Nothing
         End Sub
 
