@@ -86,12 +86,12 @@ End Class
 
 ''' <summary>
 ''' Results are held in Shared fields, so each CanRead, CanWrite or CanDelete call replaces the
-''' rights loaded by the one before.
+''' rights loaded by the one before on the same thread.
 ''' </summary>
 Public Class AccessRightsFile
 
     Private Shared mstrPath As String
-    Private Shared moRights As FileSystemAccessRights
+    <System.ThreadStatic()> Private Shared moRights As FileSystemAccessRights
 
 #Region " SET USER RIGHTS "
 
@@ -105,13 +105,18 @@ Public Class AccessRightsFile
 
         ' Identities are compared with Equals, which matches only when the rules were read as
         ' SecurityIdentifier, as CanRead, CanWrite and CanDelete do.
-        Dim mccnGroups As IdentityReferenceCollection = WindowsIdentity.GetCurrent.Groups
+        Dim mccnGroups As IdentityReferenceCollection
+        Dim mobjUser As SecurityIdentifier
+        Using moIdentity As WindowsIdentity = WindowsIdentity.GetCurrent
+            mccnGroups = moIdentity.Groups
+            mobjUser = moIdentity.User
+        End Using
         Dim moACL As FileSystemAccessRule
 
         moRights = New FileSystemAccessRights
 
         For Each moACL In ACLs
-            If WindowsIdentity.GetCurrent.User.Equals(moACL.IdentityReference) Then
+            If mobjUser.Equals(moACL.IdentityReference) Then
                 If moACL.AccessControlType = AccessControlType.Deny Then
 
                     ' AppendData and CreateDirectories share one enum value, as do WriteData and
