@@ -218,6 +218,7 @@ Public Class AssemblyInfo
 
 			CheckMatches()
 		Catch objError As Exception
+			Throw
 		End Try
 
 		xmlDoc = Nothing
@@ -413,8 +414,7 @@ Public Class AssemblyInfo
 		Dim aTemp As [Assembly]
 
 		Try
-			aTemp = [Assembly].LoadFrom(mstrFullFileName)
-			mstrAssemblyVersion = aTemp.GetName.Version.ToString()
+			mstrAssemblyVersion = AssemblyName.GetAssemblyName(mstrFullFileName).Version.ToString()
 			aTemp = Nothing
 		Catch objError As Exception
 			mstrAssemblyVersion = ""
@@ -460,10 +460,10 @@ Public Class AssemblyInfo
 
 		parrExpectedAssy = Split(mstrExpectedAssemblyVersion, ".", -1, CompareMethod.Binary)
 		parrActualAssy = Split(mstrAssemblyVersion, ".", -1, CompareMethod.Binary)
-		If UBound(parrExpected) = 0 Then _
-		   parrExpected = Split(mstrExpectedFileVersion, ",", -1, CompareMethod.Binary)
-		If UBound(parrActual) = 0 Then _
-		   parrActual = Split(mstrFileVersion, ",", -1, CompareMethod.Binary)
+		If UBound(parrExpectedAssy) = 0 Then _
+		   parrExpectedAssy = Split(mstrExpectedAssemblyVersion, ",", -1, CompareMethod.Binary)
+		If UBound(parrActualAssy) = 0 Then _
+		   parrActualAssy = Split(mstrAssemblyVersion, ",", -1, CompareMethod.Binary)
 		ReDim Preserve parrExpectedAssy(3)
 		ReDim Preserve parrActualAssy(3)
 		If Val(parrExpectedAssy(0)) <> Val(parrActualAssy(0)) Then
@@ -526,6 +526,7 @@ Module modAssemblyInfo
 
 		objAttr = System.Attribute.GetCustomAttribute(Assy, GetType(AssemblyFileVersionAttribute))
 		objVer = CType(objAttr, AssemblyFileVersionAttribute)
+		If objVer Is Nothing Then Return ""
 		Return objVer.Version.ToString()
 	End Function
 
@@ -544,6 +545,7 @@ Module modAssemblyInfo
 		Dim objVer As AssemblyCompanyAttribute
 		objAttr = Attribute.GetCustomAttribute(Assy, GetType(AssemblyCompanyAttribute))
 		objVer = CType(objAttr, AssemblyCompanyAttribute)
+		If objVer Is Nothing Then Return ""
 		Return objVer.Company.ToString()
 	End Function
 End Module
