@@ -108,8 +108,11 @@ public class Compression
 
 		Using gzMS As New IO.MemoryStream(compressedString)
 			Using gzs As New GZipStream(gzMS, CompressionMode.Decompress)
-				' No Unicode default is applied here, so the caller must pass the encoding used to
-				' compress.
+				' Nothing falls back to Unicode, matching the compress default; otherwise the caller
+				' must pass the encoding used to compress.
+				If encoding Is Nothing Then
+					encoding = Text.Encoding.Unicode
+				End If
 				Using rdr As New IO.StreamReader(gzs, encoding)
 					Dim outStr As String = rdr.ReadToEnd()
 					Return outStr
