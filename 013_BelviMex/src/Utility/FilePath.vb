@@ -101,7 +101,7 @@ Namespace Utility
          Dim lstrData As String
          Dim lstrWriteData As String
 
-         Dim lFileStream As FileStream
+         Dim lFileStream As FileStream = Nothing
 
          Dim lStreamReader As StreamReader
          Dim lStreamWriter As StreamWriter
@@ -162,6 +162,12 @@ Namespace Utility
          Catch ex As Exception
             Me.moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, "Error testing directory" + Constants.vbNewLine + lstrFileName + Constants.vbNewLine + ex.Message, False)
             llngAnswer = False
+            Try
+               If lFileStream IsNot Nothing Then
+                  lFileStream.Close()
+               End If
+            Catch
+            End Try
          End Try
 
          Return llngAnswer
@@ -265,8 +271,11 @@ Namespace Utility
             Return Me.mstrFileName
          End Get
          Set(ByVal Value As String)
-            Me.mstrFileName = Value
-            Me.mstrExtension = Path.GetExtension(Me.mstrFileName)
+            Me.mstrFileName = Path.GetFileNameWithoutExtension(Value)
+            Me.mstrExtension = Path.GetExtension(Value)
+            If Me.mstrExtension <> "" Then
+               Me.mstrExtension = Me.mstrExtension.Substring(1)
+            End If
 
             Me.SetFullPath()
          End Set
@@ -357,8 +366,8 @@ Namespace Utility
          Me.mstrFileName = mstrFileName
          Me.mstrExtension = mstrExtension
 
-         ' Every folder part ends with "\", so it can be joined directly to a file name.
-         If Me.mstrFilePath.EndsWith("\") = False Then
+         ' Every non-empty folder part ends with "\", so it can be joined directly to a file name.
+         If Me.mstrFilePath <> "" AndAlso Me.mstrFilePath.EndsWith("\") = False Then
             Me.mstrFilePath = Me.mstrFilePath + "\"
          End If
 
@@ -371,7 +380,7 @@ Namespace Utility
 
       Public Property DSNName() As String
          Get
-            Return Me.mstrDSNPath
+            Return Me.mstrDSNName
          End Get
          Set(ByVal Value As String)
             Me.mstrDSNName = Value
@@ -409,9 +418,13 @@ Namespace Utility
 
          lRegKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(Me.mstrBaseKey + "\" + Me.mstrDSNName)
 
-         lstrPath = lRegKey.GetValue("DBQ", "").ToString().Trim()
+         If lRegKey Is Nothing Then
+            lstrPath = ""
+         Else
+            lstrPath = lRegKey.GetValue("DBQ", "").ToString().Trim()
+         End If
 
-         If lstrPath = "" Then
+         If lstrPath = "" AndAlso lRegKey IsNot Nothing Then
             Me.moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "The path appears to be indirect.  Checking remote server paths...", False)
             lstrPath = lRegKey.GetValue("Server", "localhost").ToString().Trim()
             lstrPath = "\\" + lstrPath + "\" + Me.mstrDSNName
@@ -423,7 +436,9 @@ Namespace Utility
             Me.moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "DSN Path Located for DSN '" + Me.mstrDSNName + "'" + Constants.vbNewLine + lstrPath, False)
          End If
 
-         lRegKey.Close()
+         If lRegKey IsNot Nothing Then
+            lRegKey.Close()
+         End If
          ' Assigning FullPath parses the result and sets the mapping flags.
          Me.FullPath = lstrPath
 
@@ -440,6 +455,9 @@ Namespace Utility
          Dim lstrSearch As String
 
          Me.mstrDriveLetter = ""
+         Me.mblnUNCPath = False
+         Me.mblnMappedDrive = False
+         Me.mblnRemovable = False
 
          Me.moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Determining Path Mapping" + Constants.vbNewLine + Me.mstrFullPath, False)
 
