@@ -310,6 +310,7 @@ Public Class IniFile
                 ' a new INIWorker, so no worker state carries over between calls.
                 Return (moINI.GetValue(Of T)(Hive, KeyPath, ValueName, DefaultValue))
             Catch loEx As Exception
+                Return (DefaultValue)
             Finally
                 If Not moINI Is Nothing Then moINI.Dispose()
             End Try
@@ -450,6 +451,7 @@ Public Class IniFile
                 ' call gets its own worker.
                 Return (moINI.GetSecureValue(Of T)(Hive, KeyPath, ValueName, DefaultValue))
             Catch loEx As Exception
+                Return (DefaultValue)
             Finally
                 If Not moINI Is Nothing Then moINI.Dispose()
             End Try
