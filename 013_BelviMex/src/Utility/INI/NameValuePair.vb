@@ -38,8 +38,8 @@ Namespace Utility.INI
          lstrValue = Me.mstrName + "=" + oTrans.Translate(Me.mstrValue, True)
          oTrans = Nothing
 
-         ' Tokens are resolved across the whole written line, including the name.
-         Return Tokens.Resolve(lstrValue)
+         ' The line is written with the raw, unresolved name and value.
+         Return lstrValue
 
       End Function
 
