@@ -79,7 +79,7 @@ Namespace Utility.INI
          Dim lstrValue As String
          Dim oTrans As TranslatorAscii
 
-         lintPos = ValueData.IndexOf("=")
+         lintPos = ValueData.Trim().IndexOf("=")
          If lintPos = -1 Then Exit Sub
 
          oTrans = New TranslatorAscii()
@@ -208,15 +208,15 @@ Namespace Utility.INI
             lstrComment = ";" + lstrComment
          End If
 
+         oTrans = New TranslatorAscii()
+         lstrComment = oTrans.Translate(lstrComment, False)
+
          For Each lobjComment In Me.mcolComments
             lstrValue = CStr(lobjComment)
             If StrComp(lstrComment, lstrValue, vbTextCompare) = 0 Then
                Exit Sub
             End If
          Next
-
-         oTrans = New TranslatorAscii()
-         lstrComment = oTrans.Translate(lstrComment, False)
 
          Me.mcolComments.Add(lstrComment)
 
