@@ -15,7 +15,7 @@ Friend Class INIWorker
 
         Dim oMutex As System.Threading.Mutex = Nothing
 
-        If KeyPath.Substring(0, 1) = "\" Then KeyPath = KeyPath.Substring(1)
+        If KeyPath.StartsWith("\") Then KeyPath = KeyPath.Substring(1)
 
         Try
 
@@ -55,9 +55,11 @@ Friend Class INIWorker
             End If
 
         Catch oException As Exception
+            Return DefaultValue
         Finally
             If oMutex IsNot Nothing Then
                 oMutex.ReleaseMutex()
+                oMutex.Close()
                 oMutex = Nothing
             End If
         End Try
@@ -71,7 +73,7 @@ Friend Class INIWorker
 
         Dim oMutex As System.Threading.Mutex = Nothing
 
-        If KeyPath.Substring(0, 1) = "\" Then KeyPath = KeyPath.Substring(1)
+        If KeyPath.StartsWith("\") Then KeyPath = KeyPath.Substring(1)
 
         Try
 
@@ -110,6 +112,7 @@ Friend Class INIWorker
         Finally
             If oMutex IsNot Nothing Then
                 oMutex.ReleaseMutex()
+                oMutex.Close()
                 oMutex = Nothing
             End If
         End Try
@@ -122,7 +125,7 @@ Friend Class INIWorker
 
         Dim oMutex As System.Threading.Mutex = Nothing
 
-        If KeyPath.Substring(0, 1) = "\" Then KeyPath = KeyPath.Substring(1)
+        If KeyPath.StartsWith("\") Then KeyPath = KeyPath.Substring(1)
 
         Try
 
@@ -153,6 +156,7 @@ Friend Class INIWorker
         Finally
             If oMutex IsNot Nothing Then
                 oMutex.ReleaseMutex()
+                oMutex.Close()
                 oMutex = Nothing
             End If
         End Try
@@ -165,7 +169,7 @@ Friend Class INIWorker
         Dim oMutex As System.Threading.Mutex = Nothing
         Dim lnIndex As Integer
 
-        If KeyPath.Substring(0, 1) = "\" Then KeyPath = KeyPath.Substring(1)
+        If KeyPath.StartsWith("\") Then KeyPath = KeyPath.Substring(1)
 
         Try
 
@@ -198,6 +202,7 @@ Friend Class INIWorker
         Finally
             If oMutex IsNot Nothing Then
                 oMutex.ReleaseMutex()
+                oMutex.Close()
                 oMutex = Nothing
             End If
         End Try
@@ -285,7 +290,7 @@ Friend Class INIWorker
         loStopwatch = Nothing
 
         If loSections Is Nothing Then
-            Exit Sub
+            Throw New IOException("The settings file could not be read.")
         End If
 
         'Clear the current set of Sections.
@@ -475,7 +480,7 @@ Friend Class INIWorker
 
         Dim oMutex As System.Threading.Mutex = Nothing
 
-        If KeyPath.Substring(0, 1) = "\" Then KeyPath = KeyPath.Substring(1)
+        If KeyPath.StartsWith("\") Then KeyPath = KeyPath.Substring(1)
 
         Try
 
@@ -511,6 +516,7 @@ Friend Class INIWorker
 
             If oMutex IsNot Nothing Then
                 oMutex.ReleaseMutex()
+                oMutex.Close()
                 oMutex = Nothing
             End If
 
@@ -522,7 +528,7 @@ Friend Class INIWorker
 
         Dim oMutex As System.Threading.Mutex = Nothing
 
-        If KeyPath.Substring(0, 1) = "\" Then KeyPath = KeyPath.Substring(1)
+        If KeyPath.StartsWith("\") Then KeyPath = KeyPath.Substring(1)
 
         Try
 
@@ -540,11 +546,12 @@ Friend Class INIWorker
             Return moSections
 
         Catch oException As Exception
-            Return Nothing
+            Return New Sections
         Finally
 
             If oMutex IsNot Nothing Then
                 oMutex.ReleaseMutex()
+                oMutex.Close()
                 oMutex = Nothing
             End If
 
@@ -613,10 +620,10 @@ Friend Class INIWorker
         Dim RESULT As Object
         Dim lcValue As String
 
-        lcValue = GetValue(Hive, KeyPath, lcValueName, DefaultValue.ToString)
+        lcValue = GetValue(Hive, KeyPath, lcValueName, Convert.ToString(DefaultValue))
 
         RESULT = lcValue
-        If RESULT.ToString <> DefaultValue.ToString Then
+        If RESULT.ToString <> Convert.ToString(DefaultValue) Then
             RESULT = oEncrypt.Decrypt(RESULT.ToString)
         End If
 
