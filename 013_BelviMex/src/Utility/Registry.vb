@@ -355,7 +355,7 @@ Public Class Registry
       RegistryKey = RegistryHive.OpenSubKey(KeyPath, True)
 
       ' Delete the key
-      RegistryKey.DeleteSubKey(PartialKeyPath)
+      RegistryKey.DeleteSubKeyTree(PartialKeyPath)
 
     Catch ex As Exception
     Finally
