@@ -95,7 +95,7 @@ Public Class ServiceUtility
   ''' <remarks></remarks>
   Public Function StartService(ByVal ServiceID As Services, Optional ByVal Wait As Boolean = True) As Boolean
     Dim lsSvc As String = GetServiceName(ServiceID)
-    Return StartService(lsSvc, True)
+    Return StartService(lsSvc, Wait)
   End Function
 
   ''' <summary>
@@ -114,7 +114,7 @@ Public Class ServiceUtility
       ' False.
       moServiceController.Start()
 
-      ' With Wait False nothing is returned explicitly, so the result is False even after Start
+      ' With Wait False the result is True as soon as Start
       ' succeeds.
       If Wait Then
         ' wait a maximum of 20 seconds for a start.
@@ -133,6 +133,7 @@ Public Class ServiceUtility
           Return False
         End If
       End If
+      Return True
     Catch excp As Exception
       Return False
     End Try
@@ -147,7 +148,7 @@ Public Class ServiceUtility
   ''' <remarks></remarks>
   Public Function StopService(ByVal ServiceID As Services, Optional ByVal Wait As Boolean = True) As Boolean
     Dim lsSvc As String = GetServiceName(ServiceID)
-    Return StopService(lsSvc, True)
+    Return StopService(lsSvc, Wait)
   End Function
 
   ''' <summary>
@@ -179,6 +180,7 @@ Public Class ServiceUtility
           Return False
         End If
       End If
+      Return True
 
     Catch excp As Exception
       Return False
