@@ -2,6 +2,7 @@ Imports System.Timers
 
 Namespace Utility
 Public Class TimeSync
+   Implements IDisposable
    Private mdatTimeSync As DateTime
    Private mdatNextTime As DateTime
    Private meTimeUnit As TimeUnitConstants
@@ -103,6 +104,12 @@ Public Class TimeSync
 
    Public Sub Reset()
       CalculateNextEventTriggerTime()
+   End Sub
+
+   Public Sub Dispose() Implements IDisposable.Dispose
+      mblnShuttingDown = True
+      mtmrTimeBase.Stop()
+      mtmrTimeBase.Dispose()
    End Sub
 
    Private Sub SetTimeBaseInterval()
