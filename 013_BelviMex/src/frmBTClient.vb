@@ -97,8 +97,9 @@ Friend Class frmBTClient
     End Sub
 
     Private Sub cmdDetails_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDetails.Click
-        Dim o As New frmDetails
-        o.ShowDialog()
+        Using o As New frmDetails
+            o.ShowDialog()
+        End Using
     End Sub
 
     Private Sub cmdSubmit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSubmit.Click
