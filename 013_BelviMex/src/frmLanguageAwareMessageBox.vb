@@ -61,7 +61,7 @@ Friend Class frmLanguageAwareMessageBox
     ''' resize fields, or every font after the first in NONCLIENTMETRICS is read from the wrong
     ''' offset.
     ''' </summary>
-    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)> _
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi)> _
     Private Structure LOGFONT
         Public LogicalFontHeight As Integer
         Public LogicalFontWidth As Integer
@@ -733,11 +733,13 @@ Friend Class frmLanguageAwareMessageBox
         Dim iTextHeight As Integer = 0
         Dim proposedSize As Size
 
-        iTextHeight = txtMessage.CreateGraphics().MeasureString(txtMessage.Text, txtMessage.Font).Height
-        ' Wraps at the text box width plus 8 and allows up to 2000 pixels of height.
-        proposedSize = New Size(txtMessage.Size.Width + 8, 2000)
+        Using oTextGraphics As Graphics = txtMessage.CreateGraphics()
+            iTextHeight = oTextGraphics.MeasureString(txtMessage.Text, txtMessage.Font).Height
+            ' Wraps at the text box width plus 8 and allows up to 2000 pixels of height.
+            proposedSize = New Size(txtMessage.Size.Width + 8, 2000)
 
-        iTextHeight = txtMessage.CreateGraphics().MeasureString(txtMessage.Text, txtMessage.Font, proposedSize).Height
+            iTextHeight = oTextGraphics.MeasureString(txtMessage.Text, txtMessage.Font, proposedSize).Height
+        End Using
 
         Return iTextHeight
     End Function
@@ -820,18 +822,19 @@ Friend Class frmLanguageAwareMessageBox
 
         iReturn = 0
 
-        vWorkStr = mstrMessage.Split(ControlChars.NewLine)
+        vWorkStr = txtMessage.Text.Split(ControlChars.NewLine)
         '------------------------- 1 - loop through string to look for nexlines
         For iLineCounter = 0 To vWorkStr.Length - 1
 
             '-------------------- 3 - length of everything put together
-            oStringSize = graphicsDevice.MeasureString(mstrMessage, Me.Font)
+            oStringSize = graphicsDevice.MeasureString(txtMessage.Text, Me.Font)
 
             If oStringSize.Width > iReturn Then
                 iReturn = oStringSize.Width
             End If
         Next
 
+        graphicsDevice.Dispose()
         Return iReturn
     End Function
 
@@ -892,6 +895,8 @@ Friend Class frmLanguageAwareMessageBox
             Dim oGraphics As Graphics = Me.CreateGraphics
             Dim capFont As Font = Font.FromLogFont(ncmMetric.CaptionFont, _
                                                        oGraphics.GetHdc)
+            oGraphics.ReleaseHdc()
+            Dim sysCapFont As Font = capFont
 
             ' Rebuilds the font from its face name while keeping the size, style, unit and
             ' character set of the system caption font.
@@ -900,6 +905,7 @@ Friend Class frmLanguageAwareMessageBox
                                           capFont.Style, _
                                           capFont.Unit, _
                                           capFont.GdiCharSet)
+            sysCapFont.Dispose()
 
             oGraphics.Dispose()
 
@@ -909,6 +915,8 @@ Friend Class frmLanguageAwareMessageBox
 
             '= Double Padding
             iRetVal = oGraphics.MeasureString(Me.Text, capFont).Width + 15
+            oGraphics.Dispose()
+            capFont.Dispose()
 
         End If
         Return iRetVal
