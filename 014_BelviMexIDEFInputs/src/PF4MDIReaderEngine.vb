@@ -433,7 +433,6 @@ Public Class PF4MDIReaderEngine
             End Select
 
             RaiseEvent StateChanged(loState)
-            UpdatePartnerState(loState)
 
         Catch ex As Exception
             moEventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Failure, String.Concat("Exception in " & _
@@ -1812,11 +1811,12 @@ Public Class PF4MDIReaderEngine
     End Sub
 
     ''' <summary>
-    ''' True only for 1 January 1970, at any time of day. DateTime's own default, 1 January 0001,
-    ''' gives False.
+    ''' True for 1 January 1970, at any time of day, and for DateTime's own default, 1 January
+    ''' 0001.
     ''' </summary>
     Private Function IsDefaultDate(ByVal DateToTest As Date) As Boolean
 
+        If DateToTest = Date.MinValue Then Return True
         If DateToTest.Year <> 1970 Or DateToTest.Month <> 1 Or DateToTest.Day <> 1 Then Return False
         Return True
 
