@@ -59,6 +59,9 @@ Public Class frmEngineConfiguration
 
       End If
 
+      ReleaseDatabase(moDatabase)
+      moDatabase = Nothing
+
       Tools.FormHandler.FormSettingsSave(Me, False)
 
    End Sub
@@ -229,6 +232,7 @@ Public Class frmEngineConfiguration
             txtDSN.Text = oDatabase.DSN
             moConfiguration.DSN = oDatabase.DSN
 
+            ReleaseDatabase(moDatabase)
             moDatabase = oDatabase
 
          End If
@@ -244,7 +248,8 @@ Public Class frmEngineConfiguration
 
       Finally
 
-         ' Clears only the local; moDatabase still holds the connected instance.
+         ' Releases the local unless it became moDatabase, which keeps the connected instance.
+         If Not oDatabase Is moDatabase Then ReleaseDatabase(oDatabase)
          oDatabase = Nothing
 
       End Try
@@ -344,6 +349,18 @@ Public Class frmEngineConfiguration
       ' Attempt to record the issue to the event log.
 
       moEventLogger.LogEvent(Severity, Message, ForceWrite)
+
+   End Sub
+
+   Private Sub ReleaseDatabase(ByVal DataBase As Database)
+
+      If DataBase Is Nothing Then Return
+
+      If DataBase.IsConnected Then DataBase.Disconnect()
+
+      If System.Runtime.InteropServices.Marshal.IsComObject(DataBase) Then
+         System.Runtime.InteropServices.Marshal.ReleaseComObject(DataBase)
+      End If
 
    End Sub
 
