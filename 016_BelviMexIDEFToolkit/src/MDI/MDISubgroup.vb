@@ -177,9 +177,11 @@ Public Class MDISubgroup
 		mstrProcessPrompt = ""
 		mstrJobGroup = ""
 		mstrJob = ""
+		mstrJobPrompt = ""
 		mstrLot = ""
 		mstrLotPrompt = ""
 		mstrPartRevision = ""
+		mstrPartRevisionPrompt = ""
 		mstrShiftGroup = ""
 		mstrShift = ""
 		mstrShiftPrompt = ""
@@ -1089,10 +1091,10 @@ Public Class MDISubgroup
 			' With a "Z" suffix the parser returns local time, and ToUniversalTime turns it back
 			' into UTC. Text without a suffix, as the Local format writes it, is taken as local
 			' time on the reading machine. Either way the stored result is UTC. A missing or
-			' unparsable node yields System.DateTime.Now instead of an error.
+			' unparsable node yields the current UTC time instead of an error.
 			oDateTime = CDate(oItem.InnerText).ToUniversalTime
 		Catch ex As Exception
-			oDateTime = System.DateTime.Now
+			oDateTime = System.DateTime.Now.ToUniversalTime
 		End Try
 
 		Return oDateTime
