@@ -29,7 +29,7 @@ Public Class TextFile
         Try
             Clear() 'empty all buffers
             'open the file name
-            myFS = New FileStream(Folder & "\" & File, FileMode.Open, FileAccess.Read, FileShare.Read)
+            myFS = New FileStream(GetPathInFolder(Folder, File), FileMode.Open, FileAccess.Read, FileShare.Read)
             mstrFilename = File
             Try 'read the file into the string buffer, allowing us to be size independant
                 mySR = New StreamReader(myFS)
