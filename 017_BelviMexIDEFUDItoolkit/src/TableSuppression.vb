@@ -133,6 +133,7 @@ Public Class TableSuppressions
       End If
     Next
 
+    mlstTables.Add(TableSuppression)
     Return TableSuppression
 
   End Function
