@@ -4,9 +4,9 @@ Option Explicit On
 Friend Class UDIAccDat
 
     ''' <summary>
-    ''' Error is True only for missing keys, a failed Add or Edit, an update exception or an
-    ''' unrecognised find result. A find exception, an insert exception and a skipped derived
-    ''' insert request a retry without setting it.
+    ''' Error is True only for missing keys, a failed Add or Edit, an insert or update exception or
+    ''' an unrecognised find result. A find exception and a skipped derived insert request a retry
+    ''' without setting it.
     ''' </summary>
     Private mblnError As Boolean = False
     Private mstrLastMessage As String = ""
@@ -16,7 +16,7 @@ Friend Class UDIAccDat
     ''' </summary>
     Private mblnRetryDocument As Boolean
     ''' <summary>
-    ''' Starts at scNone and is overwritten only by the paths that assign it.
+    ''' Reset to scNone at the start of each Process call and set by the paths that assign it.
     ''' </summary>
     Private meStatusCode As UDIToolkit.StatusCodes = UDIToolkit.StatusCodes.scNone
 
@@ -94,12 +94,12 @@ Friend Class UDIAccDat
         ' tells the caller whether to resend.
         Dim oFR As UDIToolkit.FindResults
         Dim DBAccDat As BelviMex.Interop.quameTo.AccDat
-        ' Error, message and retry are reset on every call so they describe only this record.
-        ' meStatusCode is not reset here, so a path that never assigns it keeps the previous
-        ' call's value.
+        ' Error, message, retry and status are reset on every call so they describe only this
+        ' record.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         '* Log the start of processing for the record.
         EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Processing AccDat record!", False)
@@ -196,7 +196,7 @@ Friend Class UDIAccDat
             ' False.
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                Process = False
 
             Case Else
                 ' Guards against FindResults values added later. This path is treated as
@@ -384,10 +384,9 @@ Friend Class UDIAccDat
             '* a SQL error due to locking within the database.  Flag the error so that
             '* the record is resent at a future date!
             '*
+            mblnError = True
             mblnRetryDocument = True
-            ' An exception sets retry and scInsertRecordException but leaves Error False,
-            ' unlike a failed Add.
-            mstrLastMessage = "Exception adding AccDat record" & vbCrLf & Me.GetRecordDetail("AccDat.AddRecord", "Parsed from XML", IDEFAccDat) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding AccDat record" & vbCrLf & Me.GetRecordDetail("AccDat.AddRecord", "Parsed from XML", IDEFAccDat) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -597,7 +596,7 @@ Friend Class UDIAccDat
             '. a SQL error due to locking within the database.  Flag the error so that
             '. the record is resent at a future date!
             mblnError = True
-            ' Unlike the insert exception path, an update exception sets both Error and retry.
+            ' Like the insert exception path, an update exception sets both Error and retry.
             mblnRetryDocument = True
             mstrLastMessage = "Excepion updating AccDat record" & vbCrLf & Me.GetRecordDetail("AccDat.UpdateRecord", "Database", DBAccDat) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scUpdateRecordException
