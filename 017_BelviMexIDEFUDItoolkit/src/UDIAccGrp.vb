@@ -10,10 +10,6 @@ Friend Class UDIAccGrp
     Private mblnError As Boolean = False
     Private mstrLastMessage As String = ""
     Private mblnRetryDocument As Boolean
-    ''' <summary>
-    ''' StatusCode is not reset at the start of Process. It keeps its previous value until a
-    ''' step in the current call sets it.
-    ''' </summary>
     Private meStatusCode As UDIToolkit.StatusCodes = UDIToolkit.StatusCodes.scNone
 
     Friend ReadOnly Property [Error]() As Boolean
@@ -44,11 +40,12 @@ Friend Class UDIAccGrp
       ByVal SubType As String, ByRef DBUser As EmplInf, ByVal Crtm As Date, ByVal Edtm As Date) As Boolean
 
 
-        ' Error, message and retry are cleared per call, so the properties describe only the
-        ' latest Process.
+        ' Error, message, retry and status are cleared per call, so the properties describe only
+        ' the latest Process.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing AccGrp record!", False)
         '-------------------
@@ -84,8 +81,8 @@ Friend Class UDIAccGrp
 
         Dim DBAccGrp As AccGrp = New AccGrp
 
-        ' The Select assigns Process on every path except FindException, so the release below
-        ' runs on those paths.
+        ' The Select assigns Process on every path, so the release below
+        ' runs on all of them.
         Select Case FindRecord(EventLogger, Database, IDEFAccGrp, DBAccGrp, SubType, DBUser)
             Case UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
@@ -129,7 +126,7 @@ Friend Class UDIAccGrp
                 ' A lookup exception is treated as transient, and the whole document is
                 ' retried.
                 mblnRetryDocument = True
-                Return False
+                Process = False
 
             Case Else
                 ' Any FindResult not handled above is a hard failure, with no retry.
@@ -185,7 +182,7 @@ Friend Class UDIAccGrp
             Return UDIToolkit.FindResults.Success
         Catch ex As Exception
             ' This path sets the retry flag but leaves Error False. Process returns False
-            ' straight away for it.
+            ' for it.
             mblnRetryDocument = True
             mstrLastMessage = "Exception during AccGrp Find" & vbNewLine & GetRecordDetail("AccGrp.FindRecord", "Parsed from XML", IDEFAccGrp) & vbNewLine & GetRecordDetail("AccGrp.FindRecord", "Database", DBAccGrp) & vbNewLine & ex.Message & vbNewLine & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scFindRecordException
@@ -234,9 +231,9 @@ Friend Class UDIAccGrp
             Return True
 
         Catch ex As Exception
+            mblnError = True
             mblnRetryDocument = True
-            ' Error stays False on an insert exception, and only the retry flag is set.
-            mstrLastMessage = "Exception adding AccGrp record" & vbNewLine & GetRecordDetail("AccGrp.AddRecord", "Parsed from XML", IDEFAccGrp) & vbNewLine & mstrLastMessage
+            mstrLastMessage = "Exception adding AccGrp record" & vbNewLine & GetRecordDetail("AccGrp.AddRecord", "Parsed from XML", IDEFAccGrp) & vbNewLine & ex.Message & vbNewLine & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -412,16 +409,16 @@ Friend Class UDIAccGrp
     End Sub
 
     ''' <summary>
-    ''' Both sentinel times count as real values and are applied; any other time in 1970 or
-    ''' earlier counts as unset. For example, 1960-12-31 23:59:59 returns False, 1970-06-01
-    ''' returns True, and 1971-01-01 returns False.
+    ''' Both sentinel times count as unset, as does any other time in 1970 or earlier. For
+    ''' example, 1960-12-31 23:59:59 returns True, 1970-06-01 returns True, and 1971-01-01
+    ''' returns False.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
         Dim CreatesDefaultCrtm As Date = New Date(1960, 12, 31, 23, 59, 59)
         Dim CreatesDefaultEdtm As Date = New Date(1969, 12, 31, 23, 59, 59)
 
-        If value = CreatesDefaultCrtm Then Return False
-        If value = CreatesDefaultEdtm Then Return False
+        If value = CreatesDefaultCrtm Then Return True
+        If value = CreatesDefaultEdtm Then Return True
 
         If value.Year <= 1970 Then Return True
 
