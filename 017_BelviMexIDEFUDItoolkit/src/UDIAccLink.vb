@@ -3,8 +3,7 @@ Imports BelviMex.Interop.quameTo
 
 ''' <summary>
 ''' Error, StatusCode, ErrorMessage and RetryDocument describe the last Process call on this
-''' instance. Process resets the first three flags, but not meStatusCode, so paths that never
-''' set a status keep the previous call's value.
+''' instance. Process resets all four at the start of each call.
 ''' </summary>
 Friend Class UDIAccLink
 	Dim mblnError As Boolean = False
@@ -55,6 +54,7 @@ Friend Class UDIAccLink
 		mblnError = False
 		mstrLastMessage = ""
 		mblnRetryDocument = False
+		meStatusCode = UDIToolkit.StatusCodes.scNone
 
 		EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing AccLink record!", False)
 
@@ -189,7 +189,7 @@ Friend Class UDIAccLink
 				' FindRecord has already set the message, status and retry flag; mblnError
 				' stays False on this path.
 				mblnRetryDocument = True
-				Return False
+				blnResult = False
 
 			Case Else
 				mblnError = True
@@ -372,8 +372,9 @@ Friend Class UDIAccLink
 			Return True
 
 		Catch ex As Exception
+			mblnError = True
 			mblnRetryDocument = True
-			mstrLastMessage = "Exception adding AccLink record" & vbNewLine & GetRecordDetail("AccLink.AddRecord", "Parsed from XML", IDEFAccLink) & vbNewLine & mstrLastMessage
+			mstrLastMessage = "Exception adding AccLink record" & vbNewLine & GetRecordDetail("AccLink.AddRecord", "Parsed from XML", IDEFAccLink) & vbNewLine & ex.Message & vbNewLine & mstrLastMessage
 			meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
 			Return False
 
@@ -588,17 +589,15 @@ Friend Class UDIAccLink
 	End Sub
 
 	''' <summary>
-	''' Dates in or before 1970 count as "not supplied", except these two exact timestamps,
-	''' which count as real dates. Example: 1970-01-01 gives True, 1969-12-31 23:59:59 gives
-	''' False, any 1971 date gives False.
+	''' Dates in or before 1970 count as "not supplied", and so do these two exact timestamps.
+	''' Example: 1970-01-01 gives True, 1969-12-31 23:59:59 gives True, any 1971 date gives
+	''' False.
 	''' </summary>
 	Private Function IsDefaultDate(ByVal value As Date) As Boolean
 		Dim dtDefMin As New Date(1960, 12, 31, 23, 59, 59)
 		Dim dtDefDORVERIO As New Date(1969, 12, 31, 23, 59, 59)
-		' The exact-match checks must come before the year test, or both timestamps would be
-		' caught by Year <= 1970.
-		If value = dtDefMin Then Return False
-		If value = dtDefDORVERIO Then Return False
+		If value = dtDefMin Then Return True
+		If value = dtDefDORVERIO Then Return True
 		If value.Year <= 1970 Then Return True
 		Return False
 	End Function
