@@ -43,6 +43,7 @@ Friend Class UDIAreaInf
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing AreaInf record!", False)
 
@@ -86,7 +87,7 @@ Friend Class UDIAreaInf
             ' retried rather than failed.
             Case BelviMex.IDEF.UDItoolkit.UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                Process = False
             Case BelviMex.IDEF.UDItoolkit.UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for AreaInf record"
@@ -253,8 +254,9 @@ Friend Class UDIAreaInf
             Return True
 
         Catch ex As Exception
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding AreaInf record" & vbCrLf & GetRecordDetail("AreaInf.AddRecord", "Parsed from XML", IDEFAreaInf) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding AreaInf record" & vbCrLf & GetRecordDetail("AreaInf.AddRecord", "Parsed from XML", IDEFAreaInf) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -446,14 +448,13 @@ Friend Class UDIAreaInf
     End Sub
 
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
-        ' Returns true if value is a default date stamp (year 1970 or earlier), except the first or last valid date
+        ' Returns true if value is a default date stamp (year 1970 or earlier), including these two placeholder dates
         Const cstrFirstIncludedDate As Date = #12/31/1960 23:59:59#
         Const cstrLastExcludedDate As Date = #12/31/1969 23:59:59#
-        ' Example: 12/31/1969 23:59:59 and 12/31/1960 23:59:59 are kept as real dates. 1/1/1970
-        ' 00:00:00, or any other time in 1970 or earlier, counts as default. Anything from
-        ' 1/1/1971 on counts as real.
-        If value = cstrFirstIncludedDate Then Return False
-        If value = cstrLastExcludedDate Then Return False
+        ' Example: 12/31/1969 23:59:59, 12/31/1960 23:59:59, 1/1/1970 00:00:00, or any other
+        ' time in 1970 or earlier, counts as default. Anything from 1/1/1971 on counts as real.
+        If value = cstrFirstIncludedDate Then Return True
+        If value = cstrLastExcludedDate Then Return True
         If value.Year <= 1970 Then Return True
         Return False
     End Function
