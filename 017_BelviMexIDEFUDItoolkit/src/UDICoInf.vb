@@ -75,13 +75,14 @@ Friend Class UDICoInf
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = StatusCodes.scNone
 
         EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Processing CoInf record!", False)
         'check there is a CoInf record to process
         If IDEFCoInf Is Nothing Then
             EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "CoInf record not available", False)
-            ' No record counts as success. Error and retry stay False and the status code is left
-            ' as it was.
+            ' No record counts as success. Error and retry stay False and the status code stays
+            ' scNone.
             Return True
         End If
 
@@ -168,7 +169,7 @@ Friend Class UDICoInf
             Case FindResults.FindException
                 'Retry
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
             ' Reached only if FindRecord returns a value this Select does not list. Retry is
             ' cleared so the document is not reprocessed.
             Case Else
@@ -311,10 +312,11 @@ Friend Class UDICoInf
             EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to CoInf table.", False)
             Return True
         Catch ex As Exception
-            ' An exception during insert sets retry but leaves Error False, unlike a failed Add.
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding CoInf record" & vbCrLf & _
                 GetRecordDetail("CoInf.AddRecord", "Parsed from XML", IDEFCoInf) & vbCrLf & _
+                ex.Message & vbCrLf & _
                 mstrLastMessage
             meStatusCode = StatusCodes.scInsertRecordException
             Return False
@@ -461,8 +463,8 @@ Friend Class UDICoInf
                 Return True
             End If
         Catch ex As Exception
-            ' An exception during update sets Error as well as retry, unlike the Find and Add
-            ' exception paths.
+            ' An exception during update sets Error as well as retry, like the Add exception path
+            ' and unlike the Find exception path.
             mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Excepion updating CoInf record" & vbCrLf & _
@@ -526,14 +528,14 @@ Friend Class UDICoInf
 
     ''' <summary>
     ''' Returns True for any date in 1970 or earlier, meaning "no real date". The two exact values
-    ''' 1960-12-31 23:59:59 and 1969-12-31 23:59:59 return False, so they are applied as real dates.
-    ''' For example, 1970-06-01 returns True and is skipped, while 1969-12-31 23:59:59 is copied.
+    ''' 1960-12-31 23:59:59 and 1969-12-31 23:59:59 also return True, so they are not applied.
+    ''' For example, 1970-06-01 returns True and is skipped, as is 1969-12-31 23:59:59.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
         Dim dtDefaultOldLastMod As New Date(1960, 12, 31, 23, 59, 59)
         Dim dtDefaultNewLastMod As New Date(1969, 12, 31, 23, 59, 59)
-        If value = dtDefaultOldLastMod Then Return False
-        If value = dtDefaultNewLastMod Then Return False
+        If value = dtDefaultOldLastMod Then Return True
+        If value = dtDefaultNewLastMod Then Return True
         'return true if value is 1970 or earlier
         If value.Year <= 1970 Then Return True
         Return False
