@@ -65,11 +65,11 @@ Friend Class UDIDefDat
         Dim eFindResult As Integer              ' result of the attempt to find a Database Measurement record corresponding to the instance from the XML Document
         Dim blnResult As Boolean
 
-        ' Per-call results are cleared here, but meStatusCode is not. A branch that sets no
-        ' status reports the value left by an earlier step or call.
+        ' Per-call results, meStatusCode included, are cleared here.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing DefDat record!", False)
 
@@ -164,7 +164,7 @@ Friend Class UDIDefDat
                 ' A find exception only asks for a retry; Error stays False, and StatusCode
                 ' and ErrorMessage come from FindRecord.
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
                 'do nothing - just abort - we will attempt to re-process the XML document later 
             Case Else
                 ' Any other FindResult is an error without retry, reported as
@@ -315,10 +315,11 @@ Friend Class UDIDefDat
             Return True
 
         Catch exErr As Exception
-            ' An exception during insert requests a retry but leaves Error False. ErrorMessage
-            ' keeps the earlier message, appended after the record detail.
+            ' An exception during insert sets Error and requests a retry. ErrorMessage
+            ' keeps the earlier message, appended after the record detail and the exception text.
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding DefDat record" + vbCrLf + GetRecordDetail("DefDat.AddRecord", "Parsed from XML", IDEFDefDat) + vbCrLf + mstrLastMessage
+            mstrLastMessage = "Exception adding DefDat record" + vbCrLf + GetRecordDetail("DefDat.AddRecord", "Parsed from XML", IDEFDefDat) + vbCrLf + exErr.Message + vbCrLf + mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -533,11 +534,11 @@ Friend Class UDIDefDat
     '************************************************************************************
     '************************************************************************************
     Private Function IsDefaultDate(ByVal value As DateTime) As Boolean
-        ' Year 1970 or earlier means unset, except these two end-of-year values, which count
-        ' as real dates. Examples: 1/1/1970 returns True and the caller's time is ignored;
-        ' 12/31/1969 11:59:59 PM returns False and is used; any date in 1971 returns False.
-        If value = #12/31/1960 11:59:59 PM# Then Return False
-        If value = #12/31/1969 11:59:59 PM# Then Return False
+        ' Year 1970 or earlier means unset, and so do these two end-of-year values. Examples:
+        ' 1/1/1970 and 12/31/1969 11:59:59 PM return True and the caller's time is ignored;
+        ' any date in 1971 returns False.
+        If value = #12/31/1960 11:59:59 PM# Then Return True
+        If value = #12/31/1969 11:59:59 PM# Then Return True
         If value.Year <= 1970 Then Return True
         Return False
     End Function
