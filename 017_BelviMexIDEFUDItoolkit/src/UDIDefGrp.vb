@@ -61,6 +61,7 @@ Friend Class UDIDefGrp
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing DefGrp record!", False)
 
@@ -149,7 +150,7 @@ Friend Class UDIDefGrp
             ' FindRecord's catch has already set the message and the status code.
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
             Case Else
                 '' This should never happen
                 mblnError = True
@@ -278,8 +279,9 @@ Friend Class UDIDefGrp
             Return True
 
         Catch Ex As Exception
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding DefGrp record" + ControlChars.NewLine + GetRecordDetail("DefGrp.AddRecord", "Parsed from XML", IDEFDefGrp) + ControlChars.NewLine + mstrLastMessage
+            mstrLastMessage = "Exception adding DefGrp record" + ControlChars.NewLine + GetRecordDetail("DefGrp.AddRecord", "Parsed from XML", IDEFDefGrp) + ControlChars.NewLine + Ex.Message + ControlChars.NewLine + mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -529,8 +531,8 @@ Friend Class UDIDefGrp
         Dim defaultDate As New Date(1960, 12, 31, 23, 59, 59)
         Dim defaultDate2 As New Date(1969, 12, 31, 23, 59, 59)
 
-        If (value = defaultDate) Then Return False
-        If (value = defaultDate2) Then Return False
+        If (value = defaultDate) Then Return True
+        If (value = defaultDate2) Then Return True
 
         '' Do not enter timezone Syncing into the database.
 
