@@ -50,11 +50,12 @@ Friend Class UDIDefOpp
                             ByRef DBUser As BelviMex.Interop.quameTo.EmplInf, _
                             ByVal Crtm As Date, ByVal Edtm As Date) As Boolean
 
-        ' Error, message and retry are cleared on every call so one instance can be reused. The
-        ' status code keeps its value until a branch sets it.
+        ' Error, message, retry and status code are cleared on every call so one instance can be
+        ' reused.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing DefOpp record!", False)
 
@@ -68,8 +69,7 @@ Friend Class UDIDefOpp
         ' DefOpp subtype. A record reached through another table keeps its own values, or gets
         ' fresh timestamps in AddRecord.
         If StrComp(SubType, "DefOpp", CompareMethod.Text) = 0 Then
-            ' Only dates after 1970, or the two exact sentinel dates accepted by IsDefaultDate,
-            ' are copied. Times are stored as UTC, so the staleness check in UpdateRecord compares
+            ' Only dates after 1970 are copied. Times are stored as UTC, so the staleness check in UpdateRecord compares
             ' converted values.
             If IsDefaultDate(Crtm) = False Then
                 IDEFDefOpp.Crtm = Crtm.ToUniversalTime
@@ -138,7 +138,7 @@ Friend Class UDIDefOpp
 
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                Process = False
 
             ' Any FindResults value not handled above is an error without retry.
             Case Else
@@ -288,12 +288,14 @@ Friend Class UDIDefOpp
             Return True
 
         Catch ex As Exception
-            ' An exception here marks the document for retry with scInsertRecordException. The
-            ' Error flag keeps the False set in Process.
+            ' An exception here sets Error and marks the document for retry with
+            ' scInsertRecordException.
+            mblnError = True
             mblnRetryDocument = True
 
             mstrLastMessage = "Exception adding DefOpp record" & vbCrLf & _
                                GetRecordDetail("DefOpp.AddRecord", "Parsed from XML", IDEFDefOpp) & vbCrLf & _
+                               ex.Message & vbCrLf & _
                                mstrLastMessage
 
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
@@ -491,16 +493,15 @@ Friend Class UDIDefOpp
         End If
     End Sub
     ''' <summary>
-    ''' This returns True for any year up to 1970, except two exact values that count as real dates.
-    ''' For example, 1/1/1970 returns True and is ignored, while 12/31/1969 11:59:59 PM returns
-    ''' False and is copied.
+    ''' This returns True for any year up to 1970, including two exact placeholder values.
+    ''' For example, 1/1/1970 and 12/31/1969 11:59:59 PM return True and are ignored.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
         If Date.Compare(value, #12/31/1960 11:59:59 PM#) = 0 Then
-            Return False
+            Return True
         End If
         If Date.Compare(value, #12/31/1969 11:59:59 PM#) = 0 Then
-            Return False
+            Return True
         End If
         If value.Year <= 1970 Then
             Return True
