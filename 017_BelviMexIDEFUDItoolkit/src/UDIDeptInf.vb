@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Imports one department record per Process call. Error, ErrorMessage and RetryDocument
-''' describe the most recent call. StatusCode is set by the steps of a call and is not cleared
-''' when a call starts.
+''' describe the most recent call. StatusCode is cleared when a call starts and set by its
+''' steps.
 ''' </summary>
 Friend Class UDIDeptInf
     Private mblnError As Boolean = False
@@ -48,6 +48,7 @@ Friend Class UDIDeptInf
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing DeptInf record!", False)
 
         ' A missing record is not an error. The call returns True and writes nothing.
@@ -117,11 +118,11 @@ Friend Class UDIDeptInf
                     meStatusCode = UDIToolkit.StatusCodes.scNone
                     Process = UpdateRecord(EventLogger, Database, IDEFDeptInf, DBDeptInf, DBSiteInf, UpdateFields, DBUser)
                 End If
-            ' The status here is already scFindRecordException from FindRecord. The function
-            ' returns before the search object below is released.
+            ' The status here is already scFindRecordException from FindRecord. The search
+            ' object below is still released.
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                Process = False
             ' Any other FindResult is treated as an error with no retry.
             Case Else
                 mblnError = True
@@ -308,10 +309,12 @@ Friend Class UDIDeptInf
             EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to DeptInf table.", False)
             Return True
         Catch excp As Exception
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding DeptInf record" & vbCrLf & _
                 GetRecordDetail("DeptInf.AddRecord", _
                                 "Parsed from XML", IDEFDeptInf) & vbCrLf & _
+                excp.Message & vbCrLf & _
                 mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
@@ -482,18 +485,18 @@ Friend Class UDIDeptInf
     End Sub
 
     ''' <summary>
-    ''' Any date in 1970 or earlier counts as unset, except the two exact values below, which
-    ''' are kept as real times. For example, 1965-06-01 and 1970-06-01 give True, while
-    ''' 1969-12-31 23:59:59 and 1971-01-01 give False.
+    ''' Any date in 1970 or earlier counts as unset, as do the two exact values below. For
+    ''' example, 1965-06-01, 1970-06-01 and 1969-12-31 23:59:59 give True, while 1971-01-01
+    ''' gives False.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
         Dim dt As Date = New DateTime(1960, 12, 31, 23, 59, 59)
         Dim dt2 As Date = New DateTime(1969, 12, 31, 23, 59, 59)
         If value = dt Then
-            Return Not True
+            Return True
         End If
         If value = dt2 Then
-            Return Not True
+            Return True
         End If
         If value.Year <= 1970 Then
             Return True
