@@ -6,9 +6,8 @@ Imports BelviMex.Interop
 Imports BelviMex.Interop.quameTo
 
 ''' <summary>
-''' Handles one DescGrp record per Process call. Error, ErrorMessage and RetryDocument are
-''' cleared at the start of each call. StatusCode is not cleared there, so it changes only on
-''' the branches that assign it.
+''' Handles one DescGrp record per Process call. Error, ErrorMessage, RetryDocument and
+''' StatusCode are cleared at the start of each call.
 ''' </summary>
 Friend Class UDIDescGrp
 
@@ -55,6 +54,7 @@ Friend Class UDIDescGrp
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing DescGrp record!", False)
 
@@ -144,7 +144,7 @@ Friend Class UDIDescGrp
                 ' marked for retry and the result is False.
                 Case UDIToolkit.FindResults.FindException
                     mblnRetryDocument = True
-                    Return False
+                    blnRC = False
                 Case Else
                     mblnError = True
                     mblnRetryDocument = False
@@ -259,8 +259,9 @@ Friend Class UDIDescGrp
             EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to DescGrp table.", False)
             Return True
         Catch ex As Exception
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding DescGrp record" & vbNewLine & GetRecordDetail("DescGrp.AddRecord", "Parsed from XML", IDEFDescGrp) & vbNewLine & mstrLastMessage
+            mstrLastMessage = "Exception adding DescGrp record" & vbNewLine & GetRecordDetail("DescGrp.AddRecord", "Parsed from XML", IDEFDescGrp) & vbNewLine & ex.Message & vbNewLine & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -461,20 +462,19 @@ Friend Class UDIDescGrp
     End Sub
 
     ''' <summary>
-    ''' Returns True for any year up to and including 1970, except the two exact moments below,
-    ''' which count as real dates. For example, 1970-01-01 and Date.MinValue give True,
-    ''' 1960-12-31 23:59:59 gives False, and any date in 1971 gives False. Process skips a date
-    ''' when this returns True.
+    ''' Returns True for any year up to and including 1970, and for the two exact moments below.
+    ''' For example, 1970-01-01, Date.MinValue and 1960-12-31 23:59:59 give True, and any date
+    ''' in 1971 gives False. Process skips a date when this returns True.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
         Dim dtDate As Date = New Date(1960, 12, 31, 23, 59, 59)
         Dim dtDate2 As Date = New Date(1969, 12, 31, 23, 59, 59)
 
-        'Is the date our "valid" time?
+        'Is the date a placeholder time?
         If value = dtDate Then
-            Return False
+            Return True
         ElseIf value = dtDate2 Then
-            Return False
+            Return True
         Else
             If value.Year <= 1970 Then
                 Return True
