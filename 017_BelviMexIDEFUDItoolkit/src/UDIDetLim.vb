@@ -55,6 +55,7 @@ Friend Class UDIDetLim
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = StatusCodes.scNone
 
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                 "Processing DetLim record!")
@@ -169,7 +170,7 @@ Friend Class UDIDetLim
                 Case FindResults.FindException
                     ' Set the Retry Document Flag
                     mblnRetryDocument = True
-                    Return False
+                    Process = False
 
                 Case Else
                     ' unable to process this record
@@ -376,11 +377,13 @@ Friend Class UDIDetLim
             Return True
 
         Catch objException
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding DetLim record" + vbCrLf + _
                     GetRecordDetail("DetLim.AddRecord", _
                             "Parsed from XML", _
                             IDEFDetLim) + vbCrLf + _
+                    objException.Message + vbCrLf + _
                     mstrLastMessage
             meStatusCode = StatusCodes.scInsertRecordException
             Return False
@@ -671,10 +674,10 @@ Friend Class UDIDetLim
         Dim INTestValue As DateTime = New DateTime(1969, 12, 31, 23, 59, 59)
 
         If value = testvalue Then
-            Return False
+            Return True
         End If
         If value = INTestValue Then
-            Return False
+            Return True
         End If
         If value.Year <= 1970 Then
             Return True
