@@ -18,8 +18,7 @@ Friend Class UDIJobGrp
     Private mstrLastMessage As String = ""
     Private mblnRetryDocument As Boolean
     ''' <summary>
-    ''' Process does not reset this. It is set to scNone only on the insert and update paths, so
-    ''' other paths keep the last value assigned.
+    ''' Process resets this to scNone at the start of each call.
     ''' </summary>
     Private meStatusCode As UDIToolkit.StatusCodes = StatusCodes.scNone
 
@@ -62,6 +61,7 @@ Friend Class UDIJobGrp
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = StatusCodes.scNone
 
         'Log Start of Process
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing JobGrp record!", False)
@@ -149,7 +149,7 @@ Friend Class UDIJobGrp
                 ' A find failure is treated as passing, so the whole document is retried. Error
                 ' stays False on this path.
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
 
             Case Else
                 'Unrecognized return value from FindRecord...
@@ -284,10 +284,9 @@ Friend Class UDIJobGrp
 
         Catch ex As Exception
             'Error adding changes
+            mblnError = True
             mblnRetryDocument = True
-            ' Error is not set here, unlike the update exception path. Only retry and status
-            ' report the failure.
-            mstrLastMessage = "Exception adding JobGrp record" & vbCrLf & GetRecordDetail("JobGrp.AddRecord", "Parsed from XML", IDEFJobGrp) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding JobGrp record" & vbCrLf & GetRecordDetail("JobGrp.AddRecord", "Parsed from XML", IDEFJobGrp) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = StatusCodes.scInsertRecordException
             Return (False)
         End Try
@@ -466,10 +465,10 @@ Friend Class UDIJobGrp
         Dim blnDefaultDate2 As New Date(1969, 12, 31, 23, 59, 59)
 
         If value = blnDefaultDate1 Then
-            Return False
+            Return True
         End If
         If value = blnDefaultDate2 Then
-            Return False
+            Return True
         End If
         If value.Year <= 1970 Then
             Return True
