@@ -18,7 +18,7 @@ Friend Class UDIJobOpDsc
         meStatusCode = UDIToolkit.StatusCodes.scNone
     End Sub
     ''' <summary>
-    ''' Set for missing keys, failed adds or edits, update exceptions and unknown find results. A
+    ''' Set for missing keys, failed adds or edits, add or update exceptions and unknown find results. A
     ''' failed Find alone does not set it.
     ''' </summary>
     Friend ReadOnly Property [Error]() As Boolean
@@ -57,6 +57,7 @@ Friend Class UDIJobOpDsc
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing JobOpDsc record!", False)
         ' A missing document record is not an error. Process returns True with no error or retry
@@ -158,7 +159,7 @@ Friend Class UDIJobOpDsc
             Case UDIToolkit.FindResults.FindException
                 'retry on a find record exception, in case it was some temporary DB problem
                 mblnRetryDocument = True
-                Return False
+                blnRetVal = False
             ' Any result not listed above aborts the document without retry.
             Case Else
                 'just in case they invent a new FindResults type and forget to update this module:
@@ -289,9 +290,11 @@ Friend Class UDIJobOpDsc
             EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to JobOpDsc table.", False)
             Return True
         Catch ex As Exception
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding JobOpDsc record" & vbCrLf & _
                     GetRecordDetail("JobOpDsc.AddRecord", "Parsed from XML", IDEFJobOpDsc) & vbCrLf & _
+                    ex.Message & vbCrLf & _
                     mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
@@ -464,28 +467,26 @@ Friend Class UDIJobOpDsc
         End If
     End Sub
     ''' <summary>
-    ''' Treats any date in or before 1970 as a default time, with two exceptions. For example,
-    ''' 1970-06-01 gives True, 1971-01-01 gives False, and 1969-12-31 23:59:59 gives False.
+    ''' Treats any date in or before 1970 as a default time. For example, 1970-06-01 gives
+    ''' True, 1969-12-31 23:59:59 gives True, and 1971-01-01 gives False.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As DateTime) As Boolean
 
         'Dates in or before 1970 denote the default times for the
-        'database Create/EditTime fields, except for the two flag
-        'dates below, which are not treated as default dates.
+        'database Create/EditTime fields, as do the two flag
+        'dates below.
 
         Dim dtmEarlyFlag As DateTime
         Dim dtmLateFlag As DateTime
 
         dtmEarlyFlag = New DateTime(1960, 12, 31, 23, 59, 59)
         dtmLateFlag = New DateTime(1969, 12, 31, 23, 59, 59)
-        ' These two exact timestamps are kept as real values even though their year is 1970 or
-        ' earlier.
         If value = dtmEarlyFlag Then
-            Return False
+            Return True
         End If
 
         If value = dtmLateFlag Then
-            Return False
+            Return True
         End If
 
         ' The whole of 1970 counts here, not only 1970-01-01.
