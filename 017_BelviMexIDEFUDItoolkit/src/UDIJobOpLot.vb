@@ -67,6 +67,7 @@ Friend Class UDIJobOpLot
 		mblnError = False
 		mstrLastMessage = ""
 		mblnRetryDocument = False
+		meStatusCode = UDIToolkit.StatusCodes.scNone
 
 		' Create the JobOpLot objects
 		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing JobOpLot record!", False)
@@ -157,8 +158,8 @@ Friend Class UDIJobOpLot
 				'         an exception occurs, then set the Retry property.
 				mblnRetryDocument = True
 				' FindRecord has already set the status code, message and retry flag. This
-				' case returns at once rather than falling through to the end of the method.
-				Return False
+				' case falls through to the end of the method like the others.
+				lblnBlnOK = False
 
 			Case Else
 				mblnError = True
@@ -345,10 +346,11 @@ Friend Class UDIJobOpLot
 			AddRecord = True
 
 		Catch lExcp As System.Exception
+			mblnError = True
 			mblnRetryDocument = True
 			mstrLastMessage = "Exception adding JobOpLot record" & vbCrLf &
 			 GetRecordDetail("JobOpLot.AddRecord", "Parsed from XML", IDEFJobOpLot) & vbCrLf &
-			 mstrLastMessage
+			 lExcp.Message & vbCrLf & mstrLastMessage
 			meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
 			AddRecord = False
 		End Try
@@ -550,15 +552,14 @@ Friend Class UDIJobOpLot
 	End Sub
 
 	''' <summary>
-	''' Any year up to 1970 counts as an unset date, except these two exact instants. For
-	''' example, 1970-01-01 gives True, 1969-12-31 23:59:59 gives False, and 1971-03-02 gives
-	''' False.
+	''' Any year up to 1970 counts as an unset date, as do these two exact instants. For
+	''' example, 1970-01-01 and 1969-12-31 23:59:59 give True, and 1971-03-02 gives False.
 	''' </summary>
 	Private Function IsDefaultDate(ByVal value As DateTime) As Boolean
 		Dim Date1960 As New DateTime(1960, 12, 31, 23, 59, 59)
 		Dim Date1969 As New DateTime(1969, 12, 31, 23, 59, 59)
-		If value = Date1960 Then Return False
-		If value = Date1969 Then Return False
+		If value = Date1960 Then Return True
+		If value = Date1969 Then Return True
 		If value.Year <= 1970 Then Return True
 		Return False
 	End Function
