@@ -44,10 +44,9 @@ Friend Class UDILimTyp
 
    ''' <summary>
    ''' Returns True when there is nothing to do, when the row is skipped, or when the add or update
-   ''' succeeds. Error, ErrorMessage and RetryDocument are reset on entry, but StatusCode keeps its
-   ''' previous value until a branch below assigns it. SubType must not be Nothing, because its
-   ''' Length is read. An empty SubType is handled like "LimTyp" for add and update, but time stamps
-   ''' are restored only when it equals "LimTyp", ignoring case.
+   ''' succeeds. Error, ErrorMessage, RetryDocument and StatusCode are reset on entry. SubType must
+   ''' not be Nothing, because its Length is read. An empty SubType is handled like "LimTyp" for
+   ''' add and update, but time stamps are restored only when it equals "LimTyp", ignoring case.
    ''' </summary>
    Friend Function Process(ByRef EventLogger As EventLogger, _
                            ByRef Database As quameTo.Database, _
@@ -63,6 +62,7 @@ Friend Class UDILimTyp
       mblnError = False
       mstrLastMessage = ""
       mblnRetryDocument = False
+      meStatusCode = UDIToolkit.StatusCodes.scNone
 
       EventLogger.LogEvent(EventLogger.EventSeverity.Information, _
                            "Processing LimTyp record!", False)
@@ -225,7 +225,7 @@ Friend Class UDILimTyp
 
             ' FindRecord has already set the message and scFindRecordException. Error stays False
             ' on this path, so only RetryDocument signals the failure.
-            Return False
+            Process = False
 
          Case Else
 
@@ -463,12 +463,12 @@ Friend Class UDILimTyp
 
          'Exception during add - Failure
 
+         mblnError = True
          mblnRetryDocument = True
 
-         ' Unlike the update exception path, Error is not set here; RetryDocument and the status
-         ' code carry the failure.
          mstrLastMessage = "Exception adding LimTyp record" & vbNewLine & _
                            GetRecordDetail("LimTyp.AddRecord", "Parsed from XML", IDEFLimTyp) & vbNewLine & _
+                           ex.Message & vbNewLine & _
                            mstrLastMessage
 
          meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
@@ -909,8 +909,8 @@ Friend Class UDILimTyp
    End Sub
 
    ''' <summary>
-   ''' Any date in or before 1970 counts as unset, except the two exact values built below, which
-   ''' count as real dates. The equality tests must stay ahead of the year test because both values
+   ''' Any date in or before 1970 counts as unset, including the two exact values built below, which
+   ''' count as default dates. The equality tests come ahead of the year test and both values
    ''' fall in that range. An uninitialised Date (year 1) returns True, so Process keeps the
    ''' record's parsed time stamp; any date in 1971 or later returns False.
    ''' </summary>
@@ -924,8 +924,8 @@ Friend Class UDILimTyp
       ' alvilixDatabase Default Date
       Dim Year_1970_DB As New Date(1969, 12, 31, 23, 59, 59)
 
-      If value = Year_1970 Then Return False
-      If value = Year_1970_DB Then Return False
+      If value = Year_1970 Then Return True
+      If value = Year_1970_DB Then Return True
       If value.Year <= 1970 Then Return True
 
       Return False
