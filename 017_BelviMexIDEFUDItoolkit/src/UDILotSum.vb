@@ -57,6 +57,7 @@ Friend Class UDILotSum
     mblnError = False
     mstrLastMessage = ""
     mblnRetryDocument = False
+    meStatusCode = UDIToolkit.StatusCodes.scNone
 
     EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing LotSum record!", False)
 
@@ -141,7 +142,7 @@ Friend Class UDILotSum
         ' FindRecord has already set the message, status and retry flag. Error is left False, so
         ' the caller relies on the False result and RetryDocument.
         mblnRetryDocument = True
-        Return False
+        blnSuccess = False
 
       ' Any other find result is treated as a non-retryable error.
       Case Else
@@ -319,10 +320,9 @@ Friend Class UDILotSum
     Catch ex As Exception
 
       'Record not updated
+      mblnError = True
       mblnRetryDocument = True
-      ' Error is not set on an exception here, unlike the failed-add paths. The caller sees False
-      ' and RetryDocument.
-      mstrLastMessage = "Exception adding LotSum record" & vbCrLf & GetRecordDetail("LotSum.AddRecord", "Parsed from XML", IDEFLotSum) & vbCrLf & mstrLastMessage
+      mstrLastMessage = "Exception adding LotSum record" & vbCrLf & GetRecordDetail("LotSum.AddRecord", "Parsed from XML", IDEFLotSum) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
       meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
       Return False
 
@@ -746,8 +746,8 @@ Friend Class UDILotSum
     Dim datDefault As Date = New Date(1960, 12, 31, 23, 59, 59)
     Dim datDefault2 As Date = New Date(1969, 12, 31, 23, 59, 59)
 
-    If value = datDefault Then Return False
-    If value = datDefault2 Then Return False
+    If value = datDefault Then Return True
+    If value = datDefault2 Then Return True
 
     If value.Year <= 1970 Then Return True
     Return False
