@@ -53,8 +53,9 @@ Friend Class UDIMeasTyp
 
     Dim DBMeasTyp As BelviMex.Interop.quameTo.MeasTyp
 
-    ' StatusCode is not cleared with the other results. Paths that end early or skip, such as an
-    ' absent record or a found foreign record, leave whatever value an earlier call set.
+    ' StatusCode is cleared with the other results, so paths that end early or skip, such as an
+    ' absent record or a found foreign record, do not report a value an earlier call set.
+    meStatusCode = UDIToolkit.StatusCodes.scNone
     mblnError = False
     mstrLastMessage = ""
     mblnRetryDocument = False
@@ -147,7 +148,7 @@ Friend Class UDIMeasTyp
       ' FindRecord has already set the message, status code and retry flag for this case.
       Case UDIToolkit.FindResults.FindException
         mblnRetryDocument = True
-        Return (False)
+        Process = False
 
       Case Else
         mblnError = True
@@ -323,10 +324,12 @@ Friend Class UDIMeasTyp
       Return (True)
 
     Catch ex As Exception
+      mblnError = True
       mblnRetryDocument = True
       mstrLastMessage = _
         "Exception adding MeasTyp record" & vbCrLf & _
         GetRecordDetail("MeasTyp.AddRecord", "Parsed from XML", IDEFMeasTyp) & vbCrLf & _
+        ex.Message & vbCrLf & _
         mstrLastMessage
       meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
       Return (False)
@@ -582,16 +585,15 @@ Friend Class UDIMeasTyp
   End Sub
 
   ''' <summary>
-  ''' Years up to 1970 count as unset, except the two exact sentinel values below, which are
-  ''' treated as real dates. For example, 1965-06-01 gives True, 1960-12-31 23:59:59 gives False,
-  ''' and any date from 1971 on gives False.
+  ''' Years up to 1970 count as unset, as do the two exact sentinel values below. For example,
+  ''' 1965-06-01 and 1960-12-31 23:59:59 give True, and any date from 1971 on gives False.
   ''' </summary>
   Private Function IsDefaultDate(ByVal value As Date) As Boolean
     Dim datDefaultDateServer As New Date(1960, 12, 31, 23, 59, 59)
     Dim datDefaultDateServerConverted As New Date(1969, 12, 31, 23, 59, 59)
 
-    If value = datDefaultDateServer Then Return (False)
-    If value = datDefaultDateServerConverted Then Return (False)
+    If value = datDefaultDateServer Then Return (True)
+    If value = datDefaultDateServerConverted Then Return (True)
     If value.Year <= 1970 Then Return (True)
 
     Return (False)
