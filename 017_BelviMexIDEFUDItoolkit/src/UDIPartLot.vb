@@ -53,12 +53,12 @@ Friend Class UDIPartLot
         '| Initialize the error handler
         '+-----------------------------------------------------------------------------+
         mblnError = False
-        ' Error, message and retry are cleared on every call, but StatusCode is not, so paths that
-        ' don't assign it, such as the empty-record return, keep the previous call's value.
+        ' Error, message, retry and StatusCode are cleared on every call.
         ' Returns True when the record is added, updated, already current, stale, has updates
         ' disabled, or was reached from another table and already exists; returns False otherwise.
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = StatusCodes.scNone
 
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing PartLot record!", False)
         ' A missing record is not a failure: it returns True with no error or retry.
@@ -173,7 +173,7 @@ Friend Class UDIPartLot
             ' this path.
             Case FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                Process = False
 
             ' FindRecord returns only the four values above; this branch covers any other
             ' FindResults member and does not ask for a retry.
@@ -397,10 +397,9 @@ Friend Class UDIPartLot
             '+-----------------------------------------------------------------------------+
             '| An error has occurred trying to insert the new record                      |
             '+-----------------------------------------------------------------------------+
+            mblnError = True
             mblnRetryDocument = True
-            ' This handler does not set Error; RetryDocument and scInsertRecordException carry the
-            ' failure.
-            mstrLastMessage = "Exception adding PartLot record" & vbCrLf & GetRecordDetail("PartLot.AddRecord", "Parsed from XML", IDEFPartLot) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding PartLot record" & vbCrLf & GetRecordDetail("PartLot.AddRecord", "Parsed from XML", IDEFPartLot) & vbCrLf & exc.Message & vbCrLf & mstrLastMessage
             meStatusCode = StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -757,15 +756,15 @@ Friend Class UDIPartLot
     '| Is the record date / time value the default "NoDateTime" value?             |
     '+-----------------------------------------------------------------------------+
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
-        ' Any date in or before 1970 counts as default, except these two exact instants, which are
-        ' treated as real dates. For example, 1970-01-01 00:00:00 and 1965-06-01 return True and
-        ' are ignored by Process. 1969-12-31 23:59:59 returns False and is applied, and so does
-        ' any date in 1971 or later. Equality uses ticks only, so Kind does not matter.
+        ' Any date in or before 1970 counts as default, including these two exact instants. For
+        ' example, 1970-01-01 00:00:00, 1965-06-01 and 1969-12-31 23:59:59 return True and
+        ' are ignored by Process. Any date in 1971 or later returns False and is applied.
+        ' Equality uses ticks only, so Kind does not matter.
         Dim DateDbNoDateTime As Date = New Date(1960, 12, 31, 23, 59, 59)
         Dim DateDbNoDateTime2 As Date = New Date(1969, 12, 31, 23, 59, 59)
 
-        If value = DateDbNoDateTime Then Return False
-        If value = DateDbNoDateTime2 Then Return False
+        If value = DateDbNoDateTime Then Return True
+        If value = DateDbNoDateTime2 Then Return True
         If value.Year <= 1970 Then Return True
 
         Return False
