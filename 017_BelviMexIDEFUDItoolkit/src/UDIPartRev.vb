@@ -58,11 +58,11 @@ Friend Class UDIPartRev
                             ByVal Crtm As Date, _
                             ByVal Edtm As Date) As Boolean
 
-        ' StatusCode is not reset here. It keeps its previous value until a branch below assigns
-        ' it.
+        ' StatusCode is reset here with the other results.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing PartRev record!", False)
 
@@ -133,10 +133,10 @@ Friend Class UDIPartRev
                     blnResult = UpdateRecord(EventLogger, Database, IDEFPartRev, ALVILIXPartRev, DBPartDat, UpdateFields, DBUser)
                 End If
 
-            ' Returns at once, with RetryDocument set and Error left as FindRecord set it.
+            ' Returns False, with RetryDocument set and Error left as FindRecord set it.
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
 
             Case Else                                               'Unrecognized Response...Error
                 mblnError = True
@@ -280,9 +280,10 @@ Friend Class UDIPartRev
             EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to PartRev table.", False)
             Return True
         Catch ex As Exception
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding PartRev record" & vbNewLine & GetRecordDetail("PartRev.AddRecord", _
-                               "Parsed from XML", IDEFPartRev) & vbNewLine & mstrLastMessage
+                               "Parsed from XML", IDEFPartRev) & vbNewLine & ex.Message & vbNewLine & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -489,15 +490,14 @@ Friend Class UDIPartRev
         End If
     End Sub
     ''' <summary>
-    ''' Any date in 1970 or earlier counts as unset, except the two exact values below. For example,
-    ''' 1970-06-01 and an uninitialised Date (year 1) return True, while 1969-12-31 23:59:59 returns
-    ''' False.
+    ''' Any date in 1970 or earlier counts as unset, as do the two exact values below. For example,
+    ''' 1970-06-01, an uninitialised Date (year 1) and 1969-12-31 23:59:59 return True.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
         Dim tmpUpperDate As New Date(1960, 12, 31, 23, 59, 59)
         Dim tmpLowerDate As New Date(1969, 12, 31, 23, 59, 59)
-        If value = tmpUpperDate Then Return False
-        If value = tmpLowerDate Then Return False
+        If value = tmpUpperDate Then Return True
+        If value = tmpLowerDate Then Return True
         If value.Year <= 1970 Then Return True
 
         Return False
