@@ -59,11 +59,12 @@ Friend Class UDIPrcsDat
                                 ByVal Crtm As Date, _
                                 ByVal Edtm As Date) As Boolean
 
-        ' Error, message and retry are reset on each call, but the status code is not. A branch
-        ' that sets no status leaves the value from the previous call.
+        ' Error, message, retry and status code are reset on each call. A branch that sets no
+        ' status leaves scNone.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing PrcsDat record!")
 
@@ -155,7 +156,7 @@ Friend Class UDIPrcsDat
             ' this result.
             Case FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
 
             Case Else
 
@@ -312,8 +313,9 @@ Friend Class UDIPrcsDat
             EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to PrcsDat table.")
                 Return True
             Catch ex As Exception
+                mblnError = True
                 mblnRetryDocument = True
-                mstrLastMessage = "Exception adding PrcsDat record" & vbCrLf & GetRecordDetail("PrcsDat.AddRecord", "Parsed from XML", IDEFPrcsDat) & vbCrLf & mstrLastMessage
+                mstrLastMessage = "Exception adding PrcsDat record" & vbCrLf & GetRecordDetail("PrcsDat.AddRecord", "Parsed from XML", IDEFPrcsDat) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
                 meStatusCode = StatusCodes.scInsertRecordException
                 Return False
             End Try
@@ -520,19 +522,17 @@ Friend Class UDIPrcsDat
     End Sub
 
     ''' <summary>
-    ''' Any date in or before 1970 counts as unset, except the two exact values below, which count
-    ''' as real dates. For example, 1970-01-01 00:00:00 and 1965-06-01 give True and are ignored by
-    ''' Process, while 1969-12-31 23:59:59 and 1971-01-01 give False and are copied.
+    ''' Any date in or before 1970 counts as unset, as do the two exact values below. For example,
+    ''' 1970-01-01 00:00:00, 1965-06-01 and 1969-12-31 23:59:59 give True and are ignored by
+    ''' Process, while 1971-01-01 gives False and is copied.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
         Dim Default1 As Date = New Date(1960, 12, 31, 23, 59, 59)
         Dim Default2 As Date = New Date(1969, 12, 31, 23, 59, 59)
-        ' The exact-value checks must come before the year test, or 1969-12-31 23:59:59 would fall
-        ' under the year rule and be treated as unset.
         If (value = Default1) Then
-            Return False
+            Return True
         ElseIf (value = Default2) Then
-            Return False
+            Return True
         ElseIf (value.Year <= 1970) Then
             Return True
         Else
