@@ -54,11 +54,11 @@ Friend Class UDIPrcsGrp
         Dim DBPrcsGrp As BelviMex.Interop.quameTo.PrcsGrp
         Dim eResult As UDIToolkit.FindResults
 
-        ' Error, message and retry state are cleared per call. The status code is set only by the
-        ' paths below.
+        ' Error, message, retry state and status code are cleared per call.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing PrcsGrp record!", False)
         ' An absent record is not an error; the document simply carries no process group.
         If (IDEFPrcsGrp Is Nothing) Then
@@ -133,7 +133,7 @@ Friend Class UDIPrcsGrp
             ' transient and the document is retried.
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                Process = False
 
             ' Any other result is not retried, because repeating the document would reach the same
             ' branch.
@@ -258,10 +258,10 @@ Friend Class UDIPrcsGrp
             EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to PrcsGrp table.", False)
             Return True
         Catch ex As Exception
-            ' Exceptions here mark the document for retry but leave mblnError unchanged.
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding PrcsGrp record" & vbCrLf & _
-                Me.GetRecordDetail("PrcsGrp.AddRecord", "Parsed from XML", IDEFPrcsGrp) & vbCrLf & mstrLastMessage
+                Me.GetRecordDetail("PrcsGrp.AddRecord", "Parsed from XML", IDEFPrcsGrp) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -436,17 +436,17 @@ Friend Class UDIPrcsGrp
     End Sub
 
     ''' <summary>
-    ''' Returns True for any date in 1970 or earlier, except the two exact values below, which count
-    ''' as real dates. For example, 1965-06-01 gives True, 1960-12-31 23:59:59 gives False and
+    ''' Returns True for any date in 1970 or earlier, including the two exact default values below.
+    ''' For example, 1965-06-01 gives True, 1960-12-31 23:59:59 gives True and
     ''' 1971-01-01 gives False.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
         Dim idefDefault As Date = New Date(1960, 12, 31, 23, 59, 59)
         Dim dbDefault As Date = New Date(1969, 12, 31, 23, 59, 59)
         If (value = (idefDefault)) Then
-            Return False
+            Return True
         ElseIf (value = (dbDefault)) Then
-            Return False
+            Return True
         Else
             Return value.Year <= 1970
         End If
