@@ -17,9 +17,7 @@ Friend Class UDIPrcsStateDef
     Private mstrLastMessage As String = ""
     Private mblnRetryDocument As Boolean
     ''' <summary>
-    ''' Unlike the other fields, the status code is not reset at the start of Process. Paths
-    ''' that never set it, such as a Nothing record or a skipped update, report the value left
-    ''' by the previous call.
+    ''' Like the other fields, the status code is reset at the start of Process.
     ''' </summary>
     Private meStatusCode As UDIToolkit.StatusCodes = UDIToolkit.StatusCodes.scNone
 
@@ -64,6 +62,7 @@ Friend Class UDIPrcsStateDef
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing PrcsStateDef record!", False)
 
@@ -150,7 +149,7 @@ Friend Class UDIPrcsStateDef
             ' here.
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
 
             ' Any other FindResults value is treated as a find failure that will not be
             ' retried.
@@ -270,8 +269,9 @@ Friend Class UDIPrcsStateDef
             Return True
 
         Catch ex As Exception
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding PrcsStateDef record" & vbCrLf & GetRecordDetail("PrcsStateDef.AddRecord", "Parsed from XML", IDEFPrcsStateDef) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding PrcsStateDef record" & vbCrLf & GetRecordDetail("PrcsStateDef.AddRecord", "Parsed from XML", IDEFPrcsStateDef) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
 
@@ -471,12 +471,12 @@ Friend Class UDIPrcsStateDef
         'BELVIMEX-30379 - Check the old default value even when modifying standard toolkits, 
         'this allows Process Discovery to deploy in environments where the out of the
         'box connector is not used.
-        If (value = New Date(1960, 12, 31, 23, 59, 59)) Then Return False 'Old BelviMex Default Date
-        If (value = New Date(1969, 12, 31, 23, 59, 59)) Then Return False 'Old QS1 Default Date
+        If (value = New Date(1960, 12, 31, 23, 59, 59)) Then Return True 'Old BelviMex Default Date
+        If (value = New Date(1969, 12, 31, 23, 59, 59)) Then Return True 'Old QS1 Default Date
 
         ' Any year up to 1970 counts as "no date": 1970-06-01 and the zero Date are both
-        ' defaults, while 1971-01-01 is a real date. The two older sentinels above are tested
-        ' first so they are treated as real values and still get written.
+        ' defaults, while 1971-01-01 is a real date. The two older sentinels above are defaults
+        ' too.
         Return value.Year <= 1970
 
     End Function
