@@ -40,6 +40,9 @@ Partial Public Class UDIReader
 
                 CacDat.Buffer = 1
                 CacDat.Trtm = dtLatestKnown
+                If Me.PFVersion45 Then
+                    CacDat.Trtm = CacDat.Trtm.ToUniversalTime
+                End If
                 CacDat.TrtmFlag = CType(514, IDB6.SQLFlagConstants)
                 If CacDat.Find(moDatabase, 0) Then
                     CacDat.FirstRec()
@@ -108,7 +111,7 @@ Partial Public Class UDIReader
 
             CacDat.FirstRec()
 
-            moStatusEngine.SetStatusMessage("Processing CacDat table...")
+            If Not moStatusEngine Is Nothing Then moStatusEngine.SetStatusMessage("Processing CacDat table...")
             Do
                 Call ResetErrors()
 
@@ -249,6 +252,9 @@ Partial Public Class UDIReader
 
                 PrcsDat.Buffer = 1
                 PrcsDat.Trtm = dtLatestKnown
+                If Me.PFVersion45 Then
+                    PrcsDat.Trtm = PrcsDat.Trtm.ToUniversalTime
+                End If
                 PrcsDat.TrtmFlag = CType(514, IDB6.SQLFlagConstants)
                 If PrcsDat.Find(moDatabase, 0) Then
                     PrcsDat.FirstRec()
@@ -314,7 +320,7 @@ Partial Public Class UDIReader
 
             PrcsDat.FirstRec()
 
-            moStatusEngine.SetStatusMessage("Processing PrcsDat table...")
+            If Not moStatusEngine Is Nothing Then moStatusEngine.SetStatusMessage("Processing PrcsDat table...")
             Do
                 Call ResetErrors()
 
@@ -435,6 +441,9 @@ Partial Public Class UDIReader
 
                 CtrlLim.Buffer = 1
                 CtrlLim.Trtm = dtLatestKnown
+                If Me.PFVersion45 Then
+                    CtrlLim.Trtm = CtrlLim.Trtm.ToUniversalTime
+                End If
                 CtrlLim.TrtmFlag = CType(514, IDB6.SQLFlagConstants)
                 If CtrlLim.Find(moDatabase, 0) Then
                     CtrlLim.FirstRec()
@@ -500,7 +509,7 @@ Partial Public Class UDIReader
 
             CtrlLim.FirstRec()
 
-            moStatusEngine.SetStatusMessage("Processing CtrlLim table...")
+            If Not moStatusEngine Is Nothing Then moStatusEngine.SetStatusMessage("Processing CtrlLim table...")
             Do
                 Call ResetErrors()
 
@@ -621,6 +630,9 @@ Partial Public Class UDIReader
 
                 SpcMail.Buffer = 1
                 SpcMail.Trtm = dtLatestKnown
+                If Me.PFVersion45 Then
+                    SpcMail.Trtm = SpcMail.Trtm.ToUniversalTime
+                End If
                 SpcMail.TrtmFlag = CType(514, IDB6.SQLFlagConstants)
                 If SpcMail.Find(moDatabase, 0) Then
                     SpcMail.FirstRec()
@@ -686,7 +698,7 @@ Partial Public Class UDIReader
 
             SpcMail.FirstRec()
 
-            moStatusEngine.SetStatusMessage("Processing SpcMail table...")
+            If Not moStatusEngine Is Nothing Then moStatusEngine.SetStatusMessage("Processing SpcMail table...")
             Do
                 Call ResetErrors()
 
