@@ -82,6 +82,7 @@ Partial Public Class UDIReader
                 LotSum.Buffer = 1
                 ' Only one row is needed here: its transaction time becomes the start point.
                 LotSum.Trtm = datStart
+                If PFVersion45() Then LotSum.Trtm = LotSum.Trtm.ToUniversalTime()
                 ' At or before now. The main query is strictly greater than, so the row found
                 ' here is not exported; only later rows are.
                 LotSum.TrtmFlag = SQLFlagConstants.WhereLessEqual
@@ -207,7 +208,7 @@ Partial Public Class UDIReader
             LotSum.FirstRec()
 
             ' update status
-            moStatusEngine.SetStatusMessage("Processing LotSum table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing LotSum table...")
 
             ' Progress is written only when Trtm changes from the previous row, and it is
             ' written as the time of the last row already saved. Because the query is strictly
@@ -441,6 +442,7 @@ Partial Public Class UDIReader
                 ' find oldest record from current time
                 JobOp.Buffer = 1
                 JobOp.Trtm = datStart
+                If PFVersion45() Then JobOp.Trtm = JobOp.Trtm.ToUniversalTime()
                 ' The single row at or before now sets the start; it is not itself exported.
                 JobOp.TrtmFlag = SQLFlagConstants.WhereLessEqual
 
@@ -558,7 +560,7 @@ Partial Public Class UDIReader
             JobOp.FirstRec()
 
             ' update status
-            moStatusEngine.SetStatusMessage("Processing JobOp table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing JobOp table...")
 
             ' Progress is written only when Trtm changes, so a group of JobOp rows sharing one
             ' time is never split across polls by the strictly-greater query.
@@ -776,6 +778,7 @@ Partial Public Class UDIReader
                 ' find oldest record from current time
                 JobOpPrcs.Buffer = 1
                 JobOpPrcs.Trtm = datStart
+                If PFVersion45() Then JobOpPrcs.Trtm = JobOpPrcs.Trtm.ToUniversalTime()
                 ' The single row at or before now sets the start; it is not itself exported.
                 JobOpPrcs.TrtmFlag = SQLFlagConstants.WhereLessEqual
 
@@ -892,7 +895,7 @@ Partial Public Class UDIReader
             JobOpPrcs.FirstRec()
 
             ' update status
-            moStatusEngine.SetStatusMessage("Processing JobOpPrcs table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing JobOpPrcs table...")
 
             ' Progress is written only at Trtm changes, so rows sharing one time are finished
             ' together or retried together.
@@ -1109,6 +1112,7 @@ Partial Public Class UDIReader
                 ' find oldest record from current time
                 JobOpLot.Buffer = 1
                 JobOpLot.Trtm = datStart
+                If PFVersion45() Then JobOpLot.Trtm = JobOpLot.Trtm.ToUniversalTime()
                 ' The single row at or before now sets the start; it is not itself exported.
                 JobOpLot.TrtmFlag = SQLFlagConstants.WhereLessEqual
 
@@ -1225,7 +1229,7 @@ Partial Public Class UDIReader
             JobOpLot.FirstRec()
 
             ' update status
-            moStatusEngine.SetStatusMessage("Processing JobOpLot table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing JobOpLot table...")
 
             ' Progress is written only at Trtm changes, so rows sharing one time are finished
             ' together or retried together.
