@@ -52,6 +52,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
                 ' kept. Records transacted before the first start are never exported.
                 JobOpDsc.Buffer = 1
                 JobOpDsc.Trtm = datLastRecordTime
+                If PFVersion45() Then JobOpDsc.Trtm = JobOpDsc.Trtm.ToUniversalTime()
                 JobOpDsc.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
 
                 ' A False here with a live connection means there is no later record, so the
@@ -145,7 +146,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             '------------------------------------------------------------------------------------------
             ' Update shutdown status
             '------------------------------------------------------------------------------------------
-            moStatusEngine.SetStatusMessage("Processing JobOpDsc table...")
+            If moStatusEngine Is Nothing = False Then moStatusEngine.SetStatusMessage("Processing JobOpDsc table...")
 
             Do
 
@@ -313,6 +314,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
                 PartRev.Buffer = 1
                 PartRev.Trtm = datLastRecordTime
+                If PFVersion45() Then PartRev.Trtm = PartRev.Trtm.ToUniversalTime()
                 PartRev.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
 
                 If PartRev.Find(moDatabase, 0) Then
@@ -389,7 +391,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             '------------------------------------------------------------------------------------------
             ' Update shutdown status
             '------------------------------------------------------------------------------------------
-            moStatusEngine.SetStatusMessage("Processing PartRev table...")
+            If moStatusEngine Is Nothing = False Then moStatusEngine.SetStatusMessage("Processing PartRev table...")
 
             Do
 
@@ -527,6 +529,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
                 LimTyp.Buffer = 1
                 LimTyp.Trtm = datLastRecordTime
+                If PFVersion45() Then LimTyp.Trtm = LimTyp.Trtm.ToUniversalTime()
                 LimTyp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
 
                 If LimTyp.Find(moDatabase, 0) Then
@@ -603,7 +606,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             '------------------------------------------------------------------------------------------
             ' Update shutdown status
             '------------------------------------------------------------------------------------------
-            moStatusEngine.SetStatusMessage("Processing LimTyp table...")
+            If moStatusEngine Is Nothing = False Then moStatusEngine.SetStatusMessage("Processing LimTyp table...")
 
             Do
 
@@ -741,6 +744,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
 
                 SpecLim.Buffer = 1
                 SpecLim.Trtm = datLastRecordTime
+                If PFVersion45() Then SpecLim.Trtm = SpecLim.Trtm.ToUniversalTime()
                 SpecLim.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
 
                 If SpecLim.Find(moDatabase, 0) Then
@@ -817,7 +821,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             '------------------------------------------------------------------------------------------
             ' Update shutdown status
             '------------------------------------------------------------------------------------------
-            moStatusEngine.SetStatusMessage("Processing SpecLim table...")
+            If moStatusEngine Is Nothing = False Then moStatusEngine.SetStatusMessage("Processing SpecLim table...")
 
             Do
 
