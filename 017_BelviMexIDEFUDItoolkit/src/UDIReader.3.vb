@@ -128,6 +128,9 @@ Partial Public Class UDIReader
 
                 CoInf.Buffer = 1
                 CoInf.Trtm = local_lastDate
+                If PFVersion45() = True Then
+                    CoInf.Trtm = CoInf.Trtm.ToUniversalTime
+                End If
                 CoInf.TrtmFlag = 2 + 512
 
                 ' This seeding search uses a one-record buffer and a different flag value from
@@ -203,7 +206,7 @@ Partial Public Class UDIReader
             End If
 
             CoInf.FirstRec()
-            moStatusEngine.SetStatusMessage("Processing CoInf table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing CoInf table...")
 
             Do
                 Call ResetErrors()
@@ -368,6 +371,9 @@ Partial Public Class UDIReader
 
                 DivInf.Buffer = 1
                 DivInf.Trtm = local_lastDate
+                If PFVersion45() = True Then
+                    DivInf.Trtm = DivInf.Trtm.ToUniversalTime
+                End If
                 DivInf.TrtmFlag = 2 + 512
 
                 If (DivInf.Find(moDatabase, 0)) Then
@@ -431,7 +437,7 @@ Partial Public Class UDIReader
             End If
 
             DivInf.FirstRec()
-            moStatusEngine.SetStatusMessage("Processing DivInf table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing DivInf table...")
 
             Do
                 Call ResetErrors()
@@ -574,6 +580,9 @@ Partial Public Class UDIReader
 
                 SiteInf.Buffer = 1
                 SiteInf.Trtm = local_lastDate
+                If PFVersion45() = True Then
+                    SiteInf.Trtm = SiteInf.Trtm.ToUniversalTime
+                End If
                 SiteInf.TrtmFlag = 2 + 512
 
                 If (SiteInf.Find(moDatabase, 0)) Then
@@ -637,7 +646,7 @@ Partial Public Class UDIReader
             End If
 
             SiteInf.FirstRec()
-            moStatusEngine.SetStatusMessage("Processing SiteInf table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing SiteInf table...")
 
             Do
                 Call ResetErrors()
