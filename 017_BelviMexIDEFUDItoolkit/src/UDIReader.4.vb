@@ -55,6 +55,9 @@ Partial Public Class UDIReader
                     ' Only the first record returned is read, and its time becomes the start.
                     .Buffer = 1
                     .Trtm = datOriginalLast
+                    If PFVersion45() Then
+                        .Trtm = .Trtm.ToUniversalTime()
+                    End If
                     .TrtmFlag = CType(514, SQLFlagConstants)
                     If .Find(moDatabase, 0) Then
                         .FirstRec()
@@ -141,7 +144,7 @@ Partial Public Class UDIReader
 
                 .FirstRec()
 
-                moStatusEngine.SetStatusMessage("Processing DeptInf table...")
+                If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing DeptInf table...")
                 Do
                     'Reset errors from prior record
                     ResetErrors()
@@ -296,6 +299,9 @@ Partial Public Class UDIReader
                 With EmplInf
                     .Buffer = 1
                     .Trtm = datOriginalLast
+                    If PFVersion45() Then
+                        .Trtm = .Trtm.ToUniversalTime()
+                    End If
                     .TrtmFlag = CType(514, SQLFlagConstants)
                     If .Find(moDatabase, 0) Then
                         .FirstRec()
@@ -369,7 +375,7 @@ Partial Public Class UDIReader
 
                 .FirstRec()
 
-                moStatusEngine.SetStatusMessage("Processing EmplInf table...")
+                If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing EmplInf table...")
                 Do
                     'Reset errors from prior record
                     ResetErrors()
@@ -502,6 +508,9 @@ Partial Public Class UDIReader
                 With AreaInf
                     .Buffer = 1
                     .Trtm = datOriginalLast
+                    If PFVersion45() Then
+                        .Trtm = .Trtm.ToUniversalTime()
+                    End If
                     .TrtmFlag = CType(514, SQLFlagConstants)
                     If .Find(moDatabase, 0) Then
                         .FirstRec()
@@ -575,7 +584,7 @@ Partial Public Class UDIReader
 
                 .FirstRec()
 
-                moStatusEngine.SetStatusMessage("Processing AreaInf table...")
+                If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing AreaInf table...")
                 Do
                     'Reset errors from prior record
                     ResetErrors()
@@ -708,6 +717,9 @@ Partial Public Class UDIReader
                 With PrcsUnt
                     .Buffer = 1
                     .Trtm = datOriginalLast
+                    If PFVersion45() Then
+                        .Trtm = .Trtm.ToUniversalTime()
+                    End If
                     .TrtmFlag = CType(514, SQLFlagConstants)
                     If .Find(moDatabase, 0) Then
                         .FirstRec()
@@ -781,7 +793,7 @@ Partial Public Class UDIReader
 
                 .FirstRec()
 
-                moStatusEngine.SetStatusMessage("Processing PrcsUnt table...")
+                If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing PrcsUnt table...")
                 Do
                     'Reset errors from prior record
                     ResetErrors()
