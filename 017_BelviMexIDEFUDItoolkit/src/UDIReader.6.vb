@@ -57,6 +57,8 @@ Partial Public Class UDIReader
             ' Only the first row of the result is used; its Trtm becomes the starting checkpoint.
             PrcsGrp.Buffer = 1
             PrcsGrp.Trtm = datLastTransaction
+            ' since the connection is set to UTC
+            If PFVersion45() Then PrcsGrp.Trtm = PrcsGrp.Trtm.ToUniversalTime()
             PrcsGrp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
             If PrcsGrp.Find(moDatabase, 0) Then
                PrcsGrp.firstRec()
@@ -162,7 +164,7 @@ Partial Public Class UDIReader
          ' the checkpoint value all assume each record is no earlier than the one before it.
          PrcsGrp.firstRec()
 
-         moStatusEngine.SetStatusMessage("Processing PrcsGrp table...")
+         If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing PrcsGrp table...")
 
          Do
             ResetErrors()
@@ -355,6 +357,7 @@ Partial Public Class UDIReader
             SetLastDate("PartGrp", datLastTransaction)
             PartGrp.Buffer = 1
             PartGrp.Trtm = datLastTransaction
+            If PFVersion45() Then PartGrp.Trtm = PartGrp.Trtm.ToUniversalTime()
             PartGrp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
             If PartGrp.Find(moDatabase, 0) Then
                PartGrp.firstRec()
@@ -442,7 +445,7 @@ Partial Public Class UDIReader
 
          PartGrp.firstRec()
 
-         moStatusEngine.SetStatusMessage("Processing PartGrp table...")
+         If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing PartGrp table...")
 
          Do
             ResetErrors()
@@ -610,6 +613,7 @@ Partial Public Class UDIReader
             SetLastDate("MeasTyp", datLastTransaction)
             MeasTyp.Buffer = 1
             MeasTyp.Trtm = datLastTransaction
+            If PFVersion45() Then MeasTyp.Trtm = MeasTyp.Trtm.ToUniversalTime()
             MeasTyp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
             If MeasTyp.Find(moDatabase, 0) Then
                MeasTyp.firstRec()
@@ -697,7 +701,7 @@ Partial Public Class UDIReader
 
          MeasTyp.firstRec()
 
-         moStatusEngine.SetStatusMessage("Processing MeasTyp table...")
+         If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing MeasTyp table...")
 
          Do
             ResetErrors()
@@ -865,6 +869,7 @@ Partial Public Class UDIReader
             SetLastDate("JobGrp", datLastTransaction)
             JobGrp.Buffer = 1
             JobGrp.Trtm = datLastTransaction
+            If PFVersion45() Then JobGrp.Trtm = JobGrp.Trtm.ToUniversalTime()
             JobGrp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
             If JobGrp.Find(moDatabase, 0) Then
                JobGrp.firstRec()
@@ -952,7 +957,7 @@ Partial Public Class UDIReader
 
          JobGrp.firstRec()
 
-         moStatusEngine.SetStatusMessage("Processing JobGrp table...")
+         If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing JobGrp table...")
 
          Do
             ResetErrors()
