@@ -72,6 +72,7 @@ Partial Public Class UDIReader
                 ' Its Trtm, if one is found, replaces Now as the starting point.
                 DescGrp.Buffer = 1
                 DescGrp.Trtm = datLastDate
+                If PFVersion45() Then DescGrp.Trtm = DescGrp.Trtm.ToUniversalTime
                 DescGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
 
@@ -154,7 +155,7 @@ Partial Public Class UDIReader
 
             DescGrp.FirstRec()
 
-            moStatusEngine.SetStatusMessage("Processing DescGrp table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing DescGrp table...")
 
             Do
 
@@ -338,6 +339,7 @@ Partial Public Class UDIReader
                 Me.SetLastDate("DescDat", datLastDate)
                 DescDat.Buffer = 1
                 DescDat.Trtm = datLastDate
+                If PFVersion45() Then DescDat.Trtm = DescDat.Trtm.ToUniversalTime
                 DescDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
 
@@ -407,7 +409,7 @@ Partial Public Class UDIReader
 
             DescDat.FirstRec()
 
-            moStatusEngine.SetStatusMessage("Processing DescDat table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing DescDat table...")
 
             Do
 
@@ -577,6 +579,7 @@ Partial Public Class UDIReader
                 Me.SetLastDate("DefGrp", datLastDate)
                 DefGrp.Buffer = 1
                 DefGrp.Trtm = datLastDate
+                If PFVersion45() Then DefGrp.Trtm = DefGrp.Trtm.ToUniversalTime
                 DefGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
 
@@ -646,7 +649,7 @@ Partial Public Class UDIReader
 
             DefGrp.FirstRec()
 
-            moStatusEngine.SetStatusMessage("Processing DefGrp table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing DefGrp table...")
 
             Do
 
@@ -816,6 +819,7 @@ Partial Public Class UDIReader
                 Me.SetLastDate("TestDat", datLastDate)
                 TestDat.Buffer = 1
                 TestDat.Trtm = datLastDate
+                If PFVersion45() Then TestDat.Trtm = TestDat.Trtm.ToUniversalTime
                 TestDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
 
 
@@ -885,7 +889,7 @@ Partial Public Class UDIReader
 
             TestDat.FirstRec()
 
-            moStatusEngine.SetStatusMessage("Processing TestDat table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing TestDat table...")
 
             Do
 
