@@ -58,6 +58,7 @@ Partial Public Class UDIReader
                 ' pass then begins with the most recent existing record.
                 moTable.Buffer = 1
                 moTable.Trtm = datSTART
+                If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
                 moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereLessEqual Or _
                                    BelviMex.Interop.quameTo.SQLFlagConstants.OrderByDescending Or _
                                    BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
@@ -124,7 +125,7 @@ Partial Public Class UDIReader
 
             End If
             moTable.FirstRec()
-            moStatusEngine.SetStatusMessage("Processing JobSum table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing JobSum table...")
             Do
                 'Reset errors on moDatabase
                 ResetErrors()
@@ -277,6 +278,7 @@ Partial Public Class UDIReader
                 SetLastDate("DefOpp", datSTART)
                 moTable.Buffer = 1
                 moTable.Trtm = datSTART
+                If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
                 moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereLessEqual Or _
                                    BelviMex.Interop.quameTo.SQLFlagConstants.OrderByDescending Or _
                                    BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
@@ -336,7 +338,7 @@ Partial Public Class UDIReader
 
             End If
             moTable.FirstRec()
-            moStatusEngine.SetStatusMessage("Processing DefOpp table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing DefOpp table...")
             Do
                 'Reset errors on moDatabase
                 ResetErrors()
@@ -470,6 +472,7 @@ Partial Public Class UDIReader
                 SetLastDate("PartSn", datSTART)
                 moTable.Buffer = 1
                 moTable.Trtm = datSTART
+                If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
                 moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereLessEqual Or _
                                    BelviMex.Interop.quameTo.SQLFlagConstants.OrderByDescending Or _
                                    BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
@@ -529,7 +532,7 @@ Partial Public Class UDIReader
 
             End If
             moTable.FirstRec()
-            moStatusEngine.SetStatusMessage("Processing PartSn table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing PartSn table...")
             Do
                 'Reset errors on moDatabase
                 ResetErrors()
@@ -663,6 +666,7 @@ Partial Public Class UDIReader
                 SetLastDate("CacGrp", datSTART)
                 moTable.Buffer = 1
                 moTable.Trtm = datSTART
+                If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
                 moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereLessEqual Or _
                                    BelviMex.Interop.quameTo.SQLFlagConstants.OrderByDescending Or _
                                    BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
@@ -722,7 +726,7 @@ Partial Public Class UDIReader
 
             End If
             moTable.FirstRec()
-            moStatusEngine.SetStatusMessage("Processing CacGrp table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing CacGrp table...")
             Do
                 'Reset errors on moDatabase
                 ResetErrors()
