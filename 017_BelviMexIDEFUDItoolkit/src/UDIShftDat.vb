@@ -77,15 +77,14 @@ Friend Class UDIShftDat
     ' BelviMex objects from which tags and properties will be extracted and placed into the XML output message.
     Friend Function Process(ByRef EventLogger As EventLogger, ByRef Database As quameTo.Database, ByRef IDEFShftDat As quameTo.ShftDat, ByRef DBShftGrp As quameTo.ShftGrp, ByVal UpdateFields As Boolean, ByVal SubType As String, ByRef DBUser As EmplInf, ByVal Crtm As Date, ByVal Edtm As Date) As Boolean
 
-        ' Error, message and retry state are reset at the start of each call. The status code is
-        ' not reset here.
+        ' Error, message, retry state and status code are reset at the start of each call.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing ShftDat record!", False)
 
-        ' A missing record counts as success with nothing to do. The status code is left
-        ' unchanged.
+        ' A missing record counts as success with nothing to do.
         If IDEFShftDat Is Nothing Then
             EventLogger.LogEvent(EventLogger.EventSeverity.Information, "ShftDat record not available", False)
             Return (True)
@@ -192,7 +191,7 @@ Friend Class UDIShftDat
                 ' Lookup exceptions are treated as temporary, so the document is flagged for
                 ' retry. FindRecord has already filled the message and status code.
                 mblnRetryDocument = True
-                Return (False)
+                blnResult = False
 
             ' FindRecord returns only the four results handled above, so this branch is not
             ' reached by the shown code.
@@ -380,10 +379,11 @@ Friend Class UDIShftDat
         Catch ExceptionError As Exception
 
             ' Set common error objects and return result
+            mblnError = True
             mblnRetryDocument = True
             ' The previous message is kept at the end for context.
             mstrLastMessage = "Exception adding ShftDat record" & vbCrLf & GetRecordDetail("ShftDat.AddRecord", "Parsed from XML", IDEFShftDat) & _
-                vbCrLf & mstrLastMessage
+                vbCrLf & ExceptionError.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return (False)
 
@@ -640,10 +640,10 @@ Friend Class UDIShftDat
         Dim defaultDate As New Date(1960, 12, 31, 23, 59, 59)
         Dim defaultDateVB6 As New Date(1969, 12, 31, 23, 59, 59)
 
-        'Return False if value equals the last second of 1960 or 1969
+        'Return True if value equals the last second of 1960 or 1969
 
-        If value = defaultDate Then Return (False)
-        If value = defaultDateVB6 Then Return (False)
+        If value = defaultDate Then Return (True)
+        If value = defaultDateVB6 Then Return (True)
 
         ' Return True if year is 1970 or earlier
         If value.Year <= 1970 Then Return (True)
