@@ -19,8 +19,8 @@ Friend Class UDIShftGrp
 #Region "Public Properties"
 
     ''' <summary>
-    ''' True for a missing key, an unrecognized find result and insert or update failures. It is
-    ''' not set on a find exception, an insert exception or a skipped foreign insert, although
+    ''' True for a missing key, an unrecognized find result, an insert exception and insert or
+    ''' update failures. It is not set on a find exception or a skipped foreign insert, although
     ''' Process returns False there. Read StatusCode and RetryDocument as well.
     ''' </summary>
     Friend ReadOnly Property [Error]() As Boolean
@@ -77,11 +77,11 @@ Friend Class UDIShftGrp
         Dim FindResult As UDIToolkit.FindResults
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing ShftGrp record!", False)
 
-        ' Nothing to process counts as success. StatusCode is not reset by Process, so on this
-        ' return it keeps whatever an earlier call left in it.
+        ' Nothing to process counts as success.
         If IDEFShftGrp Is Nothing Then
             EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "ShftGrp record not available", False)
             Return True
@@ -163,7 +163,7 @@ Friend Class UDIShftGrp
             ' FindRecord has already set the message and status code; nothing is logged here.
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                Process = False
 
             Case Else
                 mblnError = True
@@ -292,9 +292,9 @@ Friend Class UDIShftGrp
             Return True
 
         Catch ex As Exception
-            ' mblnError is not set here, unlike on the failed Add paths above.
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding ShftGrp record" & vbCrLf & Me.GetRecordDetail("ShftGrp.AddRecord", "Parsed from XML", IDEFShftGrp) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding ShftGrp record" & vbCrLf & Me.GetRecordDetail("ShftGrp.AddRecord", "Parsed from XML", IDEFShftGrp) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -485,16 +485,16 @@ Friend Class UDIShftGrp
     End Sub
 
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
-        ' The two exact sentinels are reported as not default, so Process stamps them. Any
-        ' other date up to the end of 1970 is treated as default and not written. For example,
-        ' 1965-06-01 is default, 1969-12-31 23:59:59 is not, 1970-12-31 is default and
+        ' The two exact sentinels are reported as default, so Process does not stamp them. Any
+        ' other date up to the end of 1970 is also treated as default and not written. For example,
+        ' 1965-06-01 is default, 1969-12-31 23:59:59 is default, 1970-12-31 is default and
         ' 1971-01-01 is not.
         If Date.Compare(value, New Date(1960, 12, 31, 23, 59, 59)) = 0 Then
-            Return False
+            Return True
         End If
 
         If Date.Compare(value, New Date(1969, 12, 31, 23, 59, 59)) = 0 Then
-            Return False
+            Return True
         End If
 
         'Avoid writing these default dates to the database
