@@ -10,8 +10,7 @@ Imports BelviMex.Interop.quameTo
 
 Friend Class UDISiteInf
 	''' <summary>
-	''' Process resets these three fields at the start of each call. meStatusCode is not reset,
-	''' so it keeps its last value until a path sets it.
+	''' Process resets these three fields and meStatusCode at the start of each call.
 	''' </summary>
 	Private mblnError As Boolean = False
 	Private mstrLastMessage As String = ""
@@ -65,6 +64,7 @@ Friend Class UDISiteInf
 
 		'this is not a retry attempt - set the retry flag to false initially
 		mblnRetryDocument = False
+		meStatusCode = UDIToolkit.StatusCodes.scNone
 
 		EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing SiteInf record!", False)
 
@@ -144,7 +144,7 @@ Friend Class UDISiteInf
 			Case UDIToolkit.FindResults.FindException
 				'there was exception while trying to find the record - leaving it as a failure and set this to retry this document later
 				mblnRetryDocument = True
-				Return False
+				Process = False
 			Case Else
 				'an unexpected condition was encountered.
 				mblnError = True
@@ -287,11 +287,13 @@ Friend Class UDISiteInf
 			EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to SiteInf table.", False)
 			Return True
 		Catch ex As Exception
+			mblnError = True
 			mblnRetryDocument = True
 
 			'store error messages 
 			mstrLastMessage = "Exception adding SiteInf record" & vbCrLf & _
 				GetRecordDetail("SiteInf.AddRecord", "Parsed from XML", IDEFSiteInf) & vbCrLf & _
+				ex.Message & vbCrLf & _
 				mstrLastMessage
 			'Since this is an exception condition return the proper status code letting the database log error
 			meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
@@ -490,11 +492,11 @@ Friend Class UDISiteInf
 
 	Private Function IsDefaultDate(ByVal value As DateTime) As Boolean
 
-		' Two exact sentinel values count as real dates and come back False. Any other value
-		' in 1970 or earlier counts as a default, and later years do not. For example,
-		' 1969-12-31 23:59:59 gives False, 1970-06-01 gives True and 1971-01-01 gives False.
-		If value = New DateTime(1960, 12, 31, 23, 59, 59) Then Return False
-		If value = New DateTime(1969, 12, 31, 23, 59, 59) Then Return False
+		' Two exact sentinel values and any other value in 1970 or earlier count as a default,
+		' and later years do not. For example, 1969-12-31 23:59:59 and 1970-06-01 give True and
+		' 1971-01-01 gives False.
+		If value = New DateTime(1960, 12, 31, 23, 59, 59) Then Return True
+		If value = New DateTime(1969, 12, 31, 23, 59, 59) Then Return True
 		If value.Year <= 1970 Then Return True
 		Return False
 	End Function
