@@ -2,8 +2,7 @@ Imports BelviMex.Diagnostics
 Imports BelviMex.Interop.quameTo
 ''' <summary>
 ''' Holds the outcome of the last Process call for the caller to read. Process resets Error,
-''' ErrorMessage and RetryDocument on each call but not StatusCode, so a call that returns early
-''' for a missing record still reports the previous call's status.
+''' ErrorMessage, RetryDocument and StatusCode on each call.
 ''' </summary>
 Friend Class UDISpcMail
 
@@ -62,6 +61,7 @@ Friend Class UDISpcMail
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing SpcMail record!")
 
@@ -136,6 +136,7 @@ Friend Class UDISpcMail
                     ' Nothing is written to the table on this path, yet the call counts as
                     ' success. The found record is passed to AddRec on the incoming object.
                     IDEFSpcMail.AddRec(DBSpcMail)
+                    meStatusCode = UDIToolkit.StatusCodes.scNone
                     Process = True
                 Else
                     mstrLastMessage = "Performing Update on SpcMail record"
@@ -151,7 +152,7 @@ Friend Class UDISpcMail
             ' is retried, but Error is not set.
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                Process = False
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
@@ -568,10 +569,9 @@ Friend Class UDISpcMail
             Return True
 
         Catch ex As Exception
-            ' Error is left as Process reset it. RetryDocument and scInsertRecordException
-            ' alone report this failure.
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding SpcMail record" & ControlChars.NewLine & GetRecordDetail("SpcMail.AddRecord", "Parsed from XML", IDEFSpcMail) & ControlChars.NewLine & mstrLastMessage
+            mstrLastMessage = "Exception adding SpcMail record" & ControlChars.NewLine & GetRecordDetail("SpcMail.AddRecord", "Parsed from XML", IDEFSpcMail) & ControlChars.NewLine & ex.Message & ControlChars.NewLine & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -613,18 +613,18 @@ Friend Class UDISpcMail
     End Sub
     'SM-16880
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
-        ' A date counts as "default" when its year is 1970 or earlier, except for the two
-        ' exact values below, which are accepted as real. For example, 1970-06-01 and the .NET
-        ' minimum date are default, while 1969-12-31 23:59:59 and any date in 1971 are not.
+        ' A date counts as "default" when its year is 1970 or earlier, including the two
+        ' exact values below. For example, 1970-06-01, the .NET minimum date and
+        ' 1969-12-31 23:59:59 are default, while any date in 1971 is not.
         Dim Dec31st1960 As Date = New DateTime(1960, 12, 31, 23, 59, 59)
         Dim Dec31st1969 As Date = New DateTime(1969, 12, 31, 23, 59, 59)
 
         If value = Dec31st1960 Then
-            Return False
+            Return True
         End If
 
         If value = Dec31st1969 Then
-            Return False
+            Return True
         End If
 
         ' Compared by year only, so any time on 1970-12-31 is still default.
