@@ -52,6 +52,7 @@ Friend Class UDISpecLim
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing SpecLim record!")
 
@@ -121,7 +122,7 @@ Friend Class UDISpecLim
                 End If
             ' A find exception asks for a retry without setting Error. FindRecord has already set
             ' the message and status code.
-            Case UDIToolkit.FindResults.FindException : mblnRetryDocument = True : Return (False)
+            Case UDIToolkit.FindResults.FindException : mblnRetryDocument = True : Process = False
             ' Any other find result is an error and is not retried.
             Case Else : mblnError = True : mblnRetryDocument = False : EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!") : meStatusCode = UDIToolkit.StatusCodes.scFindRecordException : Process = False
         End Select
@@ -239,8 +240,8 @@ Friend Class UDISpecLim
 
                 ' On insert there is nothing stored to keep, so the flag words are set straight to
                 ' the bits and the masks play no part.
-                .Eflag = EFlagBits
-                .Aflag = AFlagBits
+                .Eflag = EFlagBits : .EflagFlag = quameTo.SQLFlagConstants.UpdateField
+                .Aflag = AFlagBits : .AflagFlag = quameTo.SQLFlagConstants.UpdateField
 
                 ' Any SubType other than SpecLim, including an empty one, stamps both times with
                 ' the current UTC time. This replaces whatever times the parsed document carried.
@@ -267,10 +268,9 @@ Friend Class UDISpecLim
             EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to SpecLim table.")
             Return (True)
         Catch Ex As Exception
-            ' Unlike a False return from Add, an exception sets RetryDocument but leaves Error
-            ' False.
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding SpecLim record" & vbNewLine & GetRecordDetail("SpecLim.AddRecord", "Parsed from XML", IDEFSpecLim) & vbNewLine & mstrLastMessage
+            mstrLastMessage = "Exception adding SpecLim record" & vbNewLine & GetRecordDetail("SpecLim.AddRecord", "Parsed from XML", IDEFSpecLim) & vbNewLine & Ex.Message & vbNewLine & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return (False)
         End Try
@@ -442,8 +442,8 @@ Friend Class UDISpecLim
 
             Return (True)
         Catch Ex As Exception
-            ' An update exception sets both Error and RetryDocument, unlike a find or insert
-            ' exception.
+            ' An update exception sets both Error and RetryDocument, like an insert exception and
+            ' unlike a find exception.
             mblnError = True : mblnRetryDocument = True : mstrLastMessage = "Excepion updating SpecLim record" & vbNewLine & GetRecordDetail("SpecLim.UpdateRecord", "Database", DBSpecLim) & vbNewLine & Ex.Message & vbNewLine & mstrLastMessage : meStatusCode = UDIToolkit.StatusCodes.scUpdateRecordException : Return (False)
         End Try
     End Function
@@ -490,24 +490,23 @@ Friend Class UDISpecLim
     End Sub
 
     ''' <summary>
-    ''' Returns True for any date in or before the year 1970, except the two exact values below,
-    ''' which count as real dates. For example, 1970-06-01 gives True, 1971-01-01 gives False, and
-    ''' 1969-12-31 23:59:59 exactly gives False while one second earlier gives True.
+    ''' Returns True for any date in or before the year 1970, including the two placeholder values
+    ''' below. For example, 1970-06-01 gives True, 1971-01-01 gives False, and
+    ''' 1969-12-31 23:59:59 exactly gives True.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As DateTime) As Boolean
 
-        ' These two exact instants are treated as real dates even though their year is not after
-        ' 1970.
+        ' These two exact instants are placeholder defaults and are never treated as real dates.
         Dim datDefaultSQLServer As DateTime = New DateTime(1960, 12, 31, 23, 59, 59)
         Dim datDefaultFromIDEF As DateTime = New DateTime(1969, 12, 31, 23, 59, 59)
 
         ' Added because SQL server DateTime Mininum value is 01/01/1753
         If (DateTime.Compare(value, datDefaultSQLServer) = 0) Then
-            Return False
+            Return True
         End If
 
         If (DateTime.Compare(value, datDefaultFromIDEF) = 0) Then
-            Return False
+            Return True
         End If
 
         ' The whole of 1970 counts as default, so 1970-12-31 also returns True.
