@@ -21,8 +21,8 @@ Friend Class UDITestDat
     End Property
 
     ''' <summary>
-    ''' Set on most failure paths, and to scNone just before an insert or update. Process does not
-    ''' clear it when it starts, so a path that never sets it keeps the previous value.
+    ''' Set on most failure paths, and to scNone just before an insert or update. Process also
+    ''' clears it when it starts, so a path that never sets it reports scNone.
     ''' </summary>
     Friend ReadOnly Property StatusCode() As UDIToolkit.StatusCodes
         Get
@@ -87,6 +87,7 @@ Friend Class UDITestDat
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
         EventLogger.LogEvent(Diag.EventLogger.EventSeverity.Information, "Processing TestDat record!", False)
         ' A document with no TestDat element is not a failure. The call returns True with Error
         ' False so the caller can carry on with the rest of the document.
@@ -164,7 +165,7 @@ Friend Class UDITestDat
             Case UDIToolkit.FindResults.FindException
                 'This typically happens during a connection error to the database server - retry the document
                 mblnRetryDocument = True
-                Return False
+                Process = False
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
@@ -319,11 +320,10 @@ Friend Class UDITestDat
 
             Return True
         Catch ex As Exception
-            ' An exception requests a retry but does not set Error, and ex.Message is not included
-            ' in the text.
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding TestDat record" & vbNewLine & GetRecordDetail("TestDat.AddRecord", "Parsed from XML", _
-                              IDEFTestDat) & vbNewLine & mstrLastMessage
+                              IDEFTestDat) & vbNewLine & ex.Message & vbNewLine & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -536,8 +536,8 @@ Friend Class UDITestDat
         Dim DefaultDate As New Date(1960, 12, 31, 23, 59, 59)
         Dim IDEFDefaultDate As New Date(1969, 12, 31, 23, 59, 59)
 
-        If value = DefaultDate Then Return False
-        If value = IDEFDefaultDate Then Return False
+        If value = DefaultDate Then Return True
+        If value = IDEFDefaultDate Then Return True
         If value.Year <= 1970 Then Return True
         Return False
     End Function
