@@ -18,8 +18,7 @@ Friend Class UDITestGrp
     End Property
 
     ''' <summary>
-    ''' This is not reset at the start of Process, so it keeps its previous value until a path
-    ''' assigns it.
+    ''' This is reset at the start of Process, so a path that never assigns it reports scNone.
     ''' </summary>
     Friend ReadOnly Property StatusCode() As UDIToolkit.StatusCodes
         Get
@@ -55,6 +54,7 @@ Friend Class UDITestGrp
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing TestGrp record!", False)
 
@@ -141,9 +141,9 @@ Friend Class UDITestGrp
 
             Case UDIToolkit.FindResults.FindException
                 ' FindRecord has already set the message and status code, so only the retry
-                ' flag is added before returning.
+                ' flag and the result are set here.
                 mblnRetryDocument = True
-                Return False
+                success = False
 
             ' A FindResult not handled above is treated as a find exception that should not be
             ' retried.
@@ -264,8 +264,9 @@ Friend Class UDITestGrp
 
         Catch ex As Exception
             ' An exception during insert also asks for a retry, with scInsertRecordException.
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding TestGrp record" & vbNewLine & Me.GetRecordDetail("TestGrp.AddRecord", "Parsed from XML", IDEFTestGrp) & vbNewLine & mstrLastMessage
+            mstrLastMessage = "Exception adding TestGrp record" & vbNewLine & Me.GetRecordDetail("TestGrp.AddRecord", "Parsed from XML", IDEFTestGrp) & vbNewLine & ex.Message & vbNewLine & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -482,19 +483,18 @@ Friend Class UDITestGrp
     End Sub
 
     ''' <summary>
-    ''' Any date in or before 1970 counts as unset, except the two exact values below, which are
-    ''' kept as real dates. For example, 1970-06-01 gives True and is ignored, 1969-12-31
-    ''' 23:59:59 gives False and is applied, and 1971-01-01 gives False.
+    ''' Any date in or before 1970 counts as unset, as do the two exact values below. For example,
+    ''' 1970-06-01 and 1969-12-31 23:59:59 give True and are ignored, and 1971-01-01 gives False.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
         Dim aDate As New Date(1960, 12, 31, 23, 59, 59)
         Dim bDate As New Date(1969, 12, 31, 23, 59, 59)
         If value = aDate Then
-            Return False
+            Return True
         End If
 
         If value = bDate Then
-            Return False
+            Return True
         End If
 
         If value.Year <= 1970 Then
