@@ -505,6 +505,9 @@ Partial Public Class UDIToolkit
             Me.mblnVersionCalculated = True
             Me.mblnPF45OrHigher = True
 
+        Finally
+            oProductKey.Close()
+
         End Try
 
         Return Me.mblnPF45OrHigher
