@@ -150,9 +150,7 @@ Partial Public Class UDIToolkit
             mstrErrorReason = "Value is expected to be an integer value " + Node.OuterXml
             moEventLogger.
                 LogEvent(EventLogger.EventSeverity.Warning,
-                         (mstrErrorReason & " - Value assumed to be '" _
-                          & Convert.ToInt32(Node.InnerText, CultureInfo.InvariantCulture).
-                              ToString(CultureInfo.InvariantCulture) & "'"), False)
+                         (mstrErrorReason & " - will try to parse as-is."), False)
         End If
 
         Try
@@ -183,14 +181,11 @@ Partial Public Class UDIToolkit
         If Node.InnerText.Length = 0 Then
             Return 0
         ElseIf Node.InnerText.Contains(",") Then
-            mblnError = False
             mstrErrorReason =
                 "Value is expected to be a numeric invariant double but it contains commas " + Node.OuterXml
             moEventLogger.
                 LogEvent(EventLogger.EventSeverity.Warning,
-                         (mstrErrorReason & " - Value assumed to be '" _
-                          & Convert.ToDouble(Node.InnerText, CultureInfo.InvariantCulture).
-                              ToString(CultureInfo.InvariantCulture) & "'"), False)
+                         (mstrErrorReason & " - will try to parse as-is."), False)
         End If
 
         Try
@@ -284,8 +279,8 @@ Partial Public Class UDIToolkit
         Dim dD1969 As New DateTime(1960, 12, 31, 23, 59, 59)
         Dim dD1970 As New DateTime(1969, 12, 31, 23, 59, 59)
 
-        If value = dD1969 Then Return False
-        If value = dD1970 Then Return False
+        If value = dD1969 Then Return True
+        If value = dD1970 Then Return True
         If value.Year <= 1970 Then Return True
 
         Return False
