@@ -57,9 +57,8 @@ Friend Class UDIUnitTyp
 
         mblnError = False
         mstrLastMessage = ""
-        ' meStatusCode is not reset here. Paths that never set it, such as a missing record or a
-        ' skipped update from another level, report the code left by the previous call.
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing UnitTyp record!", False)
 
@@ -138,7 +137,7 @@ Friend Class UDIUnitTyp
                 ' FindRecord has already set the message and scFindRecordException. Error is left
                 ' False, so the caller sees a retryable failure rather than a data error.
                 mblnRetryDocument = True
-                Return False
+                blnSuccess = False
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
@@ -256,8 +255,9 @@ Friend Class UDIUnitTyp
             Return True
 
         Catch ex As Exception
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding UnitTyp record" & vbCrLf & GetRecordDetail("UnitTyp.AddRecord", "Parsed from XML", IDEFUnitTyp) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding UnitTyp record" & vbCrLf & GetRecordDetail("UnitTyp.AddRecord", "Parsed from XML", IDEFUnitTyp) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -419,20 +419,19 @@ Friend Class UDIUnitTyp
 
     End Sub
     ''' <summary>
-    ''' Returns True only for a value that stands for "no date": any time in 1970 or earlier, except
-    ''' the two exact values below, which count as real dates and are kept. For example, 1970-06-01
-    ''' is treated as default and ignored, 1971-01-01 is used, and 1969-12-31 23:59:59 is used as
-    ''' given.
+    ''' Returns True only for a value that stands for "no date": any time in 1970 or earlier,
+    ''' including the two exact values below. For example, 1970-06-01 and 1969-12-31 23:59:59 are
+    ''' treated as default and ignored, and 1971-01-01 is used.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As DateTime) As Boolean
         ' Because IDEF pads with 'spaces' in some cases and null in other cases, several dates are possible representing "not a date"
         Dim EndOfFile As DateTime = New DateTime(1960, 12, 31, 23, 59, 59)
         Dim TandemNullDate As DateTime = New DateTime(1969, 12, 31, 23, 59, 59)
         If value = EndOfFile Then
-            Return False
+            Return True
         End If
         If value = TandemNullDate Then
-            Return False
+            Return True
         End If
         If value.Year <= 1970 Then
             Return True
