@@ -67,11 +67,11 @@ Friend Class UDIWkstInf
                      ByVal Crtm As Date, _
                      ByVal Edtm As Date) As Boolean
 
-        ' These three are reset on every call, but meStatusCode is not. It keeps the previous
-        ' call's value until a path below assigns it, as the found-and-skipped path never does.
+        ' These are reset on every call, meStatusCode included.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Processing WkstInf record!", False)
 
@@ -85,8 +85,8 @@ Friend Class UDIWkstInf
         ' If this record sourced from a different record type, then set the create and edit
         ' times to the parent-level values.
         If (StrComp(SubType, "WkstInf", CompareMethod.Text) = 0) Then
-            ' Any date with year 1970 or earlier counts as unset and is not applied, apart from
-            ' the two exact values excepted in IsDefaultDate. Applied times are stored as UTC.
+            ' Any date with year 1970 or earlier counts as unset and is not applied, as do the two
+            ' exact placeholder values in IsDefaultDate. Applied times are stored as UTC.
             If Not IsDefaultDate(Crtm) Then
                 IDEFWkstInf.Crtm = Crtm.ToUniversalTime
                 IDEFWkstInf.CrtmFlag = Interop.quameTo.SQLFlagConstants.UpdateField
@@ -171,7 +171,7 @@ Friend Class UDIWkstInf
                 ' If mblnRetryDocument in FindRecord is true, return false from the 
                 ' parent method to prevent IdefEvents from entering, and retry the import.
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
 
             Case Else
                 mblnError = True
@@ -356,11 +356,10 @@ Friend Class UDIWkstInf
             Return True
 
         Catch myException As Exception
-            ' Exceptions set the retry flag but not the Error flag, unlike the two add-failure
-            ' paths above.
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding WkstInf record" & vbNewLine & _
-                              GetRecordDetail("WkstInf.AddRecord", "Parsed from XML", IDEFWkstInf) & vbNewLine & mstrLastMessage
+                              GetRecordDetail("WkstInf.AddRecord", "Parsed from XML", IDEFWkstInf) & vbNewLine & myException.Message & vbNewLine & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -583,11 +582,11 @@ Friend Class UDIWkstInf
     '          nothing - the recalculation will follow whatever the system default is for the 
     '          interval.
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
-        ' These two exact values return False before the year test. For example, 1969-12-31
-        ' 23:59:59 is kept as a real date, while 1969-12-31 23:59:58 or 1970-06-15 count as unset.
+        ' These two exact values, like any other date up to 1970, count as unset. For example,
+        ' 1969-12-31 23:59:59, 1969-12-31 23:59:58 and 1970-06-15 count as unset.
         ' Any year from 1971 on is never treated as unset.
-        If value = New Date(1960, 12, 31, 23, 59, 59) Then Return False
-        If value = New Date(1969, 12, 31, 23, 59, 59) Then Return False
+        If value = New Date(1960, 12, 31, 23, 59, 59) Then Return True
+        If value = New Date(1969, 12, 31, 23, 59, 59) Then Return True
         If value.Year <= 1970 Then
             Return True
         End If
