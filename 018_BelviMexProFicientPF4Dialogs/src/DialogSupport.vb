@@ -85,6 +85,10 @@ Module DialogSupport
         Private Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByRef lParam As LVCOLUMN) As IntPtr
         End Function
 
+        <System.Runtime.InteropServices.DllImportAttribute("User32", CharSet:=System.Runtime.InteropServices.CharSet.Unicode)> _
+        Private Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByRef lParam As HDITEM) As IntPtr
+        End Function
+
         ''' <summary>
         ''' The fields must stay in this order and layout because the structure is passed by
         ''' reference to the native message.
@@ -99,6 +103,22 @@ Module DialogSupport
             Public iSubItem As Integer
             Public iImage As Integer
             Public iOrder As Integer
+        End Structure
+
+        <System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Sequential, CharSet:=System.Runtime.InteropServices.CharSet.Unicode)> _
+        Private Structure HDITEM
+            Public mask As Integer
+            Public cxy As Integer
+            Public pszText As IntPtr
+            Public hbm As IntPtr
+            Public cchTextMax As Integer
+            Public fmt As Integer
+            Public lParam As IntPtr
+            Public iImage As Integer
+            Public iOrder As Integer
+            Public type As Integer
+            Public pvFilter As IntPtr
+            Public state As Integer
         End Structure
 
 
@@ -116,6 +136,13 @@ Module DialogSupport
         ''' </summary>
         Private Const LVM_SETCOLUMN As Integer = (LVM_FIRST + 26) '/* LVM_SETCOLUMN=LVM_FIRST+26;*/
 
+        Private Const HDM_FIRST As Integer = &H1200
+        Private Const HDM_GETITEMW As Integer = HDM_FIRST + 11
+        Private Const HDM_SETITEMW As Integer = HDM_FIRST + 12
+        Private Const HDI_FORMAT As Integer = &H4
+        Private Const HDF_SORTDOWN As Integer = &H200
+        Private Const HDF_SORTUP As Integer = &H400
+
         Public Sub SetSortImage(ByVal lvwSites As System.Windows.Forms.ListView, ByVal Column As Integer, ByVal SortOrder As System.Windows.Forms.SortOrder)
             Dim colnum As Integer
             Dim headerHandle As IntPtr
@@ -132,9 +159,9 @@ Module DialogSupport
             headerHandle = SendMessage(lvwSites.Handle, LVM_GETHEADER, 0, 0)
             '/* Populate the LVColumn struct */
             col.mask = LVCF_FMT Or LVCF_IMAGE
-            ' The bitmap-on-right flag is always added, so Ascending gives &H400 + &H1000 = &H1400
-            ' and None gives &H1000.
-            col.fmt = colnum + LVCFMT_BITMAP_ON_RIGHT
+            ' The bitmap-on-right flag is always set, so every order gives &H1000; the sort
+            ' flags go to the header item below.
+            col.fmt = LVCFMT_BITMAP_ON_RIGHT
             ' Only the format and image fields are selected by the mask, and the remaining fields
             ' are zeroed.
             col.iImage = 0
@@ -146,6 +173,12 @@ Module DialogSupport
             '/* Send the LVM_SETCOLUMN message */
 
             SendMessage(lvwSites.Handle, LVM_SETCOLUMN, Column, col)
+
+            Dim hd As New HDITEM
+            hd.mask = HDI_FORMAT
+            SendMessage(headerHandle, HDM_GETITEMW, Column, hd)
+            hd.fmt = (hd.fmt And Not (HDF_SORTUP Or HDF_SORTDOWN)) Or colnum
+            SendMessage(headerHandle, HDM_SETITEMW, Column, hd)
         End Sub
 
         Public Sub Sort(ByVal ListView As System.Windows.Forms.ListView, ByVal Column As Integer, ByVal SortOrder As System.Windows.Forms.SortOrder)
