@@ -143,9 +143,11 @@ Public Class JobDialog
         End If
       Next
       JobDat = oJobDat
+      moSelectionDialog.Dispose()
       Return True
     End If
 
+    moSelectionDialog.Dispose()
     Return False
   End Function
   Private Function ShowPropertiesDialog(ByVal Form As Form) As Boolean
@@ -169,7 +171,11 @@ Public Class JobDialog
       moPropertiesDialog.txtFactor.Text = .Fctr
     End With
 
-    Return moPropertiesDialog.ShowDialog(Form) = DialogResult.OK
+    Try
+      Return moPropertiesDialog.ShowDialog(Form) = DialogResult.OK
+    Finally
+      moPropertiesDialog.Dispose()
+    End Try
   End Function
 
   ''' <summary>
@@ -380,12 +386,13 @@ Public Class JobDialog
       Case FilterType.FilterByDivision : eCurrentType = LocationDialog.LocationTypes.Div
       ' With no site chosen yet, the location picker opens on the current job's site.
       ' mintFilterID holds a company, division or site number, depending on menumFilter.
-      Case Else : eCurrentType = LocationDialog.LocationTypes.Site : If (mintFilterID = 0) Then mintFilterID = moJobDat.Site
+      Case FilterType.FilterBySite : eCurrentType = LocationDialog.LocationTypes.Site : If (mintFilterID = 0) Then mintFilterID = moJobDat.Site
+      Case Else : eCurrentType = LocationDialog.LocationTypes.Site : mintFilterID = moJobDat.Site
     End Select
 
     'Show filter
     With oDialog
-      If (.SelectAnyLocation(moPropertiesDialog, LocationDialog.LocationTypes.Site, eCurrentType, mintFilterID)) Then
+      If (.SelectAnyLocation(moSelectionDialog, LocationDialog.LocationTypes.Site, eCurrentType, mintFilterID)) Then
         'Save location information
         Select Case .LocationType
           Case LocationDialog.LocationTypes.Co : menumFilter = FilterType.FilterByCompany : mintFilterID = CType(.Location, CoInf).Co
