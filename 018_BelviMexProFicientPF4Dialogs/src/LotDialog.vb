@@ -187,6 +187,7 @@ Public Class LotDialog
           Else
               SelectItem = False
           End If
+          moSelectionDialog.Dispose()
 
       End Function
 
@@ -221,6 +222,7 @@ Public Class LotDialog
 		' Save runs through the callback while this dialog is open. Only an OK result reports
 		' success.
 		ShowPropertiesDialog = (moPropertiesDialog.ShowDialog(Form) = DialogResult.OK)
+		moPropertiesDialog.Dispose()
 	End Function
 
 
@@ -510,15 +512,18 @@ EditRecord:
 		Select Case menumFilter
 			Case FilterType.FilterByCompany : eType = LocationDialog.LocationTypes.Co
 			Case FilterType.FilterByDivision : eType = LocationDialog.LocationTypes.Div
-			Case Else
+			Case FilterType.FilterBySite
 				eType = LocationDialog.LocationTypes.Site
 				' With no location filter yet, the picker starts at the current lot's site.
 				If mintFilterID = 0 Then
 					mintFilterID = moPartLot.Site
 				End If
+			Case Else
+				eType = LocationDialog.LocationTypes.Site
+				mintFilterID = moPartLot.Site
 		End Select
 
-		If dlg.SelectAnyLocation(moPropertiesDialog, LocationDialog.LocationTypes.Site, eType, mintFilterID) Then
+		If dlg.SelectAnyLocation(moSelectionDialog, LocationDialog.LocationTypes.Site, eType, mintFilterID) Then
 			' The filter level follows the level the user picked, which may be above the one
 			' the picker opened on.
 			Select Case dlg.LocationType
