@@ -152,9 +152,11 @@ Public Class PartDialog
                 End If
             Next
             PartDat = oTemp
+            moSelectionDialog.Dispose()
             Return True
         End If
 
+        moSelectionDialog.Dispose()
         Return False
     End Function
 
@@ -186,7 +188,11 @@ Public Class PartDialog
             moPropertiesDialog.txtFactor.Text = .Fctr
         End With
 
-        Return moPropertiesDialog.ShowDialog(Form) = DialogResult.OK
+        Try
+            Return moPropertiesDialog.ShowDialog(Form) = DialogResult.OK
+        Finally
+            moPropertiesDialog.Dispose()
+        End Try
     End Function
 
 #End Region
@@ -410,7 +416,7 @@ Skip:
 
         ' The current filter type picks whether company or division is preselected in the
         ' location dialog.
-        If oDlg.SelectAnyLocation(moPropertiesDialog, LocationDialog.LocationTypes.Div, eLocType, intID) Then
+        If oDlg.SelectAnyLocation(moSelectionDialog, LocationDialog.LocationTypes.Div, eLocType, intID) Then
             Select Case oDlg.LocationType
                 Case LocationDialog.LocationTypes.Co
                     menumFilter = FilterType.FilterByCompany
