@@ -121,9 +121,11 @@ Public Class PartGroupDialog
 
             PartGrp = oPartGrp
 
+            moSelectionDialog.Dispose()
             Return True
         End If
 
+        moSelectionDialog.Dispose()
         Return False
     End Function
 
@@ -141,7 +143,11 @@ Public Class PartGroupDialog
         End With
 
         ' Tasks: 1) show the properties dialog
-        Return moPropertiesDialog.ShowDialog(Form) = DialogResult.OK
+        Try
+            Return moPropertiesDialog.ShowDialog(Form) = DialogResult.OK
+        Finally
+            moPropertiesDialog.Dispose()
+        End Try
     End Function
 
     Private Function NameAlreadyExists(ByVal Name As String) As Boolean
