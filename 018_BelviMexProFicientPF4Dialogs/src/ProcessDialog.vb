@@ -108,20 +108,24 @@ Public Class ProcessDialog
 
         moSelectionDialog.LockFilterItems(False, LockGroup)
         moSelectionDialog.lvwList.MultiSelect = AllowMultiSelect 'Allow multiselect if requested...
-        moSelectionDialog.ShowDialog()
+        Try
+            moSelectionDialog.ShowDialog()
 
-        ' Each selected row is resolved by its Tag ID and appended, so PrcsDat can hold several
-        ' records. With nothing selected it holds none, but the result is still True.
-        If moSelectionDialog.DialogResult = DialogResult.OK Then
-            oList = New quameTo.PrcsDat
-            For Each lvwItem In moSelectionDialog.lvwList.Items
-                If lvwItem.Selected Then oList.AddRec(DatabaseSupport.ResolvePrcsDat(moDatabase, lvwItem.Tag))
-            Next lvwItem
-            PrcsDat = oList
-            Return True
-        Else
-            Return False
-        End If
+            ' Each selected row is resolved by its Tag ID and appended, so PrcsDat can hold several
+            ' records. With nothing selected it holds none, but the result is still True.
+            If moSelectionDialog.DialogResult = DialogResult.OK Then
+                oList = New quameTo.PrcsDat
+                For Each lvwItem In moSelectionDialog.lvwList.Items
+                    If lvwItem.Selected Then oList.AddRec(DatabaseSupport.ResolvePrcsDat(moDatabase, lvwItem.Tag))
+                Next lvwItem
+                PrcsDat = oList
+                Return True
+            Else
+                Return False
+            End If
+        Finally
+            moSelectionDialog.Dispose()
+        End Try
     End Function
 
     Private Function ShowPropertiesDialog(ByVal Form As Form) As Boolean
@@ -148,7 +152,12 @@ Public Class ProcessDialog
             moPropertiesDialog.txtFactor.Text = .Fctr
         End With
 
-        Return (moPropertiesDialog.ShowDialog(Form) = DialogResult.OK)
+        Try
+            Return (moPropertiesDialog.ShowDialog(Form) = DialogResult.OK)
+        Finally
+            moPropertiesDialog.Dispose()
+            moPropertiesDialog = Nothing
+        End Try
     End Function
 
     ''' <summary>
@@ -387,11 +396,14 @@ Public Class ProcessDialog
                 eLoc = LocationDialog.LocationTypes.Dept
             Case FilterType.FilterByArea
                 eLoc = LocationDialog.LocationTypes.Area
-            Case Else
+            Case FilterType.FilterByProcessUnit
                 eLoc = LocationDialog.LocationTypes.Prut
                 If mintFilterID = 0 Then mintFilterID = moPrcsDat.Prut
+            Case Else
+                eLoc = LocationDialog.LocationTypes.Prut
+                mintFilterID = moPrcsDat.Prut
         End Select
-        If oNewItem.SelectAnyLocation(moPropertiesDialog, LocationDialog.LocationTypes.Prut, eLoc, mintFilterID) Then
+        If oNewItem.SelectAnyLocation(moSelectionDialog, LocationDialog.LocationTypes.Prut, eLoc, mintFilterID) Then
             Select Case oNewItem.LocationType
                 Case LocationDialog.LocationTypes.Co
                     menumFilter = FilterType.FilterByCompany
