@@ -77,6 +77,9 @@ Partial Public Class Prompter
     <Runtime.InteropServices.DllImport("user32.dll")> _
     Public Shared Function FlashWindow(ByVal hwnd As IntPtr, ByVal bInvert As Int32) As Int32
     End Function
+    <Runtime.InteropServices.DllImport("user32.dll")> _
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
 #End Region
 
 #Region "Private Objects"
@@ -510,8 +513,9 @@ Partial Public Class Prompter
             Return
         End If
 
-        Dim prompter_control_instance As New PrompterControl
+        Dim prompter_control_instance As PrompterControl
         For Each oItem As Object In Me.PromptPanel.Controls
+            prompter_control_instance = DirectCast(oItem, PrompterControl)
             RemoveHandler prompter_control_instance.AltKeyPressed, AddressOf Me.AltKeyPressed
         Next
 
@@ -519,6 +523,10 @@ Partial Public Class Prompter
         If mblnOkOrCancelClicked = False Then
             ' Any close that did not come from the buttons counts as Cancel.
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        End If
+        If Not moNotifyIcon Is Nothing Then
+            moNotifyIcon.Dispose()
+            moNotifyIcon = Nothing
         End If
 
         Call FormHandler.FormSettingsSave(DirectCast(Me, Form), False)
@@ -784,7 +792,8 @@ Partial Public Class Prompter
 
             ' A default from the caller always wins. The last entry fills only an empty Item or an
             ' empty Group, each independently, and only when RememberLast is on.
-            ' RestoreHistoryValues, just above, has set LastEntry for every panel control.
+            ' RestoreHistoryValues, just above, sets LastEntry for the panel controls it reaches; any left unset start empty.
+            If oPrompt.LastEntry Is Nothing Then oPrompt.LastEntry = New Values
             If oPrompt.DefaultValues.Item.Length = 0 AndAlso Me.moPrompterConfiguration.UseLastEntryAsDefault Then
                 oPrompt.DefaultValues.Item = oPrompt.LastEntry.Item
             End If
@@ -906,6 +915,7 @@ Partial Public Class Prompter
                     oMutex.ReleaseMutex()
                 Catch ex As Exception
                 End Try
+                oMutex.Close()
                 oMutex = Nothing
             End If
 
@@ -1002,6 +1012,7 @@ Partial Public Class Prompter
                     oMutex.ReleaseMutex()
                 Catch ex As Exception
                 End Try
+                oMutex.Close()
                 oMutex = Nothing
             End If
 
@@ -1187,7 +1198,7 @@ Partial Public Class Prompter
     ''' Index is a zero-based position among the panel's prompt controls, in creation order.
     ''' </summary>
     Private Sub AltKeyPressed(ByVal Index As Integer)
-        If Index > Me.Controls.Count - 1 Then
+        If Index > Me.PromptPanel.Controls.Count - 1 Then
             Exit Sub
         End If
         Dim oControl As PrompterControl = Me.PromptPanel.Controls.Item(Index)
@@ -1265,9 +1276,8 @@ Partial Public Class Prompter
         Me.lblHeader.MinimumSize = New Size(Me.DisplayRectangle.Width, 0)
         Me.lblHeader.MaximumSize = New Size(Me.DisplayRectangle.Width, 0)
         Me.lblHeader.AutoSize = True
-        ' From here on the header label shows the configuration name, replacing the text set on
-        ' load.
-        Me.lblHeader.Text = Me.mstrConfigurationName
+        ' The header label is measured with the translated header text set on load.
+        Me.lblHeader.Text = moLanguage.Text(Me.mstrHeader)
         intHeaderHeight = Me.lblHeader.Height
         Me.lblHeader.AutoSize = False
         Me.lblHeader.MinimumSize = New Size(Me.DisplayRectangle.Width, intHeaderHeight)
@@ -1413,6 +1423,7 @@ Partial Public Class Prompter
                     If oChildControl.LabelWidthWithoutWrapping > intMinImageWidth Then
                         'locate the largetst width label
                         Me.mintMaxLabelWidth = oChildControl.LabelWidthWithoutWrapping
+                        intMinImageWidth = oChildControl.LabelWidthWithoutWrapping
                     End If
                     'recalcute pertinent control and gather information for total form calculation
                     If oChildControl.btnSelectFromDatabase.Visible Then
@@ -1998,9 +2009,12 @@ Partial Public Class Prompter
 
                 ' now, detect if this form as a owner (note: if so, the next form must clear IT before it gets into the queue
                 For Each x As Prompter In malPromptQueue
-                    ' If this lock ID is already queued, the method returns early. The dialog is
-                    ' not added, and its ready and done flags are left as they were.
+                    ' If this lock ID is already queued, the dialog is added behind it, not ready,
+                    ' and waits until ReleaseDialog promotes it.
                     If StrComp(x.OwnerLockID, PrompterDialog.OwnerLockID, CompareMethod.Text) = 0 Then
+                        PrompterDialog.mblnDone = False
+                        PrompterDialog.mblnReady = False
+                        malPromptQueue.Add(PrompterDialog)
                         Return
                     End If
                 Next
@@ -2192,10 +2206,18 @@ Partial Public Class Prompter
 
     Private Sub InformBubble()
         moNotifyIcon = New NotifyIcon() ' this will inform the user we have a message waiting
-        moNotifyIcon.Icon = System.Drawing.Icon.FromHandle(My.Resources.ProFicient_DMS.GetHicon)
-        ' NotifyIcon.Text rejects text longer than 63 characters, so a long configuration name
-        ' makes this assignment throw.
-        moNotifyIcon.Text = moLanguage.Text("1071|Data Entry") & ": " & Me.mstrConfigurationName ' will get overwritten if multiple balloons pop up on the same screen without being removed
+        Dim hIcon As IntPtr = My.Resources.ProFicient_DMS.GetHicon
+        moNotifyIcon.Icon = DirectCast(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+        ' Without user32 (not Windows) the handle is left to the run time.
+        Try
+            DestroyIcon(hIcon)
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+        End Try
+        ' NotifyIcon.Text rejects text longer than 63 characters, so the text is cut to that
+        ' length.
+        Dim strTip As String = moLanguage.Text("1071|Data Entry") & ": " & Me.mstrConfigurationName
+        If strTip.Length > 63 Then strTip = strTip.Substring(0, 63)
+        moNotifyIcon.Text = strTip ' will get overwritten if multiple balloons pop up on the same screen without being removed
         ' this is problematic if the notification goes over the top and is never cleared (eg RTM CO screen tries to add second prompter by handing it the lot prompt before the screen as cleared
 
         moNotifyIcon.Visible = True
