@@ -493,6 +493,7 @@ Public Class PrompterConfiguration
                     objMutex.ReleaseMutex()
                 Catch ex As Exception
                 End Try
+                objMutex.Close()
                 objMutex = Nothing
             End If
             objDocument = Nothing
@@ -573,6 +574,7 @@ Public Class PrompterConfiguration
                     objMutex.ReleaseMutex()
                 Catch ex As Exception
                 End Try
+                objMutex.Close()
             End If
             objMutex = Nothing
             objDocument = Nothing
@@ -688,6 +690,7 @@ Public Class PrompterConfiguration
                     objMutex.ReleaseMutex()
                 Catch ex As Exception
                 End Try
+                objMutex.Close()
             End If
             objMutex = Nothing
             objDocument = Nothing
