@@ -15,6 +15,8 @@ Friend Class PrompterControl
     Private mintOversizedFontSize As Integer = 18
     Private mintWidthWithoutWrap As Integer
     Private mblnLabelWidthTestLock As Boolean
+    Private moPromptFont As Font
+    Private moResponseFont As Font
 
     ''' <summary>
     ''' Index is 0 for A, 1 for B, and so on.
@@ -296,15 +298,15 @@ Friend Class PrompterControl
 
         ' Set the textbox size
         If mblnOversizedText Then
-            lblPrompt.Font = New Font("Microsoft Sans Serif", mintOversizedFontSize)
-            txtResponse.Font = New Font("Microsoft Sans Serif", mintOversizedFontSize)
+            ApplyFont(lblPrompt, moPromptFont, mintOversizedFontSize)
+            ApplyFont(txtResponse, moResponseFont, mintOversizedFontSize)
 
             ' The height is 1.9 times the font size, converted to Integer: 8 gives 15, and 18
             ' gives 34. The button below copies this height.
             txtResponse.Height = mintOversizedFontSize * 1.9
         Else
-            lblPrompt.Font = New Font("Microsoft Sans Serif", mintNormalFontSize)
-            txtResponse.Font = New Font("Microsoft Sans Serif", mintNormalFontSize)
+            ApplyFont(lblPrompt, moPromptFont, mintNormalFontSize)
+            ApplyFont(txtResponse, moResponseFont, mintNormalFontSize)
 
             txtResponse.Height = mintNormalFontSize * 1.9
         End If
@@ -350,14 +352,22 @@ Friend Class PrompterControl
 
     End Sub
 
-    Private Sub TestLabelWidth()
+    Private Sub ApplyFont(ByVal Target As Control, ByRef OwnedFont As Font, ByVal Size As Integer)
+        If OwnedFont IsNot Nothing AndAlso Target.Font Is OwnedFont AndAlso OwnedFont.Size = Size Then Exit Sub
+        Dim oOld As Font = OwnedFont
+        OwnedFont = New Font("Microsoft Sans Serif", Size)
+        Target.Font = OwnedFont
+        If oOld IsNot Nothing Then oOld.Dispose()
+    End Sub
 
-        ' Prevent label sizing operations from invoking this method again
-        mblnLabelWidthTestLock = True
+    Private Sub TestLabelWidth()
 
         ' There's no point in dealing with a Label size change
         ' if the label isn't actually in play
         If lblPrompt.Text = "" Then Exit Sub
+
+        ' Prevent label sizing operations from invoking this method again
+        mblnLabelWidthTestLock = True
 
         ' Now remove any size limitations on the prompt label
         If mblnOversizedText Then
