@@ -94,7 +94,7 @@ Public Class PromptingPropertiesControl
         ' The positioner reads back the combined Alignment that the configuration derives from the
         ' individual flags.
         moPrompterConfiguration.AlignmentTop = chkAnchorTop.Checked
-        ctlPositioner.Alignment = moPrompterConfiguration.Alignment
+        If (Not moPrompterConfiguration.RestoreLastPosition And Not moPrompterConfiguration.LockDialogAnchors) Then ctlPositioner.Alignment = moPrompterConfiguration.Alignment Else ctlPositioner.Alignment = Prompter.Alignments.None
 
     End Sub
 
@@ -103,7 +103,7 @@ Public Class PromptingPropertiesControl
         If (Not mblnInitialized) Then Exit Sub
 
         moPrompterConfiguration.AlignmentBottom = chkAnchorBottom.Checked
-        ctlPositioner.Alignment = moPrompterConfiguration.Alignment
+        If (Not moPrompterConfiguration.RestoreLastPosition And Not moPrompterConfiguration.LockDialogAnchors) Then ctlPositioner.Alignment = moPrompterConfiguration.Alignment Else ctlPositioner.Alignment = Prompter.Alignments.None
 
     End Sub
 
@@ -111,7 +111,7 @@ Public Class PromptingPropertiesControl
         'Every click changes this property
         If (Not mblnInitialized) Then Exit Sub
         moPrompterConfiguration.AlignmentLeft = chkAnchorLeft.Checked
-        ctlPositioner.Alignment = moPrompterConfiguration.Alignment
+        If (Not moPrompterConfiguration.RestoreLastPosition And Not moPrompterConfiguration.LockDialogAnchors) Then ctlPositioner.Alignment = moPrompterConfiguration.Alignment Else ctlPositioner.Alignment = Prompter.Alignments.None
 
     End Sub
 
@@ -119,7 +119,7 @@ Public Class PromptingPropertiesControl
         'Every click changes this property
         If (Not mblnInitialized) Then Exit Sub
         moPrompterConfiguration.AlignmentRight = chkAnchorRight.Checked
-        ctlPositioner.Alignment = moPrompterConfiguration.Alignment
+        If (Not moPrompterConfiguration.RestoreLastPosition And Not moPrompterConfiguration.LockDialogAnchors) Then ctlPositioner.Alignment = moPrompterConfiguration.Alignment Else ctlPositioner.Alignment = Prompter.Alignments.None
 
     End Sub
 
@@ -127,7 +127,7 @@ Public Class PromptingPropertiesControl
         'Every click changes this property
         If (Not mblnInitialized) Then Exit Sub
         moPrompterConfiguration.AlignmentCenter = chkAnchorCenter.Checked
-        ctlPositioner.Alignment = moPrompterConfiguration.Alignment
+        If (Not moPrompterConfiguration.RestoreLastPosition And Not moPrompterConfiguration.LockDialogAnchors) Then ctlPositioner.Alignment = moPrompterConfiguration.Alignment Else ctlPositioner.Alignment = Prompter.Alignments.None
 
     End Sub
 
