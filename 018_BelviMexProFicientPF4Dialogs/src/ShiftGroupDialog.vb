@@ -70,8 +70,10 @@ Public Class ShiftGroupDialog
                 If loItem.Selected Then loShftGrp.AddRec(DatabaseSupport.ResolveShftGrp(moDatabase, loItem.Tag))
             Next
             ShftGrp = loShftGrp
+            moSelectionDialog.Dispose()
             Return True
         End If
+        moSelectionDialog.Dispose()
         Return False
     End Function
 
@@ -85,7 +87,9 @@ Public Class ShiftGroupDialog
             moPropertiesDialog.txtFactor.Text = .Fctr
         End With
         ' True only when the user confirmed with OK.
-        Return (moPropertiesDialog.ShowDialog(Form) = Windows.Forms.DialogResult.OK)
+        Dim lbOK As Boolean = (moPropertiesDialog.ShowDialog(Form) = Windows.Forms.DialogResult.OK)
+        moPropertiesDialog.Dispose()
+        Return lbOK
     End Function
 
     Private Function NameAlreadyExists(ByVal Name As String) As Boolean
