@@ -120,7 +120,10 @@ Public Class SimplePromptingPropertiesControl
 
     Public Sub ChangeName(ByVal AppId As String, ByVal ConfigName As String)
         moPrompterConfiguration.ChangeName(AppId, ConfigName)
+        Dim blnWasInitialized As Boolean = mblnInitialized
+        mblnInitialized = False
         Call DisplayDialog()
+        mblnInitialized = blnWasInitialized
     End Sub
 
     Private Sub chkShowInformational_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkShowInformational.CheckedChanged
