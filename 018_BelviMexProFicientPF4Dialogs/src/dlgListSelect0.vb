@@ -93,7 +93,7 @@ Friend Class dlgListSelect0
 
         ' Clicking the sorted column again flips its order; a new column clears the old header
         ' image and starts ascending.
-        If e.Column = mSortColumn Then
+        If e.Column = mSortColumn AndAlso mSortOrder <> SortOrder.None Then
             mSortOrder = CType(IIf(mSortOrder = SortOrder.Descending, SortOrder.Ascending, SortOrder.Descending), SortOrder)
         Else
             objSupport.SetSortImage(CType(sender, ListView), mSortColumn, SortOrder.None)
@@ -118,9 +118,9 @@ Friend Class dlgListSelect0
     Private Sub lvwList_ItemSelectionChanged(ByVal sender As Object, ByVal e As ListViewItemSelectionChangedEventArgs) Handles lvwList.ItemSelectionChanged
 
         If Not mboolRefreshing Then
-            ' The callback runs before SelectedID changes, so it still sees the previous value.
-            moCallback.ItemSelectionChanged()
+            ' SelectedID changes before the callback runs, so it sees the new value.
             SelectedID = CInt(e.Item.Tag)
+            moCallback.ItemSelectionChanged()
         End If
 
     End Sub
@@ -174,11 +174,12 @@ Friend Class dlgListSelect0
 
             lblDetails.Text = moLanguage.Text("1899|Count: ") & lvwList.Items.Count
             ' A nonzero length appends the details in parentheses after the count.
-            If Details.Length Then
+            If Not String.IsNullOrEmpty(Details) Then
                 lblDetails.Text &= " (" & Details & ")"
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
             mboolRefreshing = False
         End Try
