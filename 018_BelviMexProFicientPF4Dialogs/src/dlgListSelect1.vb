@@ -77,9 +77,8 @@ Friend Class dlgListSelect1
     End Sub
     Private Sub lvwList_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvwList.ColumnClick
         Dim support As New ListViewSupport
-        If e.Column = mSortColumn Then
-            ' The same column toggles direction. Because mSortColumn starts at 0 and mSortOrder at
-            ' None, the first click on Name sorts descending.
+        If e.Column = mSortColumn AndAlso mSortOrder <> SortOrder.None Then
+            ' The same sorted column toggles direction; the first click on Name starts ascending.
             mSortOrder = IIf(mSortOrder = SortOrder.Descending, SortOrder.Ascending, SortOrder.Descending)
         Else
             ' Clear the arrow on the previous column before switching, then restart at ascending.
@@ -107,9 +106,9 @@ Friend Class dlgListSelect1
         ' This reassigns Enabled on every open, overriding LockAddEdit. The mboolLockEdit check in
         ' mnuEdit_Click is what keeps editing blocked.
         mnuEdit.Enabled = lvwList.SelectedItems.Count > 0
-        ' Location visibility is reassigned from the callback on every open, regardless of an
-        ' earlier LockFilterItems call.
-        mnuFilterLocation.Visible = moCallback.AllowFilterByLocation
+        ' Location visibility is reassigned from the callback on every open, and stays hidden
+        ' while LockFilterItems has locked the location filter.
+        mnuFilterLocation.Visible = moCallback.AllowFilterByLocation And Not mboolLockLocation
     End Sub
     Private Sub mnuAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAdd.Click
         If (mboolLockAdd) Then Exit Sub
@@ -136,6 +135,7 @@ Friend Class dlgListSelect1
         mnuFilter.Show(Me.PointToScreen(CType(sender, Button).Location))
     End Sub
     Private Sub mnuSelectCategory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSelectLocation.Click
+        If (mboolLockLocation) Then Exit Sub
         If lvwList.SelectedItems.Count Then
             moCallback.FilterByLocation(CType(lvwList.SelectedItems(0).Tag, Integer))
         Else
@@ -154,7 +154,7 @@ Friend Class dlgListSelect1
         moCallback.FilterByNone()
     End Sub
     Private Sub mnuFilter_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles mnuFilter.Opening
-        mnuSelectLocation.Visible = moCallback.AllowFilterByLocation
+        mnuSelectLocation.Visible = moCallback.AllowFilterByLocation And Not mboolLockLocation
     End Sub
     Private Sub mnuFilterGroup_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuFilterGroup.Click
         ' This routes through the handler for the other menu so the group lock is checked in one
@@ -172,7 +172,7 @@ Friend Class dlgListSelect1
         Try
             ' The flag stays set while the callback refills the list, so items selected through
             ' AddListItem do not call back into ItemSelectionChanged during the reload. Finally
-            ' clears it even when the refresh fails, and exceptions are swallowed.
+            ' clears it even when the refresh fails, and the error is shown.
             mboolRefreshing = True
             OK_Button.Enabled = False
             ClearList()
@@ -180,11 +180,11 @@ Friend Class dlgListSelect1
             ' OK is re-enabled only if the callback marked an item as selected while refilling.
             OK_Button.Enabled = lvwList.SelectedItems.Count > 0
             lblDetails.Text = moLanguage.Text("1899|Count: ") & lvwList.Items.Count
-            If (Details.Length) Then
+            If Not String.IsNullOrEmpty(Details) Then
                 lblDetails.Text &= " (" & Details & ")"
             End If
         Catch ex As Exception
-            'Ignore
+            MessageBox.Show(ex.Message)
         Finally
             mboolRefreshing = False
         End Try
