@@ -236,7 +236,8 @@ Friend Class dlgLocationSelect
     Private Sub mnuAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAdd.Click
 
         ' The selected type serves as both the new type and the context type, giving a sibling of
-        ' the selection.
+        ' the selection. Below the limit Add only opens its submenu.
+        If Me.SelectedType = LocationTypes.Any OrElse Me.SelectedType <> Me.SelectionLimit Then Exit Sub
         moCallback.Add(Me.SelectedType, Me.SelectedType, Me.SelectedID)
 
     End Sub
