@@ -229,7 +229,7 @@ Namespace ProFicient.PF4Support
             ' Typically, it is faster to search the buffer for the required record(s) before hitting the database.
 
             If Buffer.CountRec > 0 Then
-                If String.Compare(Buffer.Name, Name, True) = 0 Then
+                If String.Compare(Buffer.Name, Name) = 0 Then
                     Return True
                 End If
             End If
