@@ -74,8 +74,8 @@ Public Class Reader
 
                 Case Else
                     ' scUnexpectedError has no case of its own, so it reads "Unknown Error (4)"
-                    ' and the details text is not appended.
-                    Return "Unknown Error (" & CType(menumStatatusCode, Integer) & ")"
+                    ' followed by the details text.
+                    Return "Unknown Error (" & CType(menumStatatusCode, Integer) & ")" & mstrStatusDetails
 
             End Select
 
@@ -103,7 +103,11 @@ Public Class Reader
         Try
             oEmplSec.Empl = Empl
             oEmplSec.EmplFlag = SQLFlagConstants.WhereEqual
-            oEmplSec.Find(moDatabase)
+            If Not oEmplSec.Find(moDatabase) Then
+                menumStatatusCode = StatusCodes.scUnexpectedError
+                mstrStatusDetails = ": EmplSec.Empl = " & Empl & " not found."
+                Return False
+            End If
             ' Casting to Object selects the private overload rather than calling this one again.
             Return Read(CType(oEmplSec, Object))
 
