@@ -277,7 +277,6 @@ Namespace ProFicient.PF4Support.EmployeeSecurity
             moEmplSec.Locked = SecurityInformation.LockTimeUTC
 
             moEmplSec.Crtm = Now.ToUniversalTime
-            moEmplSec.CrtmFlag = quameTo.SQLFlagConstants.UpdateField
             moEmplSec.Edtm = Now.ToUniversalTime
             moEmplSec.EdtmFlag = quameTo.SQLFlagConstants.UpdateField
 
@@ -285,6 +284,7 @@ Namespace ProFicient.PF4Support.EmployeeSecurity
             ' after 1970-01-01. An unset DateTime (0001-01-01) therefore falls back to now.
             If SecurityInformation.Crtm > #1/1/1970# Then
                 moEmplSec.Crtm = SecurityInformation.Crtm
+                moEmplSec.CrtmFlag = quameTo.SQLFlagConstants.UpdateField
             End If
 
             If SecurityInformation.Edtm > #1/1/1970# Then
@@ -429,18 +429,28 @@ Namespace ProFicient.PF4Support.EmployeeSecurity
         End Function
 
         Private Function DeleteRecord(ByVal EmplXtr As quameTo.EmplXtr) As Boolean
+            Dim emweEmplXtr As quameTo.EmplXtr = Nothing
             Try
                 ' A fresh record carries only the Empl and Typ match, so the delete is limited to
                 ' rows with that employee and type.
-                Dim emweEmplXtr As New quameTo.EmplXtr
+                emweEmplXtr = New quameTo.EmplXtr
                 emweEmplXtr.Empl = EmplXtr.Empl
                 emweEmplXtr.EmplFlag = quameTo.SQLFlagConstants.WhereEqual
                 emweEmplXtr.Typ = EmplXtr.Typ
                 emweEmplXtr.TypFlag = quameTo.SQLFlagConstants.WhereEqual
-                emweEmplXtr.Delete(moDatabase)
+                If Not emweEmplXtr.Delete(moDatabase) Then
+                    menumStatusCode = StatusCodes.scEditEmplXtrFailed
+                    mstrStatusDetails = "Unable remove EMPL_XTR."
+                    Return False
+                End If
             Catch ex As Exception
                 menumStatusCode = StatusCodes.scEditEmplXtrFailed
                 mstrStatusDetails = "Unable remove EMPL_XTR."
+                Return False
+            Finally
+                If emweEmplXtr IsNot Nothing Then
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(emweEmplXtr)
+                End If
             End Try
             Return True
         End Function
