@@ -48,6 +48,10 @@ Namespace ProFicient.PF4Support.ProcessEvent
                     Return "Invalid Database Object" & sSource
                 Case StatusCodes.scNoConnection
                     Return "No Database Connection" & sSource
+                Case StatusCodes.scLostConnection
+                    Return "Lost Database Connection" & sSource
+                Case StatusCodes.scInvalidSmplReqObject
+                    Return "Invalid Event Request Object" & sSource
                 Case Else
                     Return "Unknown Error (" & CStr(menumStatusCode) & ")"
                 End Select
@@ -64,13 +68,15 @@ Namespace ProFicient.PF4Support.ProcessEvent
             Dim oEvntInf As Interop.quameTo.EvntInf = New Interop.quameTo.EvntInf
             oEvntInf.Evnt = Evnt
             oEvntInf.EvntFlag = Interop.quameTo.SQLFlagConstants.WhereEqual
-            oEvntInf.Find(moDatabase, 0)
-
-            ReturnVal = Read(oEvntInf)
-
-            ' Released only after the private Read has copied every value it needs out of the
-            ' record.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(oEvntInf)
+            Try
+                If oEvntInf.Find(moDatabase, 0) Then
+                    ReturnVal = Read(oEvntInf)
+                End If
+            Finally
+                ' Released only after the private Read has copied every value it needs out of the
+                ' record.
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(oEvntInf)
+            End Try
 
             Return ReturnVal
         End Function
