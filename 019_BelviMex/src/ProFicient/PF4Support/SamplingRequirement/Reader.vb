@@ -35,10 +35,6 @@ Public Class Reader
     End Get
   End Property
 
-  ''' <summary>
-  ''' scLostConnection and scInvalidSmplReqObject fall to Case Else, so they show their numbers,
-  ''' e.g. "Unknown Error (3)" for scLostConnection.
-  ''' </summary>
   Public ReadOnly Property StatusDescription() As String
     Get
       Dim lsMesg As String = ""
@@ -50,6 +46,10 @@ Public Class Reader
           Return "Invalid Database Object" & lsMesg
         Case StatusCodes.scNoConnection
           Return "No Database Connection" & lsMesg
+        Case StatusCodes.scLostConnection
+          Return "Lost Database Connection" & lsMesg
+        Case StatusCodes.scInvalidSmplReqObject
+          Return "Invalid Sampling Requirement Object" & lsMesg
         Case Else
           Return "Unknown Error (" & CStr(menumStatatusCode) & ")"
       End Select
@@ -73,7 +73,7 @@ Public Class Reader
 
   ''' <summary>
   ''' Loads the requirement whose Sreq key equals SReq. Returns False if the database fails
-  ''' validation or anything throws while loading.
+  ''' validation, no row matches, or anything throws while loading.
   ''' </summary>
   Public Function Read(ByVal SReq As Integer) As Boolean
 
@@ -87,7 +87,7 @@ Public Class Reader
       ' WhereEqual makes Find match rows whose Sreq equals the key set above. Every child read
       ' below uses the same pattern with its own key field.
       loRec.SreqFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereEqual
-      loRec.Find(moDatabase, 0)
+      If loRec.Find(moDatabase, 0) = False Then Return False
       ' The return value is computed before Finally runs, so loRec is released only after the
       ' whole load has finished using it.
       Return Read(loRec)
@@ -144,8 +144,8 @@ Public Class Reader
     loNewSampReq.Crtm = loDbSmplReq.Crtm
     loNewSampReq.Edtm = loDbSmplReq.Edtm
 
-    ' Part, Prcs and Desc catch their own exceptions, so loading goes on with that list possibly
-    ' partly filled. The later reads have no handler, so an exception there reaches Read(Integer)
+    ' Part, Prcs and Desc release their records and rethrow, so a partly filled list is never
+    ' published. The later reads have no handler, so an exception there reaches Read(Integer)
     ' and the whole Read returns False.
     ReadSmplReqPart(loDbSmplReq.Sreq, loNewSampReq)
     ReadSmplReqPrcs(loDbSmplReq.Sreq, loNewSampReq)
@@ -232,6 +232,7 @@ Public Class Reader
 
 
     Catch ex As Exception
+      Throw
     Finally
       ' Released in Finally so the COM record is freed even when a lookup throws.
       System.Runtime.InteropServices.Marshal.ReleaseComObject(loPart)
@@ -263,6 +264,7 @@ Public Class Reader
 
 
     Catch ex As Exception
+      Throw
     Finally
       System.Runtime.InteropServices.Marshal.ReleaseComObject(loPrcs)
     End Try
@@ -403,7 +405,7 @@ Public Class Reader
 
 
     Catch ex As Exception
-
+      Throw
 
     Finally
       System.Runtime.InteropServices.Marshal.ReleaseComObject(loDesc)
