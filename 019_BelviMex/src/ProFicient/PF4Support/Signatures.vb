@@ -40,7 +40,9 @@ Public Class Signatures
     End Sub
 
     Public Sub Clear()
-        mcolSignatures.Clear()
+        SyncLock moSyncLockObject
+            mcolSignatures.Clear()
+        End SyncLock
     End Sub
 
     Public ReadOnly Property Count() As Integer
@@ -386,10 +388,12 @@ Public Class Signatures
                 oSignaturesNode = oXmlDoc.SelectSingleNode("Signatures")
                 For Each oSignatureNode In oSignaturesNode.ChildNodes
                     oSignature = Item(oSignatureNode.Attributes("ID").Value)
-                    If oSignature Is Nothing Then
+                    ' For an ID it did not find, Item returns an object outside the cache.
+                    If Not mcolSignatures.Cast(Of Signature)().Contains(oSignature) Then
                         ' This is a new item that has been added since the last read, so add it
                         oSignature = New Signature
                         oSignature.SetData(oSignatureNode.OuterXml)
+                        oSignature.Exists = True
                         mcolSignatures.Add(oSignature)
                     Else
                         If CType(oSignature.ReceptionFlag, Integer) <> CType(oSignatureNode.Attributes("Reception").Value, Integer) Then
