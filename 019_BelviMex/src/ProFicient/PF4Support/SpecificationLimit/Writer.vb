@@ -47,6 +47,7 @@ Public Class Writer
                 Case StatusCodes.scNone : Return "No Error Encountered" & strStatus
                 Case StatusCodes.scNoDatabase : Return "Invalid Database Object" & strStatus
                 Case StatusCodes.scNoConnection : Return "No Database Connection" & strStatus
+                Case StatusCodes.scLostConnection : Return "Lost Database Connection" & strStatus
                 Case StatusCodes.scAddSuccessful : Return "Added successfully" & strStatus
                 Case StatusCodes.scEditSuccesful : Return "Edited succesfully" & strStatus
                 Case StatusCodes.scPartGroupUndefined : Return "Part Group Missing" & strStatus
@@ -70,7 +71,6 @@ Public Class Writer
                 Case StatusCodes.scAddSpecLimFailed : Return "SpecLim Add Failed" & strStatus
                 Case StatusCodes.scEditSpecLimFailed : Return "SpecLim Update Failed" & strStatus
                 ' Codes without a case here are shown by number and without details.
-                ' scLostConnection, for example, gives "Unknown Error (3)".
                 Case Else : Return "Unknown Error (" & menumStatusCode & ")"
             End Select
         End Get
@@ -417,15 +417,14 @@ Public Class Writer
                 moSpecLim.AflagFlag = SQLFlagConstants.UpdateField
             End If
 
-            ' On an edit both timestamps are rewritten to the current UTC time unless the input
-            ' supplies a later date. They do not set mboolUpdate, so a date or user change alone
-            ' never triggers an edit.
-            moSpecLim.Crtm = Now.ToUniversalTime : moSpecLim.CrtmFlag = SQLFlagConstants.UpdateField
+            ' On an edit Edtm is rewritten to the current UTC time, and Crtm kept, unless the
+            ' input supplies a later date. They do not set mboolUpdate, so a date or user change
+            ' alone never triggers an edit.
             moSpecLim.Edtm = Now.ToUniversalTime : moSpecLim.EdtmFlag = SQLFlagConstants.UpdateField
 
             '*  Dates
             If SpecLimIDEF.Crtm > #1/1/1970# Then
-                moSpecLim.Crtm = SpecLimIDEF.Crtm
+                moSpecLim.Crtm = SpecLimIDEF.Crtm : moSpecLim.CrtmFlag = SQLFlagConstants.UpdateField
             End If
             If SpecLimIDEF.Edtm > #1/1/1970# Then
                 moSpecLim.Edtm = SpecLimIDEF.Edtm
@@ -818,7 +817,7 @@ Public Class Writer
     Private Function GetNullableValue(ByVal Value As Boolean?, ByRef AFlag As Integer, ByVal UseFlag As SpecLimUseConstants) As Boolean
         If Value Is Nothing Then Return False
 
-        AFlag = AFlag Or UseFlag
+        If CType(Value, Boolean) Then AFlag = AFlag Or UseFlag
         Return CType(Value, Boolean)
     End Function
 
