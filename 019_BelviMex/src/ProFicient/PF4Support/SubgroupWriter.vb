@@ -126,6 +126,8 @@ Namespace ProFicient.PF4Support
             Return "Invalid Database Object"
           Case SubgroupWriterErrorCodes.SGEC_NoConnection
             Return "No Database Connection"
+          Case SubgroupWriterErrorCodes.SGEC_LostConnection
+            Return "Lost Database Connection"
           Case SubgroupWriterErrorCodes.SGEC_NoPartDat
             Return "No PartDat Specified"
           Case SubgroupWriterErrorCodes.SGEC_NoPrcsDat
@@ -390,6 +392,10 @@ Namespace ProFicient.PF4Support
       End If
       moSgrpCmt = New InterOp.quameTo.SgrpCmt : moSgrpCmt.Clear()
 
+      If moSpecLim IsNot Nothing Then
+        Runtime.InteropServices.Marshal.ReleaseComObject(moSpecLim) : moSpecLim = Nothing
+      End If
+
     End Sub
 
     ''' <summary>
@@ -456,6 +462,7 @@ Namespace ProFicient.PF4Support
           If mboolSpecLimAllowUpdates = True Then
             'Update a SpecLimRec that already exists 
             intIndex = 0
+            boolUpdate = False
             'Make sure the filterSpecLim record exists in the database
             '(Tricky when the filterSpecLim is displayed in controls,
             ' check to be sure the user hasn't accidently changed one of the keys
@@ -497,11 +504,12 @@ Namespace ProFicient.PF4Support
             If boolUpdate = True Then
               ' Scal only grows: stored 2 and incoming 3 gives 3, while stored 4 and incoming 3
               ' keeps 4. It is changed only together with another updated field.
-              If filterSpecLim.Scal < moSpecLim.Scal Then filterSpecLim.Scal = moSpecLim.Scal
+              If filterSpecLim.Scal < moSpecLim.Scal Then filterSpecLim.Scal = moSpecLim.Scal : filterSpecLim.ScalFlag = InterOp.quameTo.SQLFlagConstants.UpdateField
               filterSpecLim.Edit(moDatabase)
             End If
           End If
         Else
+          Runtime.InteropServices.Marshal.ReleaseComObject(filterSpecLim)
           filterSpecLim = New InterOp.quameTo.SpecLim
           filterSpecLim.AddRec(moSpecLim)
           ' A new row starts with Aflag equal to its Eflag.
@@ -1022,6 +1030,7 @@ Namespace ProFicient.PF4Support
           Do
             If intCurrentDesc = moSgrpDsc.Desc And intCurrentPiece = moSgrpDsc.Tsno Then
               menumErrorCode = SubgroupWriterErrorCodes.SGEC_DuplicatePieceDescriptor
+              Return False
             End If
           Loop While moSgrpDsc.NextRec = True
           Dim objPieceSgrpDsc As New InterOp.quameTo.SgrpDsc
@@ -1063,6 +1072,7 @@ Namespace ProFicient.PF4Support
           Do
             If intCurrentPartLot = moSgrpLot.Clot Then
               menumErrorCode = SubgroupWriterErrorCodes.SGEC_DuplicateComponentLot
+              Return False
             End If
           Loop While moSgrpLot.NextRec = True
         End If
@@ -2234,6 +2244,7 @@ Namespace ProFicient.PF4Support
       Name = Trim(Name)
       If Len(Name) = 0 Then
         menumErrorCode = SubgroupWriterErrorCodes.SGEC_NoDsgpDat
+        Return 0
       ElseIf Len(Name) > 31 Then
         Name = Mid(Name, 1, 31)
       End If
