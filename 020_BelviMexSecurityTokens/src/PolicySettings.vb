@@ -121,6 +121,8 @@ Public NotInheritable Class PolicySettings
         If Not boolEqual Then Return False
         boolEqual = Me.SignInBeforeEnteringAnEventNote = objPlcyCfg.SignInBeforeEnteringAnEventNote
         If Not boolEqual Then Return False
+        boolEqual = Me.SignInBeforeEnteringASubgroupComment = objPlcyCfg.SignInBeforeEnteringASubgroupComment
+        If Not boolEqual Then Return False
         boolEqual = Me.SignInBeforeSavingAnEventNote = objPlcyCfg.SignInBeforeSavingAnEventNote
         If Not boolEqual Then Return False
         boolEqual = Me.SignInBeforeSavingASubgroupComment = objPlcyCfg.SignInBeforeSavingASubgroupComment
