@@ -91,7 +91,7 @@ Friend Class AppUtility
 
    Private Declare Function GetModuleHandle Lib "kernel32" Alias "GetModuleHandleW" (ByRef moduleName As String) As IntPtr
 
-   Private Declare Function GetModuleFileName Lib "kernel32" Alias "GetModuleFileNameW" (ByVal hModule As IntPtr, ByRef filename As String, ByVal size As Integer) As Integer
+   Private Declare Unicode Function GetModuleFileName Lib "kernel32" Alias "GetModuleFileNameW" (ByVal hModule As IntPtr, ByRef filename As String, ByVal size As Integer) As Integer
 
 #End Region
 
@@ -120,8 +120,8 @@ Friend Class AppUtility
             Return entryAssembly
          End If
 
-         Dim bytes As Byte() = System.Text.ASCIIEncoding.ASCII.GetBytes(filename)
-         bytes = System.Text.ASCIIEncoding.Convert(System.Text.Encoding.Unicode, System.Text.Encoding.ASCII, bytes, 0, filenameSize)
+         Dim bytes As Byte() = System.Text.Encoding.Unicode.GetBytes(filename)
+         bytes = System.Text.ASCIIEncoding.Convert(System.Text.Encoding.Unicode, System.Text.Encoding.ASCII, bytes, 0, bytes.Length)
          filename = System.Text.ASCIIEncoding.ASCII.GetString(bytes)
 
          If String.IsNullOrEmpty(filename) Then
