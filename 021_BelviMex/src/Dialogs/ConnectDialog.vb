@@ -135,8 +135,8 @@ Namespace Dialogs
         '''     Shows the dialog to the user as an application modal dialog.
         ''' </summary>
         Public Overloads Function ShowDialog() As DialogResult
-            ' This uses the default view and edit type 0.
-            Return Me.ShowDialog(Nothing, DialogViewStyle.DatasourceUsernamePassword, 0)
+            ' This uses the current view style and edit type 0.
+            Return Me.ShowDialog(Nothing, _dialogViewStyle, 0)
         End Function
 
         ''' <summary>
@@ -146,7 +146,7 @@ Namespace Dialogs
         '''     The parent form associated with the dialog.
         ''' </param>
         Public Overloads Function ShowDialog(ByVal owner As IWin32Window) As DialogResult
-            Return Me.ShowDialog(Nothing, DialogViewStyle.DatasourceUsernamePassword, 0)
+            Return Me.ShowDialog(owner, _dialogViewStyle, 0)
         End Function
 
         ''' <summary>
@@ -161,7 +161,7 @@ Namespace Dialogs
         '''     Set to DialogViewStyle.EmployeeNamePassword to show All controls and password controls in the dialog.
         ''' </param>
         Public Overloads Function ShowDialog(ByVal owner As IWin32Window, ByVal showStyle As DialogViewStyle) As DialogResult
-            Return Me.ShowDialog(Nothing, showStyle, 0)
+            Return Me.ShowDialog(owner, showStyle, 0)
         End Function
 
         ''' <summary>
@@ -183,6 +183,7 @@ Namespace Dialogs
         Public Overloads Function ShowDialog(ByVal owner As IWin32Window, ByVal showStyle As DialogViewStyle, ByVal showType As MasterDbManagerEditType) As DialogResult
 
             ' Load dialog
+            _dialogViewStyle = showStyle
             LoadShowDialog(showType)
 
             ' show dialog
@@ -315,13 +316,17 @@ Namespace Dialogs
         End Sub
 
         Private Sub ConnectDialog_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
-            If mboolKeyDowned Then meKeyCode = Keys.Enter
+            If mboolKeyDowned AndAlso e.KeyCode = Keys.Enter Then
+                meKeyCode = Keys.None
+                mboolKeyDowned = False
+                btnOK_Click(Nothing, Nothing)
+            End If
         End Sub
 
         Private Sub ConnectDialog_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
-            ' Windows raises KeyDown, KeyPress and KeyUp in that order, so during the first Enter
-            ' press meKeyCode is not yet Enter. OK runs on the next KeyPress after that key is
-            ' released, and both flags are cleared after the call.
+            ' Windows raises KeyDown, KeyPress and KeyUp in that order, so during the Enter
+            ' press meKeyCode is not yet Enter. OK runs from KeyUp when that key is released,
+            ' and both flags are cleared there.
             If mboolKeyDowned AndAlso meKeyCode = Keys.Enter Then
                 ' btnOK_Click ignores its arguments, so Nothing is passed.
                 btnOK_Click(Nothing, Nothing)
@@ -435,6 +440,7 @@ Namespace Dialogs
                 ' Ignore errors.
             Finally
                 RemoveHandler chgPasswordDialog.PasswordChanging, AddressOf OnPasswordChanging
+                chgPasswordDialog.Dispose()
             End Try
 
         End Sub
@@ -451,9 +457,9 @@ Namespace Dialogs
             Dim signInName As String = args.SignInName
             Dim passwordOld As String = args.PasswordCurrent
             Dim passwordNew As String = args.PasswordNew
-            ' This needs _userToken to have been set by a prior browse or sign-in. That token's
-            ' scope is used, while the database name comes from the text box.
-            Dim scope As DatabaseScope = _userToken.DatabaseScope
+            ' The scope of the current token is used, or the selected scope when no token exists
+            ' yet, while the database name comes from the text box.
+            Dim scope As DatabaseScope = If(_userToken IsNot Nothing, _userToken.DatabaseScope, _databaseScope)
             ' The text box holds the company name of the selected connection, which serves as the
             ' database name here.
             Dim dbName As String = txtDataSource.Text
@@ -468,21 +474,21 @@ Namespace Dialogs
                 Try
                     Me.Cursor = Cursors.WaitCursor
                     Me.Refresh()
-                    ' If this call throws, userToken still holds the token from the check above,
-                    ' and that token's result is evaluated below.
+                    ' If this call throws, the change is cancelled.
                     userToken = SystemManager.UpdateUserToken(scope, dbName, signInName, passwordOld, passwordNew)
                 Catch ex As Exception
 
-                    ' Ignore errors.
+                    args.Cancel = True
+                    Return
                 Finally
                     Me.Cursor = Cursors.Default
                     Me.Refresh()
                 End Try
 
-                ' Keep the changed user token if any result was returned
+                ' Keep the changed user token if the update succeeded
                 result = userToken.AuthenticationResult
-                ' Any non-zero result keeps the new token; zero cancels the change.
-                If result <> 0 Then
+                ' A successful result keeps the new token; any other result cancels the change.
+                If (result And AuthenticationResults.Success) = AuthenticationResults.Success Then
                     _userToken = userToken
                 Else
                     args.Cancel = True
@@ -787,12 +793,17 @@ Namespace Dialogs
                             notAnBelviMexDb = True
                         Case UserTokenStatusResults.OldBelviMexDb
                             tokenResults = GetUserToken(Me.Owner, scope, dbName, username, pswd, userToken)
-                            _userToken = userToken
+                            If tokenResults = UserTokenStatusResults.Success Then
+                                connection = cn
+                                dbScope = scope
+                                _userToken = userToken
+                                Return DialogResult.OK
+                            End If
 
                     End Select
                 Loop
             Catch ex As Exception
-                'do nothing
+                MessageBox.Show(Me, ex.Message, _lng.Text("22|Error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 Me.Cursor = Cursors.Default
                 Me.Refresh()
@@ -1020,8 +1031,8 @@ Namespace Dialogs
             Dim sec As EMPL_SECDataTable = Nothing
             Dim secu As SECU_INFDataTable = Nothing
 
-            ' Any exception is swallowed and the method returns False, so a query failure reads
-            ' the same as having no administrator.
+            ' Any exception is passed on to the caller, so a query failure does not read the
+            ' same as having no administrator.
             Try
                 secu = prof.SECU_INF
                 Dim secuCri As SECU_INFCriteria = Nothing
@@ -1051,7 +1062,7 @@ Namespace Dialogs
                 Next row
 
             Catch ex As Exception
-                ' Ignore errors.
+                Throw
             Finally
                 ' Cleanup.
                 If sec IsNot Nothing Then
@@ -1145,9 +1156,9 @@ Namespace Dialogs
                 ' This requires _connectionInfo. OK is only enabled while the data source text is
                 ' filled, and that text is set from this field.
                 scope = SystemManager.CreateUserToken(_databaseScope, _connectionInfo.CompanyName, signInName, password)
-                ' When the Validated bit is set, the database must also have an administrator.
+                ' When the Validated bit is clear, the database must also have an administrator.
                 ' Otherwise InvalidOperationException is thrown and leaves btnOK_Click.
-                If scope IsNot Nothing AndAlso (scope.AuthenticationResult And AuthenticationResults.Validated) = AuthenticationResults.Validated Then
+                If scope IsNot Nothing AndAlso (scope.AuthenticationResult And AuthenticationResults.Validated) <> AuthenticationResults.Validated Then
 
                     ' Fill the dataset with data from the database
                     Dim dbm As DBManager = New DBManager(scope)
@@ -1161,11 +1172,11 @@ Namespace Dialogs
                 End If
 
                 'Check if any of validation errors occured
-                If (scope.AuthenticationResult And AuthenticationResults.Validated) = AuthenticationResults.Validated Then
+                If scope Is Nothing OrElse (scope.AuthenticationResult And AuthenticationResults.Validated) = AuthenticationResults.Validated Then
 
                     ' The generic invalid-credentials box is shown only when none of the
                     ' Cancelled, ConnectionErrors, Expired or Locked bits is set.
-                    If (scope.AuthenticationResult And AuthenticationResults.Cancelled) <> AuthenticationResults.Cancelled AndAlso (scope.AuthenticationResult And AuthenticationResults.ConnectionErrors) <> AuthenticationResults.ConnectionErrors AndAlso (scope.AuthenticationResult And AuthenticationResults.Expired) <> AuthenticationResults.Expired AndAlso (scope.AuthenticationResult And AuthenticationResults.Locked) <> AuthenticationResults.Locked Then
+                    If scope Is Nothing OrElse (scope.AuthenticationResult And AuthenticationResults.Cancelled) <> AuthenticationResults.Cancelled AndAlso (scope.AuthenticationResult And AuthenticationResults.ConnectionErrors) <> AuthenticationResults.ConnectionErrors AndAlso (scope.AuthenticationResult And AuthenticationResults.Expired) <> AuthenticationResults.Expired AndAlso (scope.AuthenticationResult And AuthenticationResults.Locked) <> AuthenticationResults.Locked Then
                         If _lng Is Nothing Then
                             _lng = SystemManager.CreateLanguage()
                         End If
@@ -1320,7 +1331,7 @@ Namespace Dialogs
 
             ' Add the account credentials if it does not exist.
             Dim sec As EMPL_SECRow = Nothing
-            If Not DatabaseAdminProfileAccountExists(dbm, prof, empl.F_EPID, sec) Then
+            If Not DatabaseAdminProfileAccountExists(dbm, prof, signInName, sec) Then
                 Dim d As EMPL_SECDataTable = prof.EMPL_SEC
                 sec = d.NewEMPL_SECRow()
                 sec.F_CODE = signInName
