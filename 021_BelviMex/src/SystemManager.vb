@@ -74,8 +74,12 @@ Public Class SystemManager
          Try
             logger = New EventLogger(System.Reflection.Assembly.GetExecutingAssembly.GetName.Name)
             logger.LogEvent(EventLogger.EventSeverity.Failure, ex.Message, False)
+         Catch
+            ' A logging failure must not replace the original error.
          Finally
-            logger.Dispose()
+            If logger IsNot Nothing Then
+               logger.Dispose()
+            End If
          End Try
 
          ' A bare Throw keeps the original stack trace.
