@@ -65,7 +65,7 @@ Public Class Dataset
                ReDim Preserve mlngSortedRows(value - 1)
 
                ' assign sorted rows
-               For lngRow = mintMaxRows To (value - 1)
+               For lngRow = IIf(value < mintMaxRows, 0, mintMaxRows) To (value - 1)
                   mlngSortedRows(lngRow) = lngRow
                Next lngRow
 
@@ -199,6 +199,7 @@ Public Class Dataset
          Else
             ColumnIndexOrKey = GetColIndex(ColumnIndexOrKey)
          End If
+         DefineColumn = ColumnIndexOrKey
 
       Catch excError As Exception
          Err.Raise(Err.Number, $"Dataset.DefineColumn|{Err.Source}", Err.Description)
