@@ -408,7 +408,7 @@ Public Class Equation
 
         Catch ex As Exception
 
-            If mlngErrorCode Then
+            If mlngErrorCode = 0 Then
                 mlngErrorCode = Err.Number
                 mstrErrorDesc = Err.Description
                 mstrErrorData = Data
