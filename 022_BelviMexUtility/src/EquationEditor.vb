@@ -33,6 +33,7 @@ Public Class EquationEditor
     Private moFunctions As New Collection()
     Private mstrHeaderDescription As String
     Private mstrHeaderTitle As String
+    Private mblnCataloguesLoaded As Boolean
 
 #End Region
 
@@ -278,8 +279,11 @@ Public Class EquationEditor
             ' Must follow the language setup above, because LoadFactorFunctions calls
             ' moLanguage.Text and would fail on Nothing. Both loads add to the instance
             ' collections, whose keys must be unique.
-            Call LoadFunctionTypes()
-            Call LoadFunctions()
+            If Not mblnCataloguesLoaded Then
+                Call LoadFunctionTypes()
+                Call LoadFunctions()
+                mblnCataloguesLoaded = True
+            End If
             Me.moDialog.FunctionTypes = moFunctionTypes
             Me.moDialog.Functions = moFunctions
             ' Modal, so execution resumes here only after the dialog closes.
@@ -293,6 +297,11 @@ Public Class EquationEditor
             End If
         Catch ex As Exception
             Err.Raise(Err.Number, "EquationEditor.Show|" & Err.Source, Err.Description)
+        Finally
+            If (Me.moDialog IsNot Nothing) Then
+                Me.moDialog.Dispose()
+                Me.moDialog = Nothing
+            End If
         End Try
     End Function
 
