@@ -83,7 +83,7 @@ Public Class HistogramBins
             If valueIsAryOrObj And VariantType.Array Then
                 Select Case (valueIsAryOrObj - CInt(VariantType.Array))
 
-                    Case 2, 3, 4, 5 'Integer, Long, Single, Double
+                    Case 2, 3, 4, 5, 14, 17, 20 'Integer, Long, Single, Double, Decimal, Byte
 
                         For i As Integer = LBound(Value) To UBound(Value)
                             ' Conversion uses the invariant culture, so a string such as "2.5"
