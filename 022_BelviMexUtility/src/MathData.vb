@@ -339,7 +339,7 @@ Public Class MathData
          Dim dblMaximum As Double, dblMinimum As Double
 
          If mlngCount = 1 Then
-            Range = mdblValues(0)
+            Range = 0
          ElseIf mlngCount > 0 Then
             dblMaximum = Maximum()
             dblMinimum = Minimum()
