@@ -460,8 +460,8 @@ Friend Class dlgEquationEditor
 			If sofKey = "." Then
 				mbtnButtons(I).Text = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
 			ElseIf sofKey = "," Then 
-				' The "," key takes the currency group separator.
-				mbtnButtons(I).Text = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyGroupSeparator
+				' The "," key takes the number group separator.
+				mbtnButtons(I).Text = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator
 			End If
 		Next I
 		
