@@ -161,8 +161,10 @@ Public Class DescriptorDialog
             ' Replaces the previous selection only when OK was pressed. Cancel leaves DescDat
             ' untouched.
             DescDat = aSelection
+            moSelectionDialog.Dispose()
             Return True
         End If
+        moSelectionDialog.Dispose()
         Return False
     End Function
 
@@ -189,7 +191,11 @@ Public Class DescriptorDialog
         End With
 
         'Show dialog
-        Return moPropertiesDialog.ShowDialog(Form) = DialogResult.OK
+        Try
+            Return moPropertiesDialog.ShowDialog(Form) = DialogResult.OK
+        Finally
+            moPropertiesDialog.Dispose()
+        End Try
     End Function
 
     Private Function NameAlreadyExists(ByVal Group As Integer, ByVal Name As String) As Boolean

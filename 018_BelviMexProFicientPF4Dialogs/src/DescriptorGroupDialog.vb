@@ -94,8 +94,10 @@ Public Class DescriptorGroupDialog
                 End If
             Next Item
             DescGrp = DescriptorGroup
+            moSelectionDialog.Dispose()
             Return True
         Else
+            moSelectionDialog.Dispose()
             Return False
         End If
     End Function
@@ -109,7 +111,11 @@ Public Class DescriptorGroupDialog
             moPropertiesDialog.txtAbbreviation.Text = .Abbr
             moPropertiesDialog.txtFactor.Text = .Fctr
         End With
-        Return moPropertiesDialog.ShowDialog(Form) = System.Windows.Forms.DialogResult.OK
+        Try
+            Return moPropertiesDialog.ShowDialog(Form) = System.Windows.Forms.DialogResult.OK
+        Finally
+            moPropertiesDialog.Dispose()
+        End Try
     End Function
 
     ''' <summary>

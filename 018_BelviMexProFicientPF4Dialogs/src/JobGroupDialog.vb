@@ -133,9 +133,11 @@ Public Class JobGroupDialog
       Next
 
       JobGrp = new_JobGrp
+      moSelectionDialog.Dispose()
       Return True
     End If
 
+    moSelectionDialog.Dispose()
     Return False
 
   End Function
@@ -155,7 +157,11 @@ Public Class JobGroupDialog
       moPropertiesDialog.txtFactor.Text = .Fctr
     End With
 
-    Return (moPropertiesDialog.ShowDialog(Form) = Windows.Forms.DialogResult.OK)
+    Try
+      Return (moPropertiesDialog.ShowDialog(Form) = Windows.Forms.DialogResult.OK)
+    Finally
+      moPropertiesDialog.Dispose()
+    End Try
 
   End Function
 

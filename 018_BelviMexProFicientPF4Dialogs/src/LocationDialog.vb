@@ -182,6 +182,7 @@ Public Class LocationDialog
 		' Bring up the dialog
 		Dim rResult As DialogResult
 		rResult = moSelectionDialog.ShowDialog()
+		moSelectionDialog.Dispose()
 
 		' If the OK button was pressed, update the objects and return true
 		If rResult = DialogResult.OK Then
@@ -286,6 +287,7 @@ Public Class LocationDialog
 		' Bring up the dialog
 		Dim rResult As DialogResult
 		rResult = moSelectionDialog.ShowDialog()
+		moSelectionDialog.Dispose()
 
 		' If the OK button was pressed, update the objects and return true
 		If rResult = DialogResult.OK Then
@@ -373,7 +375,11 @@ Public Class LocationDialog
 		oCoInf = Nothing
 
 		' Returns True only when the dialog closes with OK.
-		Return (moProperties0.ShowDialog(Form) = DialogResult.OK)
+		Try
+			Return (moProperties0.ShowDialog(Form) = DialogResult.OK)
+		Finally
+			moProperties0.Dispose()
+		End Try
 	End Function
 
 	''' <summary>
@@ -442,7 +448,11 @@ Public Class LocationDialog
 		moProperties1.txtFactor.Text = CStr(oDivInf.Fctr)
 		oDivInf = Nothing
 
-		Return (moProperties1.ShowDialog(Form) = DialogResult.OK)
+		Try
+			Return (moProperties1.ShowDialog(Form) = DialogResult.OK)
+		Finally
+			moProperties1.Dispose()
+		End Try
 	End Function
 
 	Public Function AddSite(ByVal Form As Form) As Boolean
@@ -502,7 +512,11 @@ Public Class LocationDialog
 		moProperties1.txtFactor.Text = CStr(oSiteInf.Fctr)
 		oSiteInf = Nothing
 
-		Return (moProperties1.ShowDialog(Form) = DialogResult.OK)
+		Try
+			Return (moProperties1.ShowDialog(Form) = DialogResult.OK)
+		Finally
+			moProperties1.Dispose()
+		End Try
 	End Function
 
 	Public Function AddDepartment(ByVal Form As Form) As Boolean
@@ -562,7 +576,11 @@ Public Class LocationDialog
 		moProperties1.txtFactor.Text = CStr(oDeptInf.Fctr)
 		oDeptInf = Nothing
 
-		Return (moProperties1.ShowDialog(Form) = DialogResult.OK)
+		Try
+			Return (moProperties1.ShowDialog(Form) = DialogResult.OK)
+		Finally
+			moProperties1.Dispose()
+		End Try
 	End Function
 
 	Public Function AddArea(ByVal Form As Form) As Boolean
@@ -622,7 +640,11 @@ Public Class LocationDialog
 		moProperties1.txtFactor.Text = CStr(oAreaInf.Fctr)
 		oAreaInf = Nothing
 
-		Return (moProperties1.ShowDialog(Form) = DialogResult.OK)
+		Try
+			Return (moProperties1.ShowDialog(Form) = DialogResult.OK)
+		Finally
+			moProperties1.Dispose()
+		End Try
 	End Function
 
 	Public Function AddProcessUnit(ByVal Form As Form) As Boolean
@@ -682,7 +704,11 @@ Public Class LocationDialog
 		moProperties1.txtFactor.Text = CStr(oPrcsUnt.Fctr)
            oPrcsUnt = Nothing
 
-		Return (moProperties1.ShowDialog(Form) = DialogResult.OK)
+		Try
+			Return (moProperties1.ShowDialog(Form) = DialogResult.OK)
+		Finally
+			moProperties1.Dispose()
+		End Try
 	End Function
 
 #Region "4.5          dlgLocationSelect.vb Requirements         Rev: 3.0"

@@ -94,8 +94,10 @@ Public Class ProcessGroupDialog
 
             PrcsGrp = colPrcsGrp
 
+            moSelectionDialog.Dispose()
             Return True
         Else
+            moSelectionDialog.Dispose()
             Return False
         End If
     End Function
@@ -110,7 +112,11 @@ Public Class ProcessGroupDialog
             moPropertiesDialog.txtFactor.Text = CStr(.Fctr)
         End With
 
-        Return moPropertiesDialog.ShowDialog(Form) = DialogResult.OK
+        Try
+            Return moPropertiesDialog.ShowDialog(Form) = DialogResult.OK
+        Finally
+            moPropertiesDialog.Dispose()
+        End Try
     End Function
 
     Private Function NameAlreadyExists(Name As String) As Boolean

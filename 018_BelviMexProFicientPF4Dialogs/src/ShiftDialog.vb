@@ -121,8 +121,10 @@ Public Class ShiftDialog
                 End If
             Next
             ShftDat = oShftDat
+            moSelectionDialog.Dispose()
             Return True
         Else
+            moSelectionDialog.Dispose()
             Return False
         End If
     End Function
@@ -150,7 +152,11 @@ Public Class ShiftDialog
             moPropertiesDialog.txtFactor.Text = .Fctr
         End With
 
-        Return (moPropertiesDialog.ShowDialog(Form) = DialogResult.OK)
+        Try
+            Return (moPropertiesDialog.ShowDialog(Form) = DialogResult.OK)
+        Finally
+            moPropertiesDialog.Dispose()
+        End Try
     End Function
 
     Private Function NameAlreadyExists(ByVal Name As String) As Boolean
