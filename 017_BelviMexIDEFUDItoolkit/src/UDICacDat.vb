@@ -63,6 +63,7 @@ Friend Class UDICacDat
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing CacDat record!", False)
 
@@ -127,7 +128,7 @@ Friend Class UDICacDat
 
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
@@ -249,7 +250,7 @@ Friend Class UDICacDat
 
         Catch exErr As Exception
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding CacDat record" + vbCrLf + GetRecordDetail("CacDat.AddRecord", "Parsed from XML", IDEFCacDat) + vbCrLf + mstrLastMessage
+            mstrLastMessage = "Exception adding CacDat record" + vbCrLf + GetRecordDetail("CacDat.AddRecord", "Parsed from XML", IDEFCacDat) + vbCrLf + exErr.Message + vbCrLf + mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -421,8 +422,8 @@ Friend Class UDICacDat
     '************************************************************************************
     '************************************************************************************
     Private Function IsDefaultDate(ByVal value As DateTime) As Boolean
-        If value = #12/31/1960 11:59:59 PM# Then Return False
-        If value = #12/31/1969 11:59:59 PM# Then Return False
+        If value = #12/31/1960 11:59:59 PM# Then Return True
+        If value = #12/31/1969 11:59:59 PM# Then Return True
         If value.Year <= 1970 Then Return True
         Return False
     End Function

@@ -49,12 +49,13 @@ Friend Class UDICacGrp
     ByVal Crtm As Date, ByVal Edtm As Date) As Boolean
 
         Dim DBCacGrp As BelviMex.Interop.quameTo.CacGrp
-        ' Error, message and retry flag are cleared per call so a previous record's outcome does
-        ' not leak into this one.
+        ' Error, message, retry flag and status are cleared per call so a previous record's
+        ' outcome does not leak into this one.
         mblnError = False
         mstrLastMessage = ""
 
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing CacGrp record!", False)
 
@@ -132,7 +133,7 @@ Friend Class UDICacGrp
                 ' A find exception is retried, but the Error flag is left False. The status and
                 ' message were already set in FindRecord.
                 mblnRetryDocument = True
-                Return False
+                Process = False
             ' An unrecognised result is marked as an error and is not retried.
             Case Else
                 'Not supposed to be here
@@ -245,7 +246,7 @@ Friend Class UDICacGrp
             ' Insert exceptions are retried and get their own status, so they can be told apart
             ' from an Add that returned False.
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding CacGrp record" & vbNewLine & Me.GetRecordDetail("CacGrp.AddRecord", "Parsed from XML", IDEFCacGrp) & vbNewLine & mstrLastMessage
+            mstrLastMessage = "Exception adding CacGrp record" & vbNewLine & Me.GetRecordDetail("CacGrp.AddRecord", "Parsed from XML", IDEFCacGrp) & vbNewLine & ex.Message & vbNewLine & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -441,19 +442,19 @@ Friend Class UDICacGrp
     End Sub
 
     ''' <summary>
-    ''' Returns True for every date whose year is 1970 or earlier, except the two exact constant
-    ''' values. Example: #1970-06-01# gives True, #1969-12-31 23:59:59# gives False, and
-    ''' #1971-01-01# gives False.
+    ''' Returns True for every date whose year is 1970 or earlier, including the two exact constant
+    ''' values. Example: #1970-06-01# and #1969-12-31 23:59:59# give True, and #1971-01-01# gives
+    ''' False.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
         Const DefaultDateLow As Date = #1969-12-31 23:59:59#
         Const DefaultDateHigh As Date = #1960-12-31 23:59:59#
 
         If value = DefaultDateHigh Then
-            Return False
+            Return True
         End If
         If value = DefaultDateLow Then
-            Return False
+            Return True
         End If
         If value.Year <= 1970 Then
             Return True

@@ -62,6 +62,7 @@ Friend Class UDICtrlLim
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = StatusCodes.scNone
 
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing CtrlLim record!", False)
 
@@ -165,7 +166,7 @@ Friend Class UDICtrlLim
             Case FindResults.FindException
                 mblnRetryDocument = True
                 ' mstrLastMessage is set within the FindRecord Method
-                Return False
+                Process = False
 
             ' An unknown find result is an error that is not retried.
             Case Else
@@ -424,7 +425,7 @@ Friend Class UDICtrlLim
             ' mblnError is not set on this path; only the retry flag and the insert-exception
             ' status are.
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding CtrlLim record" & vbCrLf & GetRecordDetail("CtrlLim.AddRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding CtrlLim record" & vbCrLf & GetRecordDetail("CtrlLim.AddRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -737,10 +738,10 @@ Friend Class UDICtrlLim
         '   null date values
         Dim dtNullDate As DateTime = New System.DateTime(1960, 12, 31, 23, 59, 59, 0)
         Dim dtNullDate2 As DateTime = New System.DateTime(1969, 12, 31, 23, 59, 59, 0)
-        ' These two exact values return False even though their year is before 1970. Every other
-        ' date in 1970 or earlier returns True, e.g. 1970-06-01 is default and 1971-01-01 is not.
-        If value = dtNullDate Then Return False
-        If value = dtNullDate2 Then Return False
+        ' These two exact values return True, as does every other date in 1970 or earlier, e.g.
+        ' 1970-06-01 is default and 1971-01-01 is not.
+        If value = dtNullDate Then Return True
+        If value = dtNullDate2 Then Return True
 
         'If the year is 1970 or earlier, then it's ALSO a null entry.
         'The only way this could return true is if somehow they found a

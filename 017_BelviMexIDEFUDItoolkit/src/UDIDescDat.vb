@@ -63,6 +63,7 @@ Friend Class UDIDescDat
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing DescDat record!", False)
 
@@ -127,7 +128,7 @@ Friend Class UDIDescDat
 
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
@@ -249,7 +250,7 @@ Friend Class UDIDescDat
 
         Catch exErr As Exception
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding DescDat record" + vbCrLf + GetRecordDetail("DescDat.AddRecord", "Parsed from XML", IDEFDescDat) + vbCrLf + mstrLastMessage
+            mstrLastMessage = "Exception adding DescDat record" + vbCrLf + GetRecordDetail("DescDat.AddRecord", "Parsed from XML", IDEFDescDat) + vbCrLf + exErr.Message + vbCrLf + mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -433,8 +434,8 @@ Friend Class UDIDescDat
     '************************************************************************************
     '************************************************************************************
     Private Function IsDefaultDate(ByVal value As DateTime) As Boolean
-        If value = #12/31/1960 11:59:59 PM# Then Return False
-        If value = #12/31/1969 11:59:59 PM# Then Return False
+        If value = #12/31/1960 11:59:59 PM# Then Return True
+        If value = #12/31/1969 11:59:59 PM# Then Return True
         If value.Year <= 1970 Then Return True
         Return False
     End Function

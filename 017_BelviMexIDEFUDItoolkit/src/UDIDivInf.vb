@@ -49,8 +49,8 @@ Friend Class UDIDivInf
         ' clear status information
         mblnError = False
         mstrLastMessage = ""
-        ' StatusCode is not cleared here; it keeps its last value until a path below sets it.
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing DivInf record!", False)
 
@@ -130,7 +130,7 @@ Friend Class UDIDivInf
                 ' FindRecord has already set the message and status code, and a retry is
                 ' requested.
                 mblnRetryDocument = True
-                Return False
+                Process = False
             Case Else
                 '      --- Should not be possible ---
                 mblnError = True
@@ -272,7 +272,7 @@ Friend Class UDIDivInf
 
         Catch ex As Exception
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding DivInf record" & vbCrLf & GetRecordDetail("DivInf.AddRecord", "Parsed from XML", IDEFDivInf) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding DivInf record" & vbCrLf & GetRecordDetail("DivInf.AddRecord", "Parsed from XML", IDEFDivInf) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -476,11 +476,11 @@ Friend Class UDIDivInf
     End Sub
 
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
-        ' Any date in or before 1970 counts as unset, except these two exact end-of-year
-        ' values, which are kept as real dates. For example, 1970-06-01 is unset, 1969-12-31
-        ' 23:59:59 is kept, and 1971-01-01 is kept.
-        If value = New DateTime(1960, 12, 31, 23, 59, 59) Then Return False
-        If value = New DateTime(1969, 12, 31, 23, 59, 59) Then Return False
+        ' Any date in or before 1970 counts as unset, as do these two exact end-of-year
+        ' values. For example, 1970-06-01 and 1969-12-31 23:59:59 are unset, and 1971-01-01
+        ' is kept.
+        If value = New DateTime(1960, 12, 31, 23, 59, 59) Then Return True
+        If value = New DateTime(1969, 12, 31, 23, 59, 59) Then Return True
         If value.Year <= 1970 Then Return True
 
         Return False

@@ -9,10 +9,6 @@ Friend Class UDIEmplInf
     Private mblnError As Boolean = False
     Private mstrLastMessage As String = ""
     Private mblnRetryDocument As Boolean
-''' <summary>
-''' Process does not reset this one. A call that returns early for a missing record keeps
-''' the status left by the previous call.
-''' </summary>
 Private meStatusCode As UDIToolkit.StatusCodes = UDIToolkit.StatusCodes.scNone
 
     Friend ReadOnly Property [Error]() As Boolean
@@ -49,6 +45,7 @@ Friend Function Process(ByRef EventLogger As Diagnostics.EventLogger, ByRef Data
 mblnError = False
 mstrLastMessage = ""
 mblnRetryDocument = False
+meStatusCode = UDIToolkit.StatusCodes.scNone
 
 EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing EmplInf record!", False)
 If IDEFEmplInf Is Nothing Then
@@ -125,7 +122,7 @@ Case UDIToolkit.FindResults.Success
 ' FindRecord has already set the message and status code for this case.
 Case UDIToolkit.FindResults.FindException
 	mblnRetryDocument = True
-	Return False
+	Process = False
 
 Case Else
 	mblnError = True
@@ -250,7 +247,7 @@ Return True
 Catch eException As Exception
 ' some sort of database error - retry
 mblnRetryDocument = True
-mstrLastMessage = "Exception adding EmplInf record" & vbCrLf & GetRecordDetail("EmplInf.AddRecord", "Parsed from XML", IDEFEmplInf) & vbCrLf & mstrLastMessage
+mstrLastMessage = "Exception adding EmplInf record" & vbCrLf & GetRecordDetail("EmplInf.AddRecord", "Parsed from XML", IDEFEmplInf) & vbCrLf & eException.Message & vbCrLf & mstrLastMessage
 meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
 Return False
 
@@ -479,10 +476,10 @@ End Sub
         Dim DefaultValue As Date
 
         DefaultValue = New Date(1960, 12, 31, 23, 59, 59)
-        If value = DefaultValue Then Return False
+        If value = DefaultValue Then Return True
 
         DefaultValue = New Date(1969, 12, 31, 23, 59, 59)
-        If value = DefaultValue Then Return False
+        If value = DefaultValue Then Return True
 
         ' any date prior to 1/1/1971 will be considered equal to the default date.
         If value.Year <= 1970 Then Return True

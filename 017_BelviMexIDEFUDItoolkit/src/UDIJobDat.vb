@@ -72,11 +72,10 @@ Friend Class UDIJobDat
         Dim blnResult As Boolean
 
         ' These are reset on every call so a previous record's failure does not carry over.
-        ' meStatusCode is not reset here, so a path that does not set it reports the value
-        ' left by the last call.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         'See if we have anything to do...bail out if not
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing JobDat record!", False)
@@ -184,7 +183,7 @@ Friend Class UDIJobDat
 
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
 
             ' Any FindResults value not handled above is reported as an error without a retry.
             Case Else
@@ -343,7 +342,7 @@ Friend Class UDIJobDat
 
         Catch exp As Exception
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding JobDat record" & vbCrLf & GetRecordDetail("JobDat.AddRecord", "Parsed from XML", IDEFJobDat) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding JobDat record" & vbCrLf & GetRecordDetail("JobDat.AddRecord", "Parsed from XML", IDEFJobDat) & vbCrLf & exp.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -622,20 +621,20 @@ Friend Class UDIJobDat
     End Sub
 
     ''' <summary>
-    ''' Two exact values, 12/31/1960 11:59:59 PM and 12/31/1969 11:59:59 PM, are not defaults,
-    ''' even though their years are at most 1970. Any other value with year up to 1970 counts as
-    ''' a default. For example, 1/1/1970 returns True and 12/31/1969 11:59:59 PM returns False.
+    ''' Two exact values, 12/31/1960 11:59:59 PM and 12/31/1969 11:59:59 PM, are defaults, as is
+    ''' any other value with year up to 1970. For example, 1/1/1970 and 12/31/1969 11:59:59 PM
+    ''' return True.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As DateTime) As Boolean
 
         'Only legacy apps may care about this
         If value = #12/31/1960 11:59:59 PM# Then
-            Return False
+            Return True
         End If
 
         'Only legacy apps may care about this
         If value = #12/31/1969 11:59:59 PM# Then
-            Return False
+            Return True
         End If
 
         'The default for this software in many cases

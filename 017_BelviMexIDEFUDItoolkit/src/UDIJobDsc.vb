@@ -57,10 +57,11 @@ Friend Class UDIJobDsc
                           ByRef DBUser As BelviMex.Interop.quameTo.EmplInf, _
                           ByVal Crtm As Date, _
                           ByVal Edtm As Date) As Boolean
-    ' These three are reset on every call, but the status code is not.
+    ' These are reset on every call, the status code included.
     mblnError = False
     mstrLastMessage = ""
     mblnRetryDocument = False
+    meStatusCode = StatusCodes.scNone
 
     EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                          "Processing JobDsc record!", _
@@ -149,11 +150,11 @@ Friend Class UDIJobDsc
           Process = UpdateRecord(EventLogger, Database, IDEFJobDsc, DBJobDsc, DBJobDat, DBDescDat, UpdateFields, DBUser)
         End If
       ' FindRecord has already set the message and status. This path does not set the error flag
-      ' and returns before the release below.
+      ' and still reaches the release below.
       Case FindResults.FindException
         mblnRetryDocument = True
         'mstrLastMessage (Set in FindRecord)
-        Return False
+        Process = False
       ' Covers any FindResults value added later. It is treated as a non-retryable error.
       Case Else
         mblnError = True
@@ -313,6 +314,7 @@ Friend Class UDIJobDsc
       mblnRetryDocument = True
       mstrLastMessage = "Exception adding JobDsc record" & vbCrLf & _
                          GetRecordDetail("JobDsc.AddRecord", "Parsed from XML", IDEFJobDsc) & vbCrLf & _
+                         ex.Message & vbCrLf & _
                          mstrLastMessage
       meStatusCode = StatusCodes.scInsertRecordException
       Return False
@@ -483,9 +485,9 @@ Friend Class UDIJobDsc
   End Sub
 
   ''' <summary>
-  ''' Any year up to and including 1970 counts as a default date, except the two exact values below,
-  ''' which are treated as real dates. For example, 1970-06-01 returns True, so that time is not
-  ''' stamped on the record. Both 1969-12-31 23:59:59 and 1971-01-01 return False.
+  ''' Any year up to and including 1970 counts as a default date, as do the two exact values below.
+  ''' For example, 1970-06-01 and 1969-12-31 23:59:59 return True, so that time is not stamped on
+  ''' the record. 1971-01-01 returns False.
   ''' </summary>
   Private Function IsDefaultDate(ByVal value As Date) As Boolean
     Dim ldt As New Date(1960, 12, 31, 23, 59, 59)
@@ -493,7 +495,7 @@ Friend Class UDIJobDsc
 
     If value = ldt OrElse _
        value = hdt Then
-      Return False
+      Return True
     End If
 
     If value.Year <= 1970 Then

@@ -64,6 +64,7 @@ Friend Class UDIJobOp
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing JobOp record!", False)
 
@@ -128,7 +129,7 @@ Friend Class UDIJobOp
 
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
             Case Else
                 mblnError = True
                 mblnRetryDocument = False
@@ -255,7 +256,7 @@ Friend Class UDIJobOp
 
         Catch exErr As Exception
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding JobOp record" + vbCrLf + GetRecordDetail("JobOp.AddRecord", "Parsed from XML", IDEFJobOp) + vbCrLf + mstrLastMessage
+            mstrLastMessage = "Exception adding JobOp record" + vbCrLf + GetRecordDetail("JobOp.AddRecord", "Parsed from XML", IDEFJobOp) + vbCrLf + exErr.Message + vbCrLf + mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -471,8 +472,8 @@ Friend Class UDIJobOp
     '************************************************************************************
     '************************************************************************************
     Private Function IsDefaultDate(ByVal value As DateTime) As Boolean
-        If value = #12/31/1960 11:59:59 PM# Then Return False
-        If value = #12/31/1969 11:59:59 PM# Then Return False
+        If value = #12/31/1960 11:59:59 PM# Then Return True
+        If value = #12/31/1969 11:59:59 PM# Then Return True
         If value.Year <= 1970 Then Return True
         Return False
     End Function

@@ -37,10 +37,10 @@ Friend Class UDIJobOpPrcs
 	
 	Friend Function Process(ByRef EventLogger As Diagnostics.EventLogger, ByRef Database As Interop.quameTo.Database, ByRef IDEFJobOpPrcs As Interop.quameTo.JobOpPrcs, ByRef DBJobOp As Interop.quameTo.JobOp, ByRef DBPrcsDat As Interop.quameTo.PrcsDat, ByVal UpdateFields As Boolean, ByVal SubType As String, ByRef DBUser As Interop.quameTo.EmplInf, ByVal Crtm As Date, ByVal Edtm As Date) As Boolean
 		' Resets the per-call results so the outcome of a previous record does not carry over.
-		' StatusCode is not reset here; the branches below set it.
 		mblnError = False
 		mstrLastMessage = ""
 		mblnRetryDocument = False
+		meStatusCode = UDIToolkit.StatusCodes.scNone
 		
 		EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Processing JobOpPrcs record!")
 		If IDEFJobOpPrcs Is Nothing Then
@@ -51,7 +51,7 @@ Friend Class UDIJobOpPrcs
 		' The passed audit times and user are applied only when the record comes from its own
 		' table. The SubType match ignores case. Times are stored as UTC.
 		If StrComp(SubType, "JobOpPrcs", CompareMethod.Text) = 0 Then
-			' IsDefaultDate treats most dates up to 1970 as unset, so those are not copied.
+			' IsDefaultDate treats dates up to 1970 as unset, so those are not copied.
 			If Not IsDefaultDate(Crtm) Then
 				IDEFJobOpPrcs.Crtm = Crtm.ToUniversalTime
 				IDEFJobOpPrcs.CrtmFlag = Interop.quameTo.SQLFlagConstants.UpdateField
@@ -111,7 +111,7 @@ Friend Class UDIJobOpPrcs
 			' ErrorMessage.
 			Case UDIToolkit.FindResults.FindException
 				mblnRetryDocument = True
-				Return False
+				Process = False
 			Case Else
 				mblnError = True
 				mblnRetryDocument = False
@@ -217,7 +217,7 @@ Friend Class UDIJobOpPrcs
 			Return True
 		Catch ex As Exception
 			mblnRetryDocument = True
-			mstrLastMessage = "Exception adding JobOpPrcs record" & vbNewLine & GetRecordDetail("JobOpPrcs.AddRecord", "Parsed from XML", IDEFJobOpPrcs) & vbNewLine & mstrLastMessage
+			mstrLastMessage = "Exception adding JobOpPrcs record" & vbNewLine & GetRecordDetail("JobOpPrcs.AddRecord", "Parsed from XML", IDEFJobOpPrcs) & vbNewLine & ex.Message & vbNewLine & mstrLastMessage
 			meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
 			Return False
 		End Try
@@ -368,17 +368,17 @@ Friend Class UDIJobOpPrcs
 	End Sub
 	
 	''' <summary>
-	''' Returns True for any date in or before 1970, except two exact sentinels, 1960-12-31 23:59:59
-	''' and 1969-12-31 23:59:59. Examples: 1965-06-01 gives True, 1969-12-31 23:59:59 gives False,
+	''' Returns True for any date in or before 1970, including two exact sentinels, 1960-12-31
+	''' 23:59:59 and 1969-12-31 23:59:59. Examples: 1965-06-01 and 1969-12-31 23:59:59 give True,
 	''' and any 1971 date gives False.
 	''' </summary>
 	Private Function IsDefaultDate(ByVal value As Date) As Boolean
 		Dim MinDate As New Date(1960, 12, 31, 23, 59, 59)
 		Dim AltMinDate As New Date(1969, 12, 31, 23, 59, 59)
 		If value = MinDate Then
-			Return False
+			Return True
 		ElseIf value = AltMinDate Then
-			Return False
+			Return True
 		ElseIf value.Year <= 1970 Then
 			Return True
 		End If

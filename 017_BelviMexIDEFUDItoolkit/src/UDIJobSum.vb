@@ -76,11 +76,11 @@ Friend Class UDIJobSum
             ByVal Crtm As Date, ByVal Edtm As Date) As Boolean
 
         ' These resets must come before the early return so a caller never reads the previous
-        ' record's error or retry flag. StatusCode is not reset here and keeps its last value on
-        ' paths that do not set it.
+        ' record's error, retry flag or status code.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing JobSum record!", False)
 
         If IDEFJobSum Is Nothing Then
@@ -318,7 +318,7 @@ Friend Class UDIJobSum
             ' Error stays False on this path; only the retry flag and the status code mark the
             ' failure.
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding JobSum record" & vbCrLf & GetRecordDetail("JobSum.AddRecord", "Parsed from XML", IDEFJobSum) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding JobSum record" & vbCrLf & GetRecordDetail("JobSum.AddRecord", "Parsed from XML", IDEFJobSum) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False    'failed to update record
 
@@ -823,16 +823,16 @@ Friend Class UDIJobSum
     End Sub
 
     ''' <summary>
-    ''' Returns True for any date in 1970 or earlier, except the two exact values declared below,
-    ''' which return False. Example: 1/1/1970 gives True, 12/31/1969 11:59:59 PM gives False, and
-    ''' 1/2/1971 gives False. Process only writes Crtm or Edtm when this returns False.
+    ''' Returns True for any date in 1970 or earlier, including the two exact values declared
+    ''' below. Example: 1/1/1970 and 12/31/1969 11:59:59 PM give True, and 1/2/1971 gives False.
+    ''' Process only writes Crtm or Edtm when this returns False.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
         ' VB date literals are always read as month/day/year, whatever the machine culture.
         Dim DefaultDateExcel As Date = #12/31/1960 11:59:59 PM#
         Dim DefaultDateTelnet As Date = #12/31/1969 11:59:59 PM#
-        If value = DefaultDateExcel Then Return False
-        If value = DefaultDateTelnet Then Return False
+        If value = DefaultDateExcel Then Return True
+        If value = DefaultDateTelnet Then Return True
         Return (value.Year <= 1970)
     End Function
 
