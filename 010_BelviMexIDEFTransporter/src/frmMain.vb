@@ -148,6 +148,7 @@ Public Class frmMain
     Private Sub frmMain_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
 
         ShowHelp()
+        e.Cancel = True
     End Sub
 
     Private Sub frmProperties_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -833,7 +834,7 @@ NextSection:
         ByVal ConfigurationName As String, ByVal FileName As String, _
         ByVal Exception As Exception) As Boolean
         Dim strError As String
-        Dim oLogger As EventLogger
+        Dim oLogger As EventLogger = Nothing
         Dim oConfig As Configuration
         Dim oExc As System.Exception
 
@@ -863,6 +864,8 @@ NextSection:
             ShowBalloonTip(1000, Me.Text, moLanguage.Text("22|Error: ") & _
                 GetErrorTitle(ErrorCodes.Error_LogEvent) & vbNewLine & _
                 moLanguage.Text("3837|Details: ") & oExc.Message, ToolTipIcon.Error)
+        Finally
+            If oLogger IsNot Nothing Then oLogger.Dispose()
         End Try
         Return True
     End Function

@@ -216,6 +216,7 @@ Public Class PFReaderDialog
 
     Private Sub PF4MDIReaderDialog_HelpButtonClicked(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
         ShowHelp()
+        e.Cancel = True
     End Sub
 
     ''' <summary>

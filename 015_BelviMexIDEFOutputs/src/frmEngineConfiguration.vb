@@ -168,6 +168,7 @@ Public Class frmEngineConfiguration
       Handles Me.HelpButtonClicked
 
       ShowHelp()
+      e.Cancel = True
 
    End Sub
 

@@ -18,6 +18,7 @@ Public Class EventLogDialog
 
         'Display the dialog
         frm.ShowDialog(Owner, LanguageObject)
+        frm.Dispose()
     End Sub
 
     Public Property ComponentName() As String
