@@ -28,4 +28,18 @@ Public Class LanguageTests
             IO.File.Delete(strFile)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub BareIDsAreTranslatedAndThePreservedIDAppearsOnce()
+        Dim strFile As String = WriteGermanFile()
+        Try
+            Dim oLanguage As New Language("de")
+            Assert.Equal("Über", oLanguage.Text("279"))
+            Assert.Equal("Über Speichern", oLanguage.Text("279|| Speichern"))
+            oLanguage.PreserveResourceID = True
+            Assert.Equal("(279)Über...", oLanguage.Text("279|About..."))
+        Finally
+            IO.File.Delete(strFile)
+        End Try
+    End Sub
 End Class

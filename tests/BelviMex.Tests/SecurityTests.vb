@@ -14,6 +14,26 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
+    Public Sub EncryptorReadsUnmarkedValuesAfterEncryptAndTakesNonAsciiKeys()
+        ' A stored value without the leading "A" was encrypted with the plain key (the key repeated
+        ' to 24 characters), IV "Infinity", and written as three digits a byte.
+        Dim arrPlain() As Byte = System.Text.Encoding.UTF8.GetBytes("p@ss=word;1")
+        Dim oDes As New System.Security.Cryptography.TripleDESCryptoServiceProvider
+        Dim arrCipher() As Byte = oDes.CreateEncryptor(System.Text.Encoding.UTF8.GetBytes("Section-ValueSection-Val"), _
+            System.Text.Encoding.UTF8.GetBytes("Infinity")).TransformFinalBlock(arrPlain, 0, arrPlain.Length)
+        Dim strUnmarked As String = String.Join("", Array.ConvertAll(arrCipher, Function(b) b.ToString("000")))
+        ' As GetSecureValue does: the value name is encrypted first, then the stored value is read.
+        Dim oEncryptor As New Encryptor With {.PrivateKey = "Section-Value"}
+        oEncryptor.Encrypt("Password")
+        Assert.Equal("p@ss=word;1", oEncryptor.Decrypt(strUnmarked))
+
+        Dim oUmlautKey As New Encryptor With {.PrivateKey = "Gr" & ChrW(&HF6) & ChrW(&HDF) & "e-Wert"}
+        Dim strCipher As String = oUmlautKey.Encrypt("p@ss=word;1")
+        Assert.NotEqual("", strCipher)
+        Assert.Equal("p@ss=word;1", oUmlautKey.Decrypt(strCipher))
+    End Sub
+
+    <Fact>
     Public Sub ConnectionStringCryptHidesOnlyThePassword()
         Dim oCrypt As New ConnectionStringCrypt
         Dim strPlain As String = "Data Source=127.0.0.1;User ID=sa;Password=""Top=Secret"""

@@ -40,4 +40,28 @@ Public Class SettingsStoreTests
         Assert.Equal("none", IniFile.GetSecureValue(Of String)(HiveConstants.LocalMachine, SECTION, "Other", "none"))
         Assert.Equal("PlainTokenText", IniFile.GetSecureValue(Of String)(HiveConstants.LocalMachine, SECTION, "Token", ""))
     End Sub
+
+    <Fact>
+    Public Sub StoredTokensStayRawAndIndentedLinesReadWhole()
+        ' A token is kept as written, so it follows a later change of its folder.
+        IniFile.SetValue(Of String)(HiveConstants.LocalMachine, SECTION, "Buttons", "%TOOLBAR%\buttons.bmp")
+        IniFile.SetValue(Of String)(HiveConstants.LocalMachine, "PATHS", "ToolbarFolder", "T:\Toolbar")
+        Try
+            Assert.Equal("T:\Toolbar\buttons.bmp", IniFile.GetValue(Of String)(HiveConstants.LocalMachine, SECTION, "Buttons", ""))
+        Finally
+            IniFile.DeleteValue(HiveConstants.LocalMachine, "PATHS", "ToolbarFolder")
+            IniFile.DeleteValue(HiveConstants.LocalMachine, SECTION, "Buttons")
+        End Try
+
+        ' A hand-edited file may indent its lines.
+        Dim strFolder As String = ""
+        FileUtilities.GetSpecialDirectory(FileUtilities.SpecialDirectoryConstant.sdc_BelviMex, strFolder)
+        Dim strFile As String = Path.Combine(Path.Combine(strFolder, "Settings"), "DORVERIO_BelviMexTestsIndented.ini")
+        File.WriteAllText(strFile, "[BelviMexTestsIndented]" & vbCrLf & "    Port=8080" & vbCrLf)
+        Try
+            Assert.Equal("8080", IniFile.GetValue(Of String)(HiveConstants.LocalMachine, "BelviMexTestsIndented", "Port", ""))
+        Finally
+            File.Delete(strFile)
+        End Try
+    End Sub
 End Class

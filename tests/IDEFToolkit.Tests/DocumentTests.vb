@@ -50,4 +50,17 @@ Public Class DocumentTests
         Assert.Equal(1, oRequirementRead.Parts.Count)
     End Sub
 
+    <Fact>
+    Public Sub ClearedSubgroupWritesNoPromptsOfItsEarlierContents()
+        Dim oSubgroup As New MDI.MDISubgroup
+        oSubgroup.Part = "Bolt"
+        oSubgroup.JobPrompt = "Job number?"
+        oSubgroup.PartRevisionPrompt = "Revision?"
+        oSubgroup.Clear()
+        oSubgroup.Part = "Nut"
+        Dim oDocument As New Xml.XmlDocument
+        oDocument.LoadXml(oSubgroup.GetXMLString)
+        Assert.Empty(oDocument.SelectNodes("//*[@Prompt='Job number?' or @Prompt='Revision?']").Cast(Of Xml.XmlNode))
+    End Sub
+
 End Class

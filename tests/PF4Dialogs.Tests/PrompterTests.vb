@@ -67,4 +67,34 @@ Public Class PrompterTests
         Assert.Equal("L-" & strRun, oPrompter("Lot").Item)
     End Sub
 
+    ''' <summary>
+    ''' The header shows the caller's text once the form is laid out, and an Alt+letter past the
+    ''' last prompt (Alt+C with two prompts) is ignored.
+    ''' </summary>
+    <Fact>
+    Public Sub HeaderStaysAndAnAltLetterPastThePromptsIsIgnored()
+        Dim oConfiguration As New PrompterConfiguration("DCS", "PF4DialogsAltKeys")
+        oConfiguration.EntryRequired = False
+        oConfiguration.PromptInTray = False
+        oConfiguration.UseLastEntryAsDefault = False
+        oConfiguration.Save()
+
+        Dim oPrompter As New Prompter("PF4DialogsAltKeys") With {.Header = "Enter the batch"}
+        oPrompter.Add("Batch", "Batch")
+        oPrompter.Add("Operator", "Operator")
+        Using oOwner As New Form With {.Text = "PF4Dialogs tests"}
+            oOwner.Show()
+            Call New DialogDriver().On("Prompter", Sub(f)
+                                                      Assert.Equal("Enter the batch", DialogDriver.Ctl(Of Label)(f, "lblHeader").Text)
+                                                      Dim txtBatch As TextBox = DialogDriver.Ctl(Of Panel)(f, "PromptPanel").Controls(0).Controls("txtResponse")
+                                                      GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(txtBatch, {New KeyEventArgs(Keys.Alt Or Keys.C)})
+                                                      txtBatch.Text = "B-1"
+                                                      DialogDriver.Click(f, "btnOK")
+                                                  End Sub).Run(Sub() oPrompter.ShowDialog(oOwner))
+        End Using
+
+        Assert.True(oPrompter.mblnOKClicked)
+        Assert.Equal("B-1", oPrompter("Batch").Item)
+    End Sub
+
 End Class

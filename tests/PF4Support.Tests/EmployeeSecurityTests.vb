@@ -45,6 +45,22 @@ Public Class EmployeeSecurityTests
     End Sub
 
     <Fact>
+    Public Sub EditWithoutACreationTimeKeepsTheStoredOne()
+        Dim oDatabase As Database = DatabaseWithRole()
+        Dim oWriter As New SecurityWriter With {.Database = oDatabase}
+        Dim oSecurity As SecurityInformation = NewSecurity()
+        oSecurity.Crtm = New Date(2020, 1, 1)
+        Dim intEmpl As Integer = oWriter.Save(oSecurity)
+
+        Dim oChanged As SecurityInformation = NewSecurity()
+        oChanged.Role = "Supervisor"
+        Assert.Equal(intEmpl, oWriter.Save(oChanged))
+        Dim oReader As New SecurityReader With {.Database = oDatabase}
+        Assert.True(oReader.Read(intEmpl))
+        Assert.Equal({"Supervisor", "2020-01-01"}, {oReader.SecurityInformation.Role, oReader.SecurityInformation.Crtm.ToString("yyyy-MM-dd")})
+    End Sub
+
+    <Fact>
     Public Sub SecurityOfAnUnknownEmployeeOrRoleIsRefused()
         Dim oDatabase As Database = DatabaseWithRole()
         Dim oWriter As New SecurityWriter With {.Database = oDatabase}

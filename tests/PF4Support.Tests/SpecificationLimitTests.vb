@@ -41,6 +41,15 @@ Public Class SpecificationLimitTests
     End Sub
 
     <Fact>
+    Public Sub NewLimitStoresAnAlarmSetToFalseAsOff()
+        Dim oDatabase As Database = Connect()
+        Dim oLimit As Limit = NewLimit()
+        oLimit.LslAlarm = False
+        Dim intSpec As Integer = New LimitWriter With {.Database = oDatabase}.Save(oLimit)
+        Assert.Equal(SpecLimUseConstants.UseUSL, CType(Stored(intSpec, oDatabase).Aflag, SpecLimUseConstants))
+    End Sub
+
+    <Fact>
     Public Sub UnchangedLimitIsNotWrittenAndLimitWithoutPartIsRefused()
         Dim oDatabase As Database = Connect()
         Dim oWriter As New LimitWriter With {.Database = oDatabase}

@@ -35,6 +35,16 @@ Public Class UtilityTests
     End Sub
 
     <Fact>
+    Public Sub RangeOfOneValueIsZero()
+        Dim data As New MathData
+        data.Add(7.0)
+        Assert.Equal(0.0, data.Range())
+        data.Add(10.0)
+        Assert.Equal(3.0, data.Range())
+        Assert.Equal(0.0, New Equation().GetResult("RANGE(7)"))
+    End Sub
+
+    <Fact>
     Public Sub ControlLimitsOfKnownData()
         Dim limits As New ControlLimitCalculations
         Dim ucl, cl, lcl As Double
@@ -70,6 +80,16 @@ Public Class UtilityTests
         Assert.Equal(5.0, bins.GetBinMaximum(2))
         Assert.ThrowsAny(Of Exception)(Sub() bins.GetBinFrequency(5))
         Assert.ThrowsAny(Of Exception)(Sub() bins.Initialize(10, 10, 4))
+    End Sub
+
+    <Fact>
+    Public Sub HistogramBinsCountArraysOfLongDecimalAndByte()
+        Dim bins As New HistogramBins
+        bins.Initialize(0, 10, 4)
+        bins.Add(New Long() {1, 6})
+        bins.Add(New Decimal() {3.5D})
+        bins.Add(New Byte() {9})
+        Assert.Equal({1, 1, 1, 1}, Enumerable.Range(1, 4).Select(Function(n) bins.GetBinFrequency(n)))
     End Sub
 
     <Fact>

@@ -74,6 +74,43 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub ConnectDialogKeepsChangePasswordOpenWhenThePolicyRefusesTheNewPassword()
+        TestDatabase.UseNewDatabase()
+        TestDatabase.AddAccount(1, "jdoe", "secret1", changedDaysAgo:=1)
+        ' At least 6 characters.
+        TestDatabase.SetPolicy(10001, 6, 0, 0, 0)
+        Dim dialog As New ConnectDialog()
+        dialog.SelectedScopedDatasourceSet(TestDatabase.Scope, TestDatabase.Source)
+        Dim changeResult As DialogResult = DialogResult.None
+        Dim failure As Exception = Nothing
+        Drive(New Dictionary(Of String, Action(Of Form)) From {
+            {"ConnectDialog", Sub(form)
+                                  ' Change Password before signing in.
+                                  Find(Of TextBox)(form, "txtSignInName").Text = "jdoe"
+                                  Find(Of Button)(form, "btnChangePassword").PerformClick()
+                                  Find(Of Button)(form, "btnCancel").PerformClick()
+                              End Sub},
+            {"ChangePassword", Sub(form)
+                                   Find(Of TextBox)(form, "txtPasswordCurrent").Text = "secret1"
+                                   Find(Of TextBox)(form, "txtPasswordNew").Text = "abc1"
+                                   Find(Of TextBox)(form, "txtPasswordNewConfirm").Text = "abc1"
+                                   Try
+                                       Find(Of Button)(form, "btnOK").PerformClick()
+                                   Catch ex As Exception
+                                       failure = ex
+                                   End Try
+                                   changeResult = form.DialogResult
+                                   form.Close()
+                               End Sub}},
+            Sub() dialog.ShowDialog())
+
+        Assert.Null(failure)
+        ' The refused change keeps the dialog open, and the old password still signs in.
+        Assert.NotEqual(DialogResult.OK, changeResult)
+        Assert.True(SystemManager.CreateUserToken(TestDatabase.Scope, TestDatabase.Source, "jdoe", "secret1").IsValid)
+    End Sub
+
+    <Fact>
     Public Sub SignInDialogReturnsWhatWasEntered()
         Dim dialog As New SignInDialog()
         Dim result As DialogResult

@@ -141,6 +141,13 @@ Public Class UDIExportTests
     End Sub
 
     <Fact>
+    Public Sub CreateUDIXml_ForDatabase_SendsRowsWithNoStatusEngineAttached()
+        moReader.StatusEngine = Nothing
+        AddDescriptor(AddRow(New quameTo.DescGrp, "Shift", 10), "Night", 9)
+        Assert.Equal("DescGrp,DescDat", SubTypes(Export()))
+    End Sub
+
+    <Fact>
     Public Sub CreateUDIXml_ForDatabase_SkipsSuppressedTables()
         AddDescriptor(AddRow(New quameTo.DescGrp, "Shift", 10), "Night", 9)
         moReader.TableSuppressions.Item("DescDat").Enabled = False

@@ -55,6 +55,13 @@ Public Class UDIImportTests
     End Sub
 
     <Fact>
+    Public Sub ProcessUDIs_RefusesADocumentWithABadNumberEvenWhenALaterDoubleHasAComma()
+        Assert.False(moToolkit.ProcessUDIs(UDI("PartGrp", "<PartGrp_Name>Cups</PartGrp_Name><PartGrp_Dsbl>x</PartGrp_Dsbl><PartGrp_Fctr>1,5</PartGrp_Fctr>")))
+        Assert.Equal(UDIToolkit.StatusCodes.scParsingError, moToolkit.StatusCode)
+        Assert.False(FindByName(New quameTo.PartGrp, moDatabase, "Cups"))
+    End Sub
+
+    <Fact>
     Public Sub ProcessUDIs_RefusesDocumentsItCannotPlace()
         Assert.False(moToolkit.ProcessUDIs(UDI("Unknown", "<PartDat_Name>B-1</PartDat_Name>")))
         Assert.Equal(UDIToolkit.StatusCodes.scUnsupportedSubType, moToolkit.StatusCode)
@@ -63,6 +70,20 @@ Public Class UDIImportTests
         Assert.False(moToolkit.ProcessUDIs(UDI("PartDat", "<PartDat_Text>No name</PartDat_Text>")))
         Assert.Equal(UDIToolkit.StatusCodes.scMissingUniqueKey, moToolkit.StatusCode)
         Assert.False(moToolkit.RetryDocument)
+    End Sub
+
+    <Fact>
+    Public Sub ProcessUDIs_PlaceholderDocumentTimesAreNotStored()
+        ' 1969-12-31 23:59:59 stands for "no time": it is not written to the row as a time.
+        Dim loDocument As New BelviMex.IDEF.IDEFDocument
+        loDocument.Document = "<IDEF Version=""1.0"" Type=""UDI"" SubType=""CoInf"" User="""" Crtm=""1969-12-31T23:59:59"" Edtm=""1969-12-31T23:59:59""><CoInf_Name>Acme</CoInf_Name></IDEF>"
+        Assert.True(moToolkit.ProcessUDIs(loDocument), moToolkit.ErrorReason)
+
+        Dim loCompany As New quameTo.CoInf
+        Assert.True(FindByName(loCompany, moDatabase, "Acme"))
+        Dim ldtPlaceholder As New Date(1969, 12, 31, 23, 59, 59)
+        Assert.True(Math.Abs((loCompany.Crtm - ldtPlaceholder).TotalHours) > 24, loCompany.Crtm.ToString("s"))
+        Assert.True(Math.Abs((loCompany.Edtm - ldtPlaceholder).TotalHours) > 24, loCompany.Edtm.ToString("s"))
     End Sub
 
 End Class
