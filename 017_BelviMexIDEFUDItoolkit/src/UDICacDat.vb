@@ -249,6 +249,7 @@ Friend Class UDICacDat
             Return True
 
         Catch exErr As Exception
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding CacDat record" + vbCrLf + GetRecordDetail("CacDat.AddRecord", "Parsed from XML", IDEFCacDat) + vbCrLf + exErr.Message + vbCrLf + mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException

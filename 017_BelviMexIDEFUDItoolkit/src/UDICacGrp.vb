@@ -245,6 +245,7 @@ Friend Class UDICacGrp
         Catch ex As Exception
             ' Insert exceptions are retried and get their own status, so they can be told apart
             ' from an Add that returned False.
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding CacGrp record" & vbNewLine & Me.GetRecordDetail("CacGrp.AddRecord", "Parsed from XML", IDEFCacGrp) & vbNewLine & ex.Message & vbNewLine & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException

@@ -422,8 +422,7 @@ Friend Class UDICtrlLim
             Return True
 
         Catch ex As Exception
-            ' mblnError is not set on this path; only the retry flag and the insert-exception
-            ' status are.
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding CtrlLim record" & vbCrLf & GetRecordDetail("CtrlLim.AddRecord", "Parsed from XML", IDEFCtrlLim) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = StatusCodes.scInsertRecordException

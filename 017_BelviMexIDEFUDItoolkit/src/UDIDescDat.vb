@@ -249,6 +249,7 @@ Friend Class UDIDescDat
             Return True
 
         Catch exErr As Exception
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding DescDat record" + vbCrLf + GetRecordDetail("DescDat.AddRecord", "Parsed from XML", IDEFDescDat) + vbCrLf + exErr.Message + vbCrLf + mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException

@@ -271,6 +271,7 @@ Friend Class UDIDivInf
             Return True
 
         Catch ex As Exception
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding DivInf record" & vbCrLf & GetRecordDetail("DivInf.AddRecord", "Parsed from XML", IDEFDivInf) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException

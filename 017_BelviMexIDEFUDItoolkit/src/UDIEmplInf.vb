@@ -246,6 +246,7 @@ Return True
 
 Catch eException As Exception
 ' some sort of database error - retry
+mblnError = True
 mblnRetryDocument = True
 mstrLastMessage = "Exception adding EmplInf record" & vbCrLf & GetRecordDetail("EmplInf.AddRecord", "Parsed from XML", IDEFEmplInf) & vbCrLf & eException.Message & vbCrLf & mstrLastMessage
 meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException

@@ -341,6 +341,7 @@ Friend Class UDIJobDat
             Return True
 
         Catch exp As Exception
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding JobDat record" & vbCrLf & GetRecordDetail("JobDat.AddRecord", "Parsed from XML", IDEFJobDat) & vbCrLf & exp.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException

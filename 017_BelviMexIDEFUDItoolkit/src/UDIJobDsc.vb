@@ -311,6 +311,7 @@ Friend Class UDIJobDsc
       Return True
 
     Catch ex As Exception
+      mblnError = True
       mblnRetryDocument = True
       mstrLastMessage = "Exception adding JobDsc record" & vbCrLf & _
                          GetRecordDetail("JobDsc.AddRecord", "Parsed from XML", IDEFJobDsc) & vbCrLf & _

@@ -255,6 +255,7 @@ Friend Class UDIJobOp
             Return True
 
         Catch exErr As Exception
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding JobOp record" + vbCrLf + GetRecordDetail("JobOp.AddRecord", "Parsed from XML", IDEFJobOp) + vbCrLf + exErr.Message + vbCrLf + mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException

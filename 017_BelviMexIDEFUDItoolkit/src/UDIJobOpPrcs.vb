@@ -216,6 +216,7 @@ Friend Class UDIJobOpPrcs
 			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to JobOpPrcs table.")
 			Return True
 		Catch ex As Exception
+			mblnError = True
 			mblnRetryDocument = True
 			mstrLastMessage = "Exception adding JobOpPrcs record" & vbNewLine & GetRecordDetail("JobOpPrcs.AddRecord", "Parsed from XML", IDEFJobOpPrcs) & vbNewLine & ex.Message & vbNewLine & mstrLastMessage
 			meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException

@@ -21,7 +21,7 @@ Friend Class UDIJobSum
     ''' </summary>
     Private mblnRetryDocument As Boolean
     ''' <summary>
-    ''' Set by the helper methods on most outcomes; Process does not clear it at the start.
+    ''' Set by the helper methods on most outcomes; Process clears it at the start.
     ''' </summary>
     Private meStatusCode As UDIToolkit.StatusCodes = UDIToolkit.StatusCodes.scNone
 
@@ -315,8 +315,7 @@ Friend Class UDIJobSum
             Return True
 
         Catch ex As Exception
-            ' Error stays False on this path; only the retry flag and the status code mark the
-            ' failure.
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding JobSum record" & vbCrLf & GetRecordDetail("JobSum.AddRecord", "Parsed from XML", IDEFJobSum) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException

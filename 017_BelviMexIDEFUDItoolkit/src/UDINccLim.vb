@@ -44,6 +44,7 @@ Friend Class UDINccLim
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing NccLim record!")
 
@@ -94,7 +95,7 @@ Friend Class UDINccLim
                 Else
                     mstrLastMessage = "Performing Update on NccLim record" : MergeRecords(IDEFNccLim, DBNccLim) : meStatusCode = UDIToolkit.StatusCodes.scNone : Process = UpdateRecord(EventLogger, Database, IDEFNccLim, DBNccLim, DBPartDat, DBTestDat, DBPartRev, DBPrcsDat, DBJobDat, DBPartLot, DBLimTyp, UpdateFields, DBUser)
                 End If
-            Case UDIToolkit.FindResults.FindException : mblnRetryDocument = True : Return (False)
+            Case UDIToolkit.FindResults.FindException : mblnRetryDocument = True : Process = False
             Case Else : mblnError = True : mblnRetryDocument = False : EventLogger.LogEvent(EventLogger.EventSeverity.Failure, "Unrecognized FindResult Processed!") : meStatusCode = UDIToolkit.StatusCodes.scFindRecordException : Process = False
         End Select
 
@@ -213,8 +214,9 @@ Friend Class UDINccLim
             EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Record successfully saved to NccLim table.")
             Return (True)
         Catch Ex As Exception
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding NccLim record" & vbNewLine & GetRecordDetail("NccLim.AddRecord", "Parsed from XML", IDEFNccLim) & vbNewLine & mstrLastMessage
+            mstrLastMessage = "Exception adding NccLim record" & vbNewLine & GetRecordDetail("NccLim.AddRecord", "Parsed from XML", IDEFNccLim) & vbNewLine & Ex.Message & vbNewLine & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return (False)
         End Try
@@ -364,11 +366,11 @@ Friend Class UDINccLim
         Dim datDefaultFromIDEF As DateTime = New DateTime(1969, 12, 31, 23, 59, 59)
 
         If (DateTime.Compare(value, datDefaultSQLServer) = 0) Then
-            Return False
+            Return True
         End If
 
         If (DateTime.Compare(value, datDefaultFromIDEF) = 0) Then
-            Return False
+            Return True
         End If
 
         If value.Year <= 1970 Then

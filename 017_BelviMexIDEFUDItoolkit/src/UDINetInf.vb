@@ -50,10 +50,11 @@ Class UDINetInf
     Friend Function Process(ByRef EventLogger As EventLogger, ByRef Database As BelviMex.Interop.quameTo.Database, ByRef IDEFNetInf As NetInf, _
     ByVal UpdateFields As Boolean, ByVal SubType As String, ByRef DBUser As EmplInf, ByVal Crtm As Date, ByVal Edtm As Date) As Boolean
 
-        ' Only these three fields are reset per call. StatusCode is set by whichever path runs.
+        ' These four fields are reset per call.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(EventLogger.EventSeverity.Information, "Processing NetInf record!")
 
@@ -158,7 +159,7 @@ Class UDINetInf
             ' retry flag. Error stays False on this path.
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
             ' This guards against a FindResults value this method does not handle. Such a value is
             ' logged as critical and not retried.
             Case Else
@@ -298,8 +299,9 @@ Class UDINetInf
             Return True
 
         Catch ex As Exception
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding NetInf record" & ControlChars.CrLf & GetRecordDetail("NetInf.AddRecord", "Parsed from XML", IDEFNetInf) & ControlChars.CrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding NetInf record" & ControlChars.CrLf & GetRecordDetail("NetInf.AddRecord", "Parsed from XML", IDEFNetInf) & ControlChars.CrLf & ex.Message & ControlChars.CrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -523,14 +525,14 @@ Class UDINetInf
         End If
     End Sub
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
-        ' Only the two exact instants below escape the year test. Any other date in or before 1970
-        ' counts as unset, so Process does not copy it. For example, 1970-01-01 gives True,
-        ' 1960-12-31 23:59:59 gives False, and 1971-03-01 gives False.
+        ' The two exact instants below and any other date in or before 1970 count as unset, so
+        ' Process does not copy them. For example, 1970-01-01 and 1960-12-31 23:59:59 give True,
+        ' and 1971-03-01 gives False.
         Dim datDate1969 As Date = #12/31/1960 11:59:59 PM#
         Dim datDate1970 As Date = #12/31/1969 11:59:59 PM#
 
-        If value = datDate1969 Then Return False
-        If value = datDate1970 Then Return False
+        If value = datDate1969 Then Return True
+        If value = datDate1970 Then Return True
 
         ' This covers every year up to and including 1970, not only a single sentinel.
         If value.Year <= 1970 Then Return True

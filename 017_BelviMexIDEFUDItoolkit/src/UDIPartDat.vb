@@ -51,6 +51,7 @@ Friend Class UDIPartDat
 		mblnError = False
 		mstrLastMessage = ""
 		mblnRetryDocument = False
+		meStatusCode = UDIToolkit.StatusCodes.scNone
 
 		EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Processing PartDat record!", False)
 
@@ -129,7 +130,7 @@ Friend Class UDIPartDat
 			' Status, message and retry reason come from FindRecord, and Error stays False.
 			Case UDIToolkit.FindResults.FindException
 				mblnRetryDocument = True
-				Return False
+				Process = False
 
 			Case Else
 				mblnError = True
@@ -259,8 +260,9 @@ Friend Class UDIPartDat
 			EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to PartDat table.", False)
 			Return True
 		Catch ex As Exception
+			mblnError = True
 			mblnRetryDocument = True
-			mstrLastMessage = "Exception adding PartDat record" & vbCrLf & GetRecordDetail("PartDat.AddRecord", "Parsed from XML", IDEFPartDat) & vbCrLf & mstrLastMessage
+			mstrLastMessage = "Exception adding PartDat record" & vbCrLf & GetRecordDetail("PartDat.AddRecord", "Parsed from XML", IDEFPartDat) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
 			meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
 			Return False
 		End Try
@@ -471,11 +473,11 @@ Friend Class UDIPartDat
 		Dim defaultDate2 As New Date(1969, 12, 31, 23, 59, 59)
 
 		If value = defaultDate Then
-			Return False
+			Return True
 		End If
 
 		If value = defaultDate2 Then
-			Return False
+			Return True
 		End If
 
 		If value.Year <= 1970 Then

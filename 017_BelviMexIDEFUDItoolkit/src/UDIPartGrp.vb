@@ -52,6 +52,7 @@ Friend Class UDIPartGrp
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing PartGrp record!", False)
         If (IDEFPartGrp Is Nothing) Then
             EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "PartGrp record not available", False)
@@ -111,7 +112,7 @@ Friend Class UDIPartGrp
 
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                Process = False
 
             Case Else
                 mblnError = True
@@ -215,9 +216,10 @@ Friend Class UDIPartGrp
             EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to PartGrp table.", False)
             Return True
         Catch ex As Exception
+            mblnError = True
             mblnRetryDocument = True
             mstrLastMessage = "Exception adding PartGrp record" & vbCrLf & _
-                Me.GetRecordDetail("PartGrp.AddRecord", "Parsed from XML", IDEFPartGrp) & vbCrLf & mstrLastMessage
+                Me.GetRecordDetail("PartGrp.AddRecord", "Parsed from XML", IDEFPartGrp) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -379,9 +381,9 @@ Friend Class UDIPartGrp
         Dim idefDefault As Date = New Date(1960, 12, 31, 23, 59, 59)
         Dim dbDefault As Date = New Date(1969, 12, 31, 23, 59, 59)
         If (value = (idefDefault)) Then
-            Return False
+            Return True
         ElseIf (value = (dbDefault)) Then
-            Return False
+            Return True
         Else
             Return value.Year <= 1970
         End If

@@ -55,10 +55,11 @@ Friend Class UDIPartSn
         Dim mtkFind As UDIToolkit.FindResults
 
         ' The outcome fields are cleared on every call because the same instance can process
-        ' several records in turn. StatusCode is not cleared here.
+        ' several records in turn. StatusCode is cleared too.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Processing PartSn record!")
 
@@ -99,7 +100,7 @@ Friend Class UDIPartSn
                 ' FindRecord has already set the message and status code, so only the retry flag
                 ' is raised here.
                 mblnRetryDocument = True
-                Return False
+                blnResult = False
             Case UDIToolkit.FindResults.MissingRequiredKey
                 mblnError = True
                 mstrLastMessage = "Missing Required Keys for PartSn record"
@@ -273,8 +274,9 @@ Friend Class UDIPartSn
             EventLogger.LogEvent(Diagnostics.EventLogger.EventSeverity.Information, "Record successfully saved to PartSn table.")
             Return True
         Catch ex As Exception
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding PartSn record" & vbCrLf & GetRecordDetail("PartSn.AddRecord", "Parsed from XML", IDEFPartSn) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding PartSn record" & vbCrLf & GetRecordDetail("PartSn.AddRecord", "Parsed from XML", IDEFPartSn) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -434,9 +436,8 @@ Friend Class UDIPartSn
     End Sub
 
     ''' <summary>
-    ''' Returns True, meaning "treat as unset", for any year up to 1970. The two end-of-year
-    ''' timestamps above are exceptions that return False, so they pass through as real dates. For
-    ''' example, 1970-01-01 gives True, while 1969-12-31 23:59:59 gives False.
+    ''' Returns True, meaning "treat as unset", for any year up to 1970 and for the two end-of-year
+    ''' timestamps below. For example, 1970-01-01 and 1969-12-31 23:59:59 give True.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
         Dim dt As Date = New DateTime(1960, 12, 31, 23, 59, 59)
@@ -444,10 +445,10 @@ Friend Class UDIPartSn
         '>>---be returned from an IDEF record
         Dim dt2 As Date = New DateTime(1969, 12, 31, 23, 59, 59)
         If value = dt Then
-            Return False
+            Return True
         End If
         If value = dt2 Then
-            Return False
+            Return True
         End If
         '<<---End of Deprecated Checks
         If value.Year <= 1970 Then Return True

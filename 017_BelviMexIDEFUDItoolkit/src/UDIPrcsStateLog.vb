@@ -54,11 +54,11 @@ Friend Class UDIPrcsStateLog
         Dim DBPrcsStateLog As quameTo.PrcsStateLog
         Dim eFindRecordResult As UDIToolkit.FindResults
 
-        ' Error, message and retry flag are cleared on every call. StatusCode is not cleared
-        ' here and keeps its last value until a later step sets it.
+        ' Error, message, retry flag and StatusCode are cleared on every call.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing PrcsStateLog record!")
 
@@ -140,7 +140,7 @@ Friend Class UDIPrcsStateLog
             ' False here, so callers see only RetryDocument True.
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                Process = False
 
             Case Else
                 mblnError = True
@@ -344,8 +344,9 @@ Friend Class UDIPrcsStateLog
             Return True
 
         Catch ex As System.Exception
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding PrcsStateLog record" & vbCrLf & GetRecordDetail("PrcsStateLog.AddRecord", "Parsed from XML", IDEFPrcsStateLog) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding PrcsStateLog record" & vbCrLf & GetRecordDetail("PrcsStateLog.AddRecord", "Parsed from XML", IDEFPrcsStateLog) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -580,9 +581,9 @@ Friend Class UDIPrcsStateLog
     End Sub
 
     ''' <summary>
-    ''' Years up to and including 1970 count as "no date", but two year-end sentinel values are
-    ''' real dates. For example, 1970-01-01 gives True, 1969-12-31 23:59:59 gives False,
-    ''' 1960-06-01 gives True and 1971-01-01 gives False.
+    ''' Years up to and including 1970 count as "no date", as do two year-end sentinel values.
+    ''' For example, 1970-01-01, 1969-12-31 23:59:59 and 1960-06-01 give True, and 1971-01-01
+    ''' gives False.
     ''' </summary>
     Private Function IsDefaultDate(ByVal value As System.DateTime) As Boolean
 
@@ -593,10 +594,10 @@ Friend Class UDIPrcsStateLog
         ignoredate2 = New DateTime(1969, 12, 31, 23, 59, 59)
 
         If value = ignoredate Then
-            Return False
+            Return True
         End If
         If value = ignoredate2 Then
-            Return False
+            Return True
         End If
         If value.Year <= 1970 Then
             Return True

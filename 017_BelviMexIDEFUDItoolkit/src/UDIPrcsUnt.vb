@@ -11,8 +11,9 @@ Friend Class UDIPrcsUnt
     Private meStatusCode As UDIToolkit.StatusCodes = UDIToolkit.StatusCodes.scNone
 
     ''' <summary>
-    ''' True for missing keys, failed inserts or edits, update exceptions and unrecognised find
-    ''' results. A record skipped because it came from another table does not set it.
+    ''' True for missing keys, failed inserts or edits, insert or update exceptions and
+    ''' unrecognised find results. A record skipped because it came from another table does not
+    ''' set it.
     ''' </summary>
     Friend ReadOnly Property [Error]() As Boolean
         Get
@@ -54,11 +55,11 @@ Friend Class UDIPrcsUnt
             ByVal Edtm As Date) As Boolean
 
         Dim DBPrcsUnt As BelviMex.Interop.quameTo.PrcsUnt
-        ' Error, message and retry state are reset for each record, and StatusCode is not reset
-        ' here.
+        ' Error, message, retry state and StatusCode are reset for each record.
         mblnError = False
         mstrLastMessage = ""
         mblnRetryDocument = False
+        meStatusCode = UDIToolkit.StatusCodes.scNone
 
         EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Processing PrcsUnt record!", False)
 
@@ -135,7 +136,7 @@ Friend Class UDIPrcsUnt
             ' treated as retryable but does not set Error.
             Case UDIToolkit.FindResults.FindException
                 mblnRetryDocument = True
-                Return False
+                Process = False
 
             ' Guards against a FindResults value that this Select does not handle, and that is
             ' treated as a non-retryable error.
@@ -279,8 +280,9 @@ Friend Class UDIPrcsUnt
             Return True
 
         Catch ex As Exception
+            mblnError = True
             mblnRetryDocument = True
-            mstrLastMessage = "Exception adding PrcsUnt record" & vbCrLf & GetRecordDetail("PrcsUnt.AddRecord", "Parsed from XML", IDEFPrcsUnt) & vbCrLf & mstrLastMessage
+            mstrLastMessage = "Exception adding PrcsUnt record" & vbCrLf & GetRecordDetail("PrcsUnt.AddRecord", "Parsed from XML", IDEFPrcsUnt) & vbCrLf & ex.Message & vbCrLf & mstrLastMessage
             meStatusCode = UDIToolkit.StatusCodes.scInsertRecordException
             Return False
         End Try
@@ -475,8 +477,8 @@ Friend Class UDIPrcsUnt
         Dim DefaultValue As Date = #12/31/1960 11:59:59 PM#
         Dim AlternateValue As Date = #12/31/1969 11:59:59 PM#
 
-        If DateTime.Compare(value, DefaultValue) = 0 Then Return False
-        If DateTime.Compare(value, AlternateValue) = 0 Then Return False
+        If DateTime.Compare(value, DefaultValue) = 0 Then Return True
+        If DateTime.Compare(value, AlternateValue) = 0 Then Return True
         Return (value.Year <= 1970)
 
     End Function

@@ -48,6 +48,7 @@ Partial Public Class UDIReader
                 ' Only the first matching row is read here, so a buffer of one is enough.
                 AccGrp.Buffer = 1
                 AccGrp.Trtm = lastDate
+                If PFVersion45() Then AccGrp.Trtm = AccGrp.Trtm.ToUniversalTime()
                 AccGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or _
                     quameTo.SQLFlagConstants.WhereEqual
                 If AccGrp.Find(moDatabase, 0) Then
@@ -117,7 +118,7 @@ Partial Public Class UDIReader
             End If
 
             AccGrp.FirstRec()
-            moStatusEngine.SetStatusMessage("Processing AccGrp table...")
+            If moStatusEngine Is Nothing = False Then moStatusEngine.SetStatusMessage("Processing AccGrp table...")
             Do
                 Dim logDate As DateTime ' Fix date comparision problem
                 ResetErrors()
@@ -258,6 +259,7 @@ Partial Public Class UDIReader
 
                 AccLink.Buffer = 1
                 AccLink.Trtm = lastDate
+                If PFVersion45() Then AccLink.Trtm = AccLink.Trtm.ToUniversalTime()
                 AccLink.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or _
                     quameTo.SQLFlagConstants.WhereEqual
                 If AccLink.Find(moDatabase, 0) Then
@@ -317,7 +319,7 @@ Partial Public Class UDIReader
             End If
 
             AccLink.FirstRec()
-            moStatusEngine.SetStatusMessage("Processing AccLink table...")
+            If moStatusEngine Is Nothing = False Then moStatusEngine.SetStatusMessage("Processing AccLink table...")
             Do
                 Dim logDate As DateTime ' Fix date comparision problem
                 ResetErrors()
@@ -443,6 +445,7 @@ Partial Public Class UDIReader
 
                 AccDat.Buffer = 1
                 AccDat.Trtm = lastDate
+                If PFVersion45() Then AccDat.Trtm = AccDat.Trtm.ToUniversalTime()
                 AccDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or _
                     quameTo.SQLFlagConstants.WhereEqual
                 If AccDat.Find(moDatabase, 0) Then
@@ -502,7 +505,7 @@ Partial Public Class UDIReader
             End If
 
             AccDat.FirstRec()
-            moStatusEngine.SetStatusMessage("Processing AccDat table...")
+            If moStatusEngine Is Nothing = False Then moStatusEngine.SetStatusMessage("Processing AccDat table...")
             Do
                 Dim logDate As DateTime ' Fix date comparision problem
                 ResetErrors()
@@ -628,6 +631,7 @@ Partial Public Class UDIReader
 
                 PartLot.Buffer = 1
                 PartLot.Trtm = lastDate
+                If PFVersion45() Then PartLot.Trtm = PartLot.Trtm.ToUniversalTime()
                 PartLot.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or _
                     quameTo.SQLFlagConstants.WhereEqual
                 If PartLot.Find(moDatabase, 0) Then
@@ -687,7 +691,7 @@ Partial Public Class UDIReader
             End If
 
             PartLot.FirstRec()
-            moStatusEngine.SetStatusMessage("Processing PartLot table...")
+            If moStatusEngine Is Nothing = False Then moStatusEngine.SetStatusMessage("Processing PartLot table...")
             Do
                 Dim logDate As DateTime ' Fix date comparision problem
                 ResetErrors()

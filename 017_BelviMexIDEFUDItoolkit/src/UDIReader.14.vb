@@ -65,6 +65,7 @@ Partial Public Class UDIReader
                 ' converted to local under PFVersion45, replaces the current time as the
                 ' start.
                 NetInf.Trtm = datStartTime
+                If PFVersion45() Then NetInf.Trtm = NetInf.Trtm.ToUniversalTime()
                 NetInf.TrtmFlag = iDA60.SQLFlagConstants.WhereEqual Or iDA60.SQLFlagConstants.WhereGreaterEqual
 
                 ' Find a record greater than Now.
@@ -140,7 +141,7 @@ Partial Public Class UDIReader
             NetInf.FirstRec()
 
             ' Cycle through newly found records.
-            moStatusEngine.SetStatusMessage("Processing NetInf table...")
+            If Not moStatusEngine Is Nothing Then moStatusEngine.SetStatusMessage("Processing NetInf table...")
 
             Dim datCheck As Date
             Dim datLock As Date
@@ -313,6 +314,7 @@ Partial Public Class UDIReader
                 ' Find a WkstInf transaction greater than "now".
                 WkstInf.Buffer = 1
                 WkstInf.Trtm = datStartTime
+                If PFVersion45() Then WkstInf.Trtm = WkstInf.Trtm.ToUniversalTime()
                 WkstInf.TrtmFlag = iDA60.SQLFlagConstants.WhereEqual Or iDA60.SQLFlagConstants.WhereGreaterEqual
 
                 ' Find a record greater than Now.
@@ -381,7 +383,7 @@ Partial Public Class UDIReader
             WkstInf.FirstRec()
 
             ' Cycle through newly found records.
-            moStatusEngine.SetStatusMessage("Processing WkstInf table...")
+            If Not moStatusEngine Is Nothing Then moStatusEngine.SetStatusMessage("Processing WkstInf table...")
 
             Dim datCheck As Date
             Dim datLock As Date
@@ -530,6 +532,7 @@ Partial Public Class UDIReader
                 ' Find a NccLim transaction greater than "now".
                 NccLim.Buffer = 1
                 NccLim.Trtm = datStartTime
+                If PFVersion45() Then NccLim.Trtm = NccLim.Trtm.ToUniversalTime()
                 NccLim.TrtmFlag = iDA60.SQLFlagConstants.WhereEqual Or iDA60.SQLFlagConstants.WhereGreaterEqual
 
                 ' Find a record greater than Now.
@@ -598,7 +601,7 @@ Partial Public Class UDIReader
             NccLim.FirstRec()
 
             ' Cycle through newly found records.
-            moStatusEngine.SetStatusMessage("Processing NccLim table...")
+            If Not moStatusEngine Is Nothing Then moStatusEngine.SetStatusMessage("Processing NccLim table...")
 
             Dim datCheck As Date
             Dim datLock As Date
@@ -748,6 +751,7 @@ Partial Public Class UDIReader
                 ' Find a PrcsStateDef transaction greater than "now".
                 PrcsStateDef.Buffer = 1
                 PrcsStateDef.Trtm = datStartTime
+                If PFVersion45() Then PrcsStateDef.Trtm = PrcsStateDef.Trtm.ToUniversalTime()
                 PrcsStateDef.TrtmFlag = iDA60.SQLFlagConstants.WhereEqual Or iDA60.SQLFlagConstants.WhereGreaterEqual
 
                 ' Find a record greater than Now.
@@ -816,7 +820,7 @@ Partial Public Class UDIReader
             PrcsStateDef.FirstRec()
 
             ' Cycle through newly found records.
-            moStatusEngine.SetStatusMessage("Processing PrcsStateDef table...")
+            If Not moStatusEngine Is Nothing Then moStatusEngine.SetStatusMessage("Processing PrcsStateDef table...")
 
             Dim datCheck As Date
             Dim datLock As Date

@@ -44,6 +44,7 @@ Partial Public Class UDIReader
                 Me.SetLastDate("PrcsStateLog", datPrevious)
                 PrcsStateLog.Buffer = 1
                 PrcsStateLog.Trtm = datPrevious
+                If Me.PFVersion45 Then PrcsStateLog.Trtm = PrcsStateLog.Trtm.ToUniversalTime
                 ' Looks up one record at or before Now. Its Trtm replaces Now, so the start point
                 ' comes from the database clock rather than this machine's clock.
                 PrcsStateLog.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or quameTo.SQLFlagConstants.WhereEqual Or quameTo.SQLFlagConstants.OrderByAscending
@@ -118,7 +119,7 @@ Partial Public Class UDIReader
 
             PrcsStateLog.FirstRec()
 
-            moStatusEngine.SetStatusMessage("Processing PrcsStateLog table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing PrcsStateLog table...")
 
             Do
                 'Reset all error related information.
@@ -262,6 +263,7 @@ Partial Public Class UDIReader
                 Me.SetLastDate("DetLim", datPrevious)
                 DetLim.Buffer = 1
                 DetLim.Trtm = datPrevious
+                If Me.PFVersion45 Then DetLim.Trtm = DetLim.Trtm.ToUniversalTime
                 DetLim.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or quameTo.SQLFlagConstants.WhereEqual Or quameTo.SQLFlagConstants.OrderByAscending
 
                 If DetLim.Find(moDatabase) Then
@@ -321,7 +323,7 @@ Partial Public Class UDIReader
 
             DetLim.FirstRec()
 
-            moStatusEngine.SetStatusMessage("Processing DetLim table...")
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing DetLim table...")
 
             Do
                 'Reset all error related information.

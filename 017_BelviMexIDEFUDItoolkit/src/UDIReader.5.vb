@@ -50,6 +50,7 @@ Partial Public Class UDIReader
                 ' enough.
                 UnitTyp.Buffer = 1
                 UnitTyp.Trtm = datLastDate
+                If Me.PFVersion45() = True Then UnitTyp.Trtm = UnitTyp.Trtm.ToUniversalTime
                 UnitTyp.TrtmFlag = CType(514, SQLFlagConstants)
 
                 If UnitTyp.Find(moDatabase, 0) = True Then
@@ -308,6 +309,7 @@ Partial Public Class UDIReader
                 SetLastDate("TestGrp", datLastDate)   'Save the last date for future ETS cycles
                 TestGrp.Buffer = 1
                 TestGrp.Trtm = datLastDate
+                If Me.PFVersion45() = True Then TestGrp.Trtm = TestGrp.Trtm.ToUniversalTime
                 TestGrp.TrtmFlag = CType(514, SQLFlagConstants)
 
                 If TestGrp.Find(moDatabase, 0) = True Then
@@ -544,6 +546,7 @@ Partial Public Class UDIReader
                 SetLastDate("ShftGrp", datLastDate)   'Save the last date for future ETS cycles
                 ShftGrp.Buffer = 1
                 ShftGrp.Trtm = datLastDate
+                If Me.PFVersion45() = True Then ShftGrp.Trtm = ShftGrp.Trtm.ToUniversalTime
                 ShftGrp.TrtmFlag = CType(514, SQLFlagConstants)
 
                 If ShftGrp.Find(moDatabase, 0) = True Then
@@ -778,6 +781,7 @@ Partial Public Class UDIReader
                 SetLastDate("ShftDat", datLastDate)   'Save the last date for future ETS cycles
                 ShftDat.Buffer = 1
                 ShftDat.Trtm = datLastDate
+                If Me.PFVersion45() = True Then ShftDat.Trtm = ShftDat.Trtm.ToUniversalTime
                 ShftDat.TrtmFlag = CType(514, SQLFlagConstants)
 
                 If ShftDat.Find(moDatabase, 0) = True Then

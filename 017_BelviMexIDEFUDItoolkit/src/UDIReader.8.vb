@@ -55,6 +55,7 @@ Partial Public Class UDIReader
                 ' Only one record is needed here, the one the LessThanEqual search returns first.
                 DefDat.Buffer = 1
                 DefDat.Trtm = datLastTrtm
+                If PFVersion45() Then DefDat.Trtm = DefDat.Trtm.ToUniversalTime()
                 DefDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual
                 If (DefDat.Find(moDatabase, 0)) Then
                     DefDat.FirstRec()
@@ -296,6 +297,7 @@ Partial Public Class UDIReader
 
                 JobDat.Buffer = 1
                 JobDat.Trtm = datLastTrtm
+                If PFVersion45() Then JobDat.Trtm = JobDat.Trtm.ToUniversalTime()
                 JobDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual
                 If (JobDat.Find(moDatabase, 0)) Then
                     JobDat.FirstRec()
@@ -502,6 +504,7 @@ Partial Public Class UDIReader
 
                 JobDsc.Buffer = 1
                 JobDsc.Trtm = datLastTrtm
+                If PFVersion45() Then JobDsc.Trtm = JobDsc.Trtm.ToUniversalTime()
                 JobDsc.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual
                 If (JobDsc.Find(moDatabase, 0)) Then
                     JobDsc.FirstRec()
@@ -708,6 +711,7 @@ Partial Public Class UDIReader
 
                 PartDat.Buffer = 1
                 PartDat.Trtm = datLastTrtm
+                If PFVersion45() Then PartDat.Trtm = PartDat.Trtm.ToUniversalTime()
                 PartDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual
                 If (PartDat.Find(moDatabase, 0)) Then
                     PartDat.FirstRec()

@@ -523,6 +523,9 @@ Partial Public Class UDIReader
             mblnVersionCalculated = True
             mblnPF45OrHigher = True
 
+        Finally
+            mrkKey.Close()
+
         End Try
         Return mblnPF45OrHigher
     End Function
