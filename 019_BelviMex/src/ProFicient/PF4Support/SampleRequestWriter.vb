@@ -42,6 +42,8 @@ Public Class SampleRequestWriter
 					Return "Invalid Database Object"
 				Case SampleRequestWriterErrorCodes.SGEC_NoConnection
 					Return "No Database Connection"
+				Case SampleRequestWriterErrorCodes.SGEC_LostConnection
+					Return "Lost Database Connection"
 				Case SampleRequestWriterErrorCodes.SGEC_NoPart
 					Return "No Part specified"
 				Case SampleRequestWriterErrorCodes.SGEC_MissingPart

@@ -63,6 +63,7 @@ Public Class Writer
                 Case StatusCodes.scNone : Return ("No Error Encountered" & strDetail)
                 Case StatusCodes.scNoDatabase : Return ("Invalid Database Object" & strDetail)
                 Case StatusCodes.scNoConnection : Return ("No Database Connection" & strDetail)
+                Case StatusCodes.scLostConnection : Return ("Lost Database Connection" & strDetail)
                 Case StatusCodes.scNameMissing : Return ("Event Name Missing" & strDetail)
                 Case StatusCodes.scPartDatNotFound : Return ("Part not found" & strDetail)
                 Case StatusCodes.scPrcsDatNotFound : Return ("Process not found" & strDetail)
@@ -437,7 +438,6 @@ Public Class Writer
 
         '' Get the Creation time...
         moEvntInf.Crtm = Now.ToUniversalTime
-        moEvntInf.CrtmFlag = quameTo.SQLFlagConstants.UpdateField
 
         '' Get the Edit times...
         moEvntInf.Edtm = Now.ToUniversalTime
@@ -449,6 +449,7 @@ Public Class Writer
             ' Crtm and Edtm default to the PC's current UTC time and are replaced only by caller
             ' values later than 1/1/1970.
             moEvntInf.Crtm = EventInformation.Crtm
+            moEvntInf.CrtmFlag = quameTo.SQLFlagConstants.UpdateField
         End If
         If EventInformation.Edtm > #1/1/1970# Then
             moEvntInf.Edtm = EventInformation.Edtm

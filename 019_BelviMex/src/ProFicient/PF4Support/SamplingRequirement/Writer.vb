@@ -127,6 +127,9 @@ Public Class Writer
                 Case StatusCodes.scNoConnection
                     Return "No Database Connection" & strDetails
 
+                Case StatusCodes.scLostConnection
+                    Return "Lost Database Connection" & strDetails
+
                 Case StatusCodes.scPartDatNotFound
                     Return "Part not found" & strDetails
 
@@ -453,13 +456,13 @@ Public Class Writer
         ' own times only when those are later than 1 January 1970, so a default DateTime of year 1
         ' falls back to now.
         moSmplReq.Crtm = Now.ToUniversalTime()
-        moSmplReq.CrtmFlag = SQLFlagConstants.UpdateField
 
         moSmplReq.Edtm = Now.ToUniversalTime()
         moSmplReq.EdtmFlag = SQLFlagConstants.UpdateField
 
         If SamplingRequirement.Crtm > #1/1/1970# Then
             moSmplReq.Crtm = SamplingRequirement.Crtm
+            moSmplReq.CrtmFlag = SQLFlagConstants.UpdateField
         End If
 
         If SamplingRequirement.Edtm > #1/1/1970# Then
