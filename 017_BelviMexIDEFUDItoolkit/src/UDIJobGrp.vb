@@ -461,13 +461,13 @@ Friend Class UDIJobGrp
     End Sub
 
     Private Function IsDefaultDate(ByVal value As Date) As Boolean
-        Dim blnDefaultDate1 As New Date(1960, 12, 31, 23, 59, 59)
-        Dim blnDefaultDate2 As New Date(1969, 12, 31, 23, 59, 59)
+        Dim datDefaultDate1 As New Date(1960, 12, 31, 23, 59, 59)
+        Dim datDefaultDate2 As New Date(1969, 12, 31, 23, 59, 59)
 
-        If value = blnDefaultDate1 Then
+        If value = datDefaultDate1 Then
             Return True
         End If
-        If value = blnDefaultDate2 Then
+        If value = datDefaultDate2 Then
             Return True
         End If
         If value.Year <= 1970 Then

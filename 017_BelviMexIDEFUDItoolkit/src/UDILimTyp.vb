@@ -919,13 +919,13 @@ Friend Class UDILimTyp
       ' checks for a default date
       ' or a date set to the iiabase default date
 
-      Dim Year_1970 As New Date(1960, 12, 31, 23, 59, 59)
+      Dim Year_1960 As New Date(1960, 12, 31, 23, 59, 59)
 
       ' alvilixDatabase Default Date
-      Dim Year_1970_DB As New Date(1969, 12, 31, 23, 59, 59)
+      Dim Year_1969_DB As New Date(1969, 12, 31, 23, 59, 59)
 
-      If value = Year_1970 Then Return True
-      If value = Year_1970_DB Then Return True
+      If value = Year_1960 Then Return True
+      If value = Year_1969_DB Then Return True
       If value.Year <= 1970 Then Return True
 
       Return False

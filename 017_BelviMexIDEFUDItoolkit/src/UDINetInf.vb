@@ -528,11 +528,11 @@ Class UDINetInf
         ' The two exact instants below and any other date in or before 1970 count as unset, so
         ' Process does not copy them. For example, 1970-01-01 and 1960-12-31 23:59:59 give True,
         ' and 1971-03-01 gives False.
-        Dim datDate1969 As Date = #12/31/1960 11:59:59 PM#
-        Dim datDate1970 As Date = #12/31/1969 11:59:59 PM#
+        Dim datDate1960 As Date = #12/31/1960 11:59:59 PM#
+        Dim datDate1969 As Date = #12/31/1969 11:59:59 PM#
 
+        If value = datDate1960 Then Return True
         If value = datDate1969 Then Return True
-        If value = datDate1970 Then Return True
 
         ' This covers every year up to and including 1970, not only a single sentinel.
         If value.Year <= 1970 Then Return True

@@ -276,11 +276,11 @@ Partial Public Class UDIToolkit
     ''' </summary>
     Private Function IsDefaultDate(value As DateTime) As Boolean
 
-        Dim dD1969 As New DateTime(1960, 12, 31, 23, 59, 59)
-        Dim dD1970 As New DateTime(1969, 12, 31, 23, 59, 59)
+        Dim dD1960 As New DateTime(1960, 12, 31, 23, 59, 59)
+        Dim dD1969 As New DateTime(1969, 12, 31, 23, 59, 59)
 
+        If value = dD1960 Then Return True
         If value = dD1969 Then Return True
-        If value = dD1970 Then Return True
         If value.Year <= 1970 Then Return True
 
         Return False
