@@ -75,7 +75,9 @@ Public Class Permissions
             astrPropogation = PropagationFlags.None
 
 
-            acessRule = New FileSystemAccessRule(account.ToString(), FileSystemRights.FullControl, structInheritance, astrPropogation, AccessControlType.Allow)
+            ' Every user may read and write the shared files (the settings store's local machine
+            ' files among them); Modify leaves changing access rules and ownership to administrators.
+            acessRule = New FileSystemAccessRule(account.ToString(), FileSystemRights.Modify, structInheritance, astrPropogation, AccessControlType.Allow)
 
 
             If Not Directory.Exists(FolderPath) Then Exit Sub
@@ -110,7 +112,7 @@ Public Class Permissions
         Try
             newid = New SecurityIdentifier(WellKnownSidType.WorldSid, Nothing)
             account = TryCast(newid.Translate(GetType(NTAccount)), NTAccount)
-            acessRule = New FileSystemAccessRule(account.ToString(), FileSystemRights.FullControl, InheritanceFlags.None, PropagationFlags.None, AccessControlType.Allow)
+            acessRule = New FileSystemAccessRule(account.ToString(), FileSystemRights.Modify, InheritanceFlags.None, PropagationFlags.None, AccessControlType.Allow)
             If Not File.Exists(FileName) Then Exit Sub
             pInfo = New FileInfo(FileName)
             pAcl = pInfo.GetAccessControl(AccessControlSections.Access)

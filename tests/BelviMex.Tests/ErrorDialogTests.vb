@@ -40,4 +40,30 @@ Public Class ErrorDialogTests
         Assert.True(bExpandedDetails)
         Assert.True(bReportFormOpened)
     End Sub
+
+    <Fact>
+    Public Sub IssueXmlKeepsItsTimesAndReadsTheOlderShortDates()
+        Dim oIssue As Issue = NewIssue()
+        oIssue.EditTime = New Date(2024, 5, 1, 13, 45, 10)
+        oIssue.CreateTime = New Date(2024, 4, 30, 8, 0, 0)
+        Dim oRead As Issue = NewIssue()
+        oRead.XML = oIssue.XML
+        Assert.Equal(New Date(2024, 5, 1, 13, 45, 10), oRead.EditTime)
+        Assert.Equal(New Date(2024, 4, 30, 8, 0, 0), oRead.CreateTime)
+
+        ' Written before: the date alone, in the writer's short format.
+        oRead.XML = "<ISSUE_DAT><F_EDTM>" & New Date(2024, 5, 1).ToShortDateString & "</F_EDTM></ISSUE_DAT>"
+        Assert.Equal(New Date(2024, 5, 1), oRead.EditTime)
+    End Sub
+
+    ' Issue's constructor asks Secur32 for the user's name, which is not to be had here; the
+    ' issue is made without it, with the parts its fields start with.
+    Private Shared Function NewIssue() As Issue
+        Dim oIssue As Issue = CType(System.Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(Issue)), Issue)
+        For Each strField As String In {"moErrorInfo", "moSystemInfo", "moProductInfo"}
+            Dim oField As System.Reflection.FieldInfo = GetType(Issue).GetField(strField, System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+            oField.SetValue(oIssue, Activator.CreateInstance(oField.FieldType, True))
+        Next
+        Return oIssue
+    End Function
 End Class

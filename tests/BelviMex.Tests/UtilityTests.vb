@@ -23,6 +23,15 @@ Public Class UtilityTests
         Finally
             IniFile.DeleteValue(HiveConstants.LocalMachine, "PATHS", "GraphicsFolder")
         End Try
+        ' Each unmapped placeholder reads its own PATHS value.
+        IniFile.SetValue(Of String)(HiveConstants.LocalMachine, "PATHS", "Local_NoMapped", "L:\Local")
+        IniFile.SetValue(Of String)(HiveConstants.LocalMachine, "PATHS", "Public_NoMapped", "P:\Public")
+        Try
+            Assert.Equal("P:\Public\a.ini", Tokens.Resolve("%PUBLIC_NO_MAPPED%\a.ini"))
+        Finally
+            IniFile.DeleteValue(HiveConstants.LocalMachine, "PATHS", "Local_NoMapped")
+            IniFile.DeleteValue(HiveConstants.LocalMachine, "PATHS", "Public_NoMapped")
+        End Try
         ' Expansion stops at the first placeholder it does not know.
         Assert.Equal("%FOO%\%APPDATA%", Tokens.Resolve("%FOO%\%APPDATA%"))
         Assert.Equal("50%", Tokens.Resolve("50%"))
@@ -75,5 +84,19 @@ Public Class UtilityTests
             Assert.Equal("127.0.0.1", strValue)
             Assert.Equal(strFolder, strReadFrom.TrimEnd("\"c, "/"c))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub InvariantNumbersReadBack()
+        Dim oConverter As New BelviMex.Globalization.Conversion.DataConverter
+        Dim oCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
+        Try
+            Dim strAmount As String = oConverter.GetInvariantNumericString(1234.5D)
+            Assert.Equal(1234.5D, CDec(oConverter.GetInvariantValueFromString(strAmount, TypeCode.Decimal)))
+            Assert.Equal(12.5D, CDec(oConverter.GetInvariantValueFromString("$12.50", TypeCode.Decimal)))
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
     End Sub
 End Class

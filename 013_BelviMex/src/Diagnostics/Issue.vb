@@ -247,14 +247,13 @@ Namespace Diagnostics
                 objBodyNode = objRootXMLNode.AppendChild(objXMLDocument.CreateElement("F_ISSUE"))
                 objBodyNode.InnerText = mintIssueID.ToString
                 objBodyNode = objRootXMLNode.AppendChild(objXMLDocument.CreateElement("F_EDTM")) 'String representation.
-                ' Only the date part is written, in the current culture's short format. The time
-                ' of day is lost on a round trip. The setter parses the text with the reading
-                ' machine's culture.
-                objBodyNode.InnerText = mdtEditTime.ToShortDateString
+                ' Date and time of day in the sortable form ("2024-05-01T13:45:10"), which reads
+                ' the same on any culture. The setter also reads the older short-date text.
+                objBodyNode.InnerText = mdtEditTime.ToString("s", System.Globalization.CultureInfo.InvariantCulture)
                 objBodyNode = objRootXMLNode.AppendChild(objXMLDocument.CreateElement("F_CRTM")) 'String representation.
-                objBodyNode.InnerText = mdtCreateTime.ToShortDateString
+                objBodyNode.InnerText = mdtCreateTime.ToString("s", System.Globalization.CultureInfo.InvariantCulture)
                 objBodyNode = objRootXMLNode.AppendChild(objXMLDocument.CreateElement("F_COTM")) 'String representation.
-                objBodyNode.InnerText = mdtCompletedTime.ToShortDateString
+                objBodyNode.InnerText = mdtCompletedTime.ToString("s", System.Globalization.CultureInfo.InvariantCulture)
                 objBodyNode = objRootXMLNode.AppendChild(objXMLDocument.CreateElement("F_EMAIL"))
                 objBodyNode.InnerText = mstrEmail
                 objBodyNode = objRootXMLNode.AppendChild(objXMLDocument.CreateElement("F_COMMENT"))
@@ -539,8 +538,12 @@ Namespace Diagnostics
             Dim objXMLNode As XmlNode = ParentNode.SelectSingleNode(XPath)
             If objXMLNode Is Nothing Then Return CDate("1/1/1970")
             ' The initial Now is never used. TryParse overwrites dtmValue whether or not it
-            ' succeeds.
+            ' succeeds. The sortable form the getter writes is read first; text written before
+            ' (a short date of the writer's culture) is read with this machine's culture.
             Dim dtmValue As Date = Now
+            If Date.TryParseExact(objXMLNode.InnerText, "s", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dtmValue) Then
+                Return dtmValue
+            End If
             If Date.TryParse(objXMLNode.InnerText, dtmValue) Then
                 Return dtmValue
             End If

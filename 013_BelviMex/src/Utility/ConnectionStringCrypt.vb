@@ -193,9 +193,10 @@ Namespace Utility
             Try
                 Dim builder As New OleDbConnectionStringBuilder(Value)
 
-                ' Check to see if the OleDB connection could contain sensitive information.
+                ' Check to see if the OleDB connection could contain sensitive information. The
+                ' password is in the string whatever Persist Security Info says.
                 Dim o As Object = builder("Password")
-                If builder.PersistSecurityInfo AndAlso o IsNot Nothing Then
+                If o IsNot Nothing Then
                     ' Perfrom CRYPT up of Password string.
                     Dim strDecryptedPwd As String = CType(builder("Password"), String)
 
@@ -235,9 +236,11 @@ Namespace Utility
             Try
                 Dim builder As New OleDbConnectionStringBuilder(Value)
 
-                ' Check to see if the OleDB connection could contain sensitive information.
+                ' Check to see if the OleDB connection could contain sensitive information. The
+                ' password is in the string whatever Persist Security Info says; a blank one is
+                ' left blank, as Encrypt does.
                 Dim o As Object = builder("Password")
-                If builder.PersistSecurityInfo AndAlso o IsNot Nothing Then
+                If o IsNot Nothing AndAlso CStr(o) <> "" Then
                     ' Perfrom CRYPT up of Password string.
                     Dim strEncryptedPwd As String = CType(builder("Password"), String)
                     strEncryptedPwd = dom.Encrypt(strEncryptedPwd)

@@ -71,6 +71,7 @@ Namespace Utility
             INI_PATHS_SERVICE_SharedFolder
             INI_PATHS_Local_NoMapped
             INI_PATHS_Shared_NoMapped
+            INI_PATHS_Public_NoMapped
         End Enum
 
         ''' <summary>
@@ -105,8 +106,8 @@ Namespace Utility
                 Case SpecialBelviMexFolders.INI_PATHS_EIS
                     strDefault = Path.Combine(strBase, "EIS")
                 Case Else
-                    ' The local and shared settings folders (service and unmapped ones alike)
-                    ' default to the folder the settings store writes to.
+                    ' The local, shared and public settings folders (service and unmapped ones
+                    ' alike) default to the folder the settings store writes to.
                     strDefault = Path.Combine(strBase, "Settings")
             End Select
 

@@ -383,7 +383,7 @@ Namespace Utility
                         StringToResolve = StringToResolve.Remove(TokenStart, TokenLength + 1)
                         StringToResolve = StringToResolve.Insert(TokenStart, ResolvedValue)
                     Case "%PUBLIC_NO_MAPPED%"
-                        ResolvedValue = SpecialFolder.Get(SpecialFolder.SpecialBelviMexFolders.INI_PATHS_Local_NoMapped)
+                        ResolvedValue = SpecialFolder.Get(SpecialFolder.SpecialBelviMexFolders.INI_PATHS_Public_NoMapped)
                         StringToResolve = StringToResolve.Remove(TokenStart, TokenLength + 1)
                         StringToResolve = StringToResolve.Insert(TokenStart, ResolvedValue)
                     Case Else

@@ -1091,9 +1091,9 @@ Public Class FormHandler
     End Enum
 
     ''' <summary>
-    ''' Normal and Double scale the current layout by 1 and 2; FullScreen scales to the working area
-    ''' and stores -1; None throws. The read below runs first and may write 1 into a SizeFactor of
-    ''' 0.
+    ''' Normal and Double scale the layout from the factor the form stores to 1 and 2 (a form with
+    ''' no factor, or at FullScreen's -1, is taken to be at 1); FullScreen scales to the working area
+    ''' and stores -1; None throws. The read below runs first and may write 1 into a SizeFactor of 0.
     ''' </summary>
     Public Shared Sub FormSizeFactorSet(ByVal FormToSize As System.Windows.Forms.Form, ByVal Factor As FactorType)
         If FormToSize Is Nothing Then
@@ -1107,11 +1107,11 @@ Public Class FormHandler
             Case FactorType.Normal
                 ' Set the size to 'regular' size
                 fNewBaseSize = 1.0!
-                SetFormSizeFactor(FormToSize, 1.0!)
+                SetFormSizeFactor(FormToSize, 1.0!, fCurrentBaseSize)
             Case FactorType.Double
                 ' Set the size to 'large' size
                 fNewBaseSize = 2.0!
-                SetFormSizeFactor(FormToSize, 2.0!)
+                SetFormSizeFactor(FormToSize, 2.0!, fCurrentBaseSize)
             Case FactorType.FullScreen
                 ' Set the size to 'full size' size
                 fNewBaseSize = CType(FactorType.FullScreen, Single)
@@ -1246,9 +1246,10 @@ Public Class FormHandler
 
     End Sub
 
-    Private Shared Sub SetFormSizeFactor(ByVal SizeFactorForm As System.Windows.Forms.Form, ByVal SizeFactor As Single)
+    Private Shared Sub SetFormSizeFactor(ByVal SizeFactorForm As System.Windows.Forms.Form, ByVal SizeFactor As Single, Optional ByVal CurrentSizeFactor As Single = 1.0!)
         ' Accepts 0 (full screen) or 1 to 2; anything else throws ArgumentOutOfRangeException.
-        ' Example: 1.5 turns a 600x400 form into 900x600 and an 8.25 pt font into about 12.4 pt.
+        ' Example: 1.5 turns a 600x400 form at factor 1 into 900x600 and an 8.25 pt font into
+        ' about 12.4 pt; at factor 2 the same form was 1200x800 and becomes 900x600.
         If SizeFactorForm Is Nothing Then
             Throw New System.ArgumentNullException("SizeFactorForm")
         End If
@@ -1269,17 +1270,18 @@ Public Class FormHandler
             ' Stop all layout activity
             SizeFactorForm.SuspendLayout()
 
-            ' Change the size factor
-            Dim oSizeFactor As New System.Drawing.SizeF(SizeFactor, SizeFactor)
-            ' Scale multiplies the current bounds, so repeated calls compound. Applying 2 to a
-            ' form already scaled by 2 makes it four times its size before the first call.
+            ' Change the size factor. Scale multiplies the current bounds, so the step is taken
+            ' from the factor the form is at (none known, or full screen, counts as 1).
+            Dim fStep As Single = SizeFactor
+            If CurrentSizeFactor > 0.0! Then fStep = SizeFactor / CurrentSizeFactor
+            Dim oSizeFactor As New System.Drawing.SizeF(fStep, fStep)
             SizeFactorForm.Scale(oSizeFactor)
 
             ' Set font on all tool strips
             Dim oControls As Control.ControlCollection = SizeFactorForm.Controls
             For i As Integer = 0 To oControls.Count - 1
                 Dim oControl As Control = oControls(i)
-                SetControlFont(oControl, SizeFactor)
+                SetControlFont(oControl, fStep)
             Next
 
             ' Re-enable all layout activity

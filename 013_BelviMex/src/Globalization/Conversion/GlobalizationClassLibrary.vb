@@ -517,7 +517,10 @@ Public Class DataConverter
 
     Private Function FixCurrency(ByVal Value As String) As String
         Dim CultureInfo As System.Globalization.CultureInfo = New System.Globalization.CultureInfo(Me.GetCurrentCultureName)
-        Dim strValue As String = FixDecimals(Value)
+        ' The currency symbol ("¤" from GetInvariantNumericString, or the culture's own) goes first,
+        ' since Val stops at the first character that is not part of a number.
+        Dim strValue As String = Value.Replace(System.Globalization.CultureInfo.InvariantCulture.NumberFormat.CurrencySymbol, "")
+        strValue = FixDecimals(strValue.Replace(CultureInfo.NumberFormat.CurrencySymbol, ""))
         ' Val and the invariant "g" format give a "."-based string, which can be in exponent form
         ' such as "1E+20". Val reads that form back.
         strValue = Val(strValue).ToString("g", System.Globalization.CultureInfo.InvariantCulture)
