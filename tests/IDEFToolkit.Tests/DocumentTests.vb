@@ -63,4 +63,21 @@ Public Class DocumentTests
         Assert.Empty(oDocument.SelectNodes("//*[@Prompt='Job number?' or @Prompt='Revision?']").Cast(Of Xml.XmlNode))
     End Sub
 
+    <Fact>
+    Public Sub PaddingAndMissingMeasurementsStayMissing()
+        Dim oSubgroup As New MDI.MDISubgroup
+        Dim oCharacteristic As MDI.MDICharacteristic = oSubgroup.Characteristics.Add("Group", "Diameter", MDI.MDIMeasurementTypes.Variable, "", "")
+        Dim oRow As MDI.MDIRow = oSubgroup.Rows.Add()
+        oRow.Measurements.Add(oCharacteristic, 10.5, "", 1)
+        oRow.Measurements.Add(oCharacteristic, 12.5, "", 3)
+        Assert.Null(oRow.Measurements.Item(2).Value)
+        oRow.Measurements.Item(1).Value = Nothing
+        Assert.Null(oRow.Measurements.Item(1).Value)
+
+        Dim oRead As New MDI.MDISubgroup
+        oRead.LoadXMLString(oSubgroup.GetXMLString)
+        Dim oMeasurements As MDI.MDIMeasurements = oRead.Rows.Item(1).Measurements
+        Assert.Equal({Nothing, Nothing, CType(12.5, Double?)}, oMeasurements.Cast(Of MDI.MDIMeasurement).Select(Function(m) m.Value).ToArray())
+    End Sub
+
 End Class

@@ -82,6 +82,20 @@ Public Class SubgroupTests
         Assert.Equal({"0=10.20", "1=10.10", "2=10.30"}, lstRows.ToArray())
     End Sub
 
+    <Fact>
+    Public Sub MissingMeasurementIsStoredAsZero()
+        Dim oDatabase As Database = Connect()
+        Dim oSubgroup As MDISubgroup = NewSubgroup()
+        oSubgroup.Rows.Item(1).Measurements.Item(1).Value = Nothing
+        Dim oWriter As New SubgroupWriter With {.Database = oDatabase}
+        Assert.True(oWriter.Save(oSubgroup), oWriter.ErrorDescription)
+
+        Dim oTests As New SgrpTst With {.Sgrp = CType(oWriter.SgrpInf, SgrpInf).Sgrp, .SgrpFlag = SQLFlagConstants.WhereEqual,
+                                        .Test = DiameterTest(oDatabase), .TestFlag = SQLFlagConstants.WhereEqual}
+        Assert.True(oTests.Find(oDatabase, 0))
+        Assert.Equal(0.0, oTests.Val)
+    End Sub
+
     Private Function DiameterTest(ByVal Database As Database) As Integer
         Dim oTest As New TestDat With {.Name = "Diameter", .NameFlag = SQLFlagConstants.WhereEqual}
         oTest.Find(Database, 0)

@@ -697,7 +697,7 @@ Public Class MDIMeasurement
   ''' Refers to MDICharacteristic.Index, not to a position in the characteristics collection.
   ''' </summary>
   Private mlngCharacteristicIndex As Long = 0
-  Private mdblValue As Double
+  Private mdblValue As Nullable(Of Double)
   Private mstrDefect As String = ""
   Private mlngSubtest As Long = 0
 

@@ -899,7 +899,7 @@ Namespace ProFicient.PF4Support
           End If
 
           objSgrpTst.Tsno = intCurrentPiece
-          objSgrpTst.Val = CurrentMeasurement.Value
+          objSgrpTst.Val = CurrentMeasurement.Value.GetValueOrDefault
           objSgrpTst.Sn = intSerialNumber
 
           ' Measurements are collected per characteristic for the current row so that repeats
