@@ -50,7 +50,7 @@ Partial Public Class UDIReader
                 AccGrp.Trtm = lastDate
                 If PFVersion45() Then AccGrp.Trtm = AccGrp.Trtm.ToUniversalTime()
                 AccGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or _
-                    quameTo.SQLFlagConstants.WhereEqual
+                    quameTo.SQLFlagConstants.WhereEqual Or quameTo.SQLFlagConstants.OrderByDescending
                 If AccGrp.Find(moDatabase, 0) Then
                     AccGrp.FirstRec()
                     lastDate = AccGrp.Trtm
@@ -86,16 +86,14 @@ Partial Public Class UDIReader
 
         Try
             AccGrp.Buffer = 30000
-            ' Example: with a saved last date of 10:00 local, the query is Trtm >= 10:00,
-            ' converted to UTC under PFVersion45. Greater-or-equal selects the records stamped
-            ' exactly at the saved time again. A pass stopped inside a group of equal times
-            ' therefore resumes without losing the rest of that group, and documents for records
-            ' already written at that time are produced again.
+            ' Example: with a saved last date of 10:00 local, the query is Trtm > 10:00,
+            ' converted to UTC under PFVersion45, oldest first. The saved time is always that of
+            ' a group of equal times written in full, so records at it are not read again.
             AccGrp.Trtm = lastDate
             If PFVersion45() Then
                 AccGrp.Trtm = AccGrp.Trtm.ToUniversalTime()
             End If
-            AccGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.WhereEqual
+            AccGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If Me.mintLoggingLevel >= 4 Then _
                 moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select AccGrp GE '" & AccGrp.Trtm.ToString & "'", False)
@@ -261,7 +259,7 @@ Partial Public Class UDIReader
                 AccLink.Trtm = lastDate
                 If PFVersion45() Then AccLink.Trtm = AccLink.Trtm.ToUniversalTime()
                 AccLink.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or _
-                    quameTo.SQLFlagConstants.WhereEqual
+                    quameTo.SQLFlagConstants.WhereEqual Or quameTo.SQLFlagConstants.OrderByDescending
                 If AccLink.Find(moDatabase, 0) Then
                     AccLink.FirstRec()
                     lastDate = AccLink.Trtm
@@ -293,13 +291,12 @@ Partial Public Class UDIReader
 
         Try
             AccLink.Buffer = 30000
-            ' Greater-or-equal re-reads records stamped exactly at the saved time, so a group
-            ' stopped midway is resumed in full.
+            ' Only times after the saved one, oldest first, as for AccGrp.
             AccLink.Trtm = lastDate
             If PFVersion45() Then
                 AccLink.Trtm = AccLink.Trtm.ToUniversalTime()
             End If
-            AccLink.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.WhereEqual
+            AccLink.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If Me.mintLoggingLevel >= 4 Then _
                 moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select AccLink GE '" & AccLink.Trtm.ToString & "'", False)
@@ -447,7 +444,7 @@ Partial Public Class UDIReader
                 AccDat.Trtm = lastDate
                 If PFVersion45() Then AccDat.Trtm = AccDat.Trtm.ToUniversalTime()
                 AccDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or _
-                    quameTo.SQLFlagConstants.WhereEqual
+                    quameTo.SQLFlagConstants.WhereEqual Or quameTo.SQLFlagConstants.OrderByDescending
                 If AccDat.Find(moDatabase, 0) Then
                     AccDat.FirstRec()
                     lastDate = AccDat.Trtm
@@ -479,13 +476,12 @@ Partial Public Class UDIReader
 
         Try
             AccDat.Buffer = 30000
-            ' Greater-or-equal re-reads records stamped exactly at the saved time, so a group
-            ' stopped midway is resumed in full.
+            ' Only times after the saved one, oldest first, as for AccGrp.
             AccDat.Trtm = lastDate
             If PFVersion45() Then
                 AccDat.Trtm = AccDat.Trtm.ToUniversalTime()
             End If
-            AccDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.WhereEqual
+            AccDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If Me.mintLoggingLevel >= 4 Then _
                 moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select AccDat GE '" & AccDat.Trtm.ToString & "'", False)
@@ -633,7 +629,7 @@ Partial Public Class UDIReader
                 PartLot.Trtm = lastDate
                 If PFVersion45() Then PartLot.Trtm = PartLot.Trtm.ToUniversalTime()
                 PartLot.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or _
-                    quameTo.SQLFlagConstants.WhereEqual
+                    quameTo.SQLFlagConstants.WhereEqual Or quameTo.SQLFlagConstants.OrderByDescending
                 If PartLot.Find(moDatabase, 0) Then
                     PartLot.FirstRec()
                     lastDate = PartLot.Trtm
@@ -665,13 +661,12 @@ Partial Public Class UDIReader
 
         Try
             PartLot.Buffer = 30000
-            ' Greater-or-equal re-reads records stamped exactly at the saved time, so a group
-            ' stopped midway is resumed in full.
+            ' Only times after the saved one, oldest first, as for AccGrp.
             PartLot.Trtm = lastDate
             If PFVersion45() Then
                 PartLot.Trtm = PartLot.Trtm.ToUniversalTime()
             End If
-            PartLot.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.WhereEqual
+            PartLot.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If Me.mintLoggingLevel >= 4 Then _
                 moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select PartLot GE '" & PartLot.Trtm.ToString & "'", False)

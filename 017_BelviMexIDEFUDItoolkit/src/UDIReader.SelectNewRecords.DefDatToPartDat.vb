@@ -52,11 +52,11 @@ Partial Public Class UDIReader
                 ' up, datLastTrtm stays Now and that becomes the start point.
                 SetLastDate("DefDat", datLastTrtm)
 
-                ' Only one record is needed here, the one the LessThanEqual search returns first.
+                ' Only one record is needed here: the newest at or before now.
                 DefDat.Buffer = 1
                 DefDat.Trtm = datLastTrtm
                 If PFVersion45() Then DefDat.Trtm = DefDat.Trtm.ToUniversalTime()
-                DefDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual
+                DefDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual Or quameTo.SQLFlagConstants.OrderByDescending
                 If (DefDat.Find(moDatabase, 0)) Then
                     DefDat.FirstRec()
                     datLastTrtm = DefDat.Trtm
@@ -90,12 +90,11 @@ Partial Public Class UDIReader
 
         ' Create xml document for each unprocessed DefDat transaction starting with the earliest
         Try
-            ' Obtain all records from this table which are greater than or equal to the transaction time from the database
+            ' Obtain all records from this table which are greater than the transaction time from the database
             DefDat.Buffer = 30000
-            ' The search is inclusive (GreaterThanEqual). Records whose Trtm equals the checkpoint
-            ' are selected again, so the last time group of a pass is exported again on the next
-            ' pass. For example, with a checkpoint of 10:05, a record at 10:05 already saved is
-            ' written a second time.
+            ' The search takes only times after the checkpoint, oldest first. The checkpoint is
+            ' saved only once every record of its time has been written, so a record at it
+            ' was exported already.
             DefDat.Trtm = datLastTrtm
 
             If PFVersion45() Then
@@ -104,7 +103,7 @@ Partial Public Class UDIReader
                 DefDat.Trtm = DefDat.Trtm.ToUniversalTime()
             End If
 
-            DefDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
+            DefDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
                 moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
@@ -298,7 +297,7 @@ Partial Public Class UDIReader
                 JobDat.Buffer = 1
                 JobDat.Trtm = datLastTrtm
                 If PFVersion45() Then JobDat.Trtm = JobDat.Trtm.ToUniversalTime()
-                JobDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual
+                JobDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual Or quameTo.SQLFlagConstants.OrderByDescending
                 If (JobDat.Find(moDatabase, 0)) Then
                     JobDat.FirstRec()
                     datLastTrtm = JobDat.Trtm
@@ -326,17 +325,16 @@ Partial Public Class UDIReader
 
         ' Create xml document for each unprocessed JobDat transaction starting with the earliest
         Try
-            ' Obtain all records from this table which are greater than or equal to the transaction time from the database
+            ' Obtain all records from this table which are greater than the transaction time from the database
             JobDat.Buffer = 30000
-            ' The inclusive search re-reads records at the checkpoint time, so the last exported
-            ' group repeats on the next pass.
+            ' Only times after the checkpoint, oldest first, as for DefDat.
             JobDat.Trtm = datLastTrtm
 
             If PFVersion45() Then
                 JobDat.Trtm = JobDat.Trtm.ToUniversalTime()
             End If
 
-            JobDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
+            JobDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
                 moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
@@ -505,7 +503,7 @@ Partial Public Class UDIReader
                 JobDsc.Buffer = 1
                 JobDsc.Trtm = datLastTrtm
                 If PFVersion45() Then JobDsc.Trtm = JobDsc.Trtm.ToUniversalTime()
-                JobDsc.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual
+                JobDsc.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual Or quameTo.SQLFlagConstants.OrderByDescending
                 If (JobDsc.Find(moDatabase, 0)) Then
                     JobDsc.FirstRec()
                     datLastTrtm = JobDsc.Trtm
@@ -533,17 +531,16 @@ Partial Public Class UDIReader
 
         ' Create xml document for each unprocessed JobDsc transaction starting with the earliest
         Try
-            ' Obtain all records from this table which are greater than or equal to the transaction time from the database
+            ' Obtain all records from this table which are greater than the transaction time from the database
             JobDsc.Buffer = 30000
-            ' The inclusive search re-reads records at the checkpoint time, so the last exported
-            ' group repeats on the next pass.
+            ' Only times after the checkpoint, oldest first, as for DefDat.
             JobDsc.Trtm = datLastTrtm
 
             If PFVersion45() Then
                 JobDsc.Trtm = JobDsc.Trtm.ToUniversalTime()
             End If
 
-            JobDsc.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
+            JobDsc.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
                 moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _
@@ -712,7 +709,7 @@ Partial Public Class UDIReader
                 PartDat.Buffer = 1
                 PartDat.Trtm = datLastTrtm
                 If PFVersion45() Then PartDat.Trtm = PartDat.Trtm.ToUniversalTime()
-                PartDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual
+                PartDat.TrtmFlag = quameTo.SQLFlagConstants.WhereLessEqual Or quameTo.SQLFlagConstants.OrderByDescending
                 If (PartDat.Find(moDatabase, 0)) Then
                     PartDat.FirstRec()
                     datLastTrtm = PartDat.Trtm
@@ -740,17 +737,16 @@ Partial Public Class UDIReader
 
         ' Create xml document for each unprocessed PartDat transaction starting with the earliest
         Try
-            ' Obtain all records from this table which are greater than or equal to the transaction time from the database
+            ' Obtain all records from this table which are greater than the transaction time from the database
             PartDat.Buffer = 30000
-            ' The inclusive search re-reads records at the checkpoint time, so the last exported
-            ' group repeats on the next pass.
+            ' Only times after the checkpoint, oldest first, as for DefDat.
             PartDat.Trtm = datLastTrtm
 
             If PFVersion45() Then
                 PartDat.Trtm = PartDat.Trtm.ToUniversalTime()
             End If
 
-            PartDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
+            PartDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
                 moEventLogger.LogEvent(EventLogger.EventSeverity.Information, _

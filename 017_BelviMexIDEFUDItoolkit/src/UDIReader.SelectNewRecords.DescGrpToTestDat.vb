@@ -127,8 +127,9 @@ Partial Public Class UDIReader
             ' skip or repeat records.
             If PFVersion45() Then DescGrp.Trtm = DescGrp.Trtm.ToUniversalTime
             ' GT excludes records stamped exactly at the saved time. That is why the saved time
-            ' may only advance after every record sharing one Trtm has been written.
-            DescGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
+            ' may only advance after every record sharing one Trtm has been written, and why the
+            ' records are taken oldest first.
+            DescGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
                 moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select DescGrp GE '" & DescGrp.Trtm.ToString & "'", False)
@@ -384,7 +385,7 @@ Partial Public Class UDIReader
             ' The saved time is local, so it is converted back to UTC for the query when
             ' PFVersion45 is true.
             If PFVersion45() Then DescDat.Trtm = DescDat.Trtm.ToUniversalTime
-            DescDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
+            DescDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
                 moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select DescDat GE '" & DescDat.Trtm.ToString & "'", False)
@@ -624,7 +625,7 @@ Partial Public Class UDIReader
             ' The saved time is local, so it is converted back to UTC for the query when
             ' PFVersion45 is true.
             If PFVersion45() Then DefGrp.Trtm = DefGrp.Trtm.ToUniversalTime
-            DefGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
+            DefGrp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
                 moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select DefGrp GE '" & DefGrp.Trtm.ToString & "'", False)
@@ -864,7 +865,7 @@ Partial Public Class UDIReader
             ' The saved time is local, so it is converted back to UTC for the query when
             ' PFVersion45 is true.
             If PFVersion45() Then TestDat.Trtm = TestDat.Trtm.ToUniversalTime
-            TestDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater
+            TestDat.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= EventLogger.EventSeverity.Information Then
                 moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select TestDat GE '" & TestDat.Trtm.ToString & "'", False)

@@ -109,10 +109,9 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             ' read. Dropping either conversion shifts the selection window by the UTC offset.
             If PFVersion45() Then JobOpDsc.Trtm = JobOpDsc.Trtm.ToUniversalTime()
 
-            ' Greater-or-equal selects records at exactly the checkpoint time again. The last
-            ' record written in an earlier pass is queued a second time. Records that share its
-            ' time but were not reached are not lost.
-            JobOpDsc.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
+            ' Only times after the checkpoint, oldest first. The checkpoint is saved only once
+            ' every record of its time has been written, so none of them is queued a second time.
+            JobOpDsc.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select JobOpDsc GE '" & JobOpDsc.Trtm.ToString & "'", False)
 
@@ -360,7 +359,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             ' record times are converted back below.
             If PFVersion45() Then PartRev.Trtm = PartRev.Trtm.ToUniversalTime()
 
-            PartRev.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
+            PartRev.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select PartRev GE '" & PartRev.Trtm.ToString & "'", False)
 
@@ -575,7 +574,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             ' record times are converted back below.
             If PFVersion45() Then LimTyp.Trtm = LimTyp.Trtm.ToUniversalTime()
 
-            LimTyp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
+            LimTyp.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select LimTyp GE '" & LimTyp.Trtm.ToString & "'", False)
 
@@ -790,7 +789,7 @@ Private Function SelectNewRecords(ByVal JobOpDsc As quameTo.JobOpDsc) As Boolean
             ' record times are converted back below.
             If PFVersion45() Then SpecLim.Trtm = SpecLim.Trtm.ToUniversalTime()
 
-            SpecLim.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
+            SpecLim.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select SpecLim GE '" & SpecLim.Trtm.ToString & "'", False)
 

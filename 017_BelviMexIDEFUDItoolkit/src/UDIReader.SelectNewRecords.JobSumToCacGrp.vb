@@ -55,7 +55,7 @@ Partial Public Class UDIReader
                 ' below fails or throws.
                 SetLastDate("JobSum", datSTART)
                 ' A one-record backward search for the latest Trtm at or before now. The first
-                ' pass then begins with the most recent existing record.
+                ' pass then begins after the most recent existing record.
                 moTable.Buffer = 1
                 moTable.Trtm = datSTART
                 If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
@@ -104,7 +104,7 @@ Partial Public Class UDIReader
             moTable.Buffer = 30000
             moTable.Trtm = datSTART
             If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
-            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereGreaterEqual Or _
+            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereGreater Or _
                                BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
             If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select JobSum GE '" & CType(moTable.Trtm, Object).ToString() & "'", False)
             If Not CType(moTable, BelviMex.Interop.quameTo._JobSum).Find(moDatabase, 0) Then
@@ -150,8 +150,8 @@ Partial Public Class UDIReader
                     ' stored. The first group is never stored here because datTRTMLast is
                     ' still the default. Example: records at 10:00, 10:00 and 10:05 store
                     ' 10:00 when the 10:05 record arrives, and 10:05 after the loop. The query
-                    ' is greater-or-equal, so a restart reads the records at the stored time
-                    ' again.
+                    ' takes only later times, so the records at the stored time, all written,
+                    ' are not read again.
                     If Not IsDefaultDate(datTRTMLast) Then SetLastDate("JobSum", datSTART)
                     datTRTMLast = moTable.Trtm
                 End If
@@ -319,7 +319,7 @@ Partial Public Class UDIReader
             moTable.Buffer = 30000
             moTable.Trtm = datSTART
             If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
-            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereGreaterEqual Or _
+            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereGreater Or _
                                BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
             If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select DefOpp GE '" & CType(moTable.Trtm, Object).ToString() & "'", False)
             If Not CType(moTable, BelviMex.Interop.quameTo._DefOpp).Find(moDatabase, 0) Then
@@ -356,8 +356,8 @@ Partial Public Class UDIReader
                         'state table.
                         Exit Do
                     End If
-                    ' Stores the time of the last fully saved group. The greater-or-equal
-                    ' query re-reads records at that time after a restart.
+                    ' Stores the time of the last fully saved group. The query takes only
+                    ' later times, so its records are not read again.
                     If Not IsDefaultDate(datTRTMLast) Then SetLastDate("DefOpp", datSTART)
                     datTRTMLast = moTable.Trtm
                 End If
@@ -513,7 +513,7 @@ Partial Public Class UDIReader
             moTable.Buffer = 30000
             moTable.Trtm = datSTART
             If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
-            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereGreaterEqual Or _
+            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereGreater Or _
                                BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
             If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select PartSn GE '" & CType(moTable.Trtm, Object).ToString() & "'", False)
             If Not CType(moTable, BelviMex.Interop.quameTo._PartSn).Find(moDatabase, 0) Then
@@ -550,8 +550,8 @@ Partial Public Class UDIReader
                         'state table.
                         Exit Do
                     End If
-                    ' Stores the time of the last fully saved group. The greater-or-equal
-                    ' query re-reads records at that time after a restart.
+                    ' Stores the time of the last fully saved group. The query takes only
+                    ' later times, so its records are not read again.
                     If Not IsDefaultDate(datTRTMLast) Then SetLastDate("PartSn", datSTART)
                     datTRTMLast = moTable.Trtm
                 End If
@@ -707,7 +707,7 @@ Partial Public Class UDIReader
             moTable.Buffer = 30000
             moTable.Trtm = datSTART
             If PFVersion45() Then moTable.Trtm = moTable.Trtm.ToUniversalTime()
-            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereGreaterEqual Or _
+            moTable.TrtmFlag = BelviMex.Interop.quameTo.SQLFlagConstants.WhereGreater Or _
                                BelviMex.Interop.quameTo.SQLFlagConstants.OrderByAscending
             If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select CacGrp GE '" & CType(moTable.Trtm, Object).ToString() & "'", False)
             If Not CType(moTable, BelviMex.Interop.quameTo._CacGrp).Find(moDatabase, 0) Then
@@ -744,8 +744,8 @@ Partial Public Class UDIReader
                         'state table.
                         Exit Do
                     End If
-                    ' Stores the time of the last fully saved group. The greater-or-equal
-                    ' query re-reads records at that time after a restart.
+                    ' Stores the time of the last fully saved group. The query takes only
+                    ' later times, so its records are not read again.
                     If Not IsDefaultDate(datTRTMLast) Then SetLastDate("CacGrp", datSTART)
                     datTRTMLast = moTable.Trtm
                 End If

@@ -78,14 +78,14 @@ Partial Public Class UDIReader
                 ' from this time rather than running the first-run lookup again.
                 SetLastDate("LotSum", datStart)
 
-                ' find oldest record from current time
+                ' find newest record at or before current time
                 LotSum.Buffer = 1
                 ' Only one row is needed here: its transaction time becomes the start point.
                 LotSum.Trtm = datStart
                 If PFVersion45() Then LotSum.Trtm = LotSum.Trtm.ToUniversalTime()
                 ' At or before now. The main query is strictly greater than, so the row found
                 ' here is not exported; only later rows are.
-                LotSum.TrtmFlag = SQLFlagConstants.WhereLessEqual
+                LotSum.TrtmFlag = SQLFlagConstants.WhereLessEqual Or SQLFlagConstants.OrderByDescending
 
                 ' find first lower record
                 If LotSum.Find(moDatabase, 0) Then
@@ -166,7 +166,7 @@ Partial Public Class UDIReader
             If PFVersion45() Then LotSum.Trtm = LotSum.Trtm.ToUniversalTime()
 
             ' query for records after start time
-            LotSum.TrtmFlag = SQLFlagConstants.WhereGreater
+            LotSum.TrtmFlag = SQLFlagConstants.WhereGreater Or SQLFlagConstants.OrderByAscending
 
             ' logging
             If mintLoggingLevel >= 4 Then
@@ -439,12 +439,12 @@ Partial Public Class UDIReader
                 ' start point.
                 SetLastDate("JobOp", datStart)
 
-                ' find oldest record from current time
+                ' find newest record at or before current time
                 JobOp.Buffer = 1
                 JobOp.Trtm = datStart
                 If PFVersion45() Then JobOp.Trtm = JobOp.Trtm.ToUniversalTime()
                 ' The single row at or before now sets the start; it is not itself exported.
-                JobOp.TrtmFlag = SQLFlagConstants.WhereLessEqual
+                JobOp.TrtmFlag = SQLFlagConstants.WhereLessEqual Or SQLFlagConstants.OrderByDescending
 
                 ' find first lower record
                 If JobOp.Find(moDatabase, 0) Then
@@ -521,7 +521,7 @@ Partial Public Class UDIReader
             If PFVersion45() Then JobOp.Trtm = JobOp.Trtm.ToUniversalTime()
 
             ' query for records after start time
-            JobOp.TrtmFlag = SQLFlagConstants.WhereGreater
+            JobOp.TrtmFlag = SQLFlagConstants.WhereGreater Or SQLFlagConstants.OrderByAscending
 
             ' logging
             If mintLoggingLevel >= 4 Then
@@ -775,12 +775,12 @@ Partial Public Class UDIReader
                 ' Saved before the lookup so a failure below still leaves a start point.
                 SetLastDate("JobOpPrcs", datStart)
 
-                ' find oldest record from current time
+                ' find newest record at or before current time
                 JobOpPrcs.Buffer = 1
                 JobOpPrcs.Trtm = datStart
                 If PFVersion45() Then JobOpPrcs.Trtm = JobOpPrcs.Trtm.ToUniversalTime()
                 ' The single row at or before now sets the start; it is not itself exported.
-                JobOpPrcs.TrtmFlag = SQLFlagConstants.WhereLessEqual
+                JobOpPrcs.TrtmFlag = SQLFlagConstants.WhereLessEqual Or SQLFlagConstants.OrderByDescending
 
                 ' find first lower record
                 If JobOpPrcs.Find(moDatabase, 0) Then
@@ -856,7 +856,7 @@ Partial Public Class UDIReader
             If PFVersion45() Then JobOpPrcs.Trtm = JobOpPrcs.Trtm.ToUniversalTime()
 
             ' query for records after start time
-            JobOpPrcs.TrtmFlag = SQLFlagConstants.WhereGreater
+            JobOpPrcs.TrtmFlag = SQLFlagConstants.WhereGreater Or SQLFlagConstants.OrderByAscending
 
             ' logging
             If mintLoggingLevel >= 4 Then
@@ -1109,12 +1109,12 @@ Partial Public Class UDIReader
                 ' Saved before the lookup so a failure below still leaves a start point.
                 SetLastDate("JobOpLot", datStart)
 
-                ' find oldest record from current time
+                ' find newest record at or before current time
                 JobOpLot.Buffer = 1
                 JobOpLot.Trtm = datStart
                 If PFVersion45() Then JobOpLot.Trtm = JobOpLot.Trtm.ToUniversalTime()
                 ' The single row at or before now sets the start; it is not itself exported.
-                JobOpLot.TrtmFlag = SQLFlagConstants.WhereLessEqual
+                JobOpLot.TrtmFlag = SQLFlagConstants.WhereLessEqual Or SQLFlagConstants.OrderByDescending
 
                 ' find first lower record
                 If JobOpLot.Find(moDatabase, 0) Then
@@ -1190,7 +1190,7 @@ Partial Public Class UDIReader
             If PFVersion45() Then JobOpLot.Trtm = JobOpLot.Trtm.ToUniversalTime()
 
             ' query for records after start time
-            JobOpLot.TrtmFlag = SQLFlagConstants.WhereGreater
+            JobOpLot.TrtmFlag = SQLFlagConstants.WhereGreater Or SQLFlagConstants.OrderByAscending
 
             ' logging
             If mintLoggingLevel >= 4 Then

@@ -112,9 +112,9 @@ Partial Public Class UDIReader
             ' Convert back to UTC
             If PFVersion45() Then NetInf.Trtm = NetInf.Trtm.ToUniversalTime()
 
-            ' GT Or EQ selects times at or after the checkpoint, so records stamped exactly at
-            ' the saved time are selected again on the next pass.
-            NetInf.TrtmFlag = iDA60.SQLFlagConstants.WhereGreater Or iDA60.SQLFlagConstants.WhereEqual
+            ' Only times after the checkpoint, oldest first: the checkpoint is saved only when
+            ' every record of its time has been written, and the loop relies on ascending times.
+            NetInf.TrtmFlag = iDA60.SQLFlagConstants.WhereGreater Or iDA60.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= 4 Then
                 moEventLogger.LogEvent(EventSeverity.Information, "Select NetInf GE '" & NetInf.Trtm.ToString() & "'", False)
@@ -357,9 +357,8 @@ Partial Public Class UDIReader
             ' Convert back to UTC
             If PFVersion45() Then WkstInf.Trtm = WkstInf.Trtm.ToUniversalTime()
 
-            ' GT Or EQ selects times at or after the checkpoint, so WkstInf records at the
-            ' saved time are selected again.
-            WkstInf.TrtmFlag = iDA60.SQLFlagConstants.WhereGreater Or iDA60.SQLFlagConstants.WhereEqual
+            ' Only times after the checkpoint, oldest first, as for NetInf.
+            WkstInf.TrtmFlag = iDA60.SQLFlagConstants.WhereGreater Or iDA60.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= 4 Then
                 moEventLogger.LogEvent(EventSeverity.Information, "Select WkstInf GE '" & WkstInf.Trtm.ToString() & "'", False)
@@ -575,9 +574,8 @@ Partial Public Class UDIReader
             ' Convert back to UTC
             If PFVersion45() Then NccLim.Trtm = NccLim.Trtm.ToUniversalTime()
 
-            ' GT Or EQ selects times at or after the checkpoint, so NccLim records at the
-            ' saved time are selected again.
-            NccLim.TrtmFlag = iDA60.SQLFlagConstants.WhereGreater Or iDA60.SQLFlagConstants.WhereEqual
+            ' Only times after the checkpoint, oldest first, as for NetInf.
+            NccLim.TrtmFlag = iDA60.SQLFlagConstants.WhereGreater Or iDA60.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= 4 Then
                 moEventLogger.LogEvent(EventSeverity.Information, "Select NccLim GE '" & NccLim.Trtm.ToString() & "'", False)
@@ -794,9 +792,8 @@ Partial Public Class UDIReader
             ' Convert back to UTC
             If PFVersion45() Then PrcsStateDef.Trtm = PrcsStateDef.Trtm.ToUniversalTime()
 
-            ' GT Or EQ selects times at or after the checkpoint, so PrcsStateDef records at
-            ' the saved time are selected again.
-            PrcsStateDef.TrtmFlag = iDA60.SQLFlagConstants.WhereGreater Or iDA60.SQLFlagConstants.WhereEqual
+            ' Only times after the checkpoint, oldest first, as for NetInf.
+            PrcsStateDef.TrtmFlag = iDA60.SQLFlagConstants.WhereGreater Or iDA60.SQLFlagConstants.OrderByAscending
 
             If mintLoggingLevel >= 4 Then
                 moEventLogger.LogEvent(EventSeverity.Information, "Select PrcsStateDef GE '" & PrcsStateDef.Trtm.ToString() & "'", False)

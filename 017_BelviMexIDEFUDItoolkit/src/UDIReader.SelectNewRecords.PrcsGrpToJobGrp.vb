@@ -125,9 +125,8 @@ Partial Public Class UDIReader
          ' whole table and going through all the current records
          '
          PrcsGrp.Buffer = 30000
-         ' The query is inclusive, so records stamped exactly at the checkpoint are selected
-         ' again. Records that share one Trtm are then not missed when only some of them were
-         ' saved, but the ones already saved are written again.
+         ' Only times after the checkpoint, oldest first. The checkpoint is saved only once
+         ' every record of its Trtm has been written, so none of them is written again.
          PrcsGrp.Trtm = datLastTransaction
          ' since the connection is set to UTC
          If PFVersion45() Then
@@ -136,7 +135,7 @@ Partial Public Class UDIReader
             ' local, so 16:00 in a UTC+2 zone becomes 14:00.
             PrcsGrp.Trtm = PrcsGrp.Trtm.ToUniversalTime()
          End If
-         PrcsGrp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
+         PrcsGrp.TrtmFlag = SQLFlagConstants.WhereGreater Or SQLFlagConstants.OrderByAscending
 
          If (mintLoggingLevel >= 4) Then
             moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Select PrcsGrp GE '" + PrcsGrp.Trtm.ToString() + "'", False)
@@ -415,14 +414,13 @@ Partial Public Class UDIReader
          ' whole table and going through all the current records
          '
          PartGrp.Buffer = 30000
-         ' Inclusive query: records at exactly the checkpoint time are read again, so none sharing
-         ' that Trtm are missed.
+         ' Only times after the checkpoint, oldest first, as for PrcsGrp.
          PartGrp.Trtm = datLastTransaction
          ' since the connection is set to UTC
          If PFVersion45() Then
             PartGrp.Trtm = PartGrp.Trtm.ToUniversalTime()
          End If
-         PartGrp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
+         PartGrp.TrtmFlag = SQLFlagConstants.WhereGreater Or SQLFlagConstants.OrderByAscending
 
          If (mintLoggingLevel >= 4) Then
             moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Select PartGrp GE '" + PartGrp.Trtm.ToString() + "'", False)
@@ -671,14 +669,13 @@ Partial Public Class UDIReader
          ' whole table and going through all the current records
          '
          MeasTyp.Buffer = 30000
-         ' Inclusive query: records at exactly the checkpoint time are read again, so none sharing
-         ' that Trtm are missed.
+         ' Only times after the checkpoint, oldest first, as for PrcsGrp.
          MeasTyp.Trtm = datLastTransaction
          ' since the connection is set to UTC
          If PFVersion45() Then
             MeasTyp.Trtm = MeasTyp.Trtm.ToUniversalTime()
          End If
-         MeasTyp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
+         MeasTyp.TrtmFlag = SQLFlagConstants.WhereGreater Or SQLFlagConstants.OrderByAscending
 
          If (mintLoggingLevel >= 4) Then
             moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Select MeasTyp GE '" + MeasTyp.Trtm.ToString() + "'", False)
@@ -927,14 +924,13 @@ Partial Public Class UDIReader
          ' whole table and going through all the current records
          '
          JobGrp.Buffer = 30000
-         ' Inclusive query: records at exactly the checkpoint time are read again, so none sharing
-         ' that Trtm are missed.
+         ' Only times after the checkpoint, oldest first, as for PrcsGrp.
          JobGrp.Trtm = datLastTransaction
          ' since the connection is set to UTC
          If PFVersion45() Then
             JobGrp.Trtm = JobGrp.Trtm.ToUniversalTime()
          End If
-         JobGrp.TrtmFlag = SQLFlagConstants.WhereGreaterEqual
+         JobGrp.TrtmFlag = SQLFlagConstants.WhereGreater Or SQLFlagConstants.OrderByAscending
 
          If (mintLoggingLevel >= 4) Then
             moEventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, "Select JobGrp GE '" + JobGrp.Trtm.ToString() + "'", False)

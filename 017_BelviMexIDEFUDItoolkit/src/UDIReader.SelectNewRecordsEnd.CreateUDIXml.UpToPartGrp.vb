@@ -14,7 +14,7 @@ Partial Public Class UDIReader
 
 #Region "Polling SELECT Functions (All Tables)"
     ''' <summary>
-    ''' Polls PrcsStateLog for records at or after the saved last date and writes one UDI document
+    ''' Polls PrcsStateLog for records after the saved last date and writes one UDI document
     ''' per record. Returns True when there is nothing to do or the table is switched off. Returns
     ''' False on any failure and leaves the last date where it was, so the same records are read
     ''' again on the next poll.
@@ -45,9 +45,9 @@ Partial Public Class UDIReader
                 PrcsStateLog.Buffer = 1
                 PrcsStateLog.Trtm = datPrevious
                 If Me.PFVersion45 Then PrcsStateLog.Trtm = PrcsStateLog.Trtm.ToUniversalTime
-                ' Looks up one record at or before Now. Its Trtm replaces Now, so the start point
-                ' comes from the database clock rather than this machine's clock.
-                PrcsStateLog.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or quameTo.SQLFlagConstants.WhereEqual Or quameTo.SQLFlagConstants.OrderByAscending
+                ' Looks up the newest record at or before Now. Its Trtm replaces Now, so the start
+                ' point comes from the database clock rather than this machine's clock.
+                PrcsStateLog.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or quameTo.SQLFlagConstants.WhereEqual Or quameTo.SQLFlagConstants.OrderByDescending
 
                 If PrcsStateLog.Find(moDatabase) Then
                     PrcsStateLog.FirstRec()
@@ -73,8 +73,8 @@ Partial Public Class UDIReader
                 ' saved from above.
                 If Me.IsDefaultDate(datPrevious) Then Return True
 
-                ' After startup the code falls through to the normal query. That query starts at
-                ' this same time and is inclusive, so the record just found is selected too.
+                ' After startup the code falls through to the normal query. That query takes only
+                ' later times, so the record just found is not selected.
                 Me.SetLastDate("PrcsStateLog", datPrevious)
 
             Catch ex As Exception
@@ -98,9 +98,9 @@ Partial Public Class UDIReader
             ' stored time, or the window would shift by the UTC offset. For example, at UTC+2 a
             ' local 10:00 is queried as 08:00.
             If Me.PFVersion45 Then PrcsStateLog.Trtm = PrcsStateLog.Trtm.ToUniversalTime
-            ' The query is inclusive, so records whose time equals the saved last date are
-            ' selected again on the next poll.
-            PrcsStateLog.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
+            ' Only times after the saved last date, oldest first. The date is saved only once
+            ' every record of its time has been written, so none of them is selected again.
+            PrcsStateLog.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
             If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select PrcsStateLog GE '" & PrcsStateLog.Trtm.ToString() & "'")
             If Not PrcsStateLog.Find(moDatabase) Then
                 If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query PrcsStateLog Transaction time GE '" & datPrevious.ToString() & "' returned no results.")
@@ -264,7 +264,7 @@ Partial Public Class UDIReader
                 DetLim.Buffer = 1
                 DetLim.Trtm = datPrevious
                 If Me.PFVersion45 Then DetLim.Trtm = DetLim.Trtm.ToUniversalTime
-                DetLim.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or quameTo.SQLFlagConstants.WhereEqual Or quameTo.SQLFlagConstants.OrderByAscending
+                DetLim.TrtmFlag = quameTo.SQLFlagConstants.WhereLess Or quameTo.SQLFlagConstants.WhereEqual Or quameTo.SQLFlagConstants.OrderByDescending
 
                 If DetLim.Find(moDatabase) Then
                     DetLim.FirstRec()
@@ -305,7 +305,7 @@ Partial Public Class UDIReader
             ' Same stored-time conversion as for PrcsStateLog. Dropping it shifts the query window
             ' by the UTC offset.
             If Me.PFVersion45 Then DetLim.Trtm = DetLim.Trtm.ToUniversalTime
-            DetLim.TrtmFlag = quameTo.SQLFlagConstants.WhereGreaterEqual
+            DetLim.TrtmFlag = quameTo.SQLFlagConstants.WhereGreater Or quameTo.SQLFlagConstants.OrderByAscending
             If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Select DetLim GE '" & DetLim.Trtm.ToString() & "'")
             If Not DetLim.Find(moDatabase) Then
                 If mintLoggingLevel >= 4 Then moEventLogger.LogEvent(EventLogger.EventSeverity.Information, "Query DetLim Transaction time GE '" & datPrevious.ToString() & "' returned no results.")

@@ -163,6 +163,57 @@ Public Class UDIExportTests
     End Sub
 
     <Fact>
+    Public Sub CreateUDIXml_ForProcessState_DoesNotSendTheLastExportedRowAgain()
+        AddRow(New quameTo.PrcsStateDef, "Running", 5)
+        Assert.Equal("PrcsStateDef", SubTypes(Export(ProcessState:=True)))
+        ' The saved time is that of the last row sent: the next pass finds nothing new.
+        Assert.Empty(Export(ProcessState:=True))
+    End Sub
+
+    <Fact>
+    Public Sub CreateUDIXml_ForDatabase_TakesRowsInTimeOrderSoAnEarlierStoredRowIsNotSentTwice()
+        ' Stored first but stamped later, as a row edited after the second was written.
+        AddRow(New quameTo.DescGrp, "Late", 5)
+        AddRow(New quameTo.DescGrp, "Early", 10)
+        Dim loDocuments As List(Of IDEFDocument) = Export()
+        Assert.Equal("DescGrp,DescGrp", SubTypes(loDocuments))
+        Assert.Contains("<DescGrp_Name>Early</DescGrp_Name>", loDocuments(0).Document)
+        Assert.Empty(Export())
+    End Sub
+
+    ''' <summary>No saved times: the next pass is a first one.</summary>
+    Private Sub ForgetDates()
+        Call New ResetUDIDates(moConfiguration.ConfigurationName).Commit(ResetUDIDates.ResetTypes.OnlyNewValues, True, False)
+        moReader.Settings.Reload()
+    End Sub
+
+    <Fact>
+    Public Sub CreateUDIXml_ForProcessState_FirstPassSendsNoHistory()
+        Dim loProcess As New quameTo.PrcsDat
+        loProcess.Name = "Lathe"
+        loProcess.Trtm = Date.UtcNow.AddMinutes(-20)
+        Assert.True(loProcess.Add(moDatabase, quameTo.DatabaseAddConstants.databaseAddConstantsDefault))
+        For Each lintMinutesAgo As Integer In {10, 5}
+            Dim loLog As New quameTo.PrcsStateLog
+            loLog.Prcs = loProcess.Prcs
+            loLog.Trtm = Date.UtcNow.AddMinutes(-lintMinutesAgo)
+            Assert.True(loLog.Add(moDatabase, quameTo.DatabaseAddConstants.databaseAddConstantsDefault))
+        Next
+        ForgetDates()
+        Assert.Empty(Export(ProcessState:=True))
+    End Sub
+
+    <Fact>
+    Public Sub CreateUDIXml_ForDatabase_FirstPassSendsNoHistory()
+        AddRow(New quameTo.PartDat, "P-1", 10)
+        AddRow(New quameTo.PartDat, "P-2", 5)
+        ForgetDates()
+        Assert.Empty(Export())
+        AddRow(New quameTo.PartDat, "P-3", 1)
+        Assert.Equal("PartDat", SubTypes(Export()))
+    End Sub
+
+    <Fact>
     Public Sub ExportFromOneDataSourceThenImportIntoAnotherGivesTheSameRows()
         Dim loDivision As New quameTo.DivInf
         loDivision.Co = AddRow(New quameTo.CoInf, "Acme", 13).Co
