@@ -34,9 +34,13 @@ Friend Module Utilities
         Try
             'If not authenticated, try to authenticate
             hWnd = CInt(DateDiff(DateInterval.Minute, DateSerial(1980, 1, 1), Now))
-            ' hWnd goes in as an in/out VARIANT, so the component may rewrite it. Success means
-            ' only that this call did not throw; its return value is ignored.
-            Database.Authenticate(hWnd)
+            ' hWnd goes in as an in/out VARIANT, so the component may rewrite it. A refusal of the
+            ' credentials comes back as a False result rather than an exception.
+            If (False = CBool(Database.Authenticate(hWnd))) Then
+                EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Failure, _
+                    "Unable to authenticate database! The credentials of user '" & Database.UserName & "' were refused.", False)
+                Return False
+            End If
             EventLogger.LogEvent(BelviMex.Diagnostics.EventLogger.EventSeverity.Information, _
                 "[---] Database authenticated successfully!", False)
             Return True

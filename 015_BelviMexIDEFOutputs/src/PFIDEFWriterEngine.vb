@@ -222,8 +222,11 @@ Public Class PFIDEFWriterEngine
             moDatabase.UserName = "IDEF" 'set user
             ' Passes the whole minutes elapsed since 1 Jan 1980, recomputed on every connect.
             ' Exactly one day past that date would give 1440. The Integer range holds about 4,000
-            ' years of minutes.
-            moDatabase.Authenticate(CInt(DateDiff(DateInterval.Minute, DateSerial(1980, 1, 1), Now)))
+            ' years of minutes. A refusal of the credentials comes back as a False result.
+            If Not CBool(moDatabase.Authenticate(CInt(DateDiff(DateInterval.Minute, DateSerial(1980, 1, 1), Now)))) Then
+                LogEvent(EventLogger.EventSeverity.Failure, "Unable to authenticate user 'IDEF' to DSN '" & moConfiguration.DSN & "'")
+                Return False
+            End If
             moDatabase.PostErrors(Interop.quameTo.DatabaseAccessErrorConstants.LogErrorsOnly)
 
             If Not moDatabase.Connect(4096, 0) Then

@@ -73,7 +73,7 @@ Partial Class frmEngineConfiguration
       '
       Me.txtConfigurationName.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                   Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-      Me.txtConfigurationName.Enabled = False
+      Me.txtConfigurationName.Enabled = True
       Me.txtConfigurationName.Location = New System.Drawing.Point(6, 19)
       Me.txtConfigurationName.Name = "txtConfigurationName"
       Me.txtConfigurationName.ReadOnly = True

@@ -718,8 +718,11 @@ Partial Public Class UDIReader
         Try
             If Not (moDatabase.IsAuthenticated) Then
                 ' The argument is the number of whole minutes from local midnight on
-                ' 1980-01-01 to now, converted by CInt.
-                moDatabase.Authenticate(CInt(DateDiff(DateInterval.Minute, DateSerial(1980, 1, 1), Now)))
+                ' 1980-01-01 to now, converted by CInt. A refusal of the credentials comes back
+                ' as a False result.
+                If Not CBool(moDatabase.Authenticate(CInt(DateDiff(DateInterval.Minute, DateSerial(1980, 1, 1), Now)))) Then
+                    Throw New Exception("The credentials of user '" & moDatabase.UserName & "' were refused.")
+                End If
             End If
         Catch ex As Exception
             mblnFailure = True

@@ -2092,13 +2092,13 @@ Partial Public Class Prompter
             moDatabase.UserName = "IDEF"
 
             ' The value passed is the number of whole minutes from a fixed base date to now, so it
-            ' changes every minute.
-            moDatabase.Authenticate((CInt(DateDiff(DateInterval.Minute, DateSerial(1980, 1, 1), Now()))))
+            ' changes every minute. A refusal of the credentials comes back as False.
+            Dim blnAuthenticated As Boolean = CBool(moDatabase.Authenticate((CInt(DateDiff(DateInterval.Minute, DateSerial(1980, 1, 1), Now())))))
 
             moDatabase.PostErrors(BelviMex.Interop.quameTo.DatabaseAccessErrorConstants.LogErrorsOnly)
-            ' On a failed connect the object is dropped and the session details and audit flags
-            ' are cleared, so nothing from a previous connection survives.
-            If moDatabase.Connect(4096, 0) = False Then
+            ' On a refusal or a failed connect the object is dropped and the session details and
+            ' audit flags are cleared, so nothing from a previous connection survives.
+            If Not blnAuthenticated OrElse moDatabase.Connect(4096, 0) = False Then
                 moDatabase.Disconnect()
                 moDatabase = Nothing
                 mstrEmployeeName = ""

@@ -5,7 +5,8 @@
 //
 // Settings: the environment variable QUAMETO_DATA_DIR names the data folder (default: the
 // machine's common application data folder, BelviMex/quameTo). The data sources that Connect
-// accepts are the [sections] of odbc.ini in that folder, as an ODBC data-source list names them.
+// accepts are the [sections] of odbc.ini in that folder, as an ODBC data-source list names them;
+// a section's "Users = A, B" names the only users that Authenticate accepts for that data source.
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -58,6 +59,25 @@ namespace BelviMex.Interop.quameTo
                 .Select(line => line.Substring(1, line.Length - 2).Trim())
                 .Where(name => name.Length > 0 && !name.Equals("ODBC Data Sources", StringComparison.OrdinalIgnoreCase))
                 .ToList();
+        }
+
+        /// <summary>
+        /// The user names that a data source's section in odbc.ini gives as <c>Users = A, B</c>, or
+        /// null when it gives none (or the list does not name the data source).
+        /// </summary>
+        public static IList<string> Users(string dataSource)
+        {
+            string list = Path.Combine(Folder, DataSourceList);
+            if (!File.Exists(list)) return null;
+            bool inSection = false;
+            foreach (string line in File.ReadAllLines(list).Select(l => l.Trim()))
+            {
+                if (line.StartsWith("[") && line.EndsWith("]"))
+                    inSection = line.Substring(1, line.Length - 2).Trim().Equals((dataSource ?? "").Trim(), StringComparison.OrdinalIgnoreCase);
+                else if (inSection && line.Contains("=") && line.Substring(0, line.IndexOf('=')).Trim().Equals("Users", StringComparison.OrdinalIgnoreCase))
+                    return line.Substring(line.IndexOf('=') + 1).Split(',').Select(name => name.Trim()).ToList();
+            }
+            return null;
         }
 
         /// <summary>The store of a listed data source, or Nothing when the list does not name it.</summary>

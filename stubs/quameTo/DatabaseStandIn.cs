@@ -4,6 +4,7 @@
 // and fails for any other.
 using System;
 using System.Globalization;
+using System.Linq;
 using System.Runtime.InteropServices;
 
 namespace BelviMex.Interop.quameTo
@@ -40,7 +41,8 @@ namespace BelviMex.Interop.quameTo
 
         /// <summary>
         /// Takes the caller's clock as whole minutes since 1980-01-01 (local time); a value that is
-        /// not a number of minutes within a day of this machine's clock is refused.
+        /// not a number of minutes within a day of this machine's clock is refused. A UserName that
+        /// the DSN's section in odbc.ini does not list (when it lists Users) is refused with False.
         /// </summary>
         public object Authenticate(ref object hWnd)
         {
@@ -50,6 +52,9 @@ namespace BelviMex.Interop.quameTo
             double now = (DateTime.Now - AuthenticationEpoch).TotalMinutes;
             if (Math.Abs(now - minutes) > AuthenticationToleranceMinutes)
                 throw new COMException("Authentication refused: the caller's time does not match.");
+            var users = DataSourceStore.Users(DSN);
+            if (users != null && !users.Contains(UserName ?? "", StringComparer.OrdinalIgnoreCase))
+                return false;
             authenticated = true;
             return true;
         }

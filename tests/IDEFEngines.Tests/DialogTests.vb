@@ -103,4 +103,20 @@ Public Class DialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheWriterDialogTakesTheNameOfAConfigurationThatHasNone()
+        Dim loDialog As New frmEngineConfiguration
+        Dim lblnEditable As Boolean
+        loDialog.Configuration = New Outputs.Configuration
+        Show(loDialog, Sub(loForm)
+                           Dim loName As TextBox = Control(Of TextBox)(loForm, "txtConfigurationName")
+                           lblnEditable = loName.Enabled AndAlso Not loName.ReadOnly
+                           loName.Text = "Line 2 Writer"
+                           Control(Of Button)(loForm, "cmdOk").PerformClick()
+                       End Sub)
+
+        Assert.True(lblnEditable)
+        Assert.Equal("Line 2 Writer", loDialog.Configuration.ConfigurationName)
+    End Sub
+
 End Class

@@ -34,8 +34,9 @@ Public Class ReaderEngineTests
             loHost.Wire()
             ' The first pass only notes where the data source stands.
             loHost.Run(2)
+            ' A pass reads a record once it is 4 s old: the engine and its UDI reader each hold back 2 s.
             AddCompany("Acme")
-            loHost.Run(5)
+            loHost.Run(8)
 
             Dim loFound As New quameTo.CoInf
             loFound.Name = "Acme"
@@ -46,9 +47,26 @@ Public Class ReaderEngineTests
             Assert.Contains(loHost.Documents("Archive"), Function(lstrFile) File.ReadAllText(lstrFile).Contains("<CoInf_Co>"))
 
             AddCompany("Beta")
-            loHost.Run(5)
+            loHost.Run(8)
             Assert.Equal(1, Exported(loHost, "Beta"))
             Assert.Equal(1, Exported(loHost, "Acme"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ADataSourceThatRefusesTheReadersUserIsNotRead()
+        Using loHost As New RouterHost
+            ' Plant takes only jdoe, so the component refuses the reader's IDEF user.
+            File.WriteAllText(Path.Combine(loHost.Folder, "odbc.ini"), "[Plant]" & vbLf & "Users = jdoe" & vbLf & "[Central]" & vbLf)
+            loHost.ReaderConfiguration.UDIEnabled = True
+            loHost.ReaderConfiguration.ArchiveEnabled = True
+            loHost.ReaderConfiguration.ArchivePath = Path.Combine(loHost.ReaderConfiguration.StorePath, "Archive")
+            loHost.Wire()
+            loHost.Run(2)
+            AddCompany("Acme")
+            loHost.Run(8)
+
+            Assert.Equal(0, Exported(loHost, "Acme"))
         End Using
     End Sub
 

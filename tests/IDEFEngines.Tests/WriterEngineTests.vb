@@ -31,6 +31,23 @@ Public Class WriterEngineTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ADataSourceThatRefusesTheWritersUserIsNotWrittenAndTheDocumentKept()
+        Using loHost As New RouterHost
+            ' Central takes only jdoe, so the component refuses the writer's IDEF user.
+            IO.File.WriteAllText(IO.Path.Combine(loHost.Folder, "odbc.ini"), "[Plant]" & vbLf & "[Central]" & vbLf & "Users = jdoe" & vbLf)
+            loHost.Wire()
+            Assert.True(loHost.Reader.CreateIDEFDocument(CompanyDocument, "CoInf", "UDI"))
+            loHost.Run(3, False)
+
+            Dim loFound As New quameTo.CoInf
+            loFound.Name = "Acme"
+            loFound.NameFlag = quameTo.SQLFlagConstants.WhereEqual
+            Assert.False(loFound.Find(RouterHost.Connect("Central"), 0))
+            Assert.Equal(1, loHost.Reader.Count)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The other types, each built from its document model: the MDI document brings the part,
     ''' process, test, job, lot and employee that the later documents name.

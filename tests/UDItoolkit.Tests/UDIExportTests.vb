@@ -214,6 +214,17 @@ Public Class UDIExportTests
     End Sub
 
     <Fact>
+    Public Sub CreateUDIXml_ForDatabase_FailsWhenTheDataSourceRefusesTheUser()
+        Dim lstrDSN As String = NewDataSource()
+        ' The new data source takes only jdoe, so the component refuses the reader's IDEF user.
+        File.AppendAllText(Path.Combine(Folder, "odbc.ini"), "Users = jdoe" & vbLf)
+        Dim loReader As New UDIReader(New ReaderConfiguration(lstrDSN), mstrStore)
+        loReader.Enabled = True
+        Assert.False(loReader.CreateUDIXml_ForDatabase(Now))
+        Assert.Equal("Error authentication database - Connection aborted!", loReader.ErrorMessage)
+    End Sub
+
+    <Fact>
     Public Sub ExportFromOneDataSourceThenImportIntoAnotherGivesTheSameRows()
         Dim loDivision As New quameTo.DivInf
         loDivision.Co = AddRow(New quameTo.CoInf, "Acme", 13).Co
