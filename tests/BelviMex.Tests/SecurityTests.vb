@@ -44,6 +44,17 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
+    Public Sub ConnectionStringCryptKeepsSegmentsAfterOneWithoutAnEqualsSign()
+        Dim oCrypt As New ConnectionStringCrypt
+        Dim strPlain As String = "Data Source=127.0.0.1;;User ID=sa;Password=TopSecret"
+        Dim strSecured As String = oCrypt.Encrypt(strPlain)
+        Assert.StartsWith("Data Source=127.0.0.1;;User ID=sa;Password=", strSecured)
+        Assert.DoesNotContain("TopSecret", strSecured)
+        Assert.Equal(strPlain, oCrypt.Decrypt(strSecured))
+        Assert.Equal("Data Source=127.0.0.1;;User ID=sa;Password=**********", oCrypt.EncryptHidePassword(strPlain))
+    End Sub
+
+    <Fact>
     Public Sub CryptoUtilityEncryptsForAKeyContainerAndVerifiesSignatures()
         Dim oCrypto As New CryptoUtility
         Dim oKey As PublicKey = oCrypto.GetPublicKey("BelviMexTestsKey", False)

@@ -597,11 +597,10 @@ Public Class AppSettings
                 If blnHasRedirectionSection Then
                     If blnHasRedirectionKey Then
                         If blnHasRedirectedFile Then
-                            'read the first key that is just a pointer to another file & folder name
-                            If Read(strRedirectionSection, strRedirectionKey, strFolder) Then
-                                'setup those values
-                                _shortFilename = strRedirectedFile
-                            End If
+                            'read the first key that is just a pointer to another file & folder name;
+                            'the properties are read below from that folder's RedirectionFile, and
+                            'this object keeps its own settings file
+                            Read(strRedirectionSection, strRedirectionKey, strFolder)
                         End If
                     End If
                 End If
@@ -626,7 +625,7 @@ Public Class AppSettings
                     If atts.Length >= 1 Then
                         For Each attrib In atts
                             If attrib.GetType Is GetType(AppSettingPropertyAttribute) Then
-                                ps = TryCast(atts(0), AppSettingPropertyAttribute)
+                                ps = TryCast(attrib, AppSettingPropertyAttribute)
                                 Dim strProperty As String = ps.PropertyName
                                 Dim strResult As String = String.Empty
                                 Dim strValue As String = String.Empty

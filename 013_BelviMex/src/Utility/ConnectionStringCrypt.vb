@@ -94,7 +94,7 @@ Namespace Utility
                     If strResult <> "" Then
                         strResult = strResult & ";"
                     End If
-                    strResult = strResult & Connection(0) & "=" & Connection(1)
+                    strResult = strResult & Join(Connection, "=")
 
                 Next
             Catch ex As Exception
@@ -158,7 +158,7 @@ Namespace Utility
                     If strResult <> "" Then
                         strResult = strResult & ";"
                     End If
-                    strResult = strResult & Connection(0) & "=" & Connection(1)
+                    strResult = strResult & Join(Connection, "=")
 
                 Next
             Catch ex As Exception
@@ -339,7 +339,7 @@ Namespace Utility
                     If strResult <> "" Then
                         strResult = strResult & ";"
                     End If
-                    strResult = strResult & Connection(0) & "=" & Connection(1)
+                    strResult = strResult & Join(Connection, "=")
 
                 Next
             Catch ex As Exception

@@ -420,13 +420,13 @@ Public Class DataConverter
             Case TypeCode.Int32
                 strResult = CInt(Val(NumberValue)).ToString("D", System.Globalization.CultureInfo.InvariantCulture)
             Case TypeCode.Int64
-                strResult = CLng(Val(NumberValue)).ToString("D", System.Globalization.CultureInfo.InvariantCulture)
+                strResult = CLng(NumberValue).ToString("D", System.Globalization.CultureInfo.InvariantCulture)
             Case TypeCode.UInt16
                 strResult = CUShort(Val(NumberValue)).ToString("D", System.Globalization.CultureInfo.InvariantCulture)
             Case TypeCode.UInt32
                 strResult = CUInt(Val(NumberValue)).ToString("D", System.Globalization.CultureInfo.InvariantCulture)
             Case TypeCode.UInt64
-                strResult = CULng(Val(NumberValue)).ToString("D", System.Globalization.CultureInfo.InvariantCulture)
+                strResult = CULng(NumberValue).ToString("D", System.Globalization.CultureInfo.InvariantCulture)
             Case TypeCode.DateTime
                 strResult = CType(NumberValue, Date).ToString("g", System.Globalization.CultureInfo.InvariantCulture)
             Case Else
@@ -446,13 +446,17 @@ Public Class DataConverter
                     Return False
                 End If
             Case TypeCode.DateTime
-                ' Parsed with current-culture rules.
+                ' The invariant form (month first, as GetInvariantNumericString writes it) is read
+                ' with the invariant culture; other text is parsed with current-culture rules.
+                Dim dtmValue As Date
+                If Date.TryParseExact(Value, "g", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dtmValue) Then Return dtmValue
                 Return CType(Value, Date)
             Case TypeCode.Decimal
                 Dim strValue As String = FixCurrency(Value)
                 Return CDec(Val(strValue))
             Case TypeCode.Double
-                ' Separators are read with the current culture. Val returns 0 for non-numeric
+                ' Text in the invariant form is read with the invariant separators, other text
+                ' with those of the current culture (see FixDecimals). Val returns 0 for non-numeric
                 ' text, and the integer conversions round half to even and throw OverflowException
                 ' out of range. In a culture using "," as decimal separator, "1.234,56" gives 1235
                 ' for Int32.
@@ -466,7 +470,9 @@ Public Class DataConverter
                 Return CInt(Val(strValue))
             Case TypeCode.Int64
                 Dim strValue As String = FixDecimals(Value)
-                Return CLng(Val(strValue))
+                ' Digits alone are read exactly; Val goes through Double, which holds about 15 digits.
+                Dim lngValue As Long
+                Return If(Long.TryParse(strValue, System.Globalization.NumberStyles.AllowLeadingSign, System.Globalization.CultureInfo.InvariantCulture, lngValue), lngValue, CLng(Val(strValue)))
             Case TypeCode.Single
                 Dim strValue As String = FixDecimals(Value)
                 Return CSng(Val(strValue))
@@ -478,7 +484,8 @@ Public Class DataConverter
                 Return CUInt(Val(strValue))
             Case TypeCode.UInt64
                 Dim strValue As String = FixDecimals(Value)
-                Return CULng(Val(strValue))
+                Dim ulngValue As ULong
+                Return If(ULong.TryParse(strValue, System.Globalization.NumberStyles.AllowLeadingSign, System.Globalization.CultureInfo.InvariantCulture, ulngValue), ulngValue, CULng(Val(strValue)))
             Case Else
                 Return Value
         End Select
@@ -487,9 +494,12 @@ Public Class DataConverter
     Private Function FixDecimals(ByVal Value As String) As String
         Dim IsNegative As Boolean
         Dim CultureInfo As System.Globalization.CultureInfo = New System.Globalization.CultureInfo(Me.GetCurrentCultureName)
+        ' Text in the invariant form, as GetInvariantNumericString writes it (no group marks, "." as
+        ' the decimal point), keeps the invariant separators.
+        If Double.TryParse(Value, System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowParentheses, System.Globalization.CultureInfo.InvariantCulture, Nothing) Then CultureInfo = System.Globalization.CultureInfo.InvariantCulture
 
         Dim strValue As String = Value
-        ' Currency separators of the current culture are used even for plain numbers.
+        ' Currency separators are used even for plain numbers.
         Dim strSeparator As String = CultureInfo.NumberFormat.CurrencyDecimalSeparator
         Dim strGroup As String = CultureInfo.NumberFormat.CurrencyGroupSeparator
 
@@ -499,10 +509,11 @@ Public Class DataConverter
         strValue = strValue.Replace(strSeparator, ".")
         strValue = strValue.Replace(" ", "")
 
-        ' Any "-" or "(" anywhere makes the result negative, and one leading "-" is added.
-        ' "(12,50)" in a culture using "," gives "-12.50", and "1-2" gives "-12".
-        If strValue.Contains("-") Then IsNegative = True
-        strValue = strValue.Replace("-", "")
+        ' A leading or trailing "-" or any "(" makes the result negative, and one leading "-" is
+        ' added. "(12,50)" in a culture using "," gives "-12.50"; the "-" of an exponent, as in
+        ' "1E-05", stays.
+        If strValue.Trim("-"c) <> strValue Then IsNegative = True
+        strValue = strValue.Trim("-"c)
 
         If strValue.Contains("(") Then IsNegative = True
         strValue = strValue.Replace("(", "")
@@ -518,8 +529,10 @@ Public Class DataConverter
     Private Function FixCurrency(ByVal Value As String) As String
         Dim CultureInfo As System.Globalization.CultureInfo = New System.Globalization.CultureInfo(Me.GetCurrentCultureName)
         ' The currency symbol ("¤" from GetInvariantNumericString, or the culture's own) goes first,
-        ' since Val stops at the first character that is not part of a number.
+        ' since Val stops at the first character that is not part of a number. Text with "¤" is in
+        ' the invariant form, whose group marks go with it, so that FixDecimals keeps its ".".
         Dim strValue As String = Value.Replace(System.Globalization.CultureInfo.InvariantCulture.NumberFormat.CurrencySymbol, "")
+        If strValue <> Value Then strValue = strValue.Replace(System.Globalization.CultureInfo.InvariantCulture.NumberFormat.CurrencyGroupSeparator, "")
         strValue = FixDecimals(strValue.Replace(CultureInfo.NumberFormat.CurrencySymbol, ""))
         ' Val and the invariant "g" format give a "."-based string, which can be in exponent form
         ' such as "1E+20". Val reads that form back.
