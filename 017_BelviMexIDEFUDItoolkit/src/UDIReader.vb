@@ -338,8 +338,7 @@ Partial Public Class UDIReader
         End If
         ' This also runs whenever the stored value counts as a default date. The legacy EIS
         ' key wins over the IDEF key, and both are deleted after being read. The migrated date
-        ' is only returned here, so it is persisted only if the caller passes it to
-        ' SetLastDate.
+        ' is stored in their place.
         If IsDefaultDate(mdtm) Then
             'Attempt to find old Eis"LastEditDate for specified table
             Dim mstrRegistryPath As String = mstrConfigurationName & "\Reader"
@@ -362,6 +361,7 @@ Partial Public Class UDIReader
                BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                "IDEF\" & mstrRegistryPath, _
                Name & "LastEditTime")
+            moSettings.SetValue("LastEditTime_" & Name, mdtm)
         End If
         Return mdtm
     End Function
@@ -404,8 +404,8 @@ Partial Public Class UDIReader
             moTableSuppressions.Add(mtsp)
             Dim mstrState As String = moSettings.GetValue(Of String)("State_" & Name)
             ' With no stored setting, the legacy EIS key is used, then the IDEF key, then
-            ' "Enabled". Both legacy keys are deleted, and the result is not written to
-            ' moSettings here.
+            ' "Enabled". Both legacy keys are deleted, and the result is stored in moSettings
+            ' in their place.
             If moSettings.NewValue Then
                 Dim mstrRegistryPath As String = mstrConfigurationName & "\Reader"
 
@@ -427,6 +427,7 @@ Partial Public Class UDIReader
                   BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                   "IDEF\" & mstrRegistryPath, _
                   Name)
+                moSettings.SetValue("State_" & Name, mstrState)
             End If
             ' The comparison ignores case. Any value other than "enabled", for example
             ' "Disabled", leaves the table disabled.

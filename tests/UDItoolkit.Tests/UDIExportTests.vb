@@ -2,6 +2,7 @@ Imports System.IO
 Imports BelviMex.IDEF
 Imports BelviMex.IDEF.UDItoolkit
 Imports BelviMex.Interop
+Imports BelviMex.Utility.INI
 Imports Xunit
 
 ''' <summary>
@@ -210,6 +211,28 @@ Public Class UDIExportTests
         ForgetDates()
         Assert.Empty(Export())
         AddRow(New quameTo.PartDat, "P-3", 1)
+        Assert.Equal("PartDat", SubTypes(Export()))
+    End Sub
+
+    <Fact>
+    Public Sub CreateUDIXml_KeepsTheStateAndLastEditTimeTakenFromTheOldReaderKeys()
+        ' A configuration whose reader values are still in the old keys.
+        Dim lstrOldKeys As String = "IDEF\" & moConfiguration.ConfigurationName & "\Reader"
+        IniFile.SetValue(HiveConstants.LocalMachine, lstrOldKeys, "PrcsStateDef", "Disabled")
+        AddRow(New quameTo.PrcsStateDef, "Running", 5)
+        Assert.Empty(Export(ProcessState:=True))
+        ' A new reader on the same configuration, as after a restart, keeps the table switched off.
+        Dim loRestarted As New UDIReader(moConfiguration, mstrStore)
+        loRestarted.Enabled = True
+        Assert.True(loRestarted.CreateUDIXml_ForProcessState(Now), loRestarted.ErrorMessage)
+        Assert.Null(moWriterStore.GetIDEFDocument())
+
+        ' The old last edit time is kept although the first pass after it finds nothing new.
+        ForgetDates()
+        IniFile.SetValue(HiveConstants.LocalMachine, lstrOldKeys, "PartDatLastEditTime", Now.AddMinutes(-30).ToString("yyyy-MM-dd HH:mm:ss"))
+        AddRow(New quameTo.PartDat, "P-1", 40)
+        Assert.Empty(Export())
+        AddRow(New quameTo.PartDat, "P-2", 1)
         Assert.Equal("PartDat", SubTypes(Export()))
     End Sub
 
