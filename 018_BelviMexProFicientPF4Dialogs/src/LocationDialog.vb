@@ -937,8 +937,9 @@ Public Class LocationDialog
 		If menumAction = ActionType.AddItem Then
 			Return oCoinf.Add(moDatabase)
 		End If
-		' Edit writes only the fields flagged UpdateField. A new field shown in the dialog
-		' needs a flag here too.
+		' The key flagged WhereEqual selects the row, and Edit writes only the fields flagged
+		' UpdateField. A new field shown in the dialog needs a flag here too.
+		oCoinf.CoFlag = Interop.quameTo.SQLFlagConstants.WhereEqual
 		oCoinf.NameFlag = Interop.quameTo.SQLFlagConstants.UpdateField
 		oCoinf.TextFlag = Interop.quameTo.SQLFlagConstants.UpdateField
 		oCoinf.AbbrFlag = Interop.quameTo.SQLFlagConstants.UpdateField

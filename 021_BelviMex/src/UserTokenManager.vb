@@ -407,8 +407,8 @@ Friend Class UserTokenManager
                         Exp = New Regex("[0123456789]")
                         ' Does the password contain any numerals?
                         Matched = Exp.Match(NewPassword)
-                        If Matched.Length = 0 Then
-                            ' Not a numeral.
+                        If Matched.Length = 0 OrElse Not Regex.IsMatch(NewPassword, "\p{L}") Then
+                            ' No numeral, or no letter.
                             UserToken.AuthenticationResult = (Security.Tokens.AuthenticationResults.AuthenticationResultFailed _
                                                               Or Security.Tokens.AuthenticationResults.AuthenticationResultFailedNewPasswordAlphaNumericRequired)
                             UserToken.Protect()

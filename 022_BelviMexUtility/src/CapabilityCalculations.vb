@@ -227,7 +227,7 @@ Public Class CapabilityCalculations
                 Result = 2 * (Mean - Lsl) / (Usl - Lsl) - 1
             ElseIf IsUsl(SpecLimFlag) And IsTarget(SpecLimFlag) Then
                 If Usl - Target = 0 Then Exit Try
-                Result = (Usl - Mean) / (Usl - Target) - 1
+                Result = 1 - (Usl - Mean) / (Usl - Target)
             ElseIf IsLsl(SpecLimFlag) And IsTarget(SpecLimFlag) Then
                 If Target - Lsl = 0 Then Exit Try
                 Result = (Mean - Lsl) / (Target - Lsl) - 1

@@ -73,4 +73,29 @@ Public Class LocationDialogTests
         Assert.Equal("ProcessUnit " & mstrRun, oUnitInf.Name)
     End Sub
 
+    ''' <summary>A company held in Location is edited and saved: only its own row is renamed.</summary>
+    <Fact>
+    Public Sub EditedCompanyAloneTakesTheNewName()
+        For Each strName As String In {"Edited " & mstrRun, "Other " & mstrRun}
+            Dim oCoInf As New quameTo.CoInf
+            oCoInf.Name = strName
+            Assert.True(oCoInf.Add(moDatabase))
+        Next
+        Dim oLocations As New LocationDialog(moDatabase, Nothing)
+        oLocations.Location = TestDatabase.FindByName(GetType(quameTo.CoInf), moDatabase, "Edited " & mstrRun)
+        Dim blnSaved As Boolean
+        Dim oDriver As New DialogDriver()
+        oDriver.On("dlgProperties0", Sub(f)
+                                         DialogDriver.Type(f, "txtName", "Renamed " & mstrRun)
+                                         DialogDriver.Click(f, "OK_Button")
+                                     End Sub)
+        oDriver.Run(Sub() blnSaved = oLocations.EditCompany(moOwner, 0))
+
+        Assert.True(blnSaved)
+        ' FindByName fails when no row has the name.
+        Dim oRenamed As quameTo.CoInf = TestDatabase.FindByName(GetType(quameTo.CoInf), moDatabase, "Renamed " & mstrRun)
+        Dim oOther As quameTo.CoInf = TestDatabase.FindByName(GetType(quameTo.CoInf), moDatabase, "Other " & mstrRun)
+        Assert.NotEqual(oRenamed.Co, oOther.Co)
+    End Sub
+
 End Class

@@ -27,6 +27,10 @@ Public Class UtilityTests
         Assert.Equal(1.0, cpk, 10)
         Assert.Equal(15 / (6 * Math.Sqrt(5)), cpm, 10)
 
+        ' Cpr with the upper limit and the target: 0 at the target, +1 at the upper limit.
+        Assert.True(capability.GetCpr(17, 9, 2, CapabilityCalculations.SpecLimFlags.SLF_USL Or CapabilityCalculations.SpecLimFlags.SLF_TAR, 13, 2, cpr))
+        Assert.Equal(0.5, cpr, 10)
+
         ' No spread, or no limits: nothing to compute, and the result is left alone.
         cpr = -99
         Assert.False(capability.GetCP(17, 9, 2, Flags, 8, 0, cp))

@@ -98,12 +98,13 @@ Public Class SignInTests
         TestDatabase.AddAccount(1, "jdoe", "secret1", changedDaysAgo:=1)
         ' secret22 was the password until yesterday.
         TestDatabase.AddHistory(1, "secret22", daysAgo:=1)
-        ' At least 6 characters; digits required and no reuse within 30 days.
+        ' At least 6 characters; letters and digits required and no reuse within 30 days.
         TestDatabase.SetPolicy(10001, 6, 0, 0, 0)
         TestDatabase.SetPolicy(10002, 30, 1, 0, 0)
 
         Assert.True(Has(Change("jdoe", "secret1", "abc1"), AuthenticationResults.AuthenticationResultFailedNewPasswordInvalid))
         Assert.True(Has(Change("jdoe", "secret1", "abcdefg"), AuthenticationResults.AuthenticationResultFailedNewPasswordAlphaNumericRequired))
+        Assert.True(Has(Change("jdoe", "secret1", "1234567"), AuthenticationResults.AuthenticationResultFailedNewPasswordAlphaNumericRequired))
         Assert.True(Has(Change("jdoe", "secret1", "secret22"), AuthenticationResults.AuthenticationResultFailedNewPasswordinHistory))
         Assert.True(Has(Change("jdoe", "secret1", "secret33"), AuthenticationResults.Success))
 
