@@ -80,4 +80,23 @@ Public Class DocumentTests
         Assert.Equal({Nothing, Nothing, CType(12.5, Double?)}, oMeasurements.Cast(Of MDI.MDIMeasurement).Select(Function(m) m.Value).ToArray())
     End Sub
 
+    <Fact>
+    Public Sub ATestAddedToAReadSubgroupGetsAnIndexOfItsOwn()
+        ' The document read back holds only the characteristic with index 2.
+        Dim oSubgroup As New MDI.MDISubgroup
+        oSubgroup.Characteristics.Add("Group", "Diameter", MDI.MDIMeasurementTypes.Variable)
+        oSubgroup.Characteristics.Add("Group", "Length", MDI.MDIMeasurementTypes.Variable)
+        Dim oDocument As New Xml.XmlDocument
+        oDocument.LoadXml(oSubgroup.GetXMLString)
+        Dim oFirst As Xml.XmlNode = oDocument.SelectSingleNode("//Characteristic[@Index='1']")
+        oFirst.ParentNode.RemoveChild(oFirst)
+        Dim oRead As New MDI.MDISubgroup
+        oRead.LoadXMLString(oDocument.OuterXml)
+
+        Dim oWidth As MDI.MDICharacteristic = oRead.Characteristics.Add("Group", "Width", MDI.MDIMeasurementTypes.Variable)
+        Assert.Equal("Width", oWidth.TestName)
+        Assert.Equal(3, oWidth.Index)
+        Assert.Equal({"Length", "Width"}, oRead.Characteristics.Cast(Of MDI.MDICharacteristic).Select(Function(c) c.TestName).ToArray())
+    End Sub
+
 End Class

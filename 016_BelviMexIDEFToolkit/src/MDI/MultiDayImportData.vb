@@ -234,17 +234,19 @@ Public Class MDICharacteristics
 
   ''' <summary>
   ''' Test names are matched without regard to case. A match returns the existing characteristic
-  ''' unchanged, even when group, type or defect group differ. A new one gets index Count + 1.
+  ''' unchanged, even when group, type or defect group differ. A new one gets the highest index + 1.
   ''' </summary>
   Public Function Add(ByVal TestGroup As String, ByVal TestName As String, ByVal TestType As MDIMeasurementTypes, Optional ByVal Reserved As String = "", Optional ByVal DefectGroup As String = "") As MDICharacteristic
 
+    Dim lngIndex As Long = 0
     For Each Characteristic As MDICharacteristic In mcolCharacteristics
       If String.Compare(Characteristic.TestName, TestName, True) = 0 Then
         Return Characteristic
       End If
+      If Characteristic.Index > lngIndex Then lngIndex = Characteristic.Index
     Next
 
-    Return Add(CLng(mcolCharacteristics.Count + 1), TestGroup, TestName, TestType, , DefectGroup)
+    Return Add(lngIndex + 1, TestGroup, TestName, TestType, , DefectGroup)
   End Function
 
   ''' <summary>
