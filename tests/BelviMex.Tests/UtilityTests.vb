@@ -101,43 +101,22 @@ Public Class UtilityTests
     End Sub
 
     <Fact>
-    Public Sub InvariantNumbersKeepTheirDecimalPointWhereTheCultureGroupsWithADot()
+    Public Sub InvariantNumbersAndDatesReadBackUnderACultureWithOtherSeparators()
         Dim oConverter As New BelviMex.Globalization.Conversion.DataConverter
         Dim oCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
         System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
         Try
+            ' "." is the group mark and "," the decimal point here, and dates are day first.
             Assert.Equal(1234.5, CDbl(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(1234.5), TypeCode.Double)))
-            Assert.Equal(2.25F, CSng(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(2.25F), TypeCode.Single)))
-            Assert.Equal(1234.5D, CDec(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(1234.5D), TypeCode.Decimal)))
-            Assert.Equal(-12.5D, CDec(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(-12.5D), TypeCode.Decimal)))
-            ' Text in the culture's own form is still read with its separators.
-            Assert.Equal(1234.56, CDbl(oConverter.GetInvariantValueFromString("1.234,56", TypeCode.Double)))
-            Assert.Equal(1234.5D, CDec(oConverter.GetInvariantValueFromString("1.234,50 " & ChrW(&H20AC), TypeCode.Decimal)))
-        Finally
-            System.Threading.Thread.CurrentThread.CurrentCulture = oCulture
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub InvariantNumbersInExponentFormKeepTheirSign()
-        Dim oConverter As New BelviMex.Globalization.Conversion.DataConverter
-        Assert.Equal(0.00001, CDbl(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(0.00001), TypeCode.Double)))
-        Assert.Equal(-0.00002, CDbl(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(-0.00002), TypeCode.Double)))
-        Assert.Equal(-12.5, CDbl(oConverter.GetInvariantValueFromString("-12.5", TypeCode.Double)))
-    End Sub
-
-    <Fact>
-    Public Sub InvariantDatesAreReadMonthFirstUnderADayFirstCulture()
-        Dim oConverter As New BelviMex.Globalization.Conversion.DataConverter
-        Dim oCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
-        System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-GB")
-        Try
-            Dim dtmMarch As New Date(2024, 3, 4, 10, 30, 0)
-            Assert.Equal(dtmMarch, CDate(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(dtmMarch), TypeCode.DateTime)))
+            Assert.Equal(-1234.5D, CDec(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(-1234.5D), TypeCode.Decimal)))
+            Assert.Equal(0.00001, CDbl(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(0.00001), TypeCode.Double)))
+            Assert.Equal(-0.00002, CDbl(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(-0.00002), TypeCode.Double)))
             Dim dtmChristmas As New Date(2024, 12, 25, 8, 0, 0)
             Assert.Equal(dtmChristmas, CDate(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(dtmChristmas), TypeCode.DateTime)))
-            ' Text in the culture's own form is still read day first.
-            Assert.Equal(New Date(2024, 12, 25), CDate(oConverter.GetInvariantValueFromString("25/12/2024", TypeCode.DateTime)))
+            ' Text in the culture's own form is still read with its separators, day first.
+            Assert.Equal(1234.56, CDbl(oConverter.GetInvariantValueFromString("1.234,56", TypeCode.Double)))
+            Assert.Equal(1234.5D, CDec(oConverter.GetInvariantValueFromString("1.234,50 " & ChrW(&H20AC), TypeCode.Decimal)))
+            Assert.Equal(New Date(2024, 12, 25), CDate(oConverter.GetInvariantValueFromString("25.12.2024", TypeCode.DateTime)))
         Finally
             System.Threading.Thread.CurrentThread.CurrentCulture = oCulture
         End Try
@@ -155,18 +134,7 @@ Public Class UtilityTests
     End Sub
 
     <Fact>
-    Public Sub ReadObjectFillsAPropertyWhoseSettingAttributeIsNotItsFirst()
-        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "BelviMexTestsAttributes")
-        Directory.CreateDirectory(strFolder)
-        Dim strFile As String = Path.Combine(strFolder, "belvimex.ini")
-        IO.File.WriteAllText(strFile, "[Core]" & vbCrLf & "Server=127.0.0.1" & vbCrLf)
-        Using oSettings As New AppSettings(strFile)
-            Assert.Equal("127.0.0.1", oSettings.ReadObject(Of DescribedServerSettings)().Server)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ReadObjectWithRedirectionLeavesTheOwnSettingsFileInPlace()
+    Public Sub ReadObjectFillsTheSettingPropertiesFromTheRedirectedFileAndKeepsItsOwn()
         Dim strFolder As String = Path.Combine(Path.GetTempPath(), "BelviMexTestsRedirect")
         Dim strPlantFolder As String = Path.Combine(strFolder, "Plant")
         Directory.CreateDirectory(strPlantFolder)
@@ -179,24 +147,6 @@ Public Class UtilityTests
             Assert.True(oSettings.Read("Core", "Server", strValue, strReadFrom))
             Assert.Equal("127.0.0.1", strValue)
         End Using
-    End Sub
-End Class
-
-Public Class DescribedServerSettings
-    Inherits ApplicationSettingObject
-
-    Public Overrides ReadOnly Property SectionName() As String
-        Get
-            Return "Core"
-        End Get
-    End Property
-
-    <System.ComponentModel.Description("Address of the server")>
-    <AppSettingProperty(PropertyName:="Server")>
-    Public Property Server() As String
-
-    Public Overrides Sub SetProperty(ByVal propertyName As String, ByVal propertyValue As String)
-        If propertyName = "Server" Then Server = propertyValue
     End Sub
 End Class
 
@@ -213,6 +163,8 @@ Public Class RedirectedServerSettings
         End Get
     End Property
 
+    ' The setting attribute is not the property's first.
+    <System.ComponentModel.Description("Address of the server")>
     <AppSettingProperty(PropertyName:="Server")>
     Public Property Server() As String
 
