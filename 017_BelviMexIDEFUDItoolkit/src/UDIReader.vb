@@ -361,7 +361,7 @@ Partial Public Class UDIReader
                BelviMex.Utility.INI.HiveConstants.LocalMachine, _
                "IDEF\" & mstrRegistryPath, _
                Name & "LastEditTime")
-            moSettings.SetValue("LastEditTime_" & Name, mdtm)
+            SetLastDate(Name, mdtm)
         End If
         Return mdtm
     End Function
