@@ -1471,7 +1471,8 @@ Friend Class UserTokenManager
             Permissions.Add(New Security.Tokens.Permission(Product, Security.Tokens.Resources.ResourcesGages, Security.Tokens.Rights.RightModifyID))                ' Gage ID.
             Permissions.Add(New Security.Tokens.Permission(Product, Security.Tokens.Resources.ResourcesCalibrationProcedures, Security.Tokens.Rights.RightAddEdit)) ' Calibration procedures.
         Else
-            If (intGts And &H1) = &H1 Then                ' Base right.
+            If (intGts And &H1) = &H1 Then                ' Base right, sign on.
+                Permissions.Add(New Security.Tokens.Permission(Product, Security.Tokens.Resources.ResourcesProduct, Security.Tokens.Rights.RightLogon))
                 If (intGts And &H800) = &H800 Then          ' Preferences.
                     Permissions.Add(New Security.Tokens.Permission(Product, Security.Tokens.Resources.ResourcesPreferences, Security.Tokens.Rights.RightLogon))
                 End If

@@ -44,6 +44,7 @@ Public Class SignInTests
         TestDatabase.UseNewDatabase()
         ' System: sign on (1) and add employees (&H80); SPC: sign on (1) and rules (&H4000).
         TestDatabase.AddAccount(2, "operator", "secret1", admin:=0, systemBits:=&H81, spcBits:=&H4001)
+        TestDatabase.Execute("UPDATE SECU_INF SET F_GTS = @p0 WHERE F_SECU = 2", &H801)  ' GTS: sign on (1) and preferences (&H800).
 
         Dim permissions As Permissions = SignIn("operator", "secret1").Permissions
 
@@ -51,6 +52,7 @@ Public Class SignInTests
         Assert.False(permissions.HasPermission(Products.ProductSystem, Resources.ResourcesEmployees, Rights.RightDelete))
         Assert.True(permissions.HasPermission(Products.ProductSPC, Resources.ResourcesRules, Rights.RightAddEdit))
         Assert.False(permissions.HasPermission(Products.ProductSPC, Resources.ResourcesParts, Rights.RightAddEdit))
+        Assert.True(permissions.HasPermission(Products.ProductGTS, Resources.ResourcesProduct, Rights.RightLogon))
     End Sub
 
     <Fact>
