@@ -567,9 +567,9 @@ Partial Public Class UDIReader
         If msngCurrentLevel <= msngBatterySuspendLevel AndAlso
            (Not mblnBatterySuspendChargeOverride Or
             (Not (SystemInformation.PowerStatus.BatteryChargeStatus And BatteryChargeStatus.Charging) = BatteryChargeStatus.Charging)) Then
-            ' This block is outside the Try, so moStatusEngine and moEventLogger must already
-            ' be set when the battery check trips.
-            moStatusEngine.SetStatusMessage("Waiting for battery...")
+            ' This block is outside the Try, so moEventLogger must already be set when the
+            ' battery check trips. The status engine is optional.
+            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Waiting for battery...")
             moEventLogger.LogEvent(2, _
                                    "Battery at " & msngCurrentLevel.ToString("0.00") & "% - Activity suspended until battery improves", _
                                    False)
@@ -587,7 +587,7 @@ Partial Public Class UDIReader
 
                 If mstwBatteryTime.ElapsedMilliseconds >= 30000 Then
                     'Write a single event every 30 seconds while battery is suspended
-                    moStatusEngine.SetStatusMessage("Suspended until Battery Improves")
+                    If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Suspended until Battery Improves")
                     moEventLogger.LogEvent(1, _
                                            "Battery level below " & msngBatterySuspendLevel.ToString("0.00") & _
                                            "% for more than 30 seconds..." & vbCrLf & _
@@ -605,8 +605,7 @@ Partial Public Class UDIReader
             mstwBatteryTime = Nothing
         End If
 
-        ' Any exception in the queue wait, including a Nothing status engine, returns False so
-        ' the caller skips the batch.
+        ' Any exception in the queue wait returns False so the caller skips the batch.
         Try
             ' Verify the moFileHandler is functional
             If moFileHandler Is Nothing Then Return False
@@ -619,7 +618,7 @@ Partial Public Class UDIReader
             If mintInitialTempFileCount >= moFileHandler.DefaultTempCountLimit Then
                 Dim mstwWriteTime As New Stopwatch()
                 mstwWriteTime.Start()
-                moStatusEngine.SetStatusMessage("Waiting for writer queue...")
+                If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Waiting for writer queue...")
                 Do While mintCurrentTempFileCount >= moFileHandler.DefaultTempCountLimit
                     ' Sleep time is 5 seconds above 300 files, otherwise 20 ms per file. For
                     ' example, 120 files sleeps for 2.4 seconds.
@@ -647,7 +646,7 @@ Partial Public Class UDIReader
                         If mintCurrentTempFileCount >= mintInitialTempFileCount Then
                             mstwWriteTime.Stop()
                             mstwWriteTime = Nothing
-                            moStatusEngine.SetStatusMessage("Queue Full - Retry at next interval")
+                            If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Queue Full - Retry at next interval")
                             moEventLogger.LogEvent(2, _
                                             "Max Items in Temporary Folders reached and has not changed in 30 seconds..." & vbCrLf & _
                                             "Current batch aborted - will retry at next batch interval", _
@@ -663,7 +662,7 @@ Partial Public Class UDIReader
                     End If
                 Loop
 
-                moStatusEngine.SetStatusMessage("Processing " & TableName & " table...")
+                If moStatusEngine IsNot Nothing Then moStatusEngine.SetStatusMessage("Processing " & TableName & " table...")
                 mstwWriteTime.Stop()
                 mstwWriteTime = Nothing
             End If
