@@ -52,6 +52,11 @@ Public Class SecurityTests
         Assert.DoesNotContain("TopSecret", strSecured)
         Assert.Equal(strPlain, oCrypt.Decrypt(strSecured))
         Assert.Equal("Data Source=127.0.0.1;;User ID=sa;Password=**********", oCrypt.EncryptHidePassword(strPlain))
+        ' A password key without a value has nothing to hide, and the rest is kept.
+        Dim strNoValue As String = "Data Source=127.0.0.1;Password;User ID=sa"
+        Assert.Equal(strNoValue, oCrypt.Encrypt(strNoValue))
+        Assert.Equal(strNoValue, oCrypt.Decrypt(strNoValue))
+        Assert.Equal(strNoValue, oCrypt.EncryptHidePassword(strNoValue))
     End Sub
 
     <Fact>

@@ -104,9 +104,13 @@ Public Class UtilityTests
     Public Sub InvariantNumbersAndDatesReadBackUnderACultureWithOtherSeparators()
         Dim oConverter As New BelviMex.Globalization.Conversion.DataConverter
         Dim oCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        Dim strZone As String = Environment.GetEnvironmentVariable("TZ")
         System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
+        Environment.SetEnvironmentVariable("TZ", "Etc/GMT-2")
+        TimeZoneInfo.ClearCachedData()
         Try
-            ' "." is the group mark and "," the decimal point here, and dates are day first.
+            ' "." is the group mark and "," the decimal point here, dates are day first, and local
+            ' time is two hours ahead of UTC.
             Assert.Equal(1234.5, CDbl(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(1234.5), TypeCode.Double)))
             Assert.Equal(-1234.5D, CDec(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(-1234.5D), TypeCode.Decimal)))
             Assert.Equal(0.00001, CDbl(oConverter.GetInvariantValueFromString(oConverter.GetInvariantNumericString(0.00001), TypeCode.Double)))
@@ -117,8 +121,12 @@ Public Class UtilityTests
             Assert.Equal(1234.56, CDbl(oConverter.GetInvariantValueFromString("1.234,56", TypeCode.Double)))
             Assert.Equal(1234.5D, CDec(oConverter.GetInvariantValueFromString("1.234,50 " & ChrW(&H20AC), TypeCode.Decimal)))
             Assert.Equal(New Date(2024, 12, 25), CDate(oConverter.GetInvariantValueFromString("25.12.2024", TypeCode.DateTime)))
+            Assert.Equal("2024-12-25T08:00:00Z", BelviMex.Globalization.Conversion.Dates.UTC(New Date(2024, 12, 25, 10, 0, 0, DateTimeKind.Local)))
+            Assert.Equal("2024-12-25T08:00:00Z", BelviMex.Globalization.Conversion.Dates.UTC(New Date(2024, 12, 25, 8, 0, 0, DateTimeKind.Utc)))
         Finally
             System.Threading.Thread.CurrentThread.CurrentCulture = oCulture
+            Environment.SetEnvironmentVariable("TZ", strZone)
+            TimeZoneInfo.ClearCachedData()
         End Try
     End Sub
 

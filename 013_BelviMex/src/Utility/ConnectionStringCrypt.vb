@@ -70,7 +70,7 @@ Namespace Utility
                 For ndx = 0 To UBound(Connections)
 
                     Connection = Split(Connections(ndx), "=", 2)
-                    If IsKeyPassword(Connection(0)) = True Then
+                    If UBound(Connection) > 0 AndAlso IsKeyPassword(Connection(0)) = True Then
                         '***THE PROBLEM WITH PASSWORDS IS THAT THEY CAN CONTAIN EQUAL SIGNS
                         arSecure = Split(Connection(1), Chr(34))
                         If UBound(arSecure) > 0 Then
@@ -140,7 +140,7 @@ Namespace Utility
                 For ndx = 0 To UBound(Connections)  ' loops through each of the names
 
                     Connection = Split(Connections(ndx), "=", 2)
-                    If IsKeyPassword(Connection(0)) = True Then
+                    If UBound(Connection) > 0 AndAlso IsKeyPassword(Connection(0)) = True Then
 
                         arSecure = Split(Connection(1), Chr(34))
                         If UBound(arSecure) > 0 Then
@@ -225,8 +225,8 @@ Namespace Utility
             End Try
         End Function
 
-        ' <summary>Encrypts a OleDB connection string.</summary>
-        Private Function EncryptOleDb(ByVal Value As String) As String
+        ' <summary>Encrypts a OleDB connection string, or puts Mask in place of its password.</summary>
+        Private Function EncryptOleDb(ByVal Value As String, Optional ByVal Mask As String = Nothing) As String
             If String.IsNullOrEmpty(Value) Then
                 Return String.Empty
             End If
@@ -243,7 +243,7 @@ Namespace Utility
                 If o IsNot Nothing AndAlso CStr(o) <> "" Then
                     ' Perfrom CRYPT up of Password string.
                     Dim strEncryptedPwd As String = CType(builder("Password"), String)
-                    strEncryptedPwd = dom.Encrypt(strEncryptedPwd)
+                    strEncryptedPwd = If(Mask, dom.Encrypt(strEncryptedPwd))
 
                     ' Update the OleDb connection string.
                     builder("Password") = strEncryptedPwd
@@ -302,7 +302,7 @@ Namespace Utility
             End If
 
             If meConnectionProviderType = ConnectionStringCrypt.ProviderType.OleDb Then
-                Return EncryptOleDb(value)
+                Return EncryptOleDb(value, "**********")
             End If
 
             dom.PrivateKey = mstrKey ' passes the key
@@ -322,7 +322,7 @@ Namespace Utility
                 For ndx = 0 To UBound(Connections)  ' loops through each of the names
 
                     Connection = Split(Connections(ndx), "=", 2)
-                    If IsKeyPassword(Connection(0)) = True Then
+                    If UBound(Connection) > 0 AndAlso IsKeyPassword(Connection(0)) = True Then
                         arSecure = Split(Connection(1), Chr(34))
                         If UBound(arSecure) > 0 Then
                             If arSecure(1).Trim <> "" Then

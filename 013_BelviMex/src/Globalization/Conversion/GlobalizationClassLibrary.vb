@@ -33,11 +33,12 @@ Public Class Dates
                                                     value.Day, _
                                                     value.Hour, _
                                                     value.Minute, _
-                                                    value.Second)
+                                                    value.Second, _
+                                                    value.Kind)
 
         Dim dtmLocalTime As DateTime = dtmStartTime
-        ' The rebuilt value has Kind Unspecified, so ToUniversalTime always treats it as local
-        ' time and applies the local offset, even when the input was already UTC.
+        ' The rebuilt value keeps the Kind, so ToUniversalTime applies the local offset to a local
+        ' or Unspecified value and leaves a value that is already UTC unchanged.
         Dim dtmUTCTime As DateTime = dtmLocalTime.ToUniversalTime()
 
         Return (dtmUTCTime.Year.ToString("0000") & "-" & _
